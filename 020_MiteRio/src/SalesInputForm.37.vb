@@ -1,0 +1,237 @@
+Option Strict Off
+Option Explicit On
+
+Imports FarPoint.Win.Spread
+Imports GrapeCity.Win.Editors
+
+Partial Public Class SalesInputForm
+    Inherits CommonEntryForm
+
+    '入力用
+
+#Region "入力処理関連"
+
+    '-------------------------------------------------------------------------------
+    '　処理概要：品名コードがクリアされた時の処理
+    '　　　引数：INTEGER型   = PI_FirstRow:対象となる先頭行
+    '　　　戻値：なし
+    '-------------------------------------------------------------------------------
+    Private Sub SpdInput_On_HinCd_Clear(ByVal PI_FirstRow As Integer, Optional ByVal PI_RefreshTotal As Boolean = True, Optional ByVal PI_RefreshGenZaiko As Boolean = True)
+        Dim LW_ErrMsg As String = ""
+        Try
+
+            ' A slip line spans several sheet rows. Dan is a field's row offset from the
+            ' line's first row, and Retu is its column.
+            With m_SpdInfo
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, "")
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, "")
+
+                ' Warehouse cells are cleared only when warehouses are in use. Otherwise they
+                ' keep whatever they hold.
+                If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu, "")     '倉庫コード
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, "")     '倉庫名
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu, "")   '倉庫区分
+                End If
+
+                ' Units per case and cases are cleared only when that input is enabled. The
+                ' quantity cell below is reset either way.
+                If gunyUSE_IRISU_CASE = genmKyokaKbn.Ari Then
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, 0)   '入数
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, 0)   'ケース
+                End If
+
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(39).Dan, .Fld(39).Retu, "")       '仮分類コード
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, "")       '部門コード
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(40).Dan, .Fld(40).Retu, 0)       '部門名
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, 0)       '数量
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, "")       '単位コード
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(33).Dan, .Fld(33).Retu, "")       '単位
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(26).Dan, .Fld(26).Retu, "")       '課税区分
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, 0)       '単価
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, 0)       '金額
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, 0)       '消費税
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, 0)       '源泉税額
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, 0)       '原価金額
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, 0)       '粗利益
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, "")       'ロット管理ナンバー
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, "")       '商品ロットナンバー
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(34).Dan, .Fld(34).Retu, 0)       '在庫管理対象
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(35).Dan, .Fld(35).Retu, 0)       '請求金額
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(36).Dan, .Fld(36).Retu, 0)       '一般単価
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(37).Dan, .Fld(37).Retu, 0)       '一般原単価
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu, 0)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(52).Dan, .Fld(52).Retu, "")       '税率区分
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(53).Dan, .Fld(53).Retu, "")       '軽減税率区分
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(54).Dan, .Fld(54).Retu, 0)       'マージン額
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(55).Dan, .Fld(55).Retu, 0)       '手入力区分
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(56).Dan, .Fld(56).Retu, 0)       '特売区分
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(57).Dan, .Fld(57).Retu, 0)       '納品区分
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(58).Dan, .Fld(58).Retu, 0)       'マージン率
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(59).Dan, .Fld(59).Retu, 0)       '区分
+
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(60).Dan, .Fld(60).Retu, 0)       '原価合計
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(61).Dan, .Fld(61).Retu, 0)       '商品原単価
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(62).Dan, .Fld(62).Retu, 0)       '商品原単価（受注）
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(63).Dan, .Fld(63).Retu, 0)       '単価掛率
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(64).Dan, .Fld(64).Retu, 0)       '原単価掛率
+
+            End With
+
+            '-- 表示状態設定
+            SpdSetCellState_OneLine(PI_FirstRow)
+
+            ' Passing False skips the total refresh, leaving it to the caller.
+            If PI_RefreshTotal = True Then
+                Call RefreshTotal(PI_FirstRow)
+            End If
+
+        Catch ex As Exception
+            ' Frame 0 of a new StackTrace is this method, not where the exception was thrown,
+            ' so the message names this handler.
+            Dim ST As New StackTrace()
+            LW_ErrMsg = ex.Message & vbCrLf & vbCrLf & ST.GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & ST.GetFrame(0).GetMethod.Name
+        Finally
+            ' Errors are only displayed and never rethrown, so the caller carries on as if the
+            ' step had finished.
+            If LW_ErrMsg <> "" Then
+                MessageBox.Show(LW_ErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+        End Try
+    End Sub
+
+    '-------------------------------------------------------------------------------
+    '　処理概要：倉庫がセットされた時の処理
+    '　　　引数：INTEGER型   = PI_FirstRow:対象となる先頭行
+    '　　　戻値：なし
+    '-------------------------------------------------------------------------------
+    Private Sub SpdInput_On_Souko(ByVal PI_FirstRow As Integer, Optional ByVal PI_RefreshTotal As Boolean = True, Optional ByVal PI_RefreshGenZaiko As Boolean = True)
+        Dim LW_ErrMsg As String = ""
+        Dim LW_Set As Boolean = False
+        Dim LW_DenkuCd As String
+        Dim LW_HinCd As String
+        Dim LW_SokoCd As String
+        Dim LW_DenkuIdx As Integer
+        Dim LW_IrisuSu As Decimal
+        Dim LW_DenpyoKbn As Integer
+        Dim LW_GenTanka As Decimal
+        Dim LW_GenTanka2 As Decimal
+        Dim LW_GenTanka3 As Decimal
+        Dim LW_SuTsu As Integer
+        Try
+            With m_SpdInfo
+                ' All inputs are read before branching, so the lookup uses the values on the
+                ' sheet at the moment the warehouse was set.
+                LW_DenkuCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(31).Dan, .Fld(31).Retu)
+                LW_DenkuIdx = FK07_GetDenkuIdx(m_DenkuUri, LW_DenkuCd)
+                LW_SokoCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu)
+                LW_HinCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu)
+                LW_IrisuSu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu)
+                LW_SuTsu = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(34).Dan, .Fld(34).Retu)
+                LW_DenpyoKbn = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(57).Dan, .Fld(57).Retu)
+                LW_GenTanka3 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(62).Dan, .Fld(62).Retu)
+
+            End With
+
+            ' Only sales lines look up the warehouse cost. Every other kind leaves the line as
+            ' it is.
+            If LW_DenpyoKbn = FK08SwakeKbn.Uriage Then
+                '◆売上
+                '-- 倉庫の場合、倉庫・平均単価を検索し、単価にセット
+                If CalcWarehouseAvgUnitPrice(LW_SokoCd, LW_HinCd, genmTankaFl.parSur, LW_IrisuSu, m_Target.TAX_PROC_FL,
+                                    LW_SuTsu, m_KjnDate.GenkaKjnYmd, LW_GenTanka, LW_ErrMsg) = -255 Then
+                    ' Exit Sub inside Try still runs the Finally block, so any message the
+                    ' lookup wrote into LW_ErrMsg is shown before leaving. On -255 nothing on
+                    ' the line is changed.
+                    Exit Sub
+                End If
+                With m_SpdInfo
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(64).Dan, .Fld(64).Retu, LW_GenTanka, LW_Set)
+                    ' LW_Set reports whether the cell value changed. Choosing a warehouse
+                    ' whose cost equals the stored one leaves the unit price untouched.
+                    If LW_Set = True Then
+                        ' Only these six slip codes copy the cost into the unit price. For all
+                        ' other codes only the Fld(64) cell is updated.
+                        If LW_DenkuCd = "510" OrElse LW_DenkuCd = "520" OrElse LW_DenkuCd = "530" _
+                            OrElse LW_DenkuCd = "511" OrElse LW_DenkuCd = "521" OrElse LW_DenkuCd = "531" Then
+                            ' A zero warehouse cost falls back to the Fld(62) cost read
+                            ' earlier, so the price is not set to zero just because the
+                            ' warehouse has no average.
+                            If LW_GenTanka <> 0 Then
+                                LW_GenTanka2 = LW_GenTanka
+                            Else
+                                LW_GenTanka2 = LW_GenTanka3
+                            End If
+
+                            ' The sign comes only from the slip type, never from the cost. For
+                            ' example, a cost of 120 with TANKA_FUGO -1 gives -120, and a cost
+                            ' of -120 with TANKA_FUGO 1 gives 120.
+                            LW_GenTanka2 = System.Math.Abs(LW_GenTanka2) * m_DenkuUri(LW_DenkuIdx).TANKA_FUGO
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, LW_GenTanka2, LW_Set)
+
+                            If LW_Set = True Then           '単価が変更された時
+                                ' This chains into the unit price handler, which passes
+                                ' PI_RefreshTotal on, so the total refresh is decided by this
+                                ' method's caller.
+                                SpdInput_On_GenTanka(PI_FirstRow, PI_RefreshTotal)
+                            End If
+                        End If
+
+                    End If
+                End With
+            Else
+                '◆仮売上
+                '--	何もしない
+            End If
+
+        Catch ex As Exception
+            Dim ST As New StackTrace()
+            LW_ErrMsg = ex.Message & vbCrLf & vbCrLf & ST.GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & ST.GetFrame(0).GetMethod.Name
+        Finally
+            If LW_ErrMsg <> "" Then
+                MessageBox.Show(LW_ErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+        End Try
+    End Sub
+
+    '-------------------------------------------------------------------------------
+    '　処理概要：入数・ケースがフォーカスを離れた時の処理
+    '　　　引数：INTEGER型   = PI_FirstRow:対象となる先頭行
+    '　　　戻値：なし
+    '-------------------------------------------------------------------------------
+    Private Sub SpdInput_On_IriSur_CaseSur(ByVal PI_FirstRow As Integer, Optional ByVal PI_RefreshTotal As Boolean = True, Optional ByVal PI_RefreshGenZaiko As Boolean = True)
+        Dim LW_ErrMsg As String = ""
+        Dim LW_Set As Boolean = False
+        Dim LW_IrisuSu As Decimal
+        Dim LW_CaseSu As Decimal
+        Dim LW_Suryo As Decimal
+
+        Try
+            With m_SpdInfo
+                LW_IrisuSu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu)
+                LW_CaseSu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu)
+                ' Quantity is units per case times cases. For example, 12 per case and 3 cases
+                ' give 36.
+                AutoCalc_Sur(LW_IrisuSu, LW_CaseSu, LW_Suryo)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, LW_Suryo, LW_Set)
+
+                ' Downstream quantity handling runs only when the quantity cell actually
+                ' changed. Leaving the fields without editing them does not recalculate the
+                ' line.
+                If LW_Set = True Then           '数量が変更された時
+                    SpdInput_On_Sur(PI_FirstRow, PI_RefreshTotal, PI_RefreshGenZaiko)
+                End If
+            End With
+
+        Catch ex As Exception
+            Dim ST As New StackTrace()
+            LW_ErrMsg = ex.Message & vbCrLf & vbCrLf & ST.GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & ST.GetFrame(0).GetMethod.Name
+        Finally
+            If LW_ErrMsg <> "" Then
+                MessageBox.Show(LW_ErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+        End Try
+    End Sub
+#End Region
+
+End Class

@@ -1,0 +1,50 @@
+Partial Class FRM_F81_001
+    Inherits FRM_COM01_001
+
+    Friend WithEvents bgWorkerKousin As System.ComponentModel.BackgroundWorker
+    Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
+    Friend WithEvents pnl2 As System.Windows.Forms.GroupBox
+    Friend WithEvents spd1 As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spd1_Main As FarPoint.Win.Spread.SheetView
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents lblSetumei As System.Windows.Forms.Label
+    Friend WithEvents txtDummy As MiteRio.Ctl_GcColorText
+    Friend WithEvents bgWorkerHyoji As System.ComponentModel.BackgroundWorker
+    Friend WithEvents btnKensaku As System.Windows.Forms.Button
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+    Friend WithEvents pnlMeisai As System.Windows.Forms.Panel
+    Friend WithEvents pnlItiranHd As System.Windows.Forms.Panel
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents cboApproval As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents lblApprover As System.Windows.Forms.Label
+    Friend WithEvents txtApprover As MiteRio.Ctl_GcCdBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents pnlItiranBd As System.Windows.Forms.Panel
+    Friend WithEvents chkApproverSub As MiteRio.Ctl_ColorCheck
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents txtApprovalYmd As MiteRio.Ctl_GcColorDate
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents txtDenYmdTo As MiteRio.Ctl_GcColorDate
+    Friend WithEvents txtDenYmdFr As MiteRio.Ctl_GcColorDate
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents lblTanNm As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents txtTanCd As MiteRio.Ctl_GcCdBox
+    Friend WithEvents btnAllApproval As System.Windows.Forms.Button
+    Friend WithEvents btnAllNotApproval As System.Windows.Forms.Button
+    Friend WithEvents cboDenpyo As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents chkApproved As MiteRio.Ctl_ColorCheck
+    Friend WithEvents chkBack As MiteRio.Ctl_ColorCheck
+    Friend WithEvents chkApplying As MiteRio.Ctl_ColorCheck
+    Friend WithEvents cboSort As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents chkRelayzumi As MiteRio.Ctl_ColorCheck
+    Friend WithEvents ListColumn1 As GrapeCity.Win.Editors.ListColumn
+    Friend WithEvents btnEditor_MailText As System.Windows.Forms.Button
+    Friend WithEvents chkBackMail As MiteRio.Ctl_ColorCheck
+    Friend WithEvents chkApproveMail As MiteRio.Ctl_ColorCheck
+End Class

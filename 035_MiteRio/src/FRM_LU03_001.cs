@@ -1,0 +1,17 @@
+using System;
+
+namespace MiteRio
+{
+	public partial class FRM_LU03_001 : FRM_COM01_001
+	{
+		private void XlsxReport1_Error(System.Object sender, AdvanceSoftware.VBReport8.ReportErrorEventArgs e)
+		{
+			// Copied to a local because a property can't be passed by ref.
+			AdvanceSoftware.VBReport8.CellReport switchExpr = XlsxReport1;
+			Com02.Com02_JudgeVBReportError(ref switchExpr, ref e);
+			// Writes back the handler's result, since the ref call may close or replace the
+			// report.
+			XlsxReport1 = switchExpr;
+		}
+	}
+}

@@ -1,0 +1,52 @@
+Partial Class CustomerMasterForm
+    Inherits EntryFormBase
+
+    Friend WithEvents lblCurrentName As Label
+    Friend WithEvents btnUrl As Button
+    Friend WithEvents btnMail As Button
+    Friend WithEvents bgWorkerKousin As System.ComponentModel.BackgroundWorker
+    Friend WithEvents txtItiranKm As Ctl_GcColorText
+    Friend WithEvents txtBikou As Ctl_GcColorText
+    Friend WithEvents txtBikou3 As Ctl_GcColorText
+    Friend WithEvents txtBikou2 As Ctl_GcColorText
+    Friend WithEvents pnlSetumei As Panel
+    Friend WithEvents txtTokskBnrCd1 As Ctl_GcCdBox
+    Friend WithEvents lblTokskBnrNm1 As Label
+    Friend WithEvents cboTokskSyubetu As Ctl_GcColorCombo
+    Friend WithEvents txtTokskKbn5 As Ctl_GcColorText
+    Friend WithEvents txtTokskKbn4 As Ctl_GcColorText
+    Friend WithEvents txtTokskKbn3 As Ctl_GcColorText
+    Friend WithEvents txtTokskKbn2 As Ctl_GcColorText
+    Friend WithEvents txtTokskKbn1 As Ctl_GcColorText
+    Friend WithEvents BillingCustomerCodeBox As Ctl_GcCdBox
+    Friend WithEvents lblSeqskRm As Label
+    Friend WithEvents lblSeiqSim As Label
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label43 As Label
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Label14 As Label
+    Friend WithEvents Label27 As Label
+    Friend WithEvents Label23 As Label
+    Friend WithEvents Label22 As Label
+    Friend WithEvents Label10 As Label
+    Friend WithEvents lblTokskKbn5 As Label
+    Friend WithEvents lblTokskKbn4 As Label
+    Friend WithEvents lblTokskKbn3 As Label
+    Friend WithEvents lblTokskKbn2 As Label
+    Friend WithEvents lblTokskKbn1 As Label
+    Friend WithEvents Label36 As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label28 As Label
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label11 As Label
+    Friend WithEvents Label13 As Label
+    Friend WithEvents Label42 As Label
+    Friend WithEvents txtItiranNum As Ctl_GcColorNum
+    Friend WithEvents txtItiranDate As Ctl_GcColorDate
+    Friend WithEvents cboItiranCombo As Ctl_GcColorCombo
+    Friend WithEvents cboTaxProcFl As Ctl_GcColorCombo
+End Class

@@ -1,0 +1,55 @@
+Partial Class frmSysMenu
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button107 As System.Windows.Forms.Button
+    Friend WithEvents Button108 As System.Windows.Forms.Button
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button24 As System.Windows.Forms.Button
+    Friend WithEvents Button23 As System.Windows.Forms.Button
+    Friend WithEvents Button19 As System.Windows.Forms.Button
+    Friend WithEvents Button18 As System.Windows.Forms.Button
+    Friend WithEvents Button16 As System.Windows.Forms.Button
+    Friend WithEvents Button35 As System.Windows.Forms.Button
+    Friend WithEvents Button25 As System.Windows.Forms.Button
+    Friend WithEvents Button49 As System.Windows.Forms.Button
+    Friend WithEvents Button48 As System.Windows.Forms.Button
+    Friend WithEvents Button45 As System.Windows.Forms.Button
+    Friend WithEvents Button38 As System.Windows.Forms.Button
+    Friend WithEvents Button10 As System.Windows.Forms.Button
+    Friend WithEvents その他SToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuItemTanmatu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Button58 As System.Windows.Forms.Button
+    Friend WithEvents Button89 As System.Windows.Forms.Button
+    Friend WithEvents Button82 As System.Windows.Forms.Button
+    Friend WithEvents Button81 As System.Windows.Forms.Button
+    Friend WithEvents Button110 As System.Windows.Forms.Button
+    Friend WithEvents Button111 As System.Windows.Forms.Button
+    Friend WithEvents menuItemAutoUpdate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Button117 As System.Windows.Forms.Button
+    Friend WithEvents Button119 As System.Windows.Forms.Button
+    Friend WithEvents Button127 As System.Windows.Forms.Button
+    Friend WithEvents Button132 As System.Windows.Forms.Button
+    Friend WithEvents lblCloudMsg As System.Windows.Forms.Label
+    Friend WithEvents Button128 As System.Windows.Forms.Button
+    Friend WithEvents Button129 As System.Windows.Forms.Button
+    Friend WithEvents Button138 As System.Windows.Forms.Button
+    Friend WithEvents menuItemInsKaisya As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menuItemDelKaisya As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents lblTitleOsirase As System.Windows.Forms.Label
+    Friend WithEvents pnlInfo As System.Windows.Forms.Panel
+    Friend WithEvents btnInfo As System.Windows.Forms.Button
+    Friend WithEvents Button141 As System.Windows.Forms.Button
+    Friend WithEvents Button142 As System.Windows.Forms.Button
+    Friend WithEvents pnlMenu As System.Windows.Forms.Panel
+    Friend WithEvents pnlflowMenu As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents btnMenuUri As System.Windows.Forms.Button
+    Friend WithEvents btnMenuSir As System.Windows.Forms.Button
+    Friend WithEvents btnMenuZai As System.Windows.Forms.Button
+    Friend WithEvents btnMenuKai As System.Windows.Forms.Button
+    Friend WithEvents pnlfoot As System.Windows.Forms.Panel
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents pnlDoc As System.Windows.Forms.Panel
+End Class
