@@ -8,11 +8,16 @@ Public Class Com01
         Throw New NotImplementedException()
     End Function
 
-    Public Function RunSql(ByVal PI_Sql As String, Optional ByRef PO_Count As Integer = 0) As Com01Def.Com01Err
+    ' New SQL passes its values as parameters: @P1, @P2 ... in the text stand for PI_Params(0), PI_Params(1) ...
+    Public Function RunSql(ByVal PI_Sql As String) As Com01Def.Com01Err
+        Return RunSql(PI_Sql, 0)
+    End Function
+
+    Public Function RunSql(ByVal PI_Sql As String, ByRef PO_Count As Integer, ByVal ParamArray PI_Params() As Object) As Com01Def.Com01Err
         Throw New NotImplementedException()
     End Function
 
-    Public Function ExecuteAdapter(ByVal PI_Sql As String, ByRef PO_Ds As DataSet, ByVal PI_TableNm As String) As Com01Def.Com01Err
+    Public Function ExecuteAdapter(ByVal PI_Sql As String, ByRef PO_Ds As DataSet, ByVal PI_TableNm As String, ByVal ParamArray PI_Params() As Object) As Com01Def.Com01Err
         Throw New NotImplementedException()
     End Function
 
