@@ -1,0 +1,12 @@
+-- 操作ログ: one row an operation (start, end, run ...); the menu deletes rows older than the kept months.
+CREATE TABLE C16_OPERATION_LOG (
+    OPE_DATE    TIMESTAMP(3)  NOT NULL,
+    KAISYA_CD   VARCHAR(10)   NOT NULL DEFAULT '',
+    TANID       VARCHAR(10)   NOT NULL DEFAULT '',
+    TANID_NM    VARCHAR(100)  NOT NULL DEFAULT '',
+    INPMAN      VARCHAR(10)   NOT NULL DEFAULT '',
+    PG_ID       VARCHAR(10)   NOT NULL DEFAULT '',
+    SYORI       VARCHAR(50)   NOT NULL DEFAULT '',
+    NAIYOU      VARCHAR(4000) NOT NULL DEFAULT ''
+);
+CREATE INDEX C16_OPERATION_LOG_OPE_DATE ON C16_OPERATION_LOG (OPE_DATE);
