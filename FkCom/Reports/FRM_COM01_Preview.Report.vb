@@ -15,9 +15,10 @@ Partial Public Class FRM_COM01_Preview
         If m_Viewer Is Nothing Then
             m_Viewer = New ViewerControl() With {.Dock = DockStyle.Fill}
             pnlView.Controls.Add(m_Viewer)
-            m_btnPrint = New ToolStripButton("印刷")
-            m_btnClose = New ToolStripButton("閉じる")
-            Dim bar As New ToolStrip(m_btnPrint, m_btnClose) With {.Dock = DockStyle.Top, .GripStyle = ToolStripGripStyle.Hidden}
+            m_btnPrint = New ToolStripButton("印刷") With {.DisplayStyle = ToolStripItemDisplayStyle.Text}
+            m_btnClose = New ToolStripButton("閉じる") With {.DisplayStyle = ToolStripItemDisplayStyle.Text}
+            Dim bar As New ToolStrip() With {.Dock = DockStyle.Top, .GripStyle = ToolStripGripStyle.Hidden}
+            bar.Items.AddRange(New ToolStripItem() {m_btnPrint, m_btnClose})
             Me.Controls.Add(bar)
         End If
         m_Viewer.Document = PI_Document
