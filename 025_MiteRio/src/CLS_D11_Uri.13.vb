@@ -52,6 +52,7 @@ Partial Public Class CLS_D11_Uri
         None        '自動作成する回収予定データなし
         DeleteOnly  '既存のデータが残っている場合の削除のみ可能
         ReMake      '削除と新規作成を必要とする
+        NotMake = None
     End Enum
 
 

@@ -1,0 +1,150 @@
+Imports System.Globalization
+
+''' <summary>
+''' データクラス(CLS_M*/CLS_D*)の新しいSQLの読み書き。値は @P0, @P1 ... のパラメータで Com01 に渡す。
+''' 戻り値は Com01 のまま(Ok / Inv:該当なし / LockErr / PrKeyErr / その他エラー)。
+''' </summary>
+Friend Module DataSql
+
+    ''' <summary>SELECT を実行して PO_Ds に読む。</summary>
+    Friend Function SqlRead(ByVal PI_Com01 As Com01, ByVal PI_Sql As String, ByRef PO_Ds As DataSet, ByVal ParamArray PI_Vals() As Object) As Com01Def.Com01Err
+        If PO_Ds Is Nothing Then PO_Ds = New DataSet
+        Return PI_Com01.ExecuteAdapter(PI_Sql, PO_Ds, "", PI_Vals)
+    End Function
+
+    ''' <summary>INSERT / UPDATE / DELETE を実行し、件数を PO_Count に返す。</summary>
+    Friend Function SqlRun(ByVal PI_Com01 As Com01, ByVal PI_Sql As String, ByRef PO_Count As Integer, ByVal ParamArray PI_Vals() As Object) As Com01Def.Com01Err
+        Return PI_Com01.RunSql(PI_Sql, PO_Count, PI_Vals)
+    End Function
+
+    ''' <summary>
+    ''' 1行を WITH (UPDLOCK) でロックし、更新カウンタを確かめる。PI_Where は @P0 から始まる条件。
+    ''' 戻値 0:ロックOK  -100:他で更新済み(カウンタ違い)  -150:他で削除済み  -255:ロック中・エラー
+    ''' </summary>
+    Friend Function LockRow(ByVal PI_Com01 As Com01, ByVal PI_Table As String, ByVal PI_Where As String, ByVal PI_Vals() As Object,
+                            ByVal PI_OldCnter As Integer, ByVal PI_Name As String, ByRef PO_ErrMsg As String) As Integer
+        Dim ds As DataSet = Nothing
+        PO_ErrMsg = ""
+        Try
+            Select Case SqlRead(PI_Com01, "SELECT CNTER FROM " & PI_Table & " WITH (UPDLOCK) WHERE " & PI_Where, ds, PI_Vals)
+                Case Com01Def.Com01Err.Ok
+                    If PI_OldCnter <> -1 AndAlso CInt(ds.Tables(0).Rows(0)("CNTER")) <> PI_OldCnter Then
+                        PO_ErrMsg = "他の端末または他の処理から更新処理が行われています。" & PI_Name
+                        Return -100
+                    End If
+                    Return 0
+                Case Com01Def.Com01Err.Inv
+                    PO_ErrMsg = "他の端末または他の処理により削除されています。" & PI_Name
+                    Return -150
+                Case Com01Def.Com01Err.LockErr
+                    PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。" & PI_Name
+                    Return -255
+                Case Else
+                    PO_ErrMsg = "ロックに失敗しました。" & PI_Name
+                    Return -255
+            End Select
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message & vbCrLf & PI_Name
+            Return -255
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' 削除前の使用チェック: PI_Tables の各表(表名, 列名, 表の和名)に PI_Cd を使う行があるか。
+    ''' 戻値 0:未使用  -105:使用中(PO_ErrMsg に表名)  -255:エラー
+    ''' </summary>
+    Friend Function CheckInUse(ByVal PI_Com01 As Com01, ByVal PI_Tables(,) As String, ByVal PI_Cd As String,
+                               ByVal PI_What As String, ByRef PO_ErrMsg As String) As Integer
+        Dim ds As DataSet = Nothing
+        PO_ErrMsg = ""
+        Try
+            For i As Integer = 0 To PI_Tables.GetUpperBound(0)
+                ds = New DataSet
+                Select Case SqlRead(PI_Com01, "SELECT TOP 1 " & PI_Tables(i, 1) & " FROM " & PI_Tables(i, 0) &
+                                    " WHERE KAISYA_CD = @P0 AND " & PI_Tables(i, 1) & " = @P1", ds, gstrKaiCd, PI_Cd)
+                    Case Com01Def.Com01Err.Ok
+                        PO_ErrMsg = "この" & PI_What & "は" & PI_Tables(i, 2) & "で使用されているため削除できません(コード[" & PI_Cd & "])"
+                        Return -105
+                    Case Com01Def.Com01Err.Inv
+                    Case Else
+                        PO_ErrMsg = PI_Tables(i, 2) & "での使用チェックに失敗しました(コード[" & PI_Cd & "])"
+                        Return -255
+                End Select
+                ds.Dispose()
+                ds = Nothing
+            Next
+            Return 0
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message
+            Return -255
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' 大文字・小文字だけが違う同じコードが既にあるか。戻値 0:なし  -100:あり  -255:エラー
+    ''' </summary>
+    Friend Function CheckCdLower(ByVal PI_Com01 As Com01, ByVal PI_Table As String, ByVal PI_CdCol As String, ByVal PI_Cd As String,
+                                 ByVal PI_What As String, ByRef PO_ErrMsg As String) As Integer
+        Dim ds As DataSet = Nothing
+        PO_ErrMsg = ""
+        Try
+            Select Case SqlRead(PI_Com01, "SELECT " & PI_CdCol & " FROM " & PI_Table & " WHERE KAISYA_CD = @P0 AND LOWER(" & PI_CdCol &
+                                ") = LOWER(@P1) AND " & PI_CdCol & " <> @P1", ds, gstrKaiCd, PI_Cd)
+                Case Com01Def.Com01Err.Ok
+                    PO_ErrMsg = PI_What & "[" & CStr(ds.Tables(0).Rows(0)(0)) & "]が既に登録されています。大文字・小文字だけが違うコードは登録できません。"
+                    Return -100
+                Case Com01Def.Com01Err.Inv
+                    Return 0
+                Case Else
+                    PO_ErrMsg = PI_What & "の重複チェックに失敗しました。"
+                    Return -255
+            End Select
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message
+            Return -255
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Function
+
+    '--- DataRow の値 (NULL は空・0) ---
+    Friend Function DrStr(ByVal PI_Row As DataRow, ByVal PI_Col As String) As String
+        If Not PI_Row.Table.Columns.Contains(PI_Col) OrElse IsDBNull(PI_Row(PI_Col)) Then Return ""
+        Return CStr(PI_Row(PI_Col))
+    End Function
+
+    Friend Function DrInt(ByVal PI_Row As DataRow, ByVal PI_Col As String) As Integer
+        If Not PI_Row.Table.Columns.Contains(PI_Col) OrElse IsDBNull(PI_Row(PI_Col)) Then Return 0
+        Return CInt(PI_Row(PI_Col))
+    End Function
+
+    Friend Function DrDec(ByVal PI_Row As DataRow, ByVal PI_Col As String) As Decimal
+        If Not PI_Row.Table.Columns.Contains(PI_Col) OrElse IsDBNull(PI_Row(PI_Col)) Then Return 0D
+        Return CDec(PI_Row(PI_Col))
+    End Function
+
+    ''' <summary>日時の列を "yyyy/MM/dd HH:mm:ss" の文字列で返す。</summary>
+    Friend Function DrYmd(ByVal PI_Row As DataRow, ByVal PI_Col As String) As String
+        If Not PI_Row.Table.Columns.Contains(PI_Col) OrElse IsDBNull(PI_Row(PI_Col)) Then Return ""
+        Dim v As Object = PI_Row(PI_Col)
+        If TypeOf v Is Date Then Return CDate(v).ToString("yyyy/MM/dd HH:mm:ss", DateTimeFormatInfo.InvariantInfo)
+        Return CStr(v)
+    End Function
+
+    ''' <summary>日時の値: 空ならサーバー日時。</summary>
+    Friend Function YmdVal(ByVal PI_Com01 As Com01, ByVal PI_Ymd As String) As Date
+        If PI_Ymd Is Nothing OrElse PI_Ymd.Trim = "" Then PI_Ymd = PI_Com01.GetSvrTime(False)
+        Return Date.Parse(PI_Ymd, DateTimeFormatInfo.InvariantInfo)
+    End Function
+
+    ''' <summary>Nothing の文字列を空にする(パラメータ用)。</summary>
+    Friend Function NzStr(ByVal PI_Str As String) As String
+        If PI_Str Is Nothing Then Return ""
+        Return PI_Str
+    End Function
+
+End Module
