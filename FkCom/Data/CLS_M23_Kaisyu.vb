@@ -77,9 +77,9 @@ Public Class CLS_M23_Kaisyu
             End If
             PO_DataList.Clear()
 
-            sql = "SELECT * FROM M23_KAISYU WHERE KAISYA_CD = @P0 "
-            If NzStr(PI_KaisyuCd).Trim <> "" Then sql &= " AND KAISYU_CD = @P1 "
-            If PI_Kin <> 0 Then sql &= " AND TAISYO_KIN_FR <= @P2 AND TAISYO_KIN_TO >= @P2 "
+            sql = "SELECT * FROM M23_KAISYU WHERE KAISYA_CD = @P1 "
+            If NzStr(PI_KaisyuCd).Trim <> "" Then sql &= " AND KAISYU_CD = @P2 "
+            If PI_Kin <> 0 Then sql &= " AND TAISYO_KIN_FR <= @P3 AND TAISYO_KIN_TO >= @P3 "
             sql &= "ORDER BY KAISYU_CD, LINE_NO"
 
             Select Case SqlRead(m_Com01, sql, ds, gstrKaiCd, NzStr(PI_KaisyuCd).Trim, PI_Kin)
@@ -117,8 +117,8 @@ Public Class CLS_M23_Kaisyu
         Try
             PO_ErrMsg = ""
             PO_Data.Initialize()
-            Select Case SqlRead(m_Com01, "SELECT TOP 1 * FROM M23_KAISYU WHERE KAISYA_CD = @P0 AND KAISYU_CD = @P1 " &
-                                "AND TAISYO_KIN_FR <= @P2 AND TAISYO_KIN_TO >= @P2 ORDER BY LINE_NO", ds, gstrKaiCd, NzStr(PI_KaisyuCd).Trim, PI_Kin)
+            Select Case SqlRead(m_Com01, "SELECT TOP 1 * FROM M23_KAISYU WHERE KAISYA_CD = @P1 AND KAISYU_CD = @P2 " &
+                                "AND TAISYO_KIN_FR <= @P3 AND TAISYO_KIN_TO >= @P3 ORDER BY LINE_NO", ds, gstrKaiCd, NzStr(PI_KaisyuCd).Trim, PI_Kin)
                 Case Com01Def.Com01Err.Ok
                     PO_Data = SetToStruct(ds.Tables(0).Rows(0))
                     GetOneKaisyu = 0

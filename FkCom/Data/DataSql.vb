@@ -1,7 +1,7 @@
 Imports System.Globalization
 
 ''' <summary>
-''' データクラス(CLS_M*/CLS_D*)の新しいSQLの読み書き。値は @P0, @P1 ... のパラメータで Com01 に渡す。
+''' データクラス(CLS_M*/CLS_D*)の新しいSQLの読み書き。値は @P1, @P2 ... のパラメータで Com01 に渡す。
 ''' 戻り値は Com01 のまま(Ok / Inv:該当なし / LockErr / PrKeyErr / その他エラー)。
 ''' </summary>
 Friend Module DataSql
@@ -18,7 +18,7 @@ Friend Module DataSql
     End Function
 
     ''' <summary>
-    ''' 1行を WITH (UPDLOCK) でロックし、更新カウンタを確かめる。PI_Where は @P0 から始まる条件。
+    ''' 1行を WITH (UPDLOCK) でロックし、更新カウンタを確かめる。PI_Where は @P1 から始まる条件。
     ''' 戻値 0:ロックOK  -100:他で更新済み(カウンタ違い)  -150:他で削除済み  -255:ロック中・エラー
     ''' </summary>
     Friend Function LockRow(ByVal PI_Com01 As Com01, ByVal PI_Table As String, ByVal PI_Where As String, ByVal PI_Vals() As Object,
@@ -63,7 +63,7 @@ Friend Module DataSql
             For i As Integer = 0 To PI_Tables.GetUpperBound(0)
                 ds = New DataSet
                 Select Case SqlRead(PI_Com01, "SELECT TOP 1 " & PI_Tables(i, 1) & " FROM " & PI_Tables(i, 0) &
-                                    " WHERE KAISYA_CD = @P0 AND " & PI_Tables(i, 1) & " = @P1", ds, gstrKaiCd, PI_Cd)
+                                    " WHERE KAISYA_CD = @P1 AND " & PI_Tables(i, 1) & " = @P2", ds, gstrKaiCd, PI_Cd)
                     Case Com01Def.Com01Err.Ok
                         PO_ErrMsg = "この" & PI_What & "は" & PI_Tables(i, 2) & "で使用されているため削除できません(コード[" & PI_Cd & "])"
                         Return -105
@@ -92,8 +92,8 @@ Friend Module DataSql
         Dim ds As DataSet = Nothing
         PO_ErrMsg = ""
         Try
-            Select Case SqlRead(PI_Com01, "SELECT " & PI_CdCol & " FROM " & PI_Table & " WHERE KAISYA_CD = @P0 AND LOWER(" & PI_CdCol &
-                                ") = LOWER(@P1) AND " & PI_CdCol & " <> @P1", ds, gstrKaiCd, PI_Cd)
+            Select Case SqlRead(PI_Com01, "SELECT " & PI_CdCol & " FROM " & PI_Table & " WHERE KAISYA_CD = @P1 AND LOWER(" & PI_CdCol &
+                                ") = LOWER(@P2) AND " & PI_CdCol & " <> @P2", ds, gstrKaiCd, PI_Cd)
                 Case Com01Def.Com01Err.Ok
                     PO_ErrMsg = PI_What & "[" & CStr(ds.Tables(0).Rows(0)(0)) & "]が既に登録されています。大文字・小文字だけが違うコードは登録できません。"
                     Return -100
