@@ -1,0 +1,370 @@
+''' <summary>
+''' 部課マスタ M28_BUKA のアクセスクラス。読み書きは会社コード gstrKaiCd の行だけ。
+''' 戻値 0:正常  15:該当なし  -100:重複・他で更新済み  -105:使用中  -150:他で削除済み  -255:エラー。
+''' </summary>
+Public Class CLS_M28_Buka
+
+    Private Const C_TABLE As String = "M28_BUKA"
+    Private Const C_WHAT As String = "部課マスタ"
+
+    Public m_Com01 As Com01
+    Public m_Joken As gtypSearch
+
+    Public Structure gtypSearch
+        Public Cd1 As String
+        Public Cd2 As String
+        Public JigyouCd As String
+        Public Junjo As Integer
+        Public Sub Initialize()
+            Cd1 = ""
+            Cd2 = ""
+            JigyouCd = ""
+            Junjo = 0
+        End Sub
+    End Structure
+
+    Public Structure gtypBuka
+        Public CD As String
+        Public NM As String
+        Public RM As String
+        Public JIGYOU_CD As String
+        Public JIGYOU_RM As String
+        Public YAYOI_BMN As String
+        Public BUGYO_BMN As String
+        Public DAIJIN_BMN As String
+        Public TRK_YMD As String
+        Public MNT_YMD As String
+        Public INPMAN As String
+        Public CNTER As Integer
+        Public KousinSiji As MstDef.defKousin
+        Public Sub Initialize()
+            CD = ""
+            NM = ""
+            RM = ""
+            JIGYOU_CD = ""
+            JIGYOU_RM = ""
+            YAYOI_BMN = ""
+            BUGYO_BMN = ""
+            DAIJIN_BMN = ""
+            TRK_YMD = ""
+            MNT_YMD = ""
+            INPMAN = ""
+            CNTER = -1
+            KousinSiji = MstDef.defKousin.Skip
+        End Sub
+    End Structure
+
+    Public Sub New(ByRef PI_Com01 As Com01)
+        If PI_Com01 Is Nothing Then
+            Throw New Exception("CLS_M28_Buka初期化エラー  PI_Com01がNothingです")
+        End If
+        m_Com01 = PI_Com01
+        m_Joken.Initialize()
+    End Sub
+
+    ' 名称は参照先マスタから読む
+    Private Function FncSelect() As String
+        Return "SELECT M.*" & _
+               " , (SELECT JIGYOU_RM FROM M20_JIGYOUSYO AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.JIGYOU_CD = M.JIGYOU_CD) AS JIGYOU_RM" & _
+               " FROM M28_BUKA AS M "
+    End Function
+
+    '-----------------------------------------------------------
+    '部課マスタの一覧を m_Joken の条件で読む (戻値 0:正常 15:該当なし -255:エラー)
+    '-----------------------------------------------------------
+    Public Function GetBuka(ByRef PO_DataList As List(Of gtypBuka), ByRef PO_ErrMsg As String) As Integer
+        Dim ds As DataSet = Nothing
+        Dim vals As New List(Of Object)
+        GetBuka = -255
+        Try
+            PO_ErrMsg = ""
+            If PO_DataList Is Nothing Then
+                PO_ErrMsg = C_WHAT & "データを設定するリストがNothingです"
+                Exit Try
+            End If
+            PO_DataList.Clear()
+            Dim sql As String = FncSelect() & "WHERE M.KAISYA_CD = @P1 " & FncMakeWhere(vals) & "ORDER BY M.BUKA_CD" & If(m_Joken.Junjo = 0, "", " DESC")
+            vals.Insert(0, gstrKaiCd)
+            Select Case SqlRead(m_Com01, sql, ds, vals.ToArray)
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.Inv
+                    GetBuka = 15
+                    Exit Try
+                Case Else
+                    PO_ErrMsg = C_WHAT & "の読み込みに失敗しました。"
+                    Exit Try
+            End Select
+            For Each dr As DataRow In ds.Tables(0).Rows
+                PO_DataList.Add(SetToStruct(dr))
+            Next
+            GetBuka = 0
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & "CLS_M28_Buka" & vbCrLf & "GetBuka"
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Function
+
+    ' m_Joken の条件 (値は vals に足し、@P2 から)
+    Private Function FncMakeWhere(ByVal vals As List(Of Object)) As String
+        Dim s As String = ""
+        With m_Joken
+            If .Cd1 <> "" Then AddCond(s, vals, "M.BUKA_CD >= @P", .Cd1)
+            If .Cd2 <> "" Then AddCond(s, vals, "M.BUKA_CD <= @P", .Cd2)
+            If .JigyouCd <> "" Then AddCond(s, vals, "M.JIGYOU_CD = @P", .JigyouCd)
+        End With
+        Return s
+    End Function
+
+    ' 条件を1つ足す: @P は vals の次の番号
+    Private Shared Sub AddCond(ByRef s As String, ByVal vals As List(Of Object), ByVal PI_Cond As String, ByVal PI_Val As Object)
+        vals.Add(PI_Val)
+        s &= " AND " & PI_Cond.Replace("@P", "@P" & (vals.Count + 1)) & " "
+    End Sub
+
+    Private Function SetToStruct(ByVal PI_Row As DataRow) As gtypBuka
+        Dim r As New gtypBuka
+        r.Initialize()
+        r.CD = DrStr(PI_Row, "BUKA_CD")
+        r.NM = DrStr(PI_Row, "BUKA_NM")
+        r.RM = DrStr(PI_Row, "BUKA_RM")
+        r.JIGYOU_CD = DrStr(PI_Row, "JIGYOU_CD")
+        r.JIGYOU_RM = DrStr(PI_Row, "JIGYOU_RM")
+        r.YAYOI_BMN = DrStr(PI_Row, "YAYOI_BMN")
+        r.BUGYO_BMN = DrStr(PI_Row, "BUGYO_BMN")
+        r.DAIJIN_BMN = DrStr(PI_Row, "DAIJIN_BMN")
+        r.TRK_YMD = DrYmd(PI_Row, "TRK_YMD")
+        r.MNT_YMD = DrYmd(PI_Row, "MNT_YMD")
+        r.INPMAN = DrStr(PI_Row, "INPMAN")
+        r.CNTER = DrInt(PI_Row, "CNTER")
+        Return r
+    End Function
+
+    '行ロックと更新カウンタの確認 (戻値 0:OK -100:他で更新済み -150:他で削除済み -255:ロック中・エラー)
+    Public Function FncLockMyRec(ByVal PI_Cd As String, ByRef PO_ErrMsg As String, Optional ByVal PI_OldCnter As Integer = -1) As Integer
+        Return LockRow(m_Com01, C_TABLE, "KAISYA_CD = @P1 AND BUKA_CD = @P2", New Object() {gstrKaiCd, NzStr(PI_Cd)}, PI_OldCnter,
+                       "(" & C_WHAT & "　コード[" & PI_Cd & "])", PO_ErrMsg)
+    End Function
+
+    ' 保存する列と値
+    Private Shared ReadOnly C_COLS As String() = {"BUKA_CD", "BUKA_NM", "BUKA_RM", "JIGYOU_CD", "YAYOI_BMN", "BUGYO_BMN", "DAIJIN_BMN"}
+    Private Shared Function FncValues(ByRef PI_Rec As gtypBuka) As List(Of Object)
+        Dim v As New List(Of Object)
+        With PI_Rec
+            v.Add(NzStr(.CD))
+            v.Add(NzStr(.NM))
+            v.Add(NzStr(.RM))
+            v.Add(NzStr(.JIGYOU_CD))
+            v.Add(NzStr(.YAYOI_BMN))
+            v.Add(NzStr(.BUGYO_BMN))
+            v.Add(NzStr(.DAIJIN_BMN))
+        End With
+        Return v
+    End Function
+
+    '-----------------------------------------------------------
+    '追加 (PI_CanCommit True:この関数でコミット False:呼出元のトランザクション)
+    '(戻値) 0:正常  -100:主キー重複  -115:ロック中  -255:エラー
+    '-----------------------------------------------------------
+    Public Function FncInsert(ByRef PI_AddStruct As gtypBuka, ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
+        Dim bTr As Boolean = False
+        Dim cnt As Integer
+        FncInsert = -255
+        Try
+            PO_ErrMsg = ""
+            If PI_CanCommit Then
+                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
+                    Exit Try
+                End If
+                bTr = True
+            End If
+            Dim v As List(Of Object) = FncValues(PI_AddStruct)
+            v.Insert(0, gstrKaiCd)
+            v.Add(YmdVal(m_Com01, PI_AddStruct.TRK_YMD))
+            v.Add(YmdVal(m_Com01, PI_AddStruct.MNT_YMD))
+            v.Add(NzStr(PI_AddStruct.INPMAN))
+            Dim cols As String = "KAISYA_CD, " & String.Join(", ", C_COLS) & ", TRK_YMD, MNT_YMD, INPMAN, CNTER"
+            Dim prm As New List(Of String)
+            For i As Integer = 1 To v.Count
+                prm.Add("@P" & i)
+            Next
+            Select Case SqlRun(m_Com01, "INSERT INTO " & C_TABLE & " (" & cols & ") VALUES (" & String.Join(", ", prm) & ", 0)", cnt, v.ToArray)
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.PrKeyErr
+                    PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。(" & C_WHAT & "　コード[" & PI_AddStruct.CD & "])"
+                    FncInsert = -100
+                    Exit Try
+                Case Com01Def.Com01Err.LockErr
+                    PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。(" & C_WHAT & "　コード[" & PI_AddStruct.CD & "])"
+                    FncInsert = -115
+                    Exit Try
+                Case Else
+                    PO_ErrMsg = C_WHAT & "の追加に失敗しました。(コード[" & PI_AddStruct.CD & "])"
+                    Exit Try
+            End Select
+            If PI_CanCommit Then
+                m_Com01.Commit()
+                bTr = False
+            End If
+            FncInsert = 0
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & "CLS_M28_Buka" & vbCrLf & "FncInsert"
+        Finally
+            If bTr Then m_Com01.RollBack()
+        End Try
+    End Function
+
+    '-----------------------------------------------------------
+    '更新 (読んだ時の CNTER と違えば -100、削除済みなら -150)
+    '-----------------------------------------------------------
+    Public Function FncUpdate(ByRef PI_UpdStruct As gtypBuka, ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
+        Dim bTr As Boolean = False
+        Dim cnt As Integer
+        Dim ret As Integer
+        FncUpdate = -255
+        Try
+            PO_ErrMsg = ""
+            If PI_CanCommit Then
+                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
+                    Exit Try
+                End If
+                bTr = True
+            End If
+            ret = FncLockMyRec(PI_UpdStruct.CD, PO_ErrMsg, PI_UpdStruct.CNTER)
+            If ret <> 0 Then
+                FncUpdate = ret
+                Exit Try
+            End If
+            Dim v As List(Of Object) = FncValues(PI_UpdStruct)
+            Dim sets As New List(Of String)
+            For i As Integer = 0 To C_COLS.Length - 1
+                sets.Add(C_COLS(i) & " = @P" & (i + 1))
+            Next
+            v.Add(YmdVal(m_Com01, PI_UpdStruct.MNT_YMD))
+            v.Add(NzStr(PI_UpdStruct.INPMAN))
+            v.Add(gstrKaiCd)
+            v.Add(NzStr(PI_UpdStruct.CD))
+            Dim n As Integer = C_COLS.Length
+            Select Case SqlRun(m_Com01, "UPDATE " & C_TABLE & " SET " & String.Join(", ", sets) & ", MNT_YMD = @P" & (n + 1) & ", INPMAN = @P" & (n + 2) &
+                               ", CNTER = CNTER + 1 WHERE KAISYA_CD = @P" & (n + 3) & " AND BUKA_CD = @P" & (n + 4), cnt, v.ToArray)
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.LockErr
+                    PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。(" & C_WHAT & "　コード[" & PI_UpdStruct.CD & "])"
+                    FncUpdate = -115
+                    Exit Try
+                Case Else
+                    PO_ErrMsg = C_WHAT & "の更新に失敗しました。(コード[" & PI_UpdStruct.CD & "])"
+                    Exit Try
+            End Select
+            If cnt <> 1 Then
+                PO_ErrMsg = "更新データがありませんでした。(" & C_WHAT & "　コード[" & PI_UpdStruct.CD & "])"
+                Exit Try
+            End If
+            If PI_CanCommit Then
+                m_Com01.Commit()
+                bTr = False
+            End If
+            FncUpdate = 0
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & "CLS_M28_Buka" & vbCrLf & "FncUpdate"
+        Finally
+            If bTr Then m_Com01.RollBack()
+        End Try
+    End Function
+
+    '-----------------------------------------------------------
+    '削除 (他で使われていれば -105、ロックできなければロックの戻値)
+    '-----------------------------------------------------------
+    Public Function FncDelete(ByVal PI_Cd As String, ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
+        Dim bTr As Boolean = False
+        Dim cnt As Integer
+        Dim ret As Integer
+        FncDelete = -255
+        Try
+            PO_ErrMsg = ""
+            ret = FncDeleteCheck(PI_Cd, PO_ErrMsg)
+            If ret <> 0 Then
+                FncDelete = ret
+                Exit Try
+            End If
+            If PI_CanCommit Then
+                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
+                    Exit Try
+                End If
+                bTr = True
+            End If
+            ret = FncLockMyRec(PI_Cd, PO_ErrMsg)
+            If ret <> 0 Then
+                FncDelete = ret
+                Exit Try
+            End If
+            If SqlRun(m_Com01, "DELETE FROM " & C_TABLE & " WHERE KAISYA_CD = @P1 AND BUKA_CD = @P2", cnt, gstrKaiCd, NzStr(PI_Cd)) <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = C_WHAT & "の削除に失敗しました。(コード[" & PI_Cd & "])"
+                Exit Try
+            End If
+            If PI_CanCommit Then
+                m_Com01.Commit()
+                bTr = False
+            End If
+            FncDelete = 0
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & "CLS_M28_Buka" & vbCrLf & "FncDelete"
+        Finally
+            If bTr Then m_Com01.RollBack()
+        End Try
+    End Function
+
+    '削除できるか: 他の表で使われていれば -105
+    Public Function FncDeleteCheck(ByVal PI_Cd As String, ByRef PO_ErrMsg As String) As Integer
+        Return CheckInUse(m_Com01, C_USED_BY, NzStr(PI_Cd), C_WHAT, PO_ErrMsg)
+    End Function
+
+    ' このコードを使う表 (表名, 列名, 和名)
+    Private Shared ReadOnly C_USED_BY(,) As String = {
+        {"M29_TANTO", "BUKA_CD", "担当者マスタ"},
+        {"D01_MIT_HD", "BUKA_CD", "見積データ"},
+        {"D06_JYU_HD", "BUKA_CD", "受注データ"},
+        {"D11_URI_HD", "BUKA_CD", "売上データ"},
+        {"D21_HTU_HD", "BUKA_CD", "発注データ"},
+        {"D31_SIR_HD", "BUKA_CD", "仕入データ"}}
+
+    '会計ソフト連動の部門コードを他の部課が使っているか (戻値 0:なし -100:あり(PO_UseNm) -255:エラー)
+    Public Function FncCheckYayoiBmn(ByVal PI_Cd As String, ByVal PI_Bmn As String, ByRef PO_UseNm As String, ByRef PO_ErrMsg As String) As Integer
+        Return FncCheckBmn("YAYOI_BMN", PI_Cd, PI_Bmn, PO_UseNm, PO_ErrMsg)
+    End Function
+
+    Public Function FncCheckBugyoBmn(ByVal PI_Cd As String, ByVal PI_Bmn As String, ByRef PO_UseNm As String, ByRef PO_ErrMsg As String) As Integer
+        Return FncCheckBmn("BUGYO_BMN", PI_Cd, PI_Bmn, PO_UseNm, PO_ErrMsg)
+    End Function
+
+    Public Function FncCheckDaijinBmn(ByVal PI_Cd As String, ByVal PI_Bmn As String, ByRef PO_UseNm As String, ByRef PO_ErrMsg As String) As Integer
+        Return FncCheckBmn("DAIJIN_BMN", PI_Cd, PI_Bmn, PO_UseNm, PO_ErrMsg)
+    End Function
+
+    Private Function FncCheckBmn(ByVal PI_Col As String, ByVal PI_Cd As String, ByVal PI_Bmn As String, ByRef PO_UseNm As String, ByRef PO_ErrMsg As String) As Integer
+        Dim ds As DataSet = Nothing
+        PO_UseNm = ""
+        PO_ErrMsg = ""
+        Try
+            Select Case SqlRead(m_Com01, "SELECT BUKA_CD, BUKA_NM FROM M28_BUKA WHERE KAISYA_CD = @P1 AND " & PI_Col & " = @P2 AND BUKA_CD <> @P3 ORDER BY BUKA_CD", ds, gstrKaiCd, NzStr(PI_Bmn), NzStr(PI_Cd))
+                Case Com01Def.Com01Err.Ok
+                    PO_UseNm = DrStr(ds.Tables(0).Rows(0), "BUKA_CD").Trim & " " & DrStr(ds.Tables(0).Rows(0), "BUKA_NM").Trim
+                    Return -100
+                Case Com01Def.Com01Err.Inv
+                    Return 0
+                Case Else
+                    PO_ErrMsg = "部課マスタの部門コードのチェックに失敗しました。"
+                    Return -255
+            End Select
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message
+            Return -255
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Function
+
+End Class

@@ -1,0 +1,958 @@
+''' <summary>
+''' 得意先マスタ M32_TOKSK のアクセスクラス。読み書きは会社コード gstrKaiCd の行だけ。
+''' 戻値 0:正常  15:該当なし  -100:重複・他で更新済み  -105:使用中  -150:他で削除済み  -255:エラー。
+''' </summary>
+Public Class CLS_M32_Toksk
+
+    Private Const C_TABLE As String = "M32_TOKSK"
+    Private Const C_WHAT As String = "得意先マスタ"
+
+    Public m_Com01 As Com01
+    Public m_Joken As gtypSearch
+    Public myData As gtypToksk
+    Public OyaData As gtypToksk
+
+    Public Enum enmFindGaikokuFl
+        All
+        Uti
+        Soto
+    End Enum
+
+    Public Structure gtypSearch
+        Public Cd1 As String
+        Public Cd2 As String
+        Public Cd_Like As String
+        Public Km_Like As String
+        Public Nm_Like As String
+        Public JigyouCd As String
+        Public SiyoKbn As MstDef.defFindSiyoKbn
+        Public Junjo As Integer
+        Public SimeType As Integer
+        Public TaxProcKbn As Integer
+        Public GaikokuFl As enmFindGaikokuFl
+        Public SeqskCd As String
+        Public SimeYmd_Any As String
+        Public Adr_Like As String
+        Public TikuCd As String
+        Public TokskBnrCd1 As String
+        Public TokskBnrCd2 As String
+        Public TokskBnrCd3 As String
+        Public TokskBnrCd4 As String
+        Public TokskBnrCd5 As String
+        Public Sub Initialize()
+            Cd1 = ""
+            Cd2 = ""
+            Cd_Like = ""
+            Km_Like = ""
+            Nm_Like = ""
+            JigyouCd = ""
+            SiyoKbn = MstDef.defFindSiyoKbn.All
+            Junjo = 0
+            SimeType = 0
+            TaxProcKbn = 0
+            GaikokuFl = enmFindGaikokuFl.All
+            SeqskCd = ""
+            SimeYmd_Any = ""
+            Adr_Like = ""
+            TikuCd = ""
+            TokskBnrCd1 = ""
+            TokskBnrCd2 = ""
+            TokskBnrCd3 = ""
+            TokskBnrCd4 = ""
+            TokskBnrCd5 = ""
+        End Sub
+    End Structure
+
+    Public Structure gtypToksk
+        Public CD As String
+        Public NM1 As String
+        Public NM2 As String
+        Public KEISYO_NM As String
+        Public RM As String
+        Public KM As String
+        Public GAIKOKU_FL As Integer
+        Public TUKA_CD As String
+        Public POST_NO As String
+        Public ADR1 As String
+        Public ADR2 As String
+        Public ADR3 As String
+        Public ADR4 As String
+        Public TELNO As String
+        Public FAXNO As String
+        Public MAIL As String
+        Public URL As String
+        Public BIKOU As String
+        Public BIKOU2 As String
+        Public BIKOU3 As String
+        Public EIG_TNT_CD As String
+        Public EIG_TNT_RM As String
+        Public JIGYOU_CD As String
+        Public JIGYOU_RM As String
+        Public TAX_PROC_FL As Integer
+        Public GENKAKE_FL As Integer
+        Public TAX_HSU_FL As Integer
+        Public KNG_HSU_FL As Integer
+        Public OYA_FL As Integer
+        Public SEQSK_CD As String
+        Public SEQSK_RM As String
+        Public NYUKIN_GRP_KBN As Integer
+        Public SIME_TYPE As Integer
+        Public KAISYU_CD_TUDO As String
+        Public KAISYU_NM_TUDO As String
+        Public SIME_YMD1 As Integer
+        Public SIME_YMD2 As Integer
+        Public SIME_YMD3 As Integer
+        Public KAISYU_CD1 As String
+        Public KAISYU_CD2 As String
+        Public KAISYU_CD3 As String
+        Public KAISYU_NM1 As String
+        Public KAISYU_NM2 As String
+        Public KAISYU_NM3 As String
+        Public CHUKET_MD As String
+        Public CHUKET_KAISYU_CD As String
+        Public CHUKET_KAISYU_NM As String
+        Public HONKET_MD As String
+        Public HONKET_KAISYU_CD As String
+        Public HONKET_KAISYU_NM As String
+        Public YSN_T_DAY As String
+        Public YSN_T_GAK As Decimal
+        Public YSN_R_DAY As String
+        Public YSN_R_GAK As Decimal
+        Public SEK_PRN_FL As Integer
+        Public TOKSK_SYUBETU As Integer
+        Public TESUURYO_FL As Integer
+        Public TEGATA_SITE As Integer
+        Public KOZA_CD As String
+        Public KOZA_NM As String
+        Public IRAININ_NM As String
+        Public JIDO_HIKI_YOUHI As Integer
+        Public JIDO_HIKI_KOZA_FL As Integer
+        Public JIDO_BANK_CD As String
+        Public JIDO_BANK_NM As String
+        Public JIDO_SITEN_CD As String
+        Public JIDO_SITEN_NM As String
+        Public JIDO_KOZA_SYU As Integer
+        Public JIDO_KOZA_NO As String
+        Public JIDO_MEIGI As String
+        Public SOUSAI_SIRSK_CD As String
+        Public SOUSAI_SIRSK_RM As String
+        Public YAYOI_HJO As String
+        Public BUGYO_TORISK As String
+        Public DAIJIN_HJO As String
+        Public GOTANTOU As String
+        Public MIT_PRN_FL As Integer
+        Public NHN_PRN_FL As Integer
+        Public GAI_JYU_PRN_FL As Integer
+        Public TKA_SYURUI As Integer
+        Public TKA_KAKE_RATE As Decimal
+        Public TIKU_CD As String
+        Public TIKU_NM As String
+        Public TOKSK_BNR_CD1 As String
+        Public TOKSK_BNR_CD2 As String
+        Public TOKSK_BNR_CD3 As String
+        Public TOKSK_BNR_CD4 As String
+        Public TOKSK_BNR_CD5 As String
+        Public TOKSK_BNR_NM1 As String
+        Public TOKSK_BNR_NM2 As String
+        Public TOKSK_BNR_NM3 As String
+        Public TOKSK_BNR_NM4 As String
+        Public TOKSK_BNR_NM5 As String
+        Public TOKSK_KBN1 As Integer
+        Public TOKSK_KBN2 As Integer
+        Public TOKSK_KBN3 As Integer
+        Public TOKSK_KBN4 As Integer
+        Public TOKSK_KBN5 As Integer
+        Public UNSOU_CD As String
+        Public SOUFU_CD As String
+        Public SIYO_KBN As Integer
+        Public SEIQ_FL As Integer
+        Public SEIQ_SIM_YMD As String
+        Public SEIQ_KAKUTEI_YMD As String
+        Public UNSOU_NM As String
+        Public SOUFU_RM As String
+        Public BtoBUserTokskCd As String
+        Public TRK_YMD As String
+        Public MNT_YMD As String
+        Public INPMAN As String
+        Public CNTER As Integer
+        Public KousinSiji As MstDef.defKousin
+        Public Sub Initialize()
+            CD = ""
+            NM1 = ""
+            NM2 = ""
+            KEISYO_NM = ""
+            RM = ""
+            KM = ""
+            GAIKOKU_FL = 0
+            TUKA_CD = ""
+            POST_NO = ""
+            ADR1 = ""
+            ADR2 = ""
+            ADR3 = ""
+            ADR4 = ""
+            TELNO = ""
+            FAXNO = ""
+            MAIL = ""
+            URL = ""
+            BIKOU = ""
+            BIKOU2 = ""
+            BIKOU3 = ""
+            EIG_TNT_CD = ""
+            EIG_TNT_RM = ""
+            JIGYOU_CD = ""
+            JIGYOU_RM = ""
+            TAX_PROC_FL = 0
+            GENKAKE_FL = 0
+            TAX_HSU_FL = 0
+            KNG_HSU_FL = 0
+            OYA_FL = 0
+            SEQSK_CD = ""
+            SEQSK_RM = ""
+            NYUKIN_GRP_KBN = 0
+            SIME_TYPE = 0
+            KAISYU_CD_TUDO = ""
+            KAISYU_NM_TUDO = ""
+            SIME_YMD1 = 0
+            SIME_YMD2 = 0
+            SIME_YMD3 = 0
+            KAISYU_CD1 = ""
+            KAISYU_CD2 = ""
+            KAISYU_CD3 = ""
+            KAISYU_NM1 = ""
+            KAISYU_NM2 = ""
+            KAISYU_NM3 = ""
+            CHUKET_MD = ""
+            CHUKET_KAISYU_CD = ""
+            CHUKET_KAISYU_NM = ""
+            HONKET_MD = ""
+            HONKET_KAISYU_CD = ""
+            HONKET_KAISYU_NM = ""
+            YSN_T_DAY = ""
+            YSN_T_GAK = 0D
+            YSN_R_DAY = ""
+            YSN_R_GAK = 0D
+            SEK_PRN_FL = 0
+            TOKSK_SYUBETU = 0
+            TESUURYO_FL = 0
+            TEGATA_SITE = 0
+            KOZA_CD = ""
+            KOZA_NM = ""
+            IRAININ_NM = ""
+            JIDO_HIKI_YOUHI = 0
+            JIDO_HIKI_KOZA_FL = 0
+            JIDO_BANK_CD = ""
+            JIDO_BANK_NM = ""
+            JIDO_SITEN_CD = ""
+            JIDO_SITEN_NM = ""
+            JIDO_KOZA_SYU = 0
+            JIDO_KOZA_NO = ""
+            JIDO_MEIGI = ""
+            SOUSAI_SIRSK_CD = ""
+            SOUSAI_SIRSK_RM = ""
+            YAYOI_HJO = ""
+            BUGYO_TORISK = ""
+            DAIJIN_HJO = ""
+            GOTANTOU = ""
+            MIT_PRN_FL = 0
+            NHN_PRN_FL = 0
+            GAI_JYU_PRN_FL = 0
+            TKA_SYURUI = 0
+            TKA_KAKE_RATE = 0D
+            TIKU_CD = ""
+            TIKU_NM = ""
+            TOKSK_BNR_CD1 = ""
+            TOKSK_BNR_CD2 = ""
+            TOKSK_BNR_CD3 = ""
+            TOKSK_BNR_CD4 = ""
+            TOKSK_BNR_CD5 = ""
+            TOKSK_BNR_NM1 = ""
+            TOKSK_BNR_NM2 = ""
+            TOKSK_BNR_NM3 = ""
+            TOKSK_BNR_NM4 = ""
+            TOKSK_BNR_NM5 = ""
+            TOKSK_KBN1 = 0
+            TOKSK_KBN2 = 0
+            TOKSK_KBN3 = 0
+            TOKSK_KBN4 = 0
+            TOKSK_KBN5 = 0
+            UNSOU_CD = ""
+            SOUFU_CD = ""
+            SIYO_KBN = 0
+            SEIQ_FL = 0
+            SEIQ_SIM_YMD = ""
+            SEIQ_KAKUTEI_YMD = ""
+            UNSOU_NM = ""
+            SOUFU_RM = ""
+            BtoBUserTokskCd = ""
+            TRK_YMD = ""
+            MNT_YMD = ""
+            INPMAN = ""
+            CNTER = -1
+            KousinSiji = MstDef.defKousin.Skip
+        End Sub
+    End Structure
+
+    Public Sub New(ByRef PI_Com01 As Com01)
+        If PI_Com01 Is Nothing Then
+            Throw New Exception("CLS_M32_Toksk初期化エラー  PI_Com01がNothingです")
+        End If
+        m_Com01 = PI_Com01
+        m_Joken.Initialize()
+        myData.Initialize()
+        OyaData.Initialize()
+    End Sub
+
+    ' 名称は参照先マスタから読む
+    Private Function FncSelect() As String
+        Return "SELECT M.*" & _
+               " , (SELECT TAN_RM FROM M29_TANTO AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.TAN_CD = M.EIG_TNT_CD) AS EIG_TNT_RM" & _
+               " , (SELECT JIGYOU_RM FROM M20_JIGYOUSYO AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.JIGYOU_CD = M.JIGYOU_CD) AS JIGYOU_RM" & _
+               " , (SELECT TOKSK_RM FROM M32_TOKSK AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.TOKSK_CD = M.SEQSK_CD) AS SEQSK_RM" & _
+               " , (SELECT KAISYU_NM FROM M23_KAISYU AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.KAISYU_CD = M.KAISYU_CD_TUDO AND X.LINE_NO = 1) AS KAISYU_NM_TUDO" & _
+               " , (SELECT KAISYU_NM FROM M23_KAISYU AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.KAISYU_CD = M.KAISYU_CD1 AND X.LINE_NO = 1) AS KAISYU_NM1" & _
+               " , (SELECT KAISYU_NM FROM M23_KAISYU AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.KAISYU_CD = M.KAISYU_CD2 AND X.LINE_NO = 1) AS KAISYU_NM2" & _
+               " , (SELECT KAISYU_NM FROM M23_KAISYU AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.KAISYU_CD = M.KAISYU_CD3 AND X.LINE_NO = 1) AS KAISYU_NM3" & _
+               " , (SELECT KAISYU_NM FROM M23_KAISYU AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.KAISYU_CD = M.CHUKET_KAISYU_CD AND X.LINE_NO = 1) AS CHUKET_KAISYU_NM" & _
+               " , (SELECT KAISYU_NM FROM M23_KAISYU AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.KAISYU_CD = M.HONKET_KAISYU_CD AND X.LINE_NO = 1) AS HONKET_KAISYU_NM" & _
+               " , (SELECT KOZA_NM FROM M24_KOZA AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.KOZA_CD = M.KOZA_CD) AS KOZA_NM" & _
+               " , (SELECT SIRSK_RM FROM M42_SIRSK AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.SIRSK_CD = M.SOUSAI_SIRSK_CD) AS SOUSAI_SIRSK_RM" & _
+               " , (SELECT TIKU_NM FROM M27_TIKU AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.TIKU_CD = M.TIKU_CD) AS TIKU_NM" & _
+               " , (SELECT TOKSK_BNR_NM FROM M31_TOKSK_BNR AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.TOKSK_BNR_CD = M.TOKSK_BNR_CD1 AND X.TOKSK_BNR_KBN = '1') AS TOKSK_BNR_NM1" & _
+               " , (SELECT TOKSK_BNR_NM FROM M31_TOKSK_BNR AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.TOKSK_BNR_CD = M.TOKSK_BNR_CD2 AND X.TOKSK_BNR_KBN = '2') AS TOKSK_BNR_NM2" & _
+               " , (SELECT TOKSK_BNR_NM FROM M31_TOKSK_BNR AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.TOKSK_BNR_CD = M.TOKSK_BNR_CD3 AND X.TOKSK_BNR_KBN = '3') AS TOKSK_BNR_NM3" & _
+               " , (SELECT TOKSK_BNR_NM FROM M31_TOKSK_BNR AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.TOKSK_BNR_CD = M.TOKSK_BNR_CD4 AND X.TOKSK_BNR_KBN = '4') AS TOKSK_BNR_NM4" & _
+               " , (SELECT TOKSK_BNR_NM FROM M31_TOKSK_BNR AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.TOKSK_BNR_CD = M.TOKSK_BNR_CD5 AND X.TOKSK_BNR_KBN = '5') AS TOKSK_BNR_NM5" & _
+               " FROM M32_TOKSK AS M "
+    End Function
+
+    '-----------------------------------------------------------
+    '得意先マスタの一覧を m_Joken の条件で読む (戻値 0:正常 15:該当なし -255:エラー)
+    '-----------------------------------------------------------
+    Public Function GetToksk(ByRef PO_DataList As List(Of gtypToksk), ByRef PO_ErrMsg As String) As Integer
+        Dim ds As DataSet = Nothing
+        Dim vals As New List(Of Object)
+        GetToksk = -255
+        Try
+            PO_ErrMsg = ""
+            If PO_DataList Is Nothing Then
+                PO_ErrMsg = C_WHAT & "データを設定するリストがNothingです"
+                Exit Try
+            End If
+            PO_DataList.Clear()
+            Dim sql As String = FncSelect() & "WHERE M.KAISYA_CD = @P1 " & FncMakeWhere(vals) & "ORDER BY M.TOKSK_CD" & If(m_Joken.Junjo = 0, "", " DESC")
+            vals.Insert(0, gstrKaiCd)
+            Select Case SqlRead(m_Com01, sql, ds, vals.ToArray)
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.Inv
+                    GetToksk = 15
+                    Exit Try
+                Case Else
+                    PO_ErrMsg = C_WHAT & "の読み込みに失敗しました。"
+                    Exit Try
+            End Select
+            For Each dr As DataRow In ds.Tables(0).Rows
+                PO_DataList.Add(SetToStruct(dr))
+            Next
+            GetToksk = 0
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & "CLS_M32_Toksk" & vbCrLf & "GetToksk"
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Function
+
+    ' m_Joken の条件 (値は vals に足し、@P2 から)
+    Private Function FncMakeWhere(ByVal vals As List(Of Object)) As String
+        Dim s As String = ""
+        With m_Joken
+            If .Cd1 <> "" Then AddCond(s, vals, "M.TOKSK_CD >= @P", .Cd1)
+            If .Cd2 <> "" Then AddCond(s, vals, "M.TOKSK_CD <= @P", .Cd2)
+            If .Cd_Like <> "" Then AddCond(s, vals, "M.TOKSK_CD LIKE @P", "%" & .Cd_Like & "%")
+            If .Km_Like <> "" Then AddCond(s, vals, "M.TOKSK_KM LIKE @P", "%" & .Km_Like & "%")
+            If .Nm_Like <> "" Then AddCond(s, vals, "(M.TOKSK_NM1 LIKE @P OR M.TOKSK_NM2 LIKE @P)", "%" & .Nm_Like & "%")
+            If .JigyouCd <> "" Then AddCond(s, vals, "M.JIGYOU_CD = @P", .JigyouCd)
+            If .SiyoKbn <> MstDef.defFindSiyoKbn.All Then AddCond(s, vals, "M.SIYO_KBN = @P", CInt(.SiyoKbn))
+            If .SimeType <> 0 Then s &= " AND M.SIME_TYPE IN (" & FncBitList(.SimeType, {CInt(FKDef.genmSimeType.Tuki)}, {CInt(FKDef.genmSimeType.Syu)}, {CInt(FKDef.genmSimeType.Tudo)}) & ") "
+            If .TaxProcKbn <> 0 Then s &= " AND M.TAX_PROC_FL IN (" & FncBitList(.TaxProcKbn, {CInt(FKDef.genmTaxProcFl.SeiqSoto)}, {CInt(FKDef.genmTaxProcFl.DenSoto), CInt(FKDef.genmTaxProcFl.DenMeisaiSoto)}, {CInt(FKDef.genmTaxProcFl.DenUti)}, {CInt(FKDef.genmTaxProcFl.Nasi)}) & ") "
+            If .GaikokuFl = enmFindGaikokuFl.Uti Then AddCond(s, vals, "M.GAIKOKU_FL = @P", CInt(FKDef.genmGaikokuFl.Kokunai))
+            If .GaikokuFl = enmFindGaikokuFl.Soto Then AddCond(s, vals, "M.GAIKOKU_FL = @P", CInt(FKDef.genmGaikokuFl.Kokugai))
+            If IsNumeric(.SimeYmd_Any) Then AddCond(s, vals, "(M.SIME_YMD1 = @P OR M.SIME_YMD2 = @P OR M.SIME_YMD3 = @P)", CInt(.SimeYmd_Any))
+            If .Adr_Like <> "" Then AddCond(s, vals, "(M.ADR1 LIKE @P OR M.ADR2 LIKE @P OR M.ADR3 LIKE @P OR M.ADR4 LIKE @P)", "%" & .Adr_Like & "%")
+            If .TikuCd <> "" Then AddCond(s, vals, "M.TIKU_CD = @P", .TikuCd)
+            If .SeqskCd <> "" Then AddCond(s, vals, "M.SEQSK_CD = @P", .SeqskCd)
+            If .TokskBnrCd1 <> "" Then AddCond(s, vals, "M.TOKSK_BNR_CD1 = @P", .TokskBnrCd1)
+            If .TokskBnrCd2 <> "" Then AddCond(s, vals, "M.TOKSK_BNR_CD2 = @P", .TokskBnrCd2)
+            If .TokskBnrCd3 <> "" Then AddCond(s, vals, "M.TOKSK_BNR_CD3 = @P", .TokskBnrCd3)
+            If .TokskBnrCd4 <> "" Then AddCond(s, vals, "M.TOKSK_BNR_CD4 = @P", .TokskBnrCd4)
+            If .TokskBnrCd5 <> "" Then AddCond(s, vals, "M.TOKSK_BNR_CD5 = @P", .TokskBnrCd5)
+        End With
+        Return s
+    End Function
+
+    ' 条件を1つ足す: @P は vals の次の番号
+    Private Shared Sub AddCond(ByRef s As String, ByVal vals As List(Of Object), ByVal PI_Cond As String, ByVal PI_Val As Object)
+        vals.Add(PI_Val)
+        s &= " AND " & PI_Cond.Replace("@P", "@P" & (vals.Count + 1)) & " "
+    End Sub
+
+    Private Function SetToStruct(ByVal PI_Row As DataRow) As gtypToksk
+        Dim r As New gtypToksk
+        r.Initialize()
+        r.CD = DrStr(PI_Row, "TOKSK_CD")
+        r.NM1 = DrStr(PI_Row, "TOKSK_NM1")
+        r.NM2 = DrStr(PI_Row, "TOKSK_NM2")
+        r.KEISYO_NM = DrStr(PI_Row, "KEISYO_NM")
+        r.RM = DrStr(PI_Row, "TOKSK_RM")
+        r.KM = DrStr(PI_Row, "TOKSK_KM")
+        r.GAIKOKU_FL = DrInt(PI_Row, "GAIKOKU_FL")
+        r.TUKA_CD = DrStr(PI_Row, "TUKA_CD")
+        r.POST_NO = DrStr(PI_Row, "POST_NO")
+        r.ADR1 = DrStr(PI_Row, "ADR1")
+        r.ADR2 = DrStr(PI_Row, "ADR2")
+        r.ADR3 = DrStr(PI_Row, "ADR3")
+        r.ADR4 = DrStr(PI_Row, "ADR4")
+        r.TELNO = DrStr(PI_Row, "TELNO")
+        r.FAXNO = DrStr(PI_Row, "FAXNO")
+        r.MAIL = DrStr(PI_Row, "MAIL")
+        r.URL = DrStr(PI_Row, "URL")
+        r.BIKOU = DrStr(PI_Row, "BIKOU")
+        r.BIKOU2 = DrStr(PI_Row, "BIKOU2")
+        r.BIKOU3 = DrStr(PI_Row, "BIKOU3")
+        r.EIG_TNT_CD = DrStr(PI_Row, "EIG_TNT_CD")
+        r.EIG_TNT_RM = DrStr(PI_Row, "EIG_TNT_RM")
+        r.JIGYOU_CD = DrStr(PI_Row, "JIGYOU_CD")
+        r.JIGYOU_RM = DrStr(PI_Row, "JIGYOU_RM")
+        r.TAX_PROC_FL = DrInt(PI_Row, "TAX_PROC_FL")
+        r.GENKAKE_FL = DrInt(PI_Row, "GENKAKE_FL")
+        r.TAX_HSU_FL = DrInt(PI_Row, "TAX_HSU_FL")
+        r.KNG_HSU_FL = DrInt(PI_Row, "KNG_HSU_FL")
+        r.OYA_FL = DrInt(PI_Row, "OYA_FL")
+        r.SEQSK_CD = DrStr(PI_Row, "SEQSK_CD")
+        r.SEQSK_RM = DrStr(PI_Row, "SEQSK_RM")
+        r.NYUKIN_GRP_KBN = DrInt(PI_Row, "NYUKIN_GRP_KBN")
+        r.SIME_TYPE = DrInt(PI_Row, "SIME_TYPE")
+        r.KAISYU_CD_TUDO = DrStr(PI_Row, "KAISYU_CD_TUDO")
+        r.KAISYU_NM_TUDO = DrStr(PI_Row, "KAISYU_NM_TUDO")
+        r.SIME_YMD1 = DrInt(PI_Row, "SIME_YMD1")
+        r.SIME_YMD2 = DrInt(PI_Row, "SIME_YMD2")
+        r.SIME_YMD3 = DrInt(PI_Row, "SIME_YMD3")
+        r.KAISYU_CD1 = DrStr(PI_Row, "KAISYU_CD1")
+        r.KAISYU_CD2 = DrStr(PI_Row, "KAISYU_CD2")
+        r.KAISYU_CD3 = DrStr(PI_Row, "KAISYU_CD3")
+        r.KAISYU_NM1 = DrStr(PI_Row, "KAISYU_NM1")
+        r.KAISYU_NM2 = DrStr(PI_Row, "KAISYU_NM2")
+        r.KAISYU_NM3 = DrStr(PI_Row, "KAISYU_NM3")
+        r.CHUKET_MD = DrStr(PI_Row, "CHUKET_MD")
+        r.CHUKET_KAISYU_CD = DrStr(PI_Row, "CHUKET_KAISYU_CD")
+        r.CHUKET_KAISYU_NM = DrStr(PI_Row, "CHUKET_KAISYU_NM")
+        r.HONKET_MD = DrStr(PI_Row, "HONKET_MD")
+        r.HONKET_KAISYU_CD = DrStr(PI_Row, "HONKET_KAISYU_CD")
+        r.HONKET_KAISYU_NM = DrStr(PI_Row, "HONKET_KAISYU_NM")
+        r.YSN_T_DAY = DrStr(PI_Row, "YSN_T_DAY")
+        r.YSN_T_GAK = DrDec(PI_Row, "YSN_T_GAK")
+        r.YSN_R_DAY = DrStr(PI_Row, "YSN_R_DAY")
+        r.YSN_R_GAK = DrDec(PI_Row, "YSN_R_GAK")
+        r.SEK_PRN_FL = DrInt(PI_Row, "SEK_PRN_FL")
+        r.TOKSK_SYUBETU = DrInt(PI_Row, "TOKSK_SYUBETU")
+        r.TESUURYO_FL = DrInt(PI_Row, "TESUURYO_FL")
+        r.TEGATA_SITE = DrInt(PI_Row, "TEGATA_SITE")
+        r.KOZA_CD = DrStr(PI_Row, "KOZA_CD")
+        r.KOZA_NM = DrStr(PI_Row, "KOZA_NM")
+        r.IRAININ_NM = DrStr(PI_Row, "IRAININ_NM")
+        r.JIDO_HIKI_YOUHI = DrInt(PI_Row, "JIDO_HIKI_YOUHI")
+        r.JIDO_HIKI_KOZA_FL = DrInt(PI_Row, "JIDO_HIKI_KOZA_FL")
+        r.JIDO_BANK_CD = DrStr(PI_Row, "JIDO_BANK_CD")
+        r.JIDO_BANK_NM = DrStr(PI_Row, "JIDO_BANK_NM")
+        r.JIDO_SITEN_CD = DrStr(PI_Row, "JIDO_SITEN_CD")
+        r.JIDO_SITEN_NM = DrStr(PI_Row, "JIDO_SITEN_NM")
+        r.JIDO_KOZA_SYU = DrInt(PI_Row, "JIDO_KOZA_SYU")
+        r.JIDO_KOZA_NO = DrStr(PI_Row, "JIDO_KOZA_NO")
+        r.JIDO_MEIGI = DrStr(PI_Row, "JIDO_MEIGI")
+        r.SOUSAI_SIRSK_CD = DrStr(PI_Row, "SOUSAI_SIRSK_CD")
+        r.SOUSAI_SIRSK_RM = DrStr(PI_Row, "SOUSAI_SIRSK_RM")
+        r.YAYOI_HJO = DrStr(PI_Row, "YAYOI_HJO")
+        r.BUGYO_TORISK = DrStr(PI_Row, "BUGYO_TORISK")
+        r.DAIJIN_HJO = DrStr(PI_Row, "DAIJIN_HJO")
+        r.GOTANTOU = DrStr(PI_Row, "GOTANTOU")
+        r.MIT_PRN_FL = DrInt(PI_Row, "MIT_PRN_FL")
+        r.NHN_PRN_FL = DrInt(PI_Row, "NHN_PRN_FL")
+        r.GAI_JYU_PRN_FL = DrInt(PI_Row, "GAI_JYU_PRN_FL")
+        r.TKA_SYURUI = DrInt(PI_Row, "TKA_SYURUI")
+        r.TKA_KAKE_RATE = DrDec(PI_Row, "TKA_KAKE_RATE")
+        r.TIKU_CD = DrStr(PI_Row, "TIKU_CD")
+        r.TIKU_NM = DrStr(PI_Row, "TIKU_NM")
+        r.TOKSK_BNR_CD1 = DrStr(PI_Row, "TOKSK_BNR_CD1")
+        r.TOKSK_BNR_CD2 = DrStr(PI_Row, "TOKSK_BNR_CD2")
+        r.TOKSK_BNR_CD3 = DrStr(PI_Row, "TOKSK_BNR_CD3")
+        r.TOKSK_BNR_CD4 = DrStr(PI_Row, "TOKSK_BNR_CD4")
+        r.TOKSK_BNR_CD5 = DrStr(PI_Row, "TOKSK_BNR_CD5")
+        r.TOKSK_BNR_NM1 = DrStr(PI_Row, "TOKSK_BNR_NM1")
+        r.TOKSK_BNR_NM2 = DrStr(PI_Row, "TOKSK_BNR_NM2")
+        r.TOKSK_BNR_NM3 = DrStr(PI_Row, "TOKSK_BNR_NM3")
+        r.TOKSK_BNR_NM4 = DrStr(PI_Row, "TOKSK_BNR_NM4")
+        r.TOKSK_BNR_NM5 = DrStr(PI_Row, "TOKSK_BNR_NM5")
+        r.TOKSK_KBN1 = DrInt(PI_Row, "TOKSK_KBN1")
+        r.TOKSK_KBN2 = DrInt(PI_Row, "TOKSK_KBN2")
+        r.TOKSK_KBN3 = DrInt(PI_Row, "TOKSK_KBN3")
+        r.TOKSK_KBN4 = DrInt(PI_Row, "TOKSK_KBN4")
+        r.TOKSK_KBN5 = DrInt(PI_Row, "TOKSK_KBN5")
+        r.UNSOU_CD = DrStr(PI_Row, "UNSOU_CD")
+        r.SOUFU_CD = DrStr(PI_Row, "SOUFU_CD")
+        r.SIYO_KBN = DrInt(PI_Row, "SIYO_KBN")
+        r.SEIQ_FL = DrInt(PI_Row, "SEIQ_FL")
+        r.SEIQ_SIM_YMD = DrStr(PI_Row, "SEIQ_SIM_YMD")
+        r.SEIQ_KAKUTEI_YMD = DrStr(PI_Row, "SEIQ_KAKUTEI_YMD")
+        r.TRK_YMD = DrYmd(PI_Row, "TRK_YMD")
+        r.MNT_YMD = DrYmd(PI_Row, "MNT_YMD")
+        r.INPMAN = DrStr(PI_Row, "INPMAN")
+        r.CNTER = DrInt(PI_Row, "CNTER")
+        Return r
+    End Function
+
+    Public Function GetOneToksk(ByVal PI_Cd As String, ByRef PO_ErrMsg As String, Optional ByVal PI_FindSiyoKbn As MstDef.defFindSiyoKbn = MstDef.defFindSiyoKbn.All) As Integer
+        Dim ds As DataSet = Nothing
+        GetOneToksk = -255
+        Try
+            PO_ErrMsg = ""
+            myData.Initialize()
+            OyaData.Initialize()
+            Dim sql As String = FncSelect() & "WHERE M.KAISYA_CD = @P1 AND M.TOKSK_CD = @P2 "
+            If PI_FindSiyoKbn <> MstDef.defFindSiyoKbn.All Then sql &= " AND M.SIYO_KBN = @P3 "
+            Select Case SqlRead(m_Com01, sql, ds, gstrKaiCd, NzStr(PI_Cd), CInt(PI_FindSiyoKbn))
+                Case Com01Def.Com01Err.Ok
+                    myData = SetToStruct(ds.Tables(0).Rows(0))
+                    GetOneToksk = FncReadOya(myData, PO_ErrMsg)
+                Case Com01Def.Com01Err.Inv
+                    GetOneToksk = 15
+                Case Else
+                    PO_ErrMsg = C_WHAT & "の読み込みに失敗しました。(コード[" & PI_Cd & "])"
+            End Select
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & "CLS_M32_Toksk" & vbCrLf & "GetOneToksk"
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Function
+
+    '大文字・小文字だけが違う同じコードがあるか (戻値 0:なし -100:あり -255:エラー)
+    Public Function CheckCd_Lower(ByVal PI_Cd As String, ByRef PO_ErrMsg As String) As Integer
+        Return CheckCdLower(m_Com01, C_TABLE, "TOKSK_CD", NzStr(PI_Cd), C_WHAT & "コード", PO_ErrMsg)
+    End Function
+
+    '行ロックと更新カウンタの確認 (戻値 0:OK -100:他で更新済み -150:他で削除済み -255:ロック中・エラー)
+    Public Function FncLockMyRec(ByVal PI_Cd As String, ByRef PO_ErrMsg As String, Optional ByVal PI_OldCnter As Integer = -1) As Integer
+        Return LockRow(m_Com01, C_TABLE, "KAISYA_CD = @P1 AND TOKSK_CD = @P2", New Object() {gstrKaiCd, NzStr(PI_Cd)}, PI_OldCnter,
+                       "(" & C_WHAT & "　コード[" & PI_Cd & "])", PO_ErrMsg)
+    End Function
+
+    ' 保存する列と値
+    Private Shared ReadOnly C_COLS As String() = {"TOKSK_CD", "TOKSK_NM1", "TOKSK_NM2", "KEISYO_NM", "TOKSK_RM", "TOKSK_KM", "GAIKOKU_FL", "TUKA_CD", "POST_NO", "ADR1", "ADR2", "ADR3", "ADR4", "TELNO", "FAXNO", "MAIL", "URL", "BIKOU", "BIKOU2", "BIKOU3", "EIG_TNT_CD", "JIGYOU_CD", "TAX_PROC_FL", "GENKAKE_FL", "TAX_HSU_FL", "KNG_HSU_FL", "OYA_FL", "SEQSK_CD", "NYUKIN_GRP_KBN", "SIME_TYPE", "KAISYU_CD_TUDO", "SIME_YMD1", "SIME_YMD2", "SIME_YMD3", "KAISYU_CD1", "KAISYU_CD2", "KAISYU_CD3", "CHUKET_MD", "CHUKET_KAISYU_CD", "HONKET_MD", "HONKET_KAISYU_CD", "YSN_T_DAY", "YSN_T_GAK", "YSN_R_DAY", "YSN_R_GAK", "SEK_PRN_FL", "TOKSK_SYUBETU", "TESUURYO_FL", "TEGATA_SITE", "KOZA_CD", "IRAININ_NM", "JIDO_HIKI_YOUHI", "JIDO_HIKI_KOZA_FL", "JIDO_BANK_CD", "JIDO_BANK_NM", "JIDO_SITEN_CD", "JIDO_SITEN_NM", "JIDO_KOZA_SYU", "JIDO_KOZA_NO", "JIDO_MEIGI", "SOUSAI_SIRSK_CD", "YAYOI_HJO", "BUGYO_TORISK", "DAIJIN_HJO", "GOTANTOU", "MIT_PRN_FL", "NHN_PRN_FL", "GAI_JYU_PRN_FL", "TKA_SYURUI", "TKA_KAKE_RATE", "TIKU_CD", "TOKSK_BNR_CD1", "TOKSK_BNR_CD2", "TOKSK_BNR_CD3", "TOKSK_BNR_CD4", "TOKSK_BNR_CD5", "TOKSK_KBN1", "TOKSK_KBN2", "TOKSK_KBN3", "TOKSK_KBN4", "TOKSK_KBN5", "UNSOU_CD", "SOUFU_CD", "SIYO_KBN", "SEIQ_FL", "SEIQ_SIM_YMD", "SEIQ_KAKUTEI_YMD"}
+    Private Shared Function FncValues(ByRef PI_Rec As gtypToksk) As List(Of Object)
+        Dim v As New List(Of Object)
+        With PI_Rec
+            v.Add(NzStr(.CD))
+            v.Add(NzStr(.NM1))
+            v.Add(NzStr(.NM2))
+            v.Add(NzStr(.KEISYO_NM))
+            v.Add(NzStr(.RM))
+            v.Add(NzStr(.KM))
+            v.Add(CInt(.GAIKOKU_FL))
+            v.Add(NzStr(.TUKA_CD))
+            v.Add(NzStr(.POST_NO))
+            v.Add(NzStr(.ADR1))
+            v.Add(NzStr(.ADR2))
+            v.Add(NzStr(.ADR3))
+            v.Add(NzStr(.ADR4))
+            v.Add(NzStr(.TELNO))
+            v.Add(NzStr(.FAXNO))
+            v.Add(NzStr(.MAIL))
+            v.Add(NzStr(.URL))
+            v.Add(NzStr(.BIKOU))
+            v.Add(NzStr(.BIKOU2))
+            v.Add(NzStr(.BIKOU3))
+            v.Add(NzStr(.EIG_TNT_CD))
+            v.Add(NzStr(.JIGYOU_CD))
+            v.Add(CInt(.TAX_PROC_FL))
+            v.Add(CInt(.GENKAKE_FL))
+            v.Add(CInt(.TAX_HSU_FL))
+            v.Add(CInt(.KNG_HSU_FL))
+            v.Add(CInt(.OYA_FL))
+            v.Add(NzStr(.SEQSK_CD))
+            v.Add(CInt(.NYUKIN_GRP_KBN))
+            v.Add(CInt(.SIME_TYPE))
+            v.Add(NzStr(.KAISYU_CD_TUDO))
+            v.Add(CInt(.SIME_YMD1))
+            v.Add(CInt(.SIME_YMD2))
+            v.Add(CInt(.SIME_YMD3))
+            v.Add(NzStr(.KAISYU_CD1))
+            v.Add(NzStr(.KAISYU_CD2))
+            v.Add(NzStr(.KAISYU_CD3))
+            v.Add(NzStr(.CHUKET_MD))
+            v.Add(NzStr(.CHUKET_KAISYU_CD))
+            v.Add(NzStr(.HONKET_MD))
+            v.Add(NzStr(.HONKET_KAISYU_CD))
+            v.Add(NzStr(.YSN_T_DAY))
+            v.Add(CDec(.YSN_T_GAK))
+            v.Add(NzStr(.YSN_R_DAY))
+            v.Add(CDec(.YSN_R_GAK))
+            v.Add(CInt(.SEK_PRN_FL))
+            v.Add(CInt(.TOKSK_SYUBETU))
+            v.Add(CInt(.TESUURYO_FL))
+            v.Add(CInt(.TEGATA_SITE))
+            v.Add(NzStr(.KOZA_CD))
+            v.Add(NzStr(.IRAININ_NM))
+            v.Add(CInt(.JIDO_HIKI_YOUHI))
+            v.Add(CInt(.JIDO_HIKI_KOZA_FL))
+            v.Add(NzStr(.JIDO_BANK_CD))
+            v.Add(NzStr(.JIDO_BANK_NM))
+            v.Add(NzStr(.JIDO_SITEN_CD))
+            v.Add(NzStr(.JIDO_SITEN_NM))
+            v.Add(CInt(.JIDO_KOZA_SYU))
+            v.Add(NzStr(.JIDO_KOZA_NO))
+            v.Add(NzStr(.JIDO_MEIGI))
+            v.Add(NzStr(.SOUSAI_SIRSK_CD))
+            v.Add(NzStr(.YAYOI_HJO))
+            v.Add(NzStr(.BUGYO_TORISK))
+            v.Add(NzStr(.DAIJIN_HJO))
+            v.Add(NzStr(.GOTANTOU))
+            v.Add(CInt(.MIT_PRN_FL))
+            v.Add(CInt(.NHN_PRN_FL))
+            v.Add(CInt(.GAI_JYU_PRN_FL))
+            v.Add(CInt(.TKA_SYURUI))
+            v.Add(CDec(.TKA_KAKE_RATE))
+            v.Add(NzStr(.TIKU_CD))
+            v.Add(NzStr(.TOKSK_BNR_CD1))
+            v.Add(NzStr(.TOKSK_BNR_CD2))
+            v.Add(NzStr(.TOKSK_BNR_CD3))
+            v.Add(NzStr(.TOKSK_BNR_CD4))
+            v.Add(NzStr(.TOKSK_BNR_CD5))
+            v.Add(CInt(.TOKSK_KBN1))
+            v.Add(CInt(.TOKSK_KBN2))
+            v.Add(CInt(.TOKSK_KBN3))
+            v.Add(CInt(.TOKSK_KBN4))
+            v.Add(CInt(.TOKSK_KBN5))
+            v.Add(NzStr(.UNSOU_CD))
+            v.Add(NzStr(.SOUFU_CD))
+            v.Add(CInt(.SIYO_KBN))
+            v.Add(CInt(.SEIQ_FL))
+            v.Add(NzStr(.SEIQ_SIM_YMD))
+            v.Add(NzStr(.SEIQ_KAKUTEI_YMD))
+        End With
+        Return v
+    End Function
+
+    '-----------------------------------------------------------
+    '追加 (PI_CanCommit True:この関数でコミット False:呼出元のトランザクション)
+    '(戻値) 0:正常  -100:主キー重複  -115:ロック中  -255:エラー
+    '-----------------------------------------------------------
+    Public Function FncInsert(ByRef PI_AddStruct As gtypToksk, ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
+        Dim bTr As Boolean = False
+        Dim cnt As Integer
+        FncInsert = -255
+        Try
+            PO_ErrMsg = ""
+            If PI_CanCommit Then
+                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
+                    Exit Try
+                End If
+                bTr = True
+            End If
+            Dim v As List(Of Object) = FncValues(PI_AddStruct)
+            v.Insert(0, gstrKaiCd)
+            v.Add(YmdVal(m_Com01, PI_AddStruct.TRK_YMD))
+            v.Add(YmdVal(m_Com01, PI_AddStruct.MNT_YMD))
+            v.Add(NzStr(PI_AddStruct.INPMAN))
+            Dim cols As String = "KAISYA_CD, " & String.Join(", ", C_COLS) & ", TRK_YMD, MNT_YMD, INPMAN, CNTER"
+            Dim prm As New List(Of String)
+            For i As Integer = 1 To v.Count
+                prm.Add("@P" & i)
+            Next
+            Select Case SqlRun(m_Com01, "INSERT INTO " & C_TABLE & " (" & cols & ") VALUES (" & String.Join(", ", prm) & ", 0)", cnt, v.ToArray)
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.PrKeyErr
+                    PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。(" & C_WHAT & "　コード[" & PI_AddStruct.CD & "])"
+                    FncInsert = -100
+                    Exit Try
+                Case Com01Def.Com01Err.LockErr
+                    PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。(" & C_WHAT & "　コード[" & PI_AddStruct.CD & "])"
+                    FncInsert = -115
+                    Exit Try
+                Case Else
+                    PO_ErrMsg = C_WHAT & "の追加に失敗しました。(コード[" & PI_AddStruct.CD & "])"
+                    Exit Try
+            End Select
+            If PI_CanCommit Then
+                m_Com01.Commit()
+                bTr = False
+            End If
+            FncInsert = 0
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & "CLS_M32_Toksk" & vbCrLf & "FncInsert"
+        Finally
+            If bTr Then m_Com01.RollBack()
+        End Try
+    End Function
+
+    '-----------------------------------------------------------
+    '更新 (読んだ時の CNTER と違えば -100、削除済みなら -150)
+    '-----------------------------------------------------------
+    Public Function FncUpdate(ByRef PI_UpdStruct As gtypToksk, ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
+        Dim bTr As Boolean = False
+        Dim cnt As Integer
+        Dim ret As Integer
+        FncUpdate = -255
+        Try
+            PO_ErrMsg = ""
+            If PI_CanCommit Then
+                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
+                    Exit Try
+                End If
+                bTr = True
+            End If
+            ret = FncLockMyRec(PI_UpdStruct.CD, PO_ErrMsg, PI_UpdStruct.CNTER)
+            If ret <> 0 Then
+                FncUpdate = ret
+                Exit Try
+            End If
+            Dim v As List(Of Object) = FncValues(PI_UpdStruct)
+            Dim sets As New List(Of String)
+            For i As Integer = 0 To C_COLS.Length - 1
+                sets.Add(C_COLS(i) & " = @P" & (i + 1))
+            Next
+            v.Add(YmdVal(m_Com01, PI_UpdStruct.MNT_YMD))
+            v.Add(NzStr(PI_UpdStruct.INPMAN))
+            v.Add(gstrKaiCd)
+            v.Add(NzStr(PI_UpdStruct.CD))
+            Dim n As Integer = C_COLS.Length
+            Select Case SqlRun(m_Com01, "UPDATE " & C_TABLE & " SET " & String.Join(", ", sets) & ", MNT_YMD = @P" & (n + 1) & ", INPMAN = @P" & (n + 2) &
+                               ", CNTER = CNTER + 1 WHERE KAISYA_CD = @P" & (n + 3) & " AND TOKSK_CD = @P" & (n + 4), cnt, v.ToArray)
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.LockErr
+                    PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。(" & C_WHAT & "　コード[" & PI_UpdStruct.CD & "])"
+                    FncUpdate = -115
+                    Exit Try
+                Case Else
+                    PO_ErrMsg = C_WHAT & "の更新に失敗しました。(コード[" & PI_UpdStruct.CD & "])"
+                    Exit Try
+            End Select
+            If cnt <> 1 Then
+                PO_ErrMsg = "更新データがありませんでした。(" & C_WHAT & "　コード[" & PI_UpdStruct.CD & "])"
+                Exit Try
+            End If
+            If PI_CanCommit Then
+                m_Com01.Commit()
+                bTr = False
+            End If
+            FncUpdate = 0
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & "CLS_M32_Toksk" & vbCrLf & "FncUpdate"
+        Finally
+            If bTr Then m_Com01.RollBack()
+        End Try
+    End Function
+
+    '-----------------------------------------------------------
+    '削除 (他で使われていれば -105、ロックできなければロックの戻値)
+    '-----------------------------------------------------------
+    Public Function FncDelete(ByVal PI_Cd As String, ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
+        Dim bTr As Boolean = False
+        Dim cnt As Integer
+        Dim ret As Integer
+        FncDelete = -255
+        Try
+            PO_ErrMsg = ""
+            ret = FncDeleteCheck(PI_Cd, PO_ErrMsg)
+            If ret <> 0 Then
+                FncDelete = ret
+                Exit Try
+            End If
+            If PI_CanCommit Then
+                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
+                    Exit Try
+                End If
+                bTr = True
+            End If
+            ret = FncLockMyRec(PI_Cd, PO_ErrMsg)
+            If ret <> 0 Then
+                FncDelete = ret
+                Exit Try
+            End If
+            If SqlRun(m_Com01, "DELETE FROM " & C_TABLE & " WHERE KAISYA_CD = @P1 AND TOKSK_CD = @P2", cnt, gstrKaiCd, NzStr(PI_Cd)) <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = C_WHAT & "の削除に失敗しました。(コード[" & PI_Cd & "])"
+                Exit Try
+            End If
+            If PI_CanCommit Then
+                m_Com01.Commit()
+                bTr = False
+            End If
+            FncDelete = 0
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & "CLS_M32_Toksk" & vbCrLf & "FncDelete"
+        Finally
+            If bTr Then m_Com01.RollBack()
+        End Try
+    End Function
+
+    '削除できるか: 他の表で使われていれば -105
+    Public Function FncDeleteCheck(ByVal PI_Cd As String, ByRef PO_ErrMsg As String) As Integer
+        Return CheckInUse(m_Com01, C_USED_BY, NzStr(PI_Cd), C_WHAT, PO_ErrMsg)
+    End Function
+
+    ' このコードを使う表 (表名, 列名, 和名)
+    Private Shared ReadOnly C_USED_BY(,) As String = {
+        {"D01_MIT_HD", "TOKSK_CD", "見積データ"},
+        {"D06_JYU_HD", "TOKSK_CD", "受注データ"},
+        {"D11_URI_HD", "TOKSK_CD", "売上データ"},
+        {"D11_URI_HD", "SEQSK_CD", "売上データ(請求先)"},
+        {"R11_URINYUKN", "SEQSK_CD", "得意先売上入金累計"}}
+
+
+    ' ビット条件 (1, 2, 4, 8 ...) を値の一覧にする
+    Private Shared Function FncBitList(ByVal PI_Bits As Integer, ByVal ParamArray PI_Vals()() As Integer) As String
+        Dim lst As New List(Of String)
+        For i As Integer = 0 To PI_Vals.Length - 1
+            If (PI_Bits And (1 << i)) <> 0 Then
+                For Each v As Integer In PI_Vals(i)
+                    lst.Add(v.ToString)
+                Next
+            End If
+        Next
+        If lst.Count = 0 Then lst.Add("NULL")
+        Return String.Join(",", lst)
+    End Function
+
+    ' 親(請求先・支払先)を OyaData に読む
+    Private Function FncReadOya(ByRef PI_Data As gtypToksk, ByRef PO_ErrMsg As String) As Integer
+        Dim ds As DataSet = Nothing
+        Try
+            If NzStr(PI_Data.SEQSK_CD).Trim = "" OrElse PI_Data.SEQSK_CD = PI_Data.CD Then
+                OyaData = PI_Data
+                Return 0
+            End If
+            Select Case SqlRead(m_Com01, FncSelect() & "WHERE M.KAISYA_CD = @P1 AND M.TOKSK_CD = @P2", ds, gstrKaiCd, PI_Data.SEQSK_CD)
+                Case Com01Def.Com01Err.Ok
+                    OyaData = SetToStruct(ds.Tables(0).Rows(0))
+                Case Com01Def.Com01Err.Inv
+                Case Else
+                    PO_ErrMsg = "請求先の読み込みに失敗しました。(コード[" & PI_Data.SEQSK_CD & "])"
+                    Return -255
+            End Select
+            Return 0
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Function
+
+    '-----------------------------------------------------------
+    '他の得意先を請求先に指定しているか (戻値 0:なし -100:あり(PO_UseCd に一覧) -255:エラー)
+    '-----------------------------------------------------------
+    Public Function FncCheckOyaSiyo(ByVal PI_Cd As String, ByRef PO_UseCd As String, ByRef PO_ErrMsg As String) As Integer
+        Dim ds As DataSet = Nothing
+        PO_UseCd = ""
+        PO_ErrMsg = ""
+        Try
+            Select Case SqlRead(m_Com01, "SELECT TOKSK_CD, TOKSK_RM FROM M32_TOKSK WHERE KAISYA_CD = @P1 AND SEQSK_CD = @P2 AND TOKSK_CD <> @P2 ORDER BY TOKSK_CD", ds, gstrKaiCd, NzStr(PI_Cd))
+                Case Com01Def.Com01Err.Ok
+                    For Each dr As DataRow In ds.Tables(0).Rows
+                        PO_UseCd &= If(PO_UseCd = "", "", vbCrLf) & DrStr(dr, "TOKSK_CD").Trim & " " & DrStr(dr, "TOKSK_RM").Trim
+                    Next
+                    Return -100
+                Case Com01Def.Com01Err.Inv
+                    Return 0
+                Case Else
+                    PO_ErrMsg = "得意先の請求先使用チェックに失敗しました。"
+                    Return -255
+            End Select
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message
+            Return -255
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Function
+
+    '会計ソフト連動コードを他の得意先が使っているか (戻値 0:なし -100:あり(PO_ExistCd) -255:エラー)
+    Public Function FncCheckYayoiHjo(ByVal PI_Cd As String, ByVal PI_Val As String, ByRef PO_ExistCd As String, ByRef PO_ErrMsg As String) As Integer
+        Return FncCheckOtherUse("YAYOI_HJO", PI_Cd, PI_Val, PO_ExistCd, PO_ErrMsg)
+    End Function
+
+    Public Function FncCheckBugyoTorisk(ByVal PI_Cd As String, ByVal PI_Val As String, ByRef PO_ExistCd As String, ByRef PO_ErrMsg As String) As Integer
+        Return FncCheckOtherUse("BUGYO_TORISK", PI_Cd, PI_Val, PO_ExistCd, PO_ErrMsg)
+    End Function
+
+    Public Function FncCheckDaijinHjo(ByVal PI_Cd As String, ByVal PI_Val As String, ByRef PO_ExistCd As String, ByRef PO_ErrMsg As String) As Integer
+        Return FncCheckOtherUse("DAIJIN_HJO", PI_Cd, PI_Val, PO_ExistCd, PO_ErrMsg)
+    End Function
+
+    Private Function FncCheckOtherUse(ByVal PI_Col As String, ByVal PI_Cd As String, ByVal PI_Val As String, ByRef PO_ExistCd As String, ByRef PO_ErrMsg As String) As Integer
+        Dim ds As DataSet = Nothing
+        PO_ExistCd = ""
+        PO_ErrMsg = ""
+        Try
+            Select Case SqlRead(m_Com01, "SELECT TOKSK_CD, TOKSK_RM FROM M32_TOKSK WHERE KAISYA_CD = @P1 AND " & PI_Col & " = @P2 AND TOKSK_CD <> @P3 ORDER BY TOKSK_CD", ds, gstrKaiCd, NzStr(PI_Val), NzStr(PI_Cd))
+                Case Com01Def.Com01Err.Ok
+                    PO_ExistCd = DrStr(ds.Tables(0).Rows(0), "TOKSK_CD").Trim & " " & DrStr(ds.Tables(0).Rows(0), "TOKSK_RM").Trim
+                    Return -100
+                Case Com01Def.Com01Err.Inv
+                    Return 0
+                Case Else
+                    PO_ErrMsg = "得意先の会計連動コードのチェックに失敗しました。"
+                    Return -255
+            End Select
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message
+            Return -255
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Function
+
+    '-----------------------------------------------------------
+    '登録前チェック: 必須項目と参照先マスタのコード。エラーがなければ空のリスト
+    '-----------------------------------------------------------
+    Public Function FncErrCheck(ByRef PI_Data As gtypToksk, ByRef PO_ErrMsg As String) As List(Of MstDef.gtypMstErrCheck)
+        Dim lst As New List(Of MstDef.gtypMstErrCheck)
+        PO_ErrMsg = ""
+        With PI_Data
+            If NzStr(.CD).Trim = "" Then FncAddErr(lst, "コード", "コードが指定されていません")
+            If NzStr(.NM1).Trim = "" Then FncAddErr(lst, "名称１", "名称１が指定されていません")
+            If NzStr(.SEQSK_CD).Trim <> "" AndAlso .SEQSK_CD <> .CD Then FncCheckMst(lst, "M32_TOKSK", "TOKSK_CD", .SEQSK_CD, "請求先")
+            FncCheckMst(lst, "M20_JIGYOUSYO", "JIGYOU_CD", .JIGYOU_CD, "事業所")
+            FncCheckMst(lst, "M29_TANTO", "TAN_CD", .EIG_TNT_CD, "営業担当者")
+            FncCheckMst(lst, "M27_TIKU", "TIKU_CD", .TIKU_CD, "地区")
+            FncCheckMst(lst, "M65_TUKA", "TUKA_CD", .TUKA_CD, "通貨")
+            FncCheckMst(lst, "M23_KAISYU", "KAISYU_CD", .KAISYU_CD_TUDO, "回収方法(都度)")
+            FncCheckMst(lst, "M23_KAISYU", "KAISYU_CD", .KAISYU_CD1, "回収方法１")
+            FncCheckMst(lst, "M23_KAISYU", "KAISYU_CD", .KAISYU_CD2, "回収方法２")
+            FncCheckMst(lst, "M23_KAISYU", "KAISYU_CD", .KAISYU_CD3, "回収方法３")
+        End With
+        Return lst
+    End Function
+
+    Private Shared Sub FncAddErr(ByVal lst As List(Of MstDef.gtypMstErrCheck), ByVal PI_Koumoku As String, ByVal PI_Msg As String)
+        Dim e As New MstDef.gtypMstErrCheck
+        e.SetValue(PI_Koumoku, PI_Msg)
+        lst.Add(e)
+    End Sub
+
+    ' コードが空でなく、参照先マスタになければエラーに足す
+    Private Sub FncCheckMst(ByVal lst As List(Of MstDef.gtypMstErrCheck), ByVal PI_Table As String, ByVal PI_Col As String, ByVal PI_Cd As String, ByVal PI_Koumoku As String)
+        Dim ds As DataSet = Nothing
+        If NzStr(PI_Cd).Trim = "" Then Exit Sub
+        Try
+            Select Case SqlRead(m_Com01, "SELECT " & PI_Col & " FROM " & PI_Table & " WHERE KAISYA_CD = @P1 AND " & PI_Col & " = @P2", ds, gstrKaiCd, PI_Cd)
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.Inv
+                    FncAddErr(lst, PI_Koumoku, PI_Koumoku & "[" & PI_Cd & "]が登録されていません")
+                Case Else
+                    FncAddErr(lst, PI_Koumoku, PI_Koumoku & "のチェックに失敗しました")
+            End Select
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Sub
+
+End Class
