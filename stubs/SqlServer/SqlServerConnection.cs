@@ -51,6 +51,9 @@ namespace SqlServer
                     case "password": case "pwd": pw = val; break;
                 }
             }
+            // A developer's own database (db/db.env): MITERIO_DB_NAME names it in place of the connection string's.
+            string own = Environment.GetEnvironmentVariable("MITERIO_DB_NAME");
+            if (!string.IsNullOrEmpty(own)) db = own;
             Database = db;
             var b = new NpgsqlConnectionStringBuilder
             {
@@ -87,6 +90,8 @@ namespace SqlServer
         public int Execute(string tsql, params object[] values)
         {
             string sql = TSqlRewriter.Rewrite(tsql);
+            if (Rules.MergeRule.IsMerge(sql))
+                return Statement(Rules.MergeRule.Counting(sql, values), null, cmd => Convert.ToInt32(cmd.ExecuteScalar()));
             return Statement(sql, values, cmd => cmd.ExecuteNonQuery());
         }
 

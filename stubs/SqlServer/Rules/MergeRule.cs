@@ -1,10 +1,51 @@
 // Stand-in for Microsoft SQL Server: MERGE.
+using System;
+using System.Globalization;
+
 namespace SqlServer.Rules
 {
     /// <summary>MERGE [INTO] t ... (PostgreSQL 15 has MERGE): INTO where missing; WHEN NOT MATCHED BY TARGET →
     /// WHEN NOT MATCHED; the target's alias dropped from the columns of UPDATE SET and INSERT (...).</summary>
     public sealed class MergeRule : RewriteRule
     {
+        // Npgsql 4.1 reads no row count from a MERGE: the statement runs through this function, which returns it.
+        public override string SupportSql => @"
+CREATE OR REPLACE FUNCTION tsql_merge_count(stmt text) RETURNS int LANGUAGE plpgsql AS $$
+DECLARE n int;
+BEGIN EXECUTE stmt; GET DIAGNOSTICS n = ROW_COUNT; RETURN n; END $$;";
+
+        public static bool IsMerge(string pgSql)
+        {
+            var t = TokenList.Parse(pgSql);
+            return t.Is(t.Next(-1), "MERGE");
+        }
+
+        /// <summary>The MERGE as a query of its row count, its @Pn values written in as literals.</summary>
+        public static string Counting(string pgSql, object[] values)
+        {
+            var t = TokenList.Parse(pgSql);
+            for (int i = 0; i < t.Count; i++)
+            {
+                if (t[i].Kind != TokenKind.Word || !t[i].Text.StartsWith("@P", StringComparison.OrdinalIgnoreCase)) continue;
+                if (!int.TryParse(t[i].Text.Substring(2), out int n) || values == null || n < 1 || n > values.Length) continue;
+                t[i].Text = Literal(values[n - 1]);
+            }
+            return "SELECT tsql_merge_count('" + t.ToString().Replace("'", "''") + "')";
+        }
+
+        static string Literal(object v)
+        {
+            switch (v)
+            {
+                case null: case DBNull _: return "NULL";
+                case bool b: return b ? "1" : "0";
+                case Enum e: return Convert.ToInt64(e).ToString(CultureInfo.InvariantCulture);
+                case DateTime d: return "'" + d.ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture) + "'";
+                case IFormattable f: return f.ToString(null, CultureInfo.InvariantCulture);
+                default: return "'" + v.ToString().Replace("'", "''") + "'";
+            }
+        }
+
         public override void Apply(TokenList t)
         {
             int m = t.Next(-1);
