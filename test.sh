@@ -6,6 +6,7 @@ need=()
 command -v mono >/dev/null || need+=(mono-complete)
 command -v xvfb-run >/dev/null || need+=(xvfb)
 command -v xauth >/dev/null || need+=(xauth)
+command -v xdg-open >/dev/null || need+=(xdg-utils)
 fc-list 2>/dev/null | grep -qi ipa || need+=(fonts-ipafont)
 if [ ${#need[@]} -gt 0 ]; then
   apt-get update
