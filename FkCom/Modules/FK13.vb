@@ -27,7 +27,9 @@ Public Module FK13
         Public SouHtuZanJur As Decimal
 
         Public Sub Initialize()
-            Me = New gtypFK13ZaikoMeisai
+            CanSelect = False
+            JituSur = 0 : JituJur = 0 : HtuZanSur = 0 : HtuZanJur = 0 : JyuZanSur = 0 : JyuZanJur = 0
+            SyukkaSumiSur = 0 : SyukkaSumiJur = 0 : YukoSur = 0 : YukoJur = 0 : SouHtuZanSur = 0 : SouHtuZanJur = 0
             SOUKO_CD = "" : SOUKO_RM = "" : Souko_JIGYOU_CD = "" : Souko_JIGYOU_RM = ""
         End Sub
     End Structure

@@ -32,7 +32,10 @@ Public Module FK20
 
         ''' <summary>条件も結果も空にする。</summary>
         Public Sub Initialize_Joken()
-            Me = New typFK20Saiken
+            JogaiJDataNo = 0 : JogaiUriDataNo = 0 : JogaiNykDataNo = 0 : TAX_HSU_FL = 0
+            YSN_T_GAK = 0 : YSN_R_GAK = 0 : YsnLimGak = 0
+            UrikkZan = 0 : UrikkZan_Other = 0 : MukeZan = 0 : MukeZan_Other = 0 : JyuZan = 0
+            MiotiUkete = 0 : KaikkSaimu = 0 : UrikkSaiken = 0 : JunUrikkSaiken = 0 : EigyoSaiken = 0
             SeqskCd = "" : SousaiSirskCd = "" : SeqskRm = ""
             YSN_T_DAY = "" : YSN_R_DAY = "" : YsnLimDay = ""
         End Sub

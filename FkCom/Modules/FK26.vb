@@ -25,7 +25,7 @@ Public Module FK26
         Public JigyouCd As String
 
         Public Sub Initialize()
-            Me = New typFK26Joken
+            onlyPreSime = False : gokeiUriOnly = False : FuyoFukumu = False : Jogai = False
             PgId = "" : SimeYmd = "" : NyukinGrpKbn = "" : SeqskCdFr = "" : SeqskCdTo = ""
             TokskBnrCd1 = "" : TanCd = "" : JigyouCd = ""
             HakkoKbn = enmFk26HakkoKbn.All

@@ -698,7 +698,9 @@ Public Module FKDef
         Public Syokeihi_HasuuZei As Decimal
 
         Public Sub Initialize()
-            Me = New gtypTotalByZeirit
+            ZEIRIT = 0 : KIN = 0 : ZEIOFF = 0 : ZEI = 0 : IKKATUZEI = 0 : HasuuZei = 0
+            Kake_KIN = 0 : Kake_ZEI = 0 : Kake_IKKATUZEI = 0 : Kake_HasuuZei = 0
+            Syokeihi_KIN = 0 : Syokeihi_ZEI = 0 : Syokeihi_IKKATUZEI = 0 : Syokeihi_HasuuZei = 0
             KAZEI_CD = ""
             KAZEI_RM = ""
         End Sub
@@ -715,7 +717,7 @@ Public Module FKDef
         Public HasuuZei As Decimal
 
         Public Sub Initialize()
-            Me = New gtypTotalByZeirit_Sir
+            ZEIRIT = 0 : KIN = 0 : ZEIOFF = 0 : ZEI = 0 : IKKATUZEI = 0 : HasuuZei = 0
             KAZEI_CD = ""
             KAZEI_RM = ""
         End Sub

@@ -1,5 +1,5 @@
 ''' <summary>MstDef (部品 015) のうち、015 の宣言にないもの: 使用区分。</summary>
-Partial Module MstDef
+Partial Public Module MstDef
 
     ''' <summary>使用区分 (0:使用しない 1:使用する 2:使用する(注文停止))</summary>
     Public Enum defSiyoKbn As Integer
