@@ -24,6 +24,13 @@ Public Module FK01
     Public gstrTanmatuName As String = ""
     Public gstrAddParam() As String = New String() {""}
     Public gstrFormCaption As String = ""
+
+    ''' <summary>会社コード (gstrKaiCd)</summary>
+    Public ReadOnly Property CompanyCode As String
+        Get
+            Return gstrKaiCd
+        End Get
+    End Property
     Public gblnAbortSys As Boolean = False
     ''' <summary>この画面の許可区分 (FK01_Kengen_Can* に -1 を渡したときに使う)</summary>
     Public gintKyokaKbn As Integer = 0
@@ -206,6 +213,17 @@ Public Module FK01
         End Sub
     End Structure
 
+    ''' <summary>コード入力欄の文字の種類 (入力コントロールの Format) と IME</summary>
+    Public Structure typEditerCharSet
+        Public Format As String
+        Public ImeMode As ImeMode
+    End Structure
+
+    ''' <summary>伝票No: 数字だけ</summary>
+    Public gusrEditerCharSet_DenNo As New typEditerCharSet With {.Format = "9", .ImeMode = ImeMode.Disable}
+    ''' <summary>マスタコード: 英数字と記号 (+ - $ % \ , .)</summary>
+    Public gusrEditerCharSet_MstCd As New typEditerCharSet With {.Format = "9Aa@", .ImeMode = ImeMode.Disable}
+
     Public Structure typSaiban
         Public DATA_NO As Integer
         Public SAIBANHOU As genmSaibanHou
@@ -342,7 +360,9 @@ Public Module FK01
                 Return -1
         End Select
         ds = New DataSet
-        Select Case gcnnMain.ExecuteAdapter("SELECT BUKA_CD, JIGYOU_CD FROM M29_TANTO WHERE KAISYA_CD = @P1 AND TAN_CD = @P2", ds, "", gstrKaiCd, gstrInpMan)
+        Select Case gcnnMain.ExecuteAdapter("SELECT T.BUKA_CD, ISNULL(B.JIGYOU_CD, '') AS JIGYOU_CD FROM M29_TANTO AS T " &
+                                            "LEFT JOIN M28_BUKA AS B ON B.KAISYA_CD = T.KAISYA_CD AND B.BUKA_CD = T.BUKA_CD " &
+                                            "WHERE T.KAISYA_CD = @P1 AND T.TAN_CD = @P2", ds, "", gstrKaiCd, gstrInpMan)
             Case Com01Def.Com01Err.Ok
                 gstrInpBuka = CStr(NzDb(ds.Tables(0).Rows(0)("BUKA_CD"), "")).Trim
                 gstrInpJigyou = CStr(NzDb(ds.Tables(0).Rows(0)("JIGYOU_CD"), "")).Trim
@@ -1023,8 +1043,8 @@ Public Module FK01
                        ExistsNo("SELECT 1 FROM D21_HTU_HD WHERE KAISYA_CD = @P1 AND HDATA_NO = @P2", POUT_DATA_NO)
             End If
             If Not used AndAlso PI_CheckDen AndAlso POUT_SAIBANHOU <> genmSaibanHou.Nyuryoku Then
-                used = ExistsNo("SELECT 1 FROM D06_JYU_HD WHERE KAISYA_CD = @P1 AND DEN_NO = @P2", POUT_DEN_NO) OrElse
-                       ExistsNo("SELECT 1 FROM D21_HTU_HD WHERE KAISYA_CD = @P1 AND DEN_NO = @P2", POUT_DEN_NO)
+                used = ExistsNo("SELECT 1 FROM D06_JYU_HD WHERE KAISYA_CD = @P1 AND JYU_NO = @P2", POUT_DEN_NO) OrElse
+                       ExistsNo("SELECT 1 FROM D21_HTU_HD WHERE KAISYA_CD = @P1 AND HTU_NO = @P2", POUT_DEN_NO)
             End If
             If Not used Then Return 0
             If Not isCountUp Then

@@ -141,8 +141,9 @@ Public Module FK07
         Try
             Dim ds As New DataSet
             Dim ret = gcnnMain.ExecuteAdapter("SELECT H.KAZEI, H.KAZEI_RM, H.ZEIBUN, H.SIYO_KBN, " &
-                                              "(SELECT MIN(B.SEKOU_YMD) FROM M01_KAZEI_BD AS B WHERE B.KAZEI = H.KAZEI) AS MIN_SEKOU " &
-                                              "FROM M01_KAZEI_HD AS H WHERE H.ZEIBUN = @P1 AND H.SIYO_KBN <> 0 ORDER BY H.KAZEI", ds, "", CInt(PI_Zeibun))
+                                              "(SELECT MIN(B.SEKOU_YMD) FROM M01_KAZEI_BD AS B WHERE B.KAISYA_CD = H.KAISYA_CD AND B.KAZEI = H.KAZEI) AS MIN_SEKOU " &
+                                              "FROM M01_KAZEI_HD AS H WHERE H.KAISYA_CD = @P1 AND H.ZEIBUN = @P2 AND H.SIYO_KBN <> 0 ORDER BY H.KAZEI",
+                                              ds, "", gstrKaiCd, CInt(PI_Zeibun))
             If ret < 0 Then
                 PO_ErrMsg = "課税区分マスタの読み込みに失敗しました。"
                 Return -1

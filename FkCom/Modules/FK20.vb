@@ -48,7 +48,7 @@ Public Module FK20
     ''' <summary>
     ''' 基準日 PI_Ymd までの請求先 PO_Saiken.SeqskCd の債権を計算する。
     ''' 売掛残・前受残 = 請求先残高 (M63_SEQSK_ZAN) の繰越 + 繰越日の翌日から基準日までの売上入金累計
-    ''' (R11_URINYUKN) に伝区の売掛符号・前受符号を掛けたもの。受注残 = 出荷済でない受注明細の税抜金額。
+    ''' (R11_URINYUKN) に伝区の売掛符号・前受符号を掛けたもの。受注残 = 出荷済でない受注明細の金額 (税込)。
     ''' 与信限度は臨時 (終了日が基準日以後) があればそれ、なければ常備。
     ''' </summary>
     Public Function CalcTokskSaiken(ByVal PI_Ymd As String, ByRef PO_Saiken As typFK20Saiken, ByRef PO_ErrMsg As String) As Integer
@@ -83,33 +83,46 @@ Public Module FK20
                 PO_Saiken.YsnLimGak = PO_Saiken.YSN_T_GAK
             End If
 
-            ' 売掛残・前受残
+            ' 売掛残・前受残: 繰越 (請求先残高) と、繰越日の翌日から基準日までの売上入金累計
+            Dim stYmd As String = ""
             ds = New DataSet
-            ret = gcnnMain.ExecuteAdapter(
-                "SELECT ISNULL(MAX(Z.ST_URZN), 0) + ISNULL((SELECT SUM((R.ZEIOFF + R.IKKATUZEI) * DK.URIK_FUGO) FROM R11_URINYUKN AS R " &
-                "  INNER JOIN C06_DENKU AS DK ON DK.KAISYA_CD = R.KAISYA_CD AND DK.DENKU_CD = R.DENKU_CD " &
-                "  WHERE R.KAISYA_CD = @P1 AND R.SEQSK_CD = @P2 AND R.DEN_YMD > ISNULL(MAX(Z.ST_URZN_YMD), '') AND R.DEN_YMD <= @P3 " &
-                "  AND NOT (R.DEN_BNR_CD = '5' AND R.DATA_NO = @P4) AND NOT (R.DEN_BNR_CD <> '5' AND R.DATA_NO = @P5)), 0) AS URIKK, " &
-                "ISNULL(MAX(Z.ST_MUZN), 0) + ISNULL((SELECT SUM((R.ZEIOFF + R.IKKATUZEI) * DK.MUKE_FUGO) FROM R11_URINYUKN AS R " &
-                "  INNER JOIN C06_DENKU AS DK ON DK.KAISYA_CD = R.KAISYA_CD AND DK.DENKU_CD = R.DENKU_CD " &
-                "  WHERE R.KAISYA_CD = @P1 AND R.SEQSK_CD = @P2 AND R.DEN_YMD > ISNULL(MAX(Z.ST_URZN_YMD), '') AND R.DEN_YMD <= @P3 " &
-                "  AND NOT (R.DEN_BNR_CD = '5' AND R.DATA_NO = @P4) AND NOT (R.DEN_BNR_CD <> '5' AND R.DATA_NO = @P5)), 0) AS MUKE " &
-                "FROM M63_SEQSK_ZAN AS Z WHERE Z.KAISYA_CD = @P1 AND Z.SEQSK_CD = @P2",
-                ds, "", gstrKaiCd, cd, ymd, PO_Saiken.JogaiUriDataNo, PO_Saiken.JogaiNykDataNo)
+            ret = gcnnMain.ExecuteAdapter("SELECT ST_URZN_YMD, ST_URZN_KIN, ST_MAZN_KIN FROM M63_SEQSK_ZAN WHERE KAISYA_CD = @P1 AND SEQSK_CD = @P2",
+                                          ds, "", gstrKaiCd, cd)
+            If ret < 0 Then
+                PO_ErrMsg = "請求先残高マスタの読み込みに失敗しました。"
+                Return -255
+            End If
+            PO_Saiken.UrikkZan = 0D
+            PO_Saiken.MukeZan = 0D
+            If ret = Com01Def.Com01Err.Ok Then
+                With ds.Tables(0).Rows(0)
+                    stYmd = DigitsOf(CStr(NzDb(.Item("ST_URZN_YMD"), "")))
+                    PO_Saiken.UrikkZan = CDec(NzDb(.Item("ST_URZN_KIN"), 0))
+                    PO_Saiken.MukeZan = CDec(NzDb(.Item("ST_MAZN_KIN"), 0))
+                End With
+            End If
+            ds = New DataSet
+            ret = gcnnMain.ExecuteAdapter("SELECT ISNULL(SUM((R.ZEIOFF + R.ZEI + R.IKKATUZEI) * DK.URIK_FUGO), 0) AS URIKK, " &
+                                          "ISNULL(SUM((R.ZEIOFF + R.ZEI + R.IKKATUZEI) * DK.MUKE_FUGO), 0) AS MUKE " &
+                                          "FROM R11_URINYUKN AS R INNER JOIN C06_DENKU AS DK ON DK.KAISYA_CD = R.KAISYA_CD AND DK.DENKU_CD = R.DENKU_CD " &
+                                          "WHERE R.KAISYA_CD = @P1 AND R.SEQSK_CD = @P2 AND R.DEN_YMD > @P3 AND R.DEN_YMD <= @P4 " &
+                                          "AND NOT (R.DEN_BNR_CD = '5' AND R.DATA_NO = @P5) AND NOT (R.DEN_BNR_CD <> '5' AND R.DATA_NO = @P6)",
+                                          ds, "", gstrKaiCd, cd, stYmd, ymd, PO_Saiken.JogaiUriDataNo, PO_Saiken.JogaiNykDataNo)
             If ret < 0 Then
                 PO_ErrMsg = "売掛残の読み込みに失敗しました。"
                 Return -255
             End If
             If ret = Com01Def.Com01Err.Ok Then
-                PO_Saiken.UrikkZan = CDec(NzDb(ds.Tables(0).Rows(0)("URIKK"), 0))
-                PO_Saiken.MukeZan = CDec(NzDb(ds.Tables(0).Rows(0)("MUKE"), 0))
+                PO_Saiken.UrikkZan += CDec(NzDb(ds.Tables(0).Rows(0)("URIKK"), 0))
+                PO_Saiken.MukeZan += CDec(NzDb(ds.Tables(0).Rows(0)("MUKE"), 0))
             End If
 
             ' 受注残
             ds = New DataSet
-            ret = gcnnMain.ExecuteAdapter("SELECT ISNULL(SUM(JB.ZEIOFF_TOTAL), 0) AS JYUZAN FROM D07_JYU_BD AS JB " &
+            ret = gcnnMain.ExecuteAdapter("SELECT ISNULL(SUM(JB.ZEIOFF + JB.ZEI), 0) AS JYUZAN FROM D07_JYU_BD AS JB " &
                                           "INNER JOIN D06_JYU_HD AS JH ON JH.KAISYA_CD = JB.KAISYA_CD AND JH.JDATA_NO = JB.JDATA_NO " &
-                                          "WHERE JB.KAISYA_CD = @P1 AND JH.SEQSK_CD = @P2 AND JB.SYUKKA_FL <> @P3 AND JB.JDATA_NO <> @P4",
+                                          "INNER JOIN M32_TOKSK AS T ON T.KAISYA_CD = JH.KAISYA_CD AND T.TOKSK_CD = JH.TOKSK_CD " &
+                                          "WHERE JB.KAISYA_CD = @P1 AND T.SEQSK_CD = @P2 AND JB.SYUKKA_FL <> @P3 AND JB.JDATA_NO <> @P4",
                                           ds, "", gstrKaiCd, cd, CInt(genmSyukkaFl.All), PO_Saiken.JogaiJDataNo)
             If ret < 0 Then
                 PO_ErrMsg = "受注残の読み込みに失敗しました。"

@@ -19,7 +19,7 @@ Public Module MDL_FK14
         PO_ErrMsg = ""
         PO_Rows = New List(Of gtypFK14Kazei)
         Dim ds As New DataSet
-        Dim ret = gcnnMain.ExecuteAdapter("SELECT KAZEI, SEKOU_YMD, ZEIRIT FROM M01_KAZEI_BD ORDER BY KAZEI, SEKOU_YMD", ds, "")
+        Dim ret = gcnnMain.ExecuteAdapter("SELECT KAZEI, SEKOU_YMD, ZEIRIT FROM M01_KAZEI_BD WHERE KAISYA_CD = @P1 ORDER BY KAZEI, SEKOU_YMD", ds, "", gstrKaiCd)
         If ret < 0 Then
             PO_ErrMsg = "課税区分マスタの読み込みに失敗しました。"
             Return -1

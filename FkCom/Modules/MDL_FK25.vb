@@ -6,7 +6,7 @@ Public Module MDL_FK25
     ''' <summary>通貨 (桁数は金額・単価の小数桁)</summary>
     Public Class CurrencyInfo
         Public TUKA_CD As String = ""
-        Public TUKA_RM As String = ""
+        Public TUKA_NM As String = ""
         Public KIN_KETA As Integer
         Public TANKA_KETA As Integer
     End Class
@@ -20,14 +20,14 @@ Public Module MDL_FK25
         PO_List.Clear()
         Try
             Dim ds As New DataSet
-            Dim ret = gcnnMain.ExecuteAdapter("SELECT TUKA_CD, TUKA_RM, KIN_KETA, TANKA_KETA FROM M65_TUKA WHERE KAISYA_CD = @P1 ORDER BY HYOJI_JUN, TUKA_CD", ds, "", gstrKaiCd)
+            Dim ret = gcnnMain.ExecuteAdapter("SELECT TUKA_CD, TUKA_NM, KIN_KETA, TANKA_KETA FROM M65_TUKA WHERE KAISYA_CD = @P1 ORDER BY HYOJI_JUN, TUKA_CD", ds, "", gstrKaiCd)
             If ret < 0 Then
                 PO_ErrMsg = "通貨マスタの読み込みに失敗しました。"
                 Return -1
             End If
             If ret = Com01Def.Com01Err.Ok Then
                 For Each r As DataRow In ds.Tables(0).Rows
-                    PO_List.Add(New CurrencyInfo With {.TUKA_CD = CStr(NzDb(r("TUKA_CD"), "")).Trim, .TUKA_RM = CStr(NzDb(r("TUKA_RM"), "")).Trim,
+                    PO_List.Add(New CurrencyInfo With {.TUKA_CD = CStr(NzDb(r("TUKA_CD"), "")).Trim, .TUKA_NM = CStr(NzDb(r("TUKA_NM"), "")).Trim,
                                                        .KIN_KETA = CInt(NzDb(r("KIN_KETA"), 0)), .TANKA_KETA = CInt(NzDb(r("TANKA_KETA"), 0))})
                 Next
             End If

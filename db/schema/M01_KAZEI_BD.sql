@@ -1,0 +1,12 @@
+-- 課税区分の税率: each tax class's rate (%) from its enforcement date (SEKOU_YMD, yyyyMMdd) on.
+CREATE TABLE M01_KAZEI_BD (
+    KAISYA_CD   VARCHAR(10)    NOT NULL,
+    KAZEI       VARCHAR(200)   NOT NULL DEFAULT '',
+    SEKOU_YMD   VARCHAR(10)    NOT NULL DEFAULT '',
+    ZEIRIT      NUMERIC(19,4)  NOT NULL DEFAULT 0,
+    TRK_YMD     TIMESTAMP,
+    MNT_YMD     TIMESTAMP,
+    INPMAN      VARCHAR(20)    NOT NULL DEFAULT '',
+    CNTER       INTEGER        NOT NULL DEFAULT 0,
+    PRIMARY KEY (KAISYA_CD, KAZEI, SEKOU_YMD)
+);

@@ -1,0 +1,5 @@
+-- Tax classes: standard rate, reduced rate (taxed, ZEIBUN 0) and tax-free (ZEIBUN 1).
+INSERT INTO M01_KAZEI_HD (KAISYA_CD, KAZEI, KAZEI_RM, ZEIBUN, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', '10', '課税', 0, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
+('0001', '08', '軽減', 0, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
+('0001', '00', '非課税', 1, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
