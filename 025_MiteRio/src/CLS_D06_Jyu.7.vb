@@ -7,8 +7,6 @@ Imports FKCOM.[Structure]
 
 Partial Public Class CLS_D06_Jyu
 
-    Private Const C_NORMAL As Integer = 0, C_ERR As Integer = -255
-
 #Region "受注在庫割当データへの更新処理"
 
     ''' <summary>

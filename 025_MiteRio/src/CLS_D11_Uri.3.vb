@@ -2,10 +2,6 @@ Imports FKCOM
 
 Partial Public Class CLS_D11_Uri
 
-    Private NotInheritable Class CONSTANTS_Renamed
-        Public Const RTN_OK As Integer = 0, DB_FUNCTION_OK As Integer = 0, RTN_LOCK_ERR As Integer = -100, RTN_SEARCH_NO_DATA As Integer = -150
-    End Class
-
     ''' <summary>
     ''' ヘッダ情報リスト（複数）を元に伝票の追加、修正、削除を行なう。
     ''' </summary>

@@ -21,8 +21,6 @@ Imports Microsoft.VisualBasic
 
 Partial Public Class CLS_D11_Uri
 
-    Private Const C_ERR_DB_LOCK_ERR As Integer = -100
-
     '■□■ DB更新（売上）　1伝票更新処理 ■□■
 
     ' ******************************************************************************
@@ -107,7 +105,7 @@ Partial Public Class CLS_D11_Uri
             ' begins, commits nor rolls back. The order list was built before this point, so a
             ' failure there needed no rollback.
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans() <> C_OK Then
+                If m_Com01.BeginTrans() <> FKCom01.C_OK Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -670,7 +668,7 @@ Partial Public Class CLS_D11_Uri
             End If
 
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans() <> C_OK Then
+                If m_Com01.BeginTrans() <> FKCom01.C_OK Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If

@@ -5,7 +5,7 @@ Imports System.Data.SqlClient
 
 Partial Public Class CLS_D11_Uri
 
-    Private Const DB_S_OK As Integer = 0, DB_EXCLUSIVE As Integer = -100, DB_ERR_SYS As Integer = -255
+    Private Const DB_EXCLUSIVE As Integer = -100, DB_ERR_SYS As Integer = -255
 
     'Com領域
 
