@@ -538,7 +538,7 @@ Partial Public Class CLS_D11_Uri
             ' mode, OR (TantoGenkaCalc = 1 And the slip's pre-tax amount is within
             ' TantoJutyu), OR the slip is fully approved. Add brackets before changing any
             ' part of it.
-            If ((gunyURI_APPROVAL_DENPYO = genuApprovalDenpyoNouhin) _
+            If ((gunyURI_APPROVAL_DENPYO = FKDef.genmSiyoKbn.SiyoOn) _
                 OrElse (TantoGenkaCalc = 1) And (PI_Zeioff <= TantoJutyu) _
                 OrElse (PI_HdStruct.APPROVAL_FL = FKDef.genmApprovalFl.EndApprove)) Then
                 '■納品数を対象にする場合
