@@ -1,0 +1,337 @@
+''' <summary>
+''' 生産データ D61_PRD_HD (ヘッダ) / D62_PRD_BD (明細) の読込クラス。
+''' 戻値 0:正常  15:該当なし  -255:エラー。
+''' </summary>
+Public Class CLS_D61_Prd
+
+    Private m_Com01 As Com01
+
+    Public m_Joken As gtypSearch
+
+    Public Enum enmKouSiji As Integer
+        Del = -1
+        Skip = 0
+        Add = 1
+        Upd = 2
+    End Enum
+
+    Public Structure gtypSearch
+        Public DataNo_Fr As Integer
+        Public DataNo_To As Integer
+        Public DenNo_Fr As String
+        Public DenNo_To As String
+        Public DenYmd_Fr As String
+        Public DenYmd_To As String
+        Public JDataNo As Integer
+        Public KanseihinCd As String
+        Public OrderBy As String        '並び順の列 (空は DATA_NO)
+        Public Sub Initialize()
+            DataNo_Fr = 0
+            DataNo_To = 0
+            DenNo_Fr = ""
+            DenNo_To = ""
+            DenYmd_Fr = ""
+            DenYmd_To = ""
+            JDataNo = 0
+            KanseihinCd = ""
+            OrderBy = ""
+        End Sub
+    End Structure
+
+    Public Structure gtypPrdBd
+        Public MEI_SEQ As Integer
+        Public LINE_NO As Integer
+        Public DENKU_CD As String
+        Public DENKU_RM As String
+        Public SOUKO_CD As String
+        Public SOUKO_RM As String
+        Public HIN_CD As String
+        Public HIN_NM1 As String
+        Public KIKAKU As String
+        Public HIN_SYU_CD As String
+        Public HIN_SYU_RM As String
+        Public HIN_SYU_BNR As Integer
+        Public SUR As Decimal
+        Public TANI_NM As String
+        Public TANKA As Decimal
+        Public KIN As Decimal
+        Public BIKOU As String
+        Public CHECK_MK As String
+        Public JDATA_NO As Integer
+        Public JMEI_SEQ As Integer
+        Public Hin_TUKA_CD As String        '商品マスタの値
+        Public Hin_KAZEI_SIRCD As String
+        Public Hin_TANI_JUR As Decimal
+        Public Hin_HIRI_SUR As Decimal
+        Public Hin_ZAIKO_YOUHI As Integer
+        Public RelayHtuMeiCnt As Integer    'この明細から発注した発注明細の数
+        Public TRK_YMD As String
+        Public MNT_YMD As String
+        Public INPMAN As String
+        Public CNTER As Integer
+        Public KousinSiji As enmKouSiji
+        Public Sub Initialize()
+            MEI_SEQ = 0 : LINE_NO = 0 : DENKU_CD = "" : DENKU_RM = "" : SOUKO_CD = "" : SOUKO_RM = ""
+            HIN_CD = "" : HIN_NM1 = "" : KIKAKU = "" : HIN_SYU_CD = "" : HIN_SYU_RM = "" : HIN_SYU_BNR = 0
+            SUR = 0 : TANI_NM = "" : TANKA = 0 : KIN = 0 : BIKOU = "" : CHECK_MK = "" : JDATA_NO = 0 : JMEI_SEQ = 0
+            Hin_TUKA_CD = "" : Hin_KAZEI_SIRCD = "" : Hin_TANI_JUR = 0 : Hin_HIRI_SUR = 0 : Hin_ZAIKO_YOUHI = 0
+            RelayHtuMeiCnt = 0 : TRK_YMD = "" : MNT_YMD = "" : INPMAN = "" : CNTER = -1 : KousinSiji = enmKouSiji.Skip
+        End Sub
+    End Structure
+
+    Public Structure gtypPrdHd
+        Public KAISYA_CD As String
+        Public DATA_NO As Integer
+        Public DEN_NO As Integer
+        Public DEN_YMD As String
+        Public PRD_STATE As Integer
+        Public YOTEI_YMD As String
+        Public START_YMD As String
+        Public END_YMD As String
+        Public NOUKI_YMD As String
+        Public KANSEIHIN_CD As String
+        Public KANSEIHIN_NM1 As String
+        Public KANSEIHIN_KIKAKU As String
+        Public KANSEIHIN_KNG_HSU_FL As Integer
+        Public SOUKO_CD As String
+        Public SOUKO_RM As String
+        Public SUR As Decimal
+        Public KIN As Decimal
+        Public TAN_CD As String
+        Public TAN_RM As String
+        Public BUKA_CD As String
+        Public JIGYOU_CD As String
+        Public JIGYOU_RM As String
+        Public MEMO As String
+        Public JDATA_NO As Integer          '受注 (受注データから)
+        Public JMEI_SEQ As Integer
+        Public JYU_NO As Integer
+        Public MIT_NO As Integer
+        Public TOKSK_NM1 As String
+        Public KENMEI As String
+        Public CHOKUSO_NM1 As String
+        Public HDATA_NO As Integer          '発注 (この生産から発注したもの)
+        Public HTU_NO As Integer
+        Public SIRSK_NM1 As String
+        Public TRK_YMD As String
+        Public MNT_YMD As String
+        Public INPMAN As String
+        Public CNTER As Integer
+        Public KousinSiji As enmKouSiji
+        Public Bd As List(Of gtypPrdBd)
+        Public Sub Initialize()
+            KAISYA_CD = "" : DATA_NO = 0 : DEN_NO = 0 : DEN_YMD = "" : PRD_STATE = 0 : YOTEI_YMD = "" : START_YMD = "" : END_YMD = ""
+            NOUKI_YMD = "" : KANSEIHIN_CD = "" : KANSEIHIN_NM1 = "" : KANSEIHIN_KIKAKU = "" : KANSEIHIN_KNG_HSU_FL = 0
+            SOUKO_CD = "" : SOUKO_RM = "" : SUR = 0 : KIN = 0 : TAN_CD = "" : TAN_RM = "" : BUKA_CD = "" : JIGYOU_CD = "" : JIGYOU_RM = ""
+            MEMO = "" : JDATA_NO = 0 : JMEI_SEQ = 0 : JYU_NO = 0 : MIT_NO = 0 : TOKSK_NM1 = "" : KENMEI = "" : CHOKUSO_NM1 = ""
+            HDATA_NO = 0 : HTU_NO = 0 : SIRSK_NM1 = "" : TRK_YMD = "" : MNT_YMD = "" : INPMAN = "" : CNTER = -1
+            KousinSiji = enmKouSiji.Skip
+            Bd = New List(Of gtypPrdBd)
+        End Sub
+        Public Function Clone() As gtypPrdHd
+            Dim c As gtypPrdHd = Me
+            c.Bd = New List(Of gtypPrdBd)(If(Bd, New List(Of gtypPrdBd)))
+            Return c
+        End Function
+    End Structure
+
+    Public Sub New(ByRef PI_Com01 As Com01)
+        If PI_Com01 Is Nothing Then
+            Throw New Exception("CLS_D61_Prd初期化エラー  PI_Com01がNothingです")
+        End If
+        m_Com01 = PI_Com01
+        m_Joken.Initialize()
+    End Sub
+
+    ''' <summary>生産データ(１伝票分)を読み込む</summary>
+    Public Function GetOneDenpyo(ByVal PI_DataNo As Integer, ByRef PO_Struct As gtypPrdHd, ByRef PO_ErrMsg As String,
+                                 Optional ByVal PI_GetHdOnly As Boolean = False) As Integer
+        Dim lst As New List(Of gtypPrdHd)
+        m_Joken.Initialize()
+        m_Joken.DataNo_Fr = PI_DataNo
+        m_Joken.DataNo_To = PI_DataNo
+        GetOneDenpyo = GetDenpyoLst(lst, PO_ErrMsg, PI_GetHdOnly)
+        If GetOneDenpyo = 0 Then PO_Struct = lst(0)
+    End Function
+
+    ''' <summary>生産データ(複数)を m_Joken の条件で読み込む</summary>
+    Public Function GetDenpyoLst(ByRef PO_DataList As List(Of gtypPrdHd), ByRef PO_ErrMsg As String,
+                                 Optional ByVal PI_GetHdOnly As Boolean = False) As Integer
+        Dim ds As DataSet = Nothing
+        Dim vals As New List(Of Object) From {gstrKaiCd}
+        GetDenpyoLst = -255
+        Try
+            PO_ErrMsg = ""
+            If PO_DataList Is Nothing Then
+                PO_ErrMsg = "生産データを設定するリストがNothingです"
+                Exit Try
+            End If
+            PO_DataList.Clear()
+
+            Dim sql As String = "SELECT H.*, T.TAN_RM, J.JIGYOU_RM, S.SOUKO_RM, HN.HIN_NM AS KANSEIHIN_NM1, HN.KIKAKU AS KANSEIHIN_KIKAKU, HN.KNG_HSU_FL AS KANSEIHIN_KNG_HSU_FL, " &
+                                "JH.JYU_NO, JH.MIT_NO, JH.TOKSK_NM1, JH.KENMEI, JH.NOUNYU_NM1 AS CHOKUSO_NM1, " &
+                                "(SELECT MIN(HH.HDATA_NO) FROM D22_HTU_BD AS HB INNER JOIN D21_HTU_HD AS HH ON HH.KAISYA_CD = HB.KAISYA_CD AND HH.HDATA_NO = HB.HDATA_NO " &
+                                "  WHERE HB.KAISYA_CD = H.KAISYA_CD AND HB.PDATA_NO = H.DATA_NO) AS R_HDATA_NO " &
+                                "FROM D61_PRD_HD AS H " &
+                                "LEFT JOIN M29_TANTO AS T ON T.KAISYA_CD = H.KAISYA_CD AND T.TAN_CD = H.TAN_CD " &
+                                "LEFT JOIN M20_JIGYOUSYO AS J ON J.KAISYA_CD = H.KAISYA_CD AND J.JIGYOU_CD = H.JIGYOU_CD " &
+                                "LEFT JOIN M50_SOUKO AS S ON S.KAISYA_CD = H.KAISYA_CD AND S.SOUKO_CD = H.SOUKO_CD " &
+                                "LEFT JOIN M52_HIN AS HN ON HN.KAISYA_CD = H.KAISYA_CD AND HN.HIN_CD = H.KANSEIHIN_CD " &
+                                "LEFT JOIN D06_JYU_HD AS JH ON JH.KAISYA_CD = H.KAISYA_CD AND JH.JDATA_NO = H.JDATA_NO " &
+                                "WHERE H.KAISYA_CD = @P1 "
+            With m_Joken
+                If .DataNo_Fr <> 0 Then sql &= AddPrm(vals, " AND H.DATA_NO >= @P", .DataNo_Fr)
+                If .DataNo_To <> 0 Then sql &= AddPrm(vals, " AND H.DATA_NO <= @P", .DataNo_To)
+                If IsNumeric(.DenNo_Fr) Then sql &= AddPrm(vals, " AND H.DEN_NO >= @P", CInt(.DenNo_Fr))
+                If IsNumeric(.DenNo_To) Then sql &= AddPrm(vals, " AND H.DEN_NO <= @P", CInt(.DenNo_To))
+                If .DenYmd_Fr <> "" Then sql &= AddPrm(vals, " AND H.DEN_YMD >= @P", .DenYmd_Fr)
+                If .DenYmd_To <> "" Then sql &= AddPrm(vals, " AND H.DEN_YMD <= @P", .DenYmd_To)
+                If .JDataNo <> 0 Then sql &= AddPrm(vals, " AND H.JDATA_NO = @P", .JDataNo)
+                If .KanseihinCd <> "" Then sql &= AddPrm(vals, " AND H.KANSEIHIN_CD = @P", .KanseihinCd)
+                sql &= " ORDER BY " & If(.OrderBy = "DEN_NO", "H.DEN_NO", "H.DATA_NO")
+            End With
+
+            Select Case SqlRead(m_Com01, sql, ds, vals.ToArray)
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.Inv
+                    GetDenpyoLst = 15
+                    Exit Try
+                Case Else
+                    PO_ErrMsg = "生産データの読み込みに失敗しました。"
+                    Exit Try
+            End Select
+
+            For Each dr As DataRow In ds.Tables(0).Rows
+                Dim hd As gtypPrdHd = SetToStructHd(dr)
+                If Not PI_GetHdOnly Then
+                    If ReadBd(hd, PO_ErrMsg) <> 0 Then Exit Try
+                End If
+                PO_DataList.Add(hd)
+            Next
+            GetDenpyoLst = 0
+
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & "CLS_D61_Prd" & vbCrLf & "GetDenpyoLst"
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Function
+
+    Private Shared Function AddPrm(ByVal vals As List(Of Object), ByVal PI_Cond As String, ByVal PI_Val As Object) As String
+        vals.Add(PI_Val)
+        Return PI_Cond & vals.Count & " "
+    End Function
+
+    Private Function SetToStructHd(ByVal dr As DataRow) As gtypPrdHd
+        Dim h As New gtypPrdHd
+        h.Initialize()
+        h.KAISYA_CD = DrStr(dr, "KAISYA_CD")
+        h.DATA_NO = DrInt(dr, "DATA_NO")
+        h.DEN_NO = DrInt(dr, "DEN_NO")
+        h.DEN_YMD = DrStr(dr, "DEN_YMD")
+        h.PRD_STATE = DrInt(dr, "PRD_STATE")
+        h.YOTEI_YMD = DrStr(dr, "YOTEI_YMD")
+        h.START_YMD = DrStr(dr, "START_YMD")
+        h.END_YMD = DrStr(dr, "END_YMD")
+        h.NOUKI_YMD = DrStr(dr, "NOUKI_YMD")
+        h.KANSEIHIN_CD = DrStr(dr, "KANSEIHIN_CD")
+        h.KANSEIHIN_NM1 = DrStr(dr, "KANSEIHIN_NM1")
+        h.KANSEIHIN_KIKAKU = DrStr(dr, "KANSEIHIN_KIKAKU")
+        h.KANSEIHIN_KNG_HSU_FL = DrInt(dr, "KANSEIHIN_KNG_HSU_FL")
+        h.SOUKO_CD = DrStr(dr, "SOUKO_CD")
+        h.SOUKO_RM = DrStr(dr, "SOUKO_RM")
+        h.SUR = DrDec(dr, "SUR")
+        h.KIN = DrDec(dr, "KIN")
+        h.TAN_CD = DrStr(dr, "TAN_CD")
+        h.TAN_RM = DrStr(dr, "TAN_RM")
+        h.BUKA_CD = DrStr(dr, "BUKA_CD")
+        h.JIGYOU_CD = DrStr(dr, "JIGYOU_CD")
+        h.JIGYOU_RM = DrStr(dr, "JIGYOU_RM")
+        h.MEMO = DrStr(dr, "MEMO")
+        h.JDATA_NO = DrInt(dr, "JDATA_NO")
+        h.JMEI_SEQ = DrInt(dr, "JMEI_SEQ")
+        h.JYU_NO = DrInt(dr, "JYU_NO")
+        h.MIT_NO = DrInt(dr, "MIT_NO")
+        h.TOKSK_NM1 = DrStr(dr, "TOKSK_NM1")
+        h.KENMEI = DrStr(dr, "KENMEI")
+        h.CHOKUSO_NM1 = DrStr(dr, "CHOKUSO_NM1")
+        h.HDATA_NO = DrInt(dr, "R_HDATA_NO")
+        h.TRK_YMD = DrYmd(dr, "TRK_YMD")
+        h.MNT_YMD = DrYmd(dr, "MNT_YMD")
+        h.INPMAN = DrStr(dr, "INPMAN")
+        h.CNTER = DrInt(dr, "CNTER")
+        If h.HDATA_NO <> 0 Then
+            Dim ds As DataSet = Nothing
+            Try
+                If SqlRead(m_Com01, "SELECT H.HTU_NO, H.SIRSK_NM1 FROM D21_HTU_HD AS H WHERE H.KAISYA_CD = @P1 AND H.HDATA_NO = @P2", ds, h.KAISYA_CD, h.HDATA_NO) = Com01Def.Com01Err.Ok Then
+                    h.HTU_NO = DrInt(ds.Tables(0).Rows(0), "HTU_NO")
+                    h.SIRSK_NM1 = DrStr(ds.Tables(0).Rows(0), "SIRSK_NM1")
+                End If
+            Finally
+                If ds IsNot Nothing Then ds.Dispose()
+            End Try
+        End If
+        Return h
+    End Function
+
+    ' 明細を読む (伝区・倉庫・品種・商品マスタの値と、この明細からの発注明細数)
+    Private Function ReadBd(ByRef PIO_Hd As gtypPrdHd, ByRef PO_ErrMsg As String) As Integer
+        Dim ds As DataSet = Nothing
+        Try
+            Select Case SqlRead(m_Com01, "SELECT B.*, C.DENKU_RM, S.SOUKO_RM, HS.HIN_SYU_RM, HS.HIN_SYU_BNR, " &
+                                "HN.TUKA_CD AS HIN_TUKA_CD, HN.KAZEI_SIRCD AS HIN_KAZEI_SIRCD, HN.TANI_JUR AS HIN_TANI_JUR, HN.HIRI_SUR AS HIN_HIRI_SUR, HN.ZAIKO_YOUHI AS HIN_ZAIKO_YOUHI, " &
+                                "(SELECT COUNT(*) FROM D22_HTU_BD AS HB WHERE HB.KAISYA_CD = B.KAISYA_CD AND HB.PDATA_NO = B.DATA_NO AND HB.PMEI_SEQ = B.MEI_SEQ) AS RELAY_CNT " &
+                                "FROM D62_PRD_BD AS B " &
+                                "LEFT JOIN C06_DENKU AS C ON C.KAISYA_CD = B.KAISYA_CD AND C.DENKU_CD = B.DENKU_CD " &
+                                "LEFT JOIN M50_SOUKO AS S ON S.KAISYA_CD = B.KAISYA_CD AND S.SOUKO_CD = B.SOUKO_CD " &
+                                "LEFT JOIN M62_HIN_SYU AS HS ON HS.KAISYA_CD = B.KAISYA_CD AND HS.HIN_SYU_CD = B.HIN_SYU_CD " &
+                                "LEFT JOIN M52_HIN AS HN ON HN.KAISYA_CD = B.KAISYA_CD AND HN.HIN_CD = B.HIN_CD " &
+                                "WHERE B.KAISYA_CD = @P1 AND B.DATA_NO = @P2 ORDER BY B.LINE_NO, B.MEI_SEQ", ds, PIO_Hd.KAISYA_CD, PIO_Hd.DATA_NO)
+                Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
+                Case Else
+                    PO_ErrMsg = "生産データ明細の読み込みに失敗しました。(データNo[" & PIO_Hd.DATA_NO & "])"
+                    Return -255
+            End Select
+            If ds.Tables.Count = 0 Then Return 0
+            For Each dr As DataRow In ds.Tables(0).Rows
+                Dim b As New gtypPrdBd
+                b.Initialize()
+                b.MEI_SEQ = DrInt(dr, "MEI_SEQ")
+                b.LINE_NO = DrInt(dr, "LINE_NO")
+                b.DENKU_CD = DrStr(dr, "DENKU_CD")
+                b.DENKU_RM = DrStr(dr, "DENKU_RM")
+                b.SOUKO_CD = DrStr(dr, "SOUKO_CD")
+                b.SOUKO_RM = DrStr(dr, "SOUKO_RM")
+                b.HIN_CD = DrStr(dr, "HIN_CD")
+                b.HIN_NM1 = DrStr(dr, "HIN_NM1")
+                b.KIKAKU = DrStr(dr, "KIKAKU")
+                b.HIN_SYU_CD = DrStr(dr, "HIN_SYU_CD")
+                b.HIN_SYU_RM = DrStr(dr, "HIN_SYU_RM")
+                b.HIN_SYU_BNR = DrInt(dr, "HIN_SYU_BNR")
+                b.SUR = DrDec(dr, "SUR")
+                b.TANI_NM = DrStr(dr, "TANI_NM")
+                b.TANKA = DrDec(dr, "TANKA")
+                b.KIN = DrDec(dr, "KIN")
+                b.BIKOU = DrStr(dr, "BIKOU")
+                b.CHECK_MK = DrStr(dr, "CHECK_MK")
+                b.JDATA_NO = DrInt(dr, "JDATA_NO")
+                b.JMEI_SEQ = DrInt(dr, "JMEI_SEQ")
+                b.Hin_TUKA_CD = DrStr(dr, "HIN_TUKA_CD")
+                b.Hin_KAZEI_SIRCD = DrStr(dr, "HIN_KAZEI_SIRCD")
+                b.Hin_TANI_JUR = DrDec(dr, "HIN_TANI_JUR")
+                b.Hin_HIRI_SUR = DrDec(dr, "HIN_HIRI_SUR")
+                b.Hin_ZAIKO_YOUHI = DrInt(dr, "HIN_ZAIKO_YOUHI")
+                b.RelayHtuMeiCnt = DrInt(dr, "RELAY_CNT")
+                b.TRK_YMD = DrYmd(dr, "TRK_YMD")
+                b.MNT_YMD = DrYmd(dr, "MNT_YMD")
+                b.INPMAN = DrStr(dr, "INPMAN")
+                b.CNTER = DrInt(dr, "CNTER")
+                PIO_Hd.Bd.Add(b)
+            Next
+            Return 0
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Function
+
+End Class
