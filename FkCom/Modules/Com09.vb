@@ -33,7 +33,7 @@ Public Module Com09
     End Sub
 
     ''' <summary>次 (PI_Forward=False なら前) のコントロールへフォーカスを移す。</summary>
-    Public Function SetFocusToNextControl(ByVal PI_Form As Control, ByVal PI_Ctl As Control, ByVal PI_Forward As Boolean,
+    Public Function SetFocusToNextControl(ByVal PI_Form As Control, ByVal PI_Ctl As Control, Optional ByVal PI_Forward As Boolean = True,
                                           Optional ByVal PI_TabStopOnly As Boolean = True, Optional ByVal PI_Wrap As Boolean = True) As Boolean
         If PI_Form Is Nothing Then Return False
         Return PI_Form.SelectNextControl(PI_Ctl, PI_Forward, PI_TabStopOnly, True, PI_Wrap)

@@ -31,7 +31,6 @@ Public Module FK01
             Return gstrKaiCd
         End Get
     End Property
-    Public gblnAbortSys As Boolean = False
     ''' <summary>この画面の許可区分 (FK01_Kengen_Can* に -1 を渡したときに使う)</summary>
     Public gintKyokaKbn As Integer = 0
 
@@ -269,6 +268,10 @@ Public Module FK01
                 If FK01_ReadLoginInfo(PO_ErrMsg) < 0 Then Exit Function
                 If gstrPgID <> "" Then
                     If FK01_GetKengen(gstrPgID, gstrInpMan, gintKyokaKbn, PO_ErrMsg) <> 0 Then Exit Function
+                    Dim ds As New DataSet
+                    If gcnnMain.ExecuteAdapter("SELECT PG_NM FROM C12_PROGRAM WHERE KAISYA_CD = @P1 AND PG_ID = @P2", ds, "", gstrKaiCd, gstrPgID) = Com01Def.Com01Err.Ok Then
+                        gstrPgNm = CStr(NzDb(ds.Tables(0).Rows(0)("PG_NM"), "")).Trim
+                    End If
                 End If
             End If
 
