@@ -1,5 +1,7 @@
 Imports System.IO
 
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("FkCom.Tests")>
+
 ''' <summary>Start-up and the globals that every program shares.</summary>
 ''' <remarks>
 ''' Command line: "KaiCd InpMan Tanmatu TanmatuName [more...]". The extra words land in
@@ -250,17 +252,22 @@ Public Module FK01
     ''' <param name="PI_DbOpen">True: データベースを開く</param>
     ''' <returns>0:正常 それ以外:エラー (PO_ErrMsg)</returns>
     Public Function FK01_Initialize(ByVal PI_DbOpen As Boolean, ByRef PO_ErrMsg As String) As Integer
-        FK01_Initialize = -255
+        Dim args() As String = Environment.GetCommandLineArgs()
+        Dim words As New List(Of String)
+        For i As Integer = 1 To args.Length - 1
+            words.AddRange(args(i).Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries))
+        Next
+        Return FK01_InitializeWith(words.ToArray(), AppDomain.CurrentDomain.BaseDirectory, PI_DbOpen, PO_ErrMsg)
+    End Function
+
+    ''' <summary>FK01_Initialize の本体: コマンドラインの語と exe のフォルダから始める。</summary>
+    Friend Function FK01_InitializeWith(ByVal PI_Words() As String, ByVal PI_ExeDir As String, ByVal PI_DbOpen As Boolean, ByRef PO_ErrMsg As String) As Integer
+        FK01_InitializeWith = -255
         PO_ErrMsg = ""
         Try
-            Dim args() As String = Environment.GetCommandLineArgs()
-            Dim words As New List(Of String)
-            For i As Integer = 1 To args.Length - 1
-                words.AddRange(args(i).Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries))
-            Next
-            If FK01_SetCommandLine(words.ToArray(), PO_ErrMsg) <> 0 Then Exit Function
+            If FK01_SetCommandLine(PI_Words, PO_ErrMsg) <> 0 Then Exit Function
 
-            If FK01_SetDirectories(AppDomain.CurrentDomain.BaseDirectory, PO_ErrMsg) <> 0 Then Exit Function
+            If FK01_SetDirectories(PI_ExeDir, PO_ErrMsg) <> 0 Then Exit Function
 
             If PI_DbOpen Then
                 If FK01_OpenDb(PO_ErrMsg) <> 0 Then Exit Function
@@ -275,7 +282,7 @@ Public Module FK01
                 End If
             End If
 
-            FK01_Initialize = 0
+            FK01_InitializeWith = 0
         Catch ex As Exception
             PO_ErrMsg = "初期処理に失敗しました。" & vbCrLf & ex.Message
         End Try

@@ -245,4 +245,30 @@ Public Class DbJobTests
         Assert.That(s.YsnLimGak, [Is].EqualTo(1000000D))
     End Sub
 
+    <Test>
+    Public Sub StartUp_CommandLineIniUdlSettingsAndRights()
+        ' The way a program starts: the menu's command line, the ini and the .udl beside the programs, then the settings.
+        m_cn.RunSql("INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL) VALUES (@P1, '', '', 'KESSAN_MD', '1231')", 0, C_KAI)
+        m_cn.RunSql("INSERT INTO M30_KENGEN (KAISYA_CD, TAN_CD, PG_ID, KYOKA_KBN) VALUES (@P1, '0002', 'D11', 3)", 0, C_KAI)
+        Dim exeDir As String = IO.Path.GetDirectoryName(Com01Tests.UdlPath)
+        gstrPgID = "D11"
+        Dim msg As String = ""
+        Try
+            Assert.That(FK01_InitializeWith({C_KAI, "0002", "PT03", "受付", "0", "参照", "12"}, exeDir, True, msg), [Is].EqualTo(0), msg)
+            Assert.That({gstrKaiCd, gstrInpMan, gstrTanmatu, gstrTanmatuName}, [Is].EqualTo({C_KAI, "0002", "PT03", "受付"}))
+            Assert.That(gstrAddParam, [Is].EqualTo({"", "0", "参照", "12"}))
+            Assert.That(gstrMyIniFullPath, [Is].EqualTo(IO.Path.Combine(exeDir, "FkHanbai.ini")))
+            Assert.That(gstrXlsDirNm, [Is].EqualTo(IO.Path.Combine(exeDir, "Xls")))
+            Assert.That(gunyKESSAN_MD, [Is].EqualTo("1231"))
+            Assert.That(FK01_Kengen_CanAdd(-1) AndAlso Not FK01_Kengen_CanEdit(-1), [Is].True)
+            Assert.That(gcnnMain, [Is].Not.SameAs(m_cn))
+            gcnnMain.Close()
+        Finally
+            gcnnMain = m_cn
+            gstrPgID = ""
+        End Try
+        Assert.That(FK01_InitializeWith({C_KAI, "0002"}, exeDir, True, msg), [Is].Not.EqualTo(0))
+        Assert.That(msg, [Is].Not.Empty)
+    End Sub
+
 End Class
