@@ -218,12 +218,12 @@ Public Module FK02
     End Structure
 
     Public Structure gtypChokuso_Rec
-        Public TOKSK_CD As String
+        Public SIRSK_CD As String
         Public CHOKUSO_CD As String
         Public CHOKUSO_NM1 As String
         Public CHOKUSO_NM2 As String
         Public Sub Initialize()
-            TOKSK_CD = ""
+            SIRSK_CD = ""
             CHOKUSO_CD = ""
             CHOKUSO_NM1 = ""
             CHOKUSO_NM2 = ""
@@ -329,11 +329,12 @@ Public Module FK02
     Public Function FK02_Search_Tanto(ByVal PI_TanCd As String, Optional ByVal PI_Dialog As Boolean = False,
                                       Optional ByVal PI_Siyo As FK02Siyokbn = FK02Siyokbn.SiyoAll,
                                       Optional ByVal PI_BukaCd As String = "", Optional ByVal PI_JigyouCd As String = "") As Integer
-        Dim d As New SearchDef("担当者", "M29_TANTO TN LEFT JOIN M20_JIGYOUSYO JG ON JG.KAISYA_CD = TN.KAISYA_CD AND JG.JIGYOU_CD = TN.JIGYOU_CD",
-                               "TN.*, JG.JIGYOU_RM AS JIGYOU_RM", "TN", "TAN_CD", {"TN.TAN_NM", "TN.TAN_RM"}, True,
+        Dim d As New SearchDef("担当者", "M29_TANTO TN LEFT JOIN M28_BUKA BK ON BK.KAISYA_CD = TN.KAISYA_CD AND BK.BUKA_CD = TN.BUKA_CD" &
+                               " LEFT JOIN M20_JIGYOUSYO JG ON JG.KAISYA_CD = BK.KAISYA_CD AND JG.JIGYOU_CD = BK.JIGYOU_CD",
+                               "TN.*, BK.JIGYOU_CD AS JIGYOU_CD, JG.JIGYOU_RM AS JIGYOU_RM", "TN", "TAN_CD", {"TN.TAN_NM", "TN.TAN_RM"}, True,
                                New FRM_FK02.gtypCol("TAN_CD", "コード", 100), New FRM_FK02.gtypCol("TAN_NM", "担当者名", 220),
                                New FRM_FK02.gtypCol("TAN_RM", "略称", 120), New FRM_FK02.gtypCol("JIGYOU_RM", "事業所", 120))
-        d.Narrow("TN.BUKA_CD", PI_BukaCd).Narrow("TN.JIGYOU_CD", PI_JigyouCd)
+        d.Narrow("TN.BUKA_CD", PI_BukaCd).Narrow("BK.JIGYOU_CD", PI_JigyouCd)
         Return Search(d, PI_TanCd, PI_Dialog, PI_Siyo, "", gusrFK02_Tanto)
     End Function
 
@@ -377,7 +378,7 @@ Public Module FK02
 
     Public Function FK02_Search_Souko(ByVal PI_SoukoCd As String, ByVal PI_Dialog As Boolean, ByVal PI_Siyo As FK02Siyokbn,
                                       Optional ByVal PI_JigyouCd As String = "") As Integer
-        Dim d As New SearchDef("倉庫", "M50_SOUKO SU", "SU.*", "SU", "SOUKO_CD", {"SU.SOUKO_NM", "SU.SOUKO_RM"}, True,
+        Dim d As New SearchDef("倉庫", "M50_SOUKO SU", "SU.*", "SU", "SOUKO_CD", {"SU.SOUKO_NM", "SU.SOUKO_RM"}, False,
                                New FRM_FK02.gtypCol("SOUKO_CD", "コード", 100), New FRM_FK02.gtypCol("SOUKO_NM", "倉庫名", 240),
                                New FRM_FK02.gtypCol("SOUKO_RM", "略称", 120))
         d.Narrow("SU.JIGYOU_CD", PI_JigyouCd)
@@ -393,12 +394,13 @@ Public Module FK02
         Return Search(d, PI_NounyuCd, PI_Dialog, PI_Siyo, TakeTop(gusrFK02_NounyuCdTop), gusrFK02_Nounyu)
     End Function
 
-    Public Function FK02_Search_Chokuso(ByVal PI_TokskCd As String, ByVal PI_ChokusoCd As String, ByVal PI_Dialog As Boolean,
+    ''' <summary>直送先(仕入先ごと)。</summary>
+    Public Function FK02_Search_Chokuso(ByVal PI_SirskCd As String, ByVal PI_ChokusoCd As String, ByVal PI_Dialog As Boolean,
                                         ByVal PI_Siyo As FK02Siyokbn, Optional ByVal PI_JigyouCd As String = "") As Integer
         Dim d As New SearchDef("直送先", "M34_CHOKUSOSAKI CS", "CS.*", "CS", "CHOKUSO_CD", {"CS.CHOKUSO_NM1", "CS.CHOKUSO_NM2"}, True,
                                New FRM_FK02.gtypCol("CHOKUSO_CD", "コード", 120), New FRM_FK02.gtypCol("CHOKUSO_NM1", "直送先名１", 220),
                                New FRM_FK02.gtypCol("CHOKUSO_NM2", "直送先名２", 160))
-        d.Narrow("CS.TOKSK_CD", PI_TokskCd).Narrow("CS.JIGYOU_CD", PI_JigyouCd)
+        d.Narrow("CS.SIRSK_CD", PI_SirskCd).Narrow("CS.JIGYOU_CD", PI_JigyouCd)
         Return Search(d, PI_ChokusoCd, PI_Dialog, PI_Siyo, "", gusrFK02_Chokuso)
     End Function
 
@@ -457,7 +459,7 @@ Public Module FK02
     End Function
 
     Public Function FK02_Search_Koza(ByVal PI_KozaCd As String, ByVal PI_Dialog As Boolean, ByVal PI_Siyo As FK02Siyokbn) As Integer
-        Dim d As New SearchDef("口座", "M24_KOZA KZ", "KZ.*", "KZ", "KOZA_CD", {"KZ.KOZA_NM"}, True,
+        Dim d As New SearchDef("口座", "M24_KOZA KZ", "KZ.*", "KZ", "KOZA_CD", {"KZ.KOZA_NM"}, False,
                                New FRM_FK02.gtypCol("KOZA_CD", "コード", 100), New FRM_FK02.gtypCol("KOZA_NM", "口座名", 300))
         Return Search(d, PI_KozaCd, PI_Dialog, PI_Siyo, "", gusrFK02_Koza)
     End Function

@@ -19,11 +19,11 @@ Public Class FRM_FK02
     Private ReadOnly m_CdCol As String
     Private ReadOnly m_CdTop As String
 
-    Friend WithEvents txtJoken As New TextBox()
-    Friend WithEvents btnSearch As New Button()
-    Friend WithEvents dgvList As New DataGridView()
-    Friend WithEvents btnOK As New Button()
-    Friend WithEvents btnCancel As New Button()
+    Public WithEvents txtJoken As New TextBox()
+    Public WithEvents btnSearch As New Button()
+    Public WithEvents dgvList As New DataGridView()
+    Public WithEvents btnOK As New Button()
+    Public WithEvents btnCancel As New Button()
     Private ReadOnly lblJoken As New Label()
     Private ReadOnly lblMsg As New Label()
 
