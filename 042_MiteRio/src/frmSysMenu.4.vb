@@ -109,7 +109,7 @@ Partial Public Class frmSysMenu
                         ' no match. Any other exception leaves the whole scan, and the program is
                         ' started anew.
                         Process2NameAry = ps.MainModule.FileName
-                    Catch ex As ComponentModel.Win32Exception
+                    Catch ex As System.ComponentModel.Win32Exception
                         Process2NameAry = ""
                     End Try
                     If Process2NameAry = FullPath Then
