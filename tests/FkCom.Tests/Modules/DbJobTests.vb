@@ -271,4 +271,42 @@ Public Class DbJobTests
         Assert.That(msg, [Is].Not.Empty)
     End Sub
 
+    <Test>
+    Public Sub Combos_FillFromMasterAndSelectByCode()
+        m_cn.RunSql("INSERT INTO M20_JIGYOUSYO (KAISYA_CD, JIGYOU_CD, JIGYOU_RM) VALUES (@P1, '01', '本社'), (@P1, '02', '大阪')", 0, C_KAI)
+        Try
+            Dim cbo As New Ctl_GcColorCombo, cbo2 As New Ctl_GcColorCombo, msg As String = ""
+            Assert.That(FK04_SetCombo_Jigyou(True, msg, cbo, cbo2), [Is].EqualTo(0), msg)
+            Assert.That(cbo.Items.Count, [Is].EqualTo(3), "a blank first item, then the offices")
+            Assert.That(FK04_GetComboSelectIndex(cbo2, "02", True, 0, 0), [Is].EqualTo(2))
+            Assert.That(CStr(cbo2.SelectedItem.Tag), [Is].EqualTo("02"))
+            Assert.That(cbo2.SelectedItem.Text, [Is].EqualTo("大阪"))
+            Assert.That(FK04_GetComboSelectIndex(cbo2, "99", True, 0, 0), [Is].EqualTo(0), "an unknown code selects the default item")
+            Assert.That(FK04_GetComboSelectIndex(cbo2, "99", False, 0, 0), [Is].EqualTo(-1))
+        Finally
+            m_cn.RunSql("DELETE FROM M20_JIGYOUSYO WHERE KAISYA_CD = @P1", 0, C_KAI)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub Invoices_BillingPartiesOfTheClosingDate()
+        m_cn.RunSql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, SEQSK_CD, NYUKIN_GRP_KBN) VALUES (@P1, 'T1', '一商店', 'T1', 'G1'), (@P1, 'T2', '二商店', 'T2', '')", 0, C_KAI)
+        m_cn.RunSql("INSERT INTO LU10_SEIQ (KAISYA_CD, SEQSK_CD, SIME_YMD, URI_KIN, KONZAN, SEIQ_FL) VALUES " &
+                    "(@P1, 'T1', '20240399', 1000, 1000, 0), (@P1, 'T2', '20240399', 2000, 2000, 1), (@P1, 'T1', '20240299', 500, 500, 1)", 0, C_KAI)
+        Dim msg As String = ""
+        gusrFK26_Joken.Initialize()
+        gusrFK26_Joken.SimeYmd = "2024/03/31"
+        gusrFK26_Joken.HakkoKbn = enmFk26HakkoKbn.All
+        Assert.That(FK26_GetData_Seqsk(msg), [Is].EqualTo(0), msg)
+        Assert.That(gdtFK26_Seqsk.Rows.Count, [Is].EqualTo(2))
+        Assert.That(gdtFK26_Seqsk.Select("Sumi = 0").Length, [Is].EqualTo(2))
+        gusrFK26_Joken.HakkoKbn = enmFk26HakkoKbn.Yet
+        FK26_GetData_Seqsk(msg)
+        Assert.That(gdtFK26_Seqsk.Rows.Count, [Is].EqualTo(1))
+        Assert.That(CStr(gdtFK26_Seqsk.Rows(0)("SEQSK_NM1")) & CStr(gdtFK26_Seqsk.Rows(0)("NYUKIN_GRP_KBN")), [Is].EqualTo("一商店G1"))
+        gusrFK26_Joken.SimeYmd = "20240430"
+        Assert.That(FK26_GetData_Seqsk(msg), [Is].EqualTo(0))
+        Assert.That(gdtFK26_Seqsk.Rows.Count, [Is].EqualTo(0))
+    End Sub
+
 End Class
