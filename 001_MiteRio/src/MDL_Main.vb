@@ -8,6 +8,8 @@ Partial Module YayoiJournalExport
         Real        '現場取込(東芝TEC含む)
         Rireki_NotDel '履歴未削除
         Rireki_Del  '履歴削除済
+        Syorizumi = Rireki_Del      '削除済の履歴 (赤を出す。TENSO_FL 2, LOG_FL 4 と削除時の更新日時で書く)
+        DelRirekiMnt = Rireki_Del
     End Enum
 
     ''' <summary>
@@ -305,6 +307,7 @@ Partial Module YayoiJournalExport
         ''' order as listed.
         ''' </summary>
         None = 0    '以下の順番は弥生会計のデフォルトの順番
+        Nasi = None
         Denpyo
         DayGrp
         ToriskGrp
