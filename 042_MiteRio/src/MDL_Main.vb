@@ -34,7 +34,7 @@ Public Module MDL_Main
                 Exit Try
             End If
 
-            m_InpManNm = ReadInpManNm()
+            SetLoginInfo()
 
             FK01_WriteOpeLog("起動", "")
             Application.Run(New frmSysMenu())
@@ -52,13 +52,14 @@ Public Module MDL_Main
         End Try
     End Sub
 
-    ''' <summary>The logged-in staff member's name from M29_TANTO, or "" when there is none.</summary>
-    Private Function ReadInpManNm() As String
+    ''' <summary>After FK01_Initialize: the logged-in staff member's name (M29_TANTO) and the company for the caption.</summary>
+    Public Sub SetLoginInfo()
         Dim ds As New DataSet
-        If gcnnMain.ExecuteAdapter("SELECT TAN_NM FROM M29_TANTO WHERE KAISYA_CD = @P1 AND TAN_CD = @P2", ds, "", gstrKaiCd, gstrInpMan) <> Com01Def.Com01Err.Ok Then
-            Return ""
+        m_InpManNm = ""
+        If gcnnMain.ExecuteAdapter("SELECT TAN_NM FROM M29_TANTO WHERE KAISYA_CD = @P1 AND TAN_CD = @P2", ds, "", gstrKaiCd, gstrInpMan) = Com01Def.Com01Err.Ok Then
+            m_InpManNm = Trim(CStr(ds.Tables(0).Rows(0)("TAN_NM")))
         End If
-        Return Trim(CStr(ds.Tables(0).Rows(0)("TAN_NM")))
-    End Function
+        gstrFormCaption = gstrKaiMei
+    End Sub
 
 End Module

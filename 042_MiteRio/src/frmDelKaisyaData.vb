@@ -7,9 +7,9 @@ Public Class frmDelKaisyaData
 
     Private Const C_MSGBOX_TITLE As String = "会社データ削除"
 
-    Private WithEvents lstKaisya As New ListBox
-    Private WithEvents btnDel As New Button
-    Private WithEvents btnClose As New Button
+    Private WithEvents lstKaisya As New ListBox With {.Name = "lstKaisya"}
+    Private WithEvents btnDel As New Button With {.Name = "btnDel"}
+    Private WithEvents btnClose As New Button With {.Name = "btnClose"}
 
     Public Sub New()
         Me.Text = C_MSGBOX_TITLE

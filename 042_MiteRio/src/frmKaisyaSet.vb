@@ -2,9 +2,9 @@
 Public Class frmKaisyaSet
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents lstKaisya As New ListBox
-    Private WithEvents btnOk As New Button
-    Private WithEvents btnCancel As New Button
+    Private WithEvents lstKaisya As New ListBox With {.Name = "lstKaisya"}
+    Private WithEvents btnOk As New Button With {.Name = "btnOk"}
+    Private WithEvents btnCancel As New Button With {.Name = "btnCancel"}
     Private m_dtKaisya As DataTable
 
     Public Sub New()

@@ -7,12 +7,12 @@ Public Class frmTanmatuState
 
     Private Const C_MSGBOX_TITLE As String = "端末稼動状況"
 
-    Private WithEvents grdTanmatu As New DataGridView
-    Private WithEvents cboPg As New ComboBox
-    Private WithEvents btnClearPg As New Button
-    Private WithEvents btnClearOne As New Button
-    Private WithEvents btnClearAll As New Button
-    Private WithEvents btnClose As New Button
+    Private WithEvents grdTanmatu As New DataGridView With {.Name = "grdTanmatu"}
+    Private WithEvents cboPg As New ComboBox With {.Name = "cboPg"}
+    Private WithEvents btnClearPg As New Button With {.Name = "btnClearPg"}
+    Private WithEvents btnClearOne As New Button With {.Name = "btnClearOne"}
+    Private WithEvents btnClearAll As New Button With {.Name = "btnClearAll"}
+    Private WithEvents btnClose As New Button With {.Name = "btnClose"}
 
     Public Sub New()
         Me.Text = C_MSGBOX_TITLE
