@@ -32,6 +32,7 @@ namespace SqlServer
             new TypeNameRule(),
             new DatePartRule(),
             new LenRule(),
+            new RTrimRule(),
             new CharIndexRule(),
             new GetDateRule(),
             new SpaceRule(),

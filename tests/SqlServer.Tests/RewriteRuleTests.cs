@@ -162,6 +162,13 @@ namespace SqlServer.Tests
         }
 
         [Test]
+        public void RTrim_OnANumberComparesAsTheNumber_OnTextTrims()
+        {
+            Assert.That(One("SELECT COUNT(*) FROM TST_HD WHERE RTRIM(SUR) <> 0 AND RTRIM(SUR) <> 2"), Is.EqualTo(2));
+            Assert.That(One("SELECT RTRIM(CD) + '|' + RTRIM('ab  ') FROM TST_HD WHERE CD = 'A001'"), Is.EqualTo("A001|ab"));
+        }
+
+        [Test]
         public void Round_OnFloats_AndCuttingOff()
         {
             Assert.That(Convert.ToDecimal(One("SELECT ROUND(1.2345, 2)")), Is.EqualTo(1.23m));
