@@ -867,8 +867,8 @@ Public Module FK01
             Else
                 Try
                     SetForegroundWindow(PI_Hwnd)
-                Catch
-                    ' ウィンドウを前面に出せない環境 (Mono) では何もしない
+                Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
+                    X11RaiseWindow(PI_Hwnd)
                 End Try
             End If
             Return 0
@@ -886,6 +886,27 @@ Public Module FK01
     <System.Runtime.InteropServices.DllImport("user32.dll")>
     Private Function SetForegroundWindow(ByVal hWnd As IntPtr) As Boolean
     End Function
+
+    ' Mono の画面は X11 のウィンドウ: 窓のハンドルはその中身で、前面に出すのは親 (枠) のほう。
+    Private Declare Function XOpenDisplay Lib "libX11.so.6" (ByVal name As IntPtr) As IntPtr
+    Private Declare Function XCloseDisplay Lib "libX11.so.6" (ByVal display As IntPtr) As Integer
+    Private Declare Function XQueryTree Lib "libX11.so.6" (ByVal display As IntPtr, ByVal w As IntPtr, ByRef root As IntPtr, ByRef parent As IntPtr, ByRef children As IntPtr, ByRef n As Integer) As Integer
+    Private Declare Function XMapRaised Lib "libX11.so.6" (ByVal display As IntPtr, ByVal w As IntPtr) As Integer
+    Private Declare Function XFree Lib "libX11.so.6" (ByVal data As IntPtr) As Integer
+
+    Private Sub X11RaiseWindow(ByVal PI_Hwnd As IntPtr)
+        Dim display As IntPtr = XOpenDisplay(IntPtr.Zero)
+        If display = IntPtr.Zero Then Exit Sub
+        Try
+            Dim root, parent, children As IntPtr, n As Integer
+            If XQueryTree(display, PI_Hwnd, root, parent, children, n) <> 0 Then
+                If children <> IntPtr.Zero Then XFree(children)
+                XMapRaised(display, If(parent = root, PI_Hwnd, parent))
+            End If
+        Finally
+            XCloseDisplay(display)
+        End Try
+    End Sub
 
     ''' <summary>画面 FkHb_[PG_ID].exe を起動登録して起動する。</summary>
     Public Function FK01_OpenPg(ByVal PI_PgId As String) As Integer
