@@ -5,6 +5,7 @@
 Public Class CLS_M32_Toksk
 
     Private Const C_TABLE As String = "M32_TOKSK"
+    Private Const C_LOG_TABLE As String = "MR32_TOKSK_LOG"    '履歴 (履歴照会が読む)
     Private Const C_WHAT As String = "得意先マスタ"
 
     Public m_Com01 As Com01
@@ -682,6 +683,7 @@ Public Class CLS_M32_Toksk
                     PO_ErrMsg = C_WHAT & "の追加に失敗しました。(コード[" & PI_AddStruct.CD & "])"
                     Exit Try
             End Select
+            If WriteMstLog(m_Com01, C_TABLE, C_LOG_TABLE, "TOKSK_CD", PI_AddStruct.CD, MstDef.defLogFl.Add, C_WHAT, PO_ErrMsg) <> 0 Then Exit Try
             If PI_CanCommit Then
                 m_Com01.Commit()
                 bTr = False
@@ -716,6 +718,7 @@ Public Class CLS_M32_Toksk
                 FncUpdate = ret
                 Exit Try
             End If
+            If WriteMstLog(m_Com01, C_TABLE, C_LOG_TABLE, "TOKSK_CD", PI_UpdStruct.CD, MstDef.defLogFl.UpdBefore, C_WHAT, PO_ErrMsg) <> 0 Then Exit Try
             Dim v As List(Of Object) = FncValues(PI_UpdStruct)
             Dim sets As New List(Of String)
             For i As Integer = 0 To C_COLS.Length - 1
@@ -741,6 +744,7 @@ Public Class CLS_M32_Toksk
                 PO_ErrMsg = "更新データがありませんでした。(" & C_WHAT & "　コード[" & PI_UpdStruct.CD & "])"
                 Exit Try
             End If
+            If WriteMstLog(m_Com01, C_TABLE, C_LOG_TABLE, "TOKSK_CD", PI_UpdStruct.CD, MstDef.defLogFl.UpdAfter, C_WHAT, PO_ErrMsg) <> 0 Then Exit Try
             If PI_CanCommit Then
                 m_Com01.Commit()
                 bTr = False
@@ -780,6 +784,7 @@ Public Class CLS_M32_Toksk
                 FncDelete = ret
                 Exit Try
             End If
+            If WriteMstLog(m_Com01, C_TABLE, C_LOG_TABLE, "TOKSK_CD", PI_Cd, MstDef.defLogFl.Del, C_WHAT, PO_ErrMsg) <> 0 Then Exit Try
             If SqlRun(m_Com01, "DELETE FROM " & C_TABLE & " WHERE KAISYA_CD = @P1 AND TOKSK_CD = @P2", cnt, gstrKaiCd, NzStr(PI_Cd)) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = C_WHAT & "の削除に失敗しました。(コード[" & PI_Cd & "])"
                 Exit Try

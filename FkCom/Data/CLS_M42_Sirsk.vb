@@ -5,6 +5,7 @@
 Public Class CLS_M42_Sirsk
 
     Private Const C_TABLE As String = "M42_SIRSK"
+    Private Const C_LOG_TABLE As String = "MR42_SIRSK_LOG"    '履歴 (履歴照会が読む)
     Private Const C_WHAT As String = "仕入先マスタ"
 
     Public m_Com01 As Com01
@@ -624,6 +625,7 @@ Public Class CLS_M42_Sirsk
                     PO_ErrMsg = C_WHAT & "の追加に失敗しました。(コード[" & PI_AddStruct.CD & "])"
                     Exit Try
             End Select
+            If WriteMstLog(m_Com01, C_TABLE, C_LOG_TABLE, "SIRSK_CD", PI_AddStruct.CD, MstDef.defLogFl.Add, C_WHAT, PO_ErrMsg) <> 0 Then Exit Try
             If PI_CanCommit Then
                 m_Com01.Commit()
                 bTr = False
@@ -658,6 +660,7 @@ Public Class CLS_M42_Sirsk
                 FncUpdate = ret
                 Exit Try
             End If
+            If WriteMstLog(m_Com01, C_TABLE, C_LOG_TABLE, "SIRSK_CD", PI_UpdStruct.CD, MstDef.defLogFl.UpdBefore, C_WHAT, PO_ErrMsg) <> 0 Then Exit Try
             Dim v As List(Of Object) = FncValues(PI_UpdStruct)
             Dim sets As New List(Of String)
             For i As Integer = 0 To C_COLS.Length - 1
@@ -683,6 +686,7 @@ Public Class CLS_M42_Sirsk
                 PO_ErrMsg = "更新データがありませんでした。(" & C_WHAT & "　コード[" & PI_UpdStruct.CD & "])"
                 Exit Try
             End If
+            If WriteMstLog(m_Com01, C_TABLE, C_LOG_TABLE, "SIRSK_CD", PI_UpdStruct.CD, MstDef.defLogFl.UpdAfter, C_WHAT, PO_ErrMsg) <> 0 Then Exit Try
             If PI_CanCommit Then
                 m_Com01.Commit()
                 bTr = False
@@ -722,6 +726,7 @@ Public Class CLS_M42_Sirsk
                 FncDelete = ret
                 Exit Try
             End If
+            If WriteMstLog(m_Com01, C_TABLE, C_LOG_TABLE, "SIRSK_CD", PI_Cd, MstDef.defLogFl.Del, C_WHAT, PO_ErrMsg) <> 0 Then Exit Try
             If SqlRun(m_Com01, "DELETE FROM " & C_TABLE & " WHERE KAISYA_CD = @P1 AND SIRSK_CD = @P2", cnt, gstrKaiCd, NzStr(PI_Cd)) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = C_WHAT & "の削除に失敗しました。(コード[" & PI_Cd & "])"
                 Exit Try

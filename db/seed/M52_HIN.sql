@@ -1,0 +1,3 @@
+-- One product whose changes MR52 shows (history in MR52_HIN_LOG).
+INSERT INTO M52_HIN (KAISYA_CD, HIN_NM, HIN_RM, TANI_NM, HURI_TNK_NUKI, ZAIKO_YOUHI, SIYO_KBN, HIN_CD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', '見本ボールペン 黒', 'ボールペン黒', 'ダース', 1200, 1, 1, '000001', '2024-04-01 10:00:00', '2024-06-10 09:30:00', '0001', 2);
