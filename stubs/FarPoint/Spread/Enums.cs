@@ -18,6 +18,6 @@ namespace FarPoint.Win.Spread
     public enum GridLineType { None = 0, Flat = 1 }
     public enum VerticalPosition { Nearest = 0, Top = 1, Center = 2, Bottom = 3 }
     public enum HorizontalPosition { Nearest = 0, Left = 1, Center = 2, Right = 3 }
-    public enum TextTipPolicy { Off = 0, Floating = 1, Fixed = 2, FixedFocusOff = 3 }
+    public enum TextTipPolicy { Off = 0, Floating = 1, FloatingFocusOnly = 2, Fixed = 3, FixedFocusOff = 4 }
     public enum HeaderAutoText { Blank = 0, Numbers = 1, Letters = 2 }
 }

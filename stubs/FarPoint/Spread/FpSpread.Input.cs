@@ -316,25 +316,30 @@ namespace FarPoint.Win.Spread
 
         int ColumnAt(SheetView s, int x, Rectangle d)
         {
-            int fc = FrozenCols(s), fw = Sum(s.Model.Cols, 0, fc);
-            int start = x < d.X + fw ? 0 : LeftColumn, end = x < d.X + fw ? fc : s.ColumnCount;
-            for (int c = start; c < end; c++)
+            foreach (var cb in ColBands(s))
             {
-                int cx = ColX(s, c), w = s.Model.Cols.Extent(c);
-                if (w > 0 && x >= cx && x < cx + w) return c;
+                if (x < cb.x0 || x >= cb.x1) continue;
+                for (int c = cb.from; c < cb.to; c++)
+                {
+                    int cx = ColX(s, c), w = s.Model.Cols.Extent(c);
+                    if (cx > cb.x1) break;
+                    if (w > 0 && x >= cx && x < cx + w) return c;
+                }
             }
             return -1;
         }
 
         int RowAt(SheetView s, int y, Rectangle d)
         {
-            int fr = FrozenRows(s), fh = Sum(s.Model.Rows, 0, fr);
-            int start = y < d.Y + fh ? 0 : TopRow, end = y < d.Y + fh ? fr : s.RowCount;
-            for (int r = start; r < end; r++)
+            foreach (var rb in RowBands(s))
             {
-                int ry = RowY(s, r), h = s.Model.Rows.Extent(r);
-                if (ry > d.Bottom) break;
-                if (h > 0 && y >= ry && y < ry + h) return r;
+                if (y < rb.y0 || y >= rb.y1) continue;
+                for (int r = rb.from; r < rb.to; r++)
+                {
+                    int ry = RowY(s, r), h = s.Model.Rows.Extent(r);
+                    if (ry > rb.y1) break;
+                    if (h > 0 && y >= ry && y < ry + h) return r;
+                }
             }
             return -1;
         }
@@ -479,7 +484,7 @@ namespace FarPoint.Win.Spread
 
         void UpdateTip(SheetView s, Point p)
         {
-            if (TextTipPolicy == TextTipPolicy.Off) return;
+            if (TextTipPolicy == TextTipPolicy.Off || (TextTipPolicy == TextTipPolicy.FloatingFocusOnly && !Focused && !editing)) return;
             if (tip == null) tip = new ToolTip();
             string text = null;
             if (HitTest(p, out int r, out int c) == HitArea.Data)

@@ -2,6 +2,8 @@
 using System;
 using System.Collections.Generic;
 using System.Drawing;
+using System.Drawing.Drawing2D;
+using System.Linq;
 using System.Windows.Forms;
 using FarPoint.Win.Spread.CellType;
 using FarPoint.Win.Spread.Model;
@@ -56,8 +58,46 @@ namespace FarPoint.Win.Spread
             return new Rectangle(left, top, Math.Max(0, right - left), Math.Max(0, bottom - top));
         }
 
-        internal int TopRow => ActiveSheet == null ? 0 : Math.Max(FrozenRows(ActiveSheet), Math.Min(ActiveSheet.ViewTop, Math.Max(FrozenRows(ActiveSheet), ActiveSheet.RowCount - 1)));
+        /// <summary>Rows kept at the bottom of the view (FrozenTrailingRowCount).</summary>
+        int TrailRows(SheetView s) => Math.Max(0, Math.Min(s.Model.FrozenTrailingRowCount, s.RowCount - FrozenRows(s)));
+        /// <summary>End (exclusive) of the rows that scroll.</summary>
+        int ScrollEnd(SheetView s) => s.RowCount - TrailRows(s);
+
+        internal int TopRow => ActiveSheet == null ? 0 : Math.Max(FrozenRows(ActiveSheet), Math.Min(ActiveSheet.ViewTop, Math.Max(FrozenRows(ActiveSheet), ScrollEnd(ActiveSheet) - 1)));
         internal int LeftColumn => ActiveSheet == null ? 0 : Math.Max(FrozenCols(ActiveSheet), Math.Min(ActiveSheet.ViewLeft, Math.Max(FrozenCols(ActiveSheet), ActiveSheet.ColumnCount - 1)));
+
+        /// <summary>Top of the trailing rows: right after the scrolled rows, at most at the bottom of the view.</summary>
+        int TrailTop(SheetView s)
+        {
+            var d = DataRect(s);
+            int fr = FrozenRows(s), end = ScrollEnd(s);
+            int th = Sum(s.Model.Rows, end, s.RowCount);
+            int content = d.Y + Sum(s.Model.Rows, 0, fr) + Sum(s.Model.Rows, TopRow, end);
+            return Math.Max(d.Y + Sum(s.Model.Rows, 0, fr), Math.Min(d.Bottom - th, content));
+        }
+
+        /// <summary>The bands of rows (frozen, scrolled, trailing) with the part of the view each takes.</summary>
+        List<(int from, int to, int y0, int y1)> RowBands(SheetView s)
+        {
+            var d = DataRect(s);
+            int fr = FrozenRows(s), end = ScrollEnd(s);
+            int fh = Math.Min(d.Height, Sum(s.Model.Rows, 0, fr));
+            int tt = TrailTop(s);
+            return new List<(int, int, int, int)>
+            {
+                (0, fr, d.Y, d.Y + fh),
+                (TopRow, end, d.Y + fh, Math.Max(d.Y + fh, tt)),
+                (end, s.RowCount, tt, Math.Min(d.Bottom, tt + Sum(s.Model.Rows, end, s.RowCount))),
+            };
+        }
+
+        List<(int from, int to, int x0, int x1)> ColBands(SheetView s)
+        {
+            var d = DataRect(s);
+            int fc = FrozenCols(s);
+            int fw = Math.Min(d.Width, Sum(s.Model.Cols, 0, fc));
+            return new List<(int, int, int, int)> { (0, fc, d.X, d.X + fw), (LeftColumn, s.ColumnCount, d.X + fw, d.Right) };
+        }
 
         int ColX(SheetView s, int c)
         {
@@ -72,8 +112,9 @@ namespace FarPoint.Win.Spread
         int RowY(SheetView s, int r)
         {
             var d = DataRect(s);
-            int fr = FrozenRows(s);
+            int fr = FrozenRows(s), end = ScrollEnd(s);
             if (r < fr) return d.Y + Sum(s.Model.Rows, 0, r);
+            if (r >= end) return TrailTop(s) + Sum(s.Model.Rows, end, r);
             int y = d.Y + Sum(s.Model.Rows, 0, fr);
             int top = TopRow;
             return r >= top ? y + Sum(s.Model.Rows, top, r) : y - Sum(s.Model.Rows, r, top);
@@ -89,14 +130,13 @@ namespace FarPoint.Win.Spread
             return new Rectangle(ColX(s, c), RowY(s, r), Sum(s.Model.Cols, c, c + cc), Sum(s.Model.Rows, r, r + rc));
         }
 
-        /// <summary>The part of the data area in which the cell may show (frozen or scrolled part).</summary>
+        /// <summary>The part of the data area in which the cell may show (its row band and column band).</summary>
         Rectangle RegionOf(SheetView s, int r, int c)
         {
-            var d = DataRect(s);
-            int fw = Sum(s.Model.Cols, 0, FrozenCols(s)), fh = Sum(s.Model.Rows, 0, FrozenRows(s));
-            int x0 = c < FrozenCols(s) ? d.X : d.X + fw, x1 = c < FrozenCols(s) ? Math.Min(d.Right, d.X + fw) : d.Right;
-            int y0 = r < FrozenRows(s) ? d.Y : d.Y + fh, y1 = r < FrozenRows(s) ? Math.Min(d.Bottom, d.Y + fh) : d.Bottom;
-            return Rectangle.FromLTRB(x0, y0, Math.Max(x0, x1), Math.Max(y0, y1));
+            var rb = RowBands(s); var cb = ColBands(s);
+            var rowBand = r < FrozenRows(s) ? rb[0] : r >= ScrollEnd(s) ? rb[2] : rb[1];
+            var colBand = c < FrozenCols(s) ? cb[0] : cb[1];
+            return Rectangle.FromLTRB(colBand.x0, rowBand.y0, Math.Max(colBand.x0, colBand.x1), Math.Max(rowBand.y0, rowBand.y1));
         }
 
         internal bool CellVisible(SheetView s, int r, int c)
@@ -113,10 +153,11 @@ namespace FarPoint.Win.Spread
         int MaxTop(SheetView s)
         {
             var d = DataRect(s);
-            int avail = d.Height - Sum(s.Model.Rows, 0, FrozenRows(s));
-            int r = s.RowCount - 1, h = 0;
+            int end = ScrollEnd(s);
+            int avail = d.Height - Sum(s.Model.Rows, 0, FrozenRows(s)) - Sum(s.Model.Rows, end, s.RowCount);
+            int r = end - 1, h = 0;
             while (r >= FrozenRows(s) && h + s.Model.Rows.Extent(r) <= avail) { h += s.Model.Rows.Extent(r); r--; }
-            return Math.Max(FrozenRows(s), Math.Min(r + 1, s.RowCount - 1));
+            return Math.Max(FrozenRows(s), Math.Min(r + 1, end - 1));
         }
 
         int MaxLeft(SheetView s)
@@ -159,11 +200,11 @@ namespace FarPoint.Win.Spread
             var s = ActiveSheet;
             if (s == null || row < 0 || column < 0 || row >= s.RowCount || column >= s.ColumnCount) return;
             var d = DataRect(s);
-            if (row >= FrozenRows(s))
+            if (row >= FrozenRows(s) && row < ScrollEnd(s))
             {
-                int avail = d.Height - Sum(s.Model.Rows, 0, FrozenRows(s));
+                int avail = d.Height - Sum(s.Model.Rows, 0, FrozenRows(s)) - Sum(s.Model.Rows, ScrollEnd(s), s.RowCount);
                 int top = TopRow;
-                bool fits = row >= top && RowY(s, row) + s.Model.Rows.Extent(row) <= d.Bottom;
+                bool fits = row >= top && RowY(s, row) + s.Model.Rows.Extent(row) <= d.Bottom - Sum(s.Model.Rows, ScrollEnd(s), s.RowCount);
                 if (vertical == VerticalPosition.Top || (vertical == VerticalPosition.Nearest && row < top)) top = row;
                 else if (vertical == VerticalPosition.Bottom || (vertical == VerticalPosition.Nearest && !fits)) top = FirstFor(s.Model.Rows, row, avail, FrozenRows(s));
                 else if (vertical == VerticalPosition.Center) top = FirstFor(s.Model.Rows, row, avail / 2 + s.Model.Rows.Extent(row) / 2, FrozenRows(s));
@@ -194,7 +235,7 @@ namespace FarPoint.Win.Spread
             if (initDepth > 0) return;
             var s = ActiveSheet;
             var inner = Inner;
-            showTabs = tabStripPolicy == TabStripPolicy.Always || (tabStripPolicy == TabStripPolicy.AsNeeded && sheets.Count > 1);
+            showTabs = tabStripPolicy == TabStripPolicy.Always || (tabStripPolicy == TabStripPolicy.AsNeeded && sheets.Count(x => x.Visible) > 1);
             showV = showH = false;
             if (s != null)
             {
@@ -232,7 +273,7 @@ namespace FarPoint.Win.Spread
             try
             {
                 int fr = FrozenRows(s), maxTop = MaxTop(s);
-                int page = Math.Max(1, s.RowCount - maxTop);
+                int page = Math.Max(1, ScrollEnd(s) - maxTop);
                 vbar.Minimum = fr; vbar.SmallChange = 1; vbar.LargeChange = page;
                 vbar.Maximum = Math.Max(fr, maxTop + page - 1);
                 vbar.Value = Math.Max(vbar.Minimum, Math.Min(TopRow, maxTop));
@@ -260,6 +301,7 @@ namespace FarPoint.Win.Spread
             int x = tabRect.X + 2;
             for (int i = 0; i < sheets.Count; i++)
             {
+                if (!sheets[i].Visible) continue;
                 int w = TextRenderer.MeasureText(sheets[i].SheetName ?? "", Font).Width + 12;
                 yield return (i, new Rectangle(x, tabRect.Y, w, tabRect.Height - 1));
                 x += w;
@@ -277,32 +319,25 @@ namespace FarPoint.Win.Spread
             if (s != null)
             {
                 var d = DataRect(s);
-                int fw = Sum(s.Model.Cols, 0, FrozenCols(s)), fh = Sum(s.Model.Rows, 0, FrozenRows(s));
-                var scrollRows = VisibleRows(s, TopRow, s.RowCount, d.Bottom);
-                var frozenRows = VisibleRows(s, 0, FrozenRows(s), d.Bottom);
-                var scrollCols = VisibleCols(s, LeftColumn, s.ColumnCount, d.Right);
-                var frozenCols = VisibleCols(s, 0, FrozenCols(s), d.Right);
-                var xScroll = Rectangle.FromLTRB(Math.Min(d.Right, d.X + fw), 0, d.Right, 0);
-                var xFrozen = Rectangle.FromLTRB(d.X, 0, Math.Min(d.Right, d.X + fw), 0);
-                var yScroll = (Math.Min(d.Bottom, d.Y + fh), d.Bottom);
-                var yFrozen = (d.Y, Math.Min(d.Bottom, d.Y + fh));
-
-                PaintBlock(g, s, scrollRows, scrollCols, Rectangle.FromLTRB(xScroll.X, yScroll.Item1, xScroll.Right, yScroll.Item2));
-                PaintBlock(g, s, frozenRows, scrollCols, Rectangle.FromLTRB(xScroll.X, yFrozen.Item1, xScroll.Right, yFrozen.Item2));
-                PaintBlock(g, s, scrollRows, frozenCols, Rectangle.FromLTRB(xFrozen.X, yScroll.Item1, xFrozen.Right, yScroll.Item2));
-                PaintBlock(g, s, frozenRows, frozenCols, Rectangle.FromLTRB(xFrozen.X, yFrozen.Item1, xFrozen.Right, yFrozen.Item2));
-
-                var allCols = new List<int>(frozenCols); allCols.AddRange(scrollCols);
-                var allRows = new List<int>(frozenRows); allRows.AddRange(scrollRows);
-                if (s.Model.ColumnHeaderVisible) PaintColumnHeader(g, s, frozenCols, scrollCols, d, fw);
-                if (s.Model.RowHeaderVisible) PaintRowHeader(g, s, frozenRows, scrollRows, d, fh);
+                var rowBands = RowBands(s);
+                var colBands = ColBands(s);
+                foreach (var rb in rowBands)
+                    foreach (var cb in colBands)
+                        PaintBlock(g, s, VisibleRows(s, rb.from, rb.to), VisibleCols(s, cb.from, cb.to), Rectangle.FromLTRB(cb.x0, rb.y0, cb.x1, rb.y1));
+                if (s.Model.ColumnHeaderVisible) PaintColumnHeader(g, s, colBands, d);
+                if (s.Model.RowHeaderVisible) PaintRowHeader(g, s, rowBands, d);
                 if (s.Model.ColumnHeaderVisible && s.Model.RowHeaderVisible)
                 {
                     var corner = new Rectangle(inner.X, inner.Y, RowHeaderWidth(s), ColHeaderHeight(s));
                     var st = new StyleData(); st.FillFrom(s.Model.SheetCornerStyle);
                     PaintHeaderBox(g, corner, st.BackColor ?? SystemColors.Control, "", st, s);
                 }
-                if (s.Model.ColumnFooterVisible) PaintFooter(g, s, allCols, d);
+                if (s.Model.ColumnFooterVisible)
+                {
+                    var allCols = VisibleCols(s, 0, FrozenCols(s));
+                    allCols.AddRange(VisibleCols(s, LeftColumn, s.ColumnCount));
+                    PaintFooter(g, s, allCols, d);
+                }
 
                 // active cell frame
                 if (s.RowCount > 0 && s.ColumnCount > 0 && CellVisible(s, s.ActiveRowIndex, s.ActiveColumnIndex))
@@ -324,14 +359,14 @@ namespace FarPoint.Win.Spread
             base.OnPaint(e);
         }
 
-        static List<int> VisibleRows(SheetView s, int from, int to, int bottom)
+        static List<int> VisibleRows(SheetView s, int from, int to)
         {
             var res = new List<int>();
             for (int r = from; r < to && r < s.RowCount; r++) if (s.Model.Rows.IsVisible(r)) res.Add(r);
             return res;
         }
 
-        static List<int> VisibleCols(SheetView s, int from, int to, int right)
+        static List<int> VisibleCols(SheetView s, int from, int to)
         {
             var res = new List<int>();
             for (int c = from; c < to && c < s.ColumnCount; c++) if (s.Model.Cols.IsVisible(c)) res.Add(c);
@@ -397,7 +432,8 @@ namespace FarPoint.Win.Spread
                         var br = Rectangle.Inflate(cellRect, -1, -1);
                         if (br.Width > 4 && br.Height > 4)
                         {
-                            using (var b = new SolidBrush(((ButtonCellType)ct).ButtonColor)) g.FillRectangle(b, br);
+                            var bt = (ButtonCellType)ct;
+                            using (var b = new LinearGradientBrush(br, bt.ButtonColor, bt.ButtonColor2, LinearGradientMode.Vertical)) g.FillRectangle(b, br);
                             ControlPaint.DrawBorder3D(g, br, pressedButton == (r, c) ? Border3DStyle.Sunken : Border3DStyle.Raised);
                         }
                         var text = value == null || value is DBNull || value.ToString().Length == 0 ? ((ButtonCellType)ct).Text : value.ToString();
@@ -514,26 +550,24 @@ namespace FarPoint.Win.Spread
             }
         }
 
-        void PaintColumnHeader(Graphics g, SheetView s, List<int> frozenCols, List<int> scrollCols, Rectangle d, int fw)
+        void PaintColumnHeader(Graphics g, SheetView s, List<(int from, int to, int x0, int x1)> colBands, Rectangle d)
         {
             var area = s.Model.ColHeader;
-            var inner = Inner;
-            int y0 = inner.Y;
-            foreach (var (cols, clip) in new[] {
-                (scrollCols, Rectangle.FromLTRB(Math.Min(d.Right, d.X + fw), y0, d.Right, d.Y)),
-                (frozenCols, Rectangle.FromLTRB(d.X, y0, Math.Min(d.Right, d.X + fw), d.Y)) })
+            int y0 = Inner.Y;
+            foreach (var cb in colBands)
             {
+                var clip = Rectangle.FromLTRB(cb.x0, y0, cb.x1, d.Y);
                 if (clip.Width <= 0 || clip.Height <= 0) continue;
+                var cols = VisibleCols(s, cb.from, cb.to);
                 var state = g.Save();
                 g.SetClip(clip);
                 var done = new HashSet<CellRange>();
-                int y = y0;
                 for (int hr = 0; hr < area.RowAxis.Count; hr++)
                 {
-                    int hh = area.RowAxis.Extent(hr);
-                    if (hh <= 0) continue;
+                    if (area.RowAxis.Extent(hr) <= 0) continue;
                     foreach (var c in cols)
                     {
+                        if (ColX(s, c) > clip.Right) break;
                         var span = area.SpanAt(hr, c);
                         int ar = hr, ac = c, rc = 1, cc = 1;
                         if (span != null) { if (!done.Add(span)) continue; ar = span.Row; ac = span.Column; rc = span.RowCount; cc = span.ColumnCount; }
@@ -541,28 +575,25 @@ namespace FarPoint.Win.Spread
                         var st = s.Resolve(area, ar, ac);
                         PaintHeaderBox(g, rect, st.BackColor ?? SystemColors.Control, HeaderText(s, area, ar, ac, true), st, s);
                     }
-                    y += hh;
                 }
                 g.Restore(state);
             }
         }
 
-        void PaintRowHeader(Graphics g, SheetView s, List<int> frozenRows, List<int> scrollRows, Rectangle d, int fh)
+        void PaintRowHeader(Graphics g, SheetView s, List<(int from, int to, int y0, int y1)> rowBands, Rectangle d)
         {
             var area = s.Model.RowHeader;
             int x0 = Inner.X;
-            foreach (var (rows, clip) in new[] {
-                (scrollRows, Rectangle.FromLTRB(x0, Math.Min(d.Bottom, d.Y + fh), d.X, d.Bottom)),
-                (frozenRows, Rectangle.FromLTRB(x0, d.Y, d.X, Math.Min(d.Bottom, d.Y + fh))) })
+            foreach (var rb in rowBands)
             {
+                var clip = Rectangle.FromLTRB(x0, rb.y0, d.X, rb.y1);
                 if (clip.Width <= 0 || clip.Height <= 0) continue;
                 var state = g.Save();
                 g.SetClip(clip);
                 var done = new HashSet<CellRange>();
-                foreach (var r in rows)
+                foreach (var r in VisibleRows(s, rb.from, rb.to))
                 {
-                    int y = RowY(s, r);
-                    if (y > clip.Bottom) break;
+                    if (RowY(s, r) > clip.Bottom) break;
                     for (int hc = 0; hc < area.ColAxis.Count; hc++)
                     {
                         if (area.ColAxis.Extent(hc) <= 0) continue;

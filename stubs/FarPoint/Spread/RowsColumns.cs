@@ -78,6 +78,8 @@ namespace FarPoint.Win.Spread
         internal override Axis Axis => Area.ColAxis;
         internal override StyleData StyleOf(int i) => Area.ColStyle(i);
         public float Width { get => Axis.SizeOf(First); set => SetItem(x => x.Size = value); }
+        /// <summary>Name of the data field the column would show when the sheet is bound.</summary>
+        public string DataField { get => Item.DataField ?? ""; set => SetItem(x => x.DataField = value); }
         public void Remove() { if (First >= 0) Sheet.RemoveColumns(First, Last - First + 1); }
     }
 

@@ -52,6 +52,7 @@ namespace FarPoint.Win.Spread
         public bool? Resizable;
         public string Label;
         public object Tag;
+        public string DataField;
     }
 
     /// <summary>The rows (or columns) of a sheet: shared by the data area and the header beside it.</summary>
@@ -230,7 +231,8 @@ namespace FarPoint.Win.Spread
         public StyleData SheetCornerStyle = new StyleData(), ColumnFooterSheetCornerStyle = new StyleData();
         public StyleData FilterBarHeaderStyle = new StyleData(), FilterBarStyle = new StyleData();
         public bool Protect = true;
-        public int FrozenRowCount, FrozenColumnCount;
+        public int FrozenRowCount, FrozenColumnCount, FrozenTrailingRowCount;
+        public bool Visible = true, AllowNoteEdit = true;
         public Model.ReferenceStyle ReferenceStyle;
         public OperationMode OperationMode;
         public SelectionPolicy SelectionPolicy = SelectionPolicy.MultiRange;

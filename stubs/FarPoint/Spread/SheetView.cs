@@ -84,6 +84,16 @@ namespace FarPoint.Win.Spread
         public bool Protect { get => model.Protect; set { model.Protect = value; Changed(); } }
         public int FrozenRowCount { get => model.FrozenRowCount; set { model.FrozenRowCount = Math.Max(0, value); LayoutChanged(); } }
         public int FrozenColumnCount { get => model.FrozenColumnCount; set { model.FrozenColumnCount = Math.Max(0, value); LayoutChanged(); } }
+        /// <summary>Rows at the end of the sheet that stay at the bottom of the view (totals).</summary>
+        public int FrozenTrailingRowCount { get => model.FrozenTrailingRowCount; set { model.FrozenTrailingRowCount = Math.Max(0, value); LayoutChanged(); } }
+        /// <summary>Whether the sheet has a tab (a hidden sheet can still be made active by code).</summary>
+        public bool Visible { get => model.Visible; set { model.Visible = value; Owner?.SheetsChanged(); } }
+        public bool AllowNoteEdit { get => model.AllowNoteEdit; set => model.AllowNoteEdit = value; }
+        /// <summary>Data binding settings; the sheet holds its cells itself (no source is bound).</summary>
+        public object DataSource { get; set; }
+        public bool AutoGenerateColumns { get; set; } = true;
+        public bool DataAutoCellTypes { get; set; } = true;
+        public bool DataAutoSizeColumns { get; set; } = true;
         public OperationMode OperationMode { get => model.OperationMode; set { model.OperationMode = value; Changed(); } }
         public SelectionPolicy SelectionPolicy { get => model.SelectionPolicy; set => model.SelectionPolicy = value; }
         public SelectionUnit SelectionUnit { get => model.SelectionUnit; set => model.SelectionUnit = value; }

@@ -8,18 +8,11 @@ using FarPoint.Win.Spread.CellType;
 namespace FarPoint.Win.Spread
 {
     /// <summary>A set of style settings; the unset ones come from the level below (row, column, default, parent).</summary>
-    public class StyleInfo
+    public class StyleInfo : GrapeCity.Spreadsheet.Win.BaseStyleInfo
     {
-        internal StyleData Data;
-        internal Action OnChange;
-
         public StyleInfo() { Data = new StyleData(); }
         internal StyleInfo(StyleData data, Action onChange) { Data = data; OnChange = onChange; }
 
-        void Set(Action<StyleData> a) { a(Data); OnChange?.Invoke(); }
-
-        public Color BackColor { get => Data.BackColor ?? Color.Empty; set => Set(d => d.BackColor = value); }
-        public Color ForeColor { get => Data.ForeColor ?? Color.Empty; set => Set(d => d.ForeColor = value); }
         public Color NoteIndicatorColor { get => Data.NoteIndicatorColor ?? Color.Red; set => Set(d => d.NoteIndicatorColor = value); }
         public Font Font { get => Data.Font; set => Set(d => d.Font = value); }
         public BaseCellType CellType { get => Data.CellType; set => Set(d => d.CellType = value); }
@@ -173,4 +166,25 @@ namespace FarPoint.Win.Spread
         public Color ForeColor { get; set; } = SystemColors.InfoText;
         public Font Font { get; set; }
     }
+}
+
+namespace GrapeCity.Spreadsheet.Win
+{
+    /// <summary>Base of the style classes (the designers cast styles to it to set colours and the lock).</summary>
+    public abstract class BaseStyleInfo
+    {
+        internal FarPoint.Win.Spread.StyleData Data;
+        internal Action OnChange;
+        internal void Set(Action<FarPoint.Win.Spread.StyleData> a) { a(Data); OnChange?.Invoke(); }
+
+        public Color BackColor { get => Data.BackColor ?? Color.Empty; set => Set(d => d.BackColor = value); }
+        public Color ForeColor { get => Data.ForeColor ?? Color.Empty; set => Set(d => d.ForeColor = value); }
+        public bool Locked { get => Data.Locked ?? false; set => Set(d => d.Locked = value); }
+    }
+}
+
+namespace GrapeCity.Spreadsheet.Data
+{
+    // The programs import this namespace (using) without taking anything from it.
+    internal static class NamespaceMarker { }
 }

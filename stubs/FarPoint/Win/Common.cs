@@ -7,7 +7,7 @@ using System.Xml;
 
 namespace FarPoint.Win
 {
-    public enum VisualStyles { Auto = 0, On = 1, Off = 2 }
+    public enum VisualStyles { Auto = 0, On = 1, Off = 2, False = Off }
 
     /// <summary>Line style of one side of a cell border (6 = thin line, 13 = double line).</summary>
     public enum ComplexBorderSideStyle { None = 0, ThinLine = 6, DoubleLine = 13 }
@@ -78,4 +78,10 @@ namespace FarPoint.Win
             return new Spread.SheetView(model);
         }
     }
+}
+
+namespace FarPoint.Win.Spread.UpgradeHelpers
+{
+    // The programs import this namespace (using) without taking anything from it.
+    internal static class NamespaceMarker { }
 }

@@ -27,9 +27,9 @@ namespace FarPoint.Win.Spread.CellType
         internal static readonly CultureInfo Ja = CultureInfo.GetCultureInfo("ja-JP");
 
         /// <summary>Text shown in the cell for the value.</summary>
-        internal virtual string Format(object value) => GeneralCellType.FormatGeneral(value, null, null);
+        public virtual string Format(object value) => GeneralCellType.FormatGeneral(value, null, null);
         /// <summary>Value for typed text; FormatException when the text does not fit the type.</summary>
-        internal virtual object Parse(string text) => text;
+        public virtual object Parse(string text) => text;
         /// <summary>Text put into the editor when editing starts.</summary>
         internal virtual string EditText(object value) => Format(value);
         internal virtual CellHorizontalAlignment DefaultAlignment => CellHorizontalAlignment.Left;
@@ -76,7 +76,7 @@ namespace FarPoint.Win.Spread.CellType
         public CharacterSet CharacterSet { get; set; } = CharacterSet.AllIME;
         public SuperEdit.AcceptsArrowKeys AcceptsArrowKeys { get; set; }
 
-        internal override string Format(object value)
+        public override string Format(object value)
         {
             var s = base.Format(value);
             if (CharacterCasing == CharacterCasing.Upper) s = s.ToUpperInvariant();
@@ -85,7 +85,7 @@ namespace FarPoint.Win.Spread.CellType
         }
 
         internal override string EditText(object value) => base.Format(value);
-        internal override object Parse(string text) => text ?? "";
+        public override object Parse(string text) => text ?? "";
         internal override int EditMaxLength => MaxLength;
         internal override char EditPasswordChar => PasswordChar;
         internal override bool Accepts(char c) => !ReadOnly && (CharacterSet != CharacterSet.Ascii || c < 128);
@@ -125,7 +125,7 @@ namespace FarPoint.Win.Spread.CellType
             catch (Exception) { return false; }
         }
 
-        internal override string Format(object value)
+        public override string Format(object value)
         {
             if (!TryNumber(value, out var d)) return value is string s ? s : "";
             return FormatNumber(d, true);
@@ -147,7 +147,7 @@ namespace FarPoint.Win.Spread.CellType
 
         internal override string EditText(object value) => TryNumber(value, out var d) ? FormatNumber(d, false) : "";
 
-        internal override object Parse(string text)
+        public override object Parse(string text)
         {
             if (string.IsNullOrEmpty(text?.Trim())) return null;
             var t = text.Trim();
@@ -217,10 +217,10 @@ namespace FarPoint.Win.Spread.CellType
             return DateTime.TryParse(s, Ja, DateTimeStyles.None, out d);
         }
 
-        internal override string Format(object value) =>
+        public override string Format(object value) =>
             TryDate(value, out var d) ? d.ToString(Pattern, Ja) : (value is string s ? s : "");
 
-        internal override object Parse(string text)
+        public override object Parse(string text)
         {
             if (string.IsNullOrEmpty(text?.Trim())) return null;
             if (DateTime.TryParseExact(text.Trim(), Pattern, Ja, DateTimeStyles.None, out var d) || TryDate(text, out d))
@@ -249,8 +249,8 @@ namespace FarPoint.Win.Spread.CellType
             return decimal.TryParse(s, NumberStyles.Float, CultureInfo.InvariantCulture, out var d) && d != 0;
         }
 
-        internal override string Format(object value) => IsBlank(value) ? "" : (IsChecked(value) ? "True" : "False");
-        internal override object Parse(string text) => IsBlank(text) ? (object)null : IsChecked(text);
+        public override string Format(object value) => IsBlank(value) ? "" : (IsChecked(value) ? "True" : "False");
+        public override object Parse(string text) => IsBlank(text) ? (object)null : IsChecked(text);
         internal override CellHorizontalAlignment DefaultAlignment => CellHorizontalAlignment.Center;
         internal override EditorKind Kind => EditorKind.CheckBox;
     }
@@ -261,6 +261,8 @@ namespace FarPoint.Win.Spread.CellType
     {
         public string Text { get; set; } = "";
         public Color ButtonColor { get; set; } = SystemColors.Control;
+        /// <summary>Second colour of the button face (a gradient towards it).</summary>
+        public Color ButtonColor2 { get; set; } = SystemColors.Control;
         internal override CellHorizontalAlignment DefaultAlignment => CellHorizontalAlignment.Center;
         internal override EditorKind Kind => EditorKind.Button;
     }
