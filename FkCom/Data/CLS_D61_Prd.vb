@@ -50,20 +50,20 @@ Public Class CLS_D61_Prd
         Public KIKAKU As String
         Public HIN_SYU_CD As String
         Public HIN_SYU_RM As String
-        Public HIN_SYU_BNR As Integer
+        Public HIN_SYU_BNR As FKDef.genmHinSyuBnr
         Public SUR As Decimal
         Public TANI_NM As String
         Public TANKA As Decimal
         Public KIN As Decimal
         Public BIKOU As String
-        Public CHECK_MK As String
+        Public CHECK_MK As Integer
         Public JDATA_NO As Integer
         Public JMEI_SEQ As Integer
         Public Hin_TUKA_CD As String        '商品マスタの値
         Public Hin_KAZEI_SIRCD As String
         Public Hin_TANI_JUR As Decimal
         Public Hin_HIRI_SUR As Decimal
-        Public Hin_ZAIKO_YOUHI As Integer
+        Public Hin_ZAIKO_YOUHI As FKDef.genmZaikoYouhi
         Public RelayHtuMeiCnt As Integer    'この明細から発注した発注明細の数
         Public TRK_YMD As String
         Public MNT_YMD As String
@@ -73,7 +73,7 @@ Public Class CLS_D61_Prd
         Public Sub Initialize()
             MEI_SEQ = 0 : LINE_NO = 0 : DENKU_CD = "" : DENKU_RM = "" : SOUKO_CD = "" : SOUKO_RM = ""
             HIN_CD = "" : HIN_NM1 = "" : KIKAKU = "" : HIN_SYU_CD = "" : HIN_SYU_RM = "" : HIN_SYU_BNR = 0
-            SUR = 0 : TANI_NM = "" : TANKA = 0 : KIN = 0 : BIKOU = "" : CHECK_MK = "" : JDATA_NO = 0 : JMEI_SEQ = 0
+            SUR = 0 : TANI_NM = "" : TANKA = 0 : KIN = 0 : BIKOU = "" : CHECK_MK = 0 : JDATA_NO = 0 : JMEI_SEQ = 0
             Hin_TUKA_CD = "" : Hin_KAZEI_SIRCD = "" : Hin_TANI_JUR = 0 : Hin_HIRI_SUR = 0 : Hin_ZAIKO_YOUHI = 0
             RelayHtuMeiCnt = 0 : TRK_YMD = "" : MNT_YMD = "" : INPMAN = "" : CNTER = -1 : KousinSiji = enmKouSiji.Skip
         End Sub
@@ -84,7 +84,7 @@ Public Class CLS_D61_Prd
         Public DATA_NO As Integer
         Public DEN_NO As Integer
         Public DEN_YMD As String
-        Public PRD_STATE As Integer
+        Public PRD_STATE As FKDef.genmPrdState
         Public YOTEI_YMD As String
         Public START_YMD As String
         Public END_YMD As String
@@ -103,9 +103,13 @@ Public Class CLS_D61_Prd
         Public JIGYOU_CD As String
         Public JIGYOU_RM As String
         Public MEMO As String
+        Public CHECK_FL As Integer
+        Public DENH_FL As Integer
         Public JDATA_NO As Integer          '受注 (受注データから)
         Public JMEI_SEQ As Integer
-        Public JYU_NO As Integer
+        Public JYU_NO As String
+        Public JLINE_NO As Integer
+        Public CNTER_Jyu As Integer
         Public MIT_NO As Integer
         Public TOKSK_NM1 As String
         Public KENMEI As String
@@ -115,16 +119,17 @@ Public Class CLS_D61_Prd
         Public SIRSK_NM1 As String
         Public TRK_YMD As String
         Public MNT_YMD As String
+        Public CHG_YMD As String
         Public INPMAN As String
         Public CNTER As Integer
         Public KousinSiji As enmKouSiji
         Public Bd As List(Of gtypPrdBd)
         Public Sub Initialize()
-            KAISYA_CD = "" : DATA_NO = 0 : DEN_NO = 0 : DEN_YMD = "" : PRD_STATE = 0 : YOTEI_YMD = "" : START_YMD = "" : END_YMD = ""
+            KAISYA_CD = "" : DATA_NO = 0 : DEN_NO = 0 : DEN_YMD = "" : PRD_STATE = FKDef.genmPrdState.Mi : YOTEI_YMD = "" : START_YMD = "" : END_YMD = ""
             NOUKI_YMD = "" : KANSEIHIN_CD = "" : KANSEIHIN_NM1 = "" : KANSEIHIN_KIKAKU = "" : KANSEIHIN_KNG_HSU_FL = 0
             SOUKO_CD = "" : SOUKO_RM = "" : SUR = 0 : KIN = 0 : TAN_CD = "" : TAN_RM = "" : BUKA_CD = "" : JIGYOU_CD = "" : JIGYOU_RM = ""
-            MEMO = "" : JDATA_NO = 0 : JMEI_SEQ = 0 : JYU_NO = 0 : MIT_NO = 0 : TOKSK_NM1 = "" : KENMEI = "" : CHOKUSO_NM1 = ""
-            HDATA_NO = 0 : HTU_NO = 0 : SIRSK_NM1 = "" : TRK_YMD = "" : MNT_YMD = "" : INPMAN = "" : CNTER = -1
+            MEMO = "" : CHECK_FL = 0 : DENH_FL = 0 : JDATA_NO = 0 : JMEI_SEQ = 0 : JYU_NO = "" : JLINE_NO = 0 : CNTER_Jyu = -1 : MIT_NO = 0 : TOKSK_NM1 = "" : KENMEI = "" : CHOKUSO_NM1 = ""
+            HDATA_NO = 0 : HTU_NO = 0 : SIRSK_NM1 = "" : TRK_YMD = "" : MNT_YMD = "" : CHG_YMD = "" : INPMAN = "" : CNTER = -1
             KousinSiji = enmKouSiji.Skip
             Bd = New List(Of gtypPrdBd)
         End Sub
@@ -169,7 +174,7 @@ Public Class CLS_D61_Prd
             PO_DataList.Clear()
 
             Dim sql As String = "SELECT H.*, T.TAN_RM, J.JIGYOU_RM, S.SOUKO_RM, HN.HIN_NM AS KANSEIHIN_NM1, HN.KIKAKU AS KANSEIHIN_KIKAKU, HN.KNG_HSU_FL AS KANSEIHIN_KNG_HSU_FL, " &
-                                "JH.JYU_NO, JH.MIT_NO, JH.TOKSK_NM1, JH.KENMEI, JH.NOUNYU_NM1 AS CHOKUSO_NM1, " &
+                                "JH.JYU_NO, JH.MIT_NO, JH.TOKSK_NM1, JH.KENMEI, JH.NOUNYU_NM1 AS CHOKUSO_NM1, ISNULL(JH.CNTER, -1) AS CNTER_Jyu, JB.LINE_NO AS JLINE_NO, " &
                                 "(SELECT MIN(HH.HDATA_NO) FROM D22_HTU_BD AS HB INNER JOIN D21_HTU_HD AS HH ON HH.KAISYA_CD = HB.KAISYA_CD AND HH.HDATA_NO = HB.HDATA_NO " &
                                 "  WHERE HB.KAISYA_CD = H.KAISYA_CD AND HB.PDATA_NO = H.DATA_NO) AS R_HDATA_NO " &
                                 "FROM D61_PRD_HD AS H " &
@@ -178,6 +183,7 @@ Public Class CLS_D61_Prd
                                 "LEFT JOIN M50_SOUKO AS S ON S.KAISYA_CD = H.KAISYA_CD AND S.SOUKO_CD = H.SOUKO_CD " &
                                 "LEFT JOIN M52_HIN AS HN ON HN.KAISYA_CD = H.KAISYA_CD AND HN.HIN_CD = H.KANSEIHIN_CD " &
                                 "LEFT JOIN D06_JYU_HD AS JH ON JH.KAISYA_CD = H.KAISYA_CD AND JH.JDATA_NO = H.JDATA_NO " &
+                                "LEFT JOIN D07_JYU_BD AS JB ON JB.KAISYA_CD = H.KAISYA_CD AND JB.JDATA_NO = H.JDATA_NO AND JB.JMEI_SEQ = H.JMEI_SEQ " &
                                 "WHERE H.KAISYA_CD = @P1 "
             With m_Joken
                 If .DataNo_Fr <> 0 Then sql &= AddPrm(vals, " AND H.DATA_NO >= @P", .DataNo_Fr)
@@ -229,7 +235,7 @@ Public Class CLS_D61_Prd
         h.DATA_NO = DrInt(dr, "DATA_NO")
         h.DEN_NO = DrInt(dr, "DEN_NO")
         h.DEN_YMD = DrStr(dr, "DEN_YMD")
-        h.PRD_STATE = DrInt(dr, "PRD_STATE")
+        h.PRD_STATE = CType(DrInt(dr, "PRD_STATE"), FKDef.genmPrdState)
         h.YOTEI_YMD = DrStr(dr, "YOTEI_YMD")
         h.START_YMD = DrStr(dr, "START_YMD")
         h.END_YMD = DrStr(dr, "END_YMD")
@@ -248,9 +254,13 @@ Public Class CLS_D61_Prd
         h.JIGYOU_CD = DrStr(dr, "JIGYOU_CD")
         h.JIGYOU_RM = DrStr(dr, "JIGYOU_RM")
         h.MEMO = DrStr(dr, "MEMO")
+        h.CHECK_FL = DrInt(dr, "CHECK_FL")
+        h.DENH_FL = DrInt(dr, "DENH_FL")
         h.JDATA_NO = DrInt(dr, "JDATA_NO")
         h.JMEI_SEQ = DrInt(dr, "JMEI_SEQ")
-        h.JYU_NO = DrInt(dr, "JYU_NO")
+        h.JYU_NO = If(DrInt(dr, "JYU_NO") = 0, "", CStr(DrInt(dr, "JYU_NO")))
+        h.JLINE_NO = DrInt(dr, "JLINE_NO")
+        h.CNTER_Jyu = DrInt(dr, "CNTER_Jyu")
         h.MIT_NO = DrInt(dr, "MIT_NO")
         h.TOKSK_NM1 = DrStr(dr, "TOKSK_NM1")
         h.KENMEI = DrStr(dr, "KENMEI")
@@ -258,6 +268,7 @@ Public Class CLS_D61_Prd
         h.HDATA_NO = DrInt(dr, "R_HDATA_NO")
         h.TRK_YMD = DrYmd(dr, "TRK_YMD")
         h.MNT_YMD = DrYmd(dr, "MNT_YMD")
+        h.CHG_YMD = DrYmd(dr, "CHG_YMD")
         h.INPMAN = DrStr(dr, "INPMAN")
         h.CNTER = DrInt(dr, "CNTER")
         If h.HDATA_NO <> 0 Then
@@ -307,20 +318,20 @@ Public Class CLS_D61_Prd
                 b.KIKAKU = DrStr(dr, "KIKAKU")
                 b.HIN_SYU_CD = DrStr(dr, "HIN_SYU_CD")
                 b.HIN_SYU_RM = DrStr(dr, "HIN_SYU_RM")
-                b.HIN_SYU_BNR = DrInt(dr, "HIN_SYU_BNR")
+                b.HIN_SYU_BNR = CType(DrInt(dr, "HIN_SYU_BNR"), FKDef.genmHinSyuBnr)
                 b.SUR = DrDec(dr, "SUR")
                 b.TANI_NM = DrStr(dr, "TANI_NM")
                 b.TANKA = DrDec(dr, "TANKA")
                 b.KIN = DrDec(dr, "KIN")
                 b.BIKOU = DrStr(dr, "BIKOU")
-                b.CHECK_MK = DrStr(dr, "CHECK_MK")
+                b.CHECK_MK = DrInt(dr, "CHECK_MK")
                 b.JDATA_NO = DrInt(dr, "JDATA_NO")
                 b.JMEI_SEQ = DrInt(dr, "JMEI_SEQ")
                 b.Hin_TUKA_CD = DrStr(dr, "HIN_TUKA_CD")
                 b.Hin_KAZEI_SIRCD = DrStr(dr, "HIN_KAZEI_SIRCD")
                 b.Hin_TANI_JUR = DrDec(dr, "HIN_TANI_JUR")
                 b.Hin_HIRI_SUR = DrDec(dr, "HIN_HIRI_SUR")
-                b.Hin_ZAIKO_YOUHI = DrInt(dr, "HIN_ZAIKO_YOUHI")
+                b.Hin_ZAIKO_YOUHI = CType(DrInt(dr, "HIN_ZAIKO_YOUHI"), FKDef.genmZaikoYouhi)
                 b.RelayHtuMeiCnt = DrInt(dr, "RELAY_CNT")
                 b.TRK_YMD = DrYmd(dr, "TRK_YMD")
                 b.MNT_YMD = DrYmd(dr, "MNT_YMD")

@@ -111,6 +111,39 @@ Friend Module DataSql
         End Try
     End Function
 
+    ''' <summary>INSERT 文: PI_Cols の列に @P1, @P2 ... を順に当てる。</summary>
+    Friend Function InsertSql(ByVal PI_Table As String, ByVal PI_Cols() As String) As String
+        Dim prms As New List(Of String)
+        For i As Integer = 1 To PI_Cols.Length
+            prms.Add("@P" & i)
+        Next
+        Return "INSERT INTO " & PI_Table & " (" & String.Join(", ", PI_Cols) & ") VALUES (" & String.Join(", ", prms) & ")"
+    End Function
+
+    ''' <summary>
+    ''' UPDATE 文: PI_Cols の列に @P1 ... を当て、PI_Set (CNTER = CNTER + 1 など) を足す。
+    ''' 条件 PI_Keys の列には列の後の番号 (@P(n+1) ...) を当てる。値は列、条件の順に渡す。
+    ''' </summary>
+    Friend Function UpdateSql(ByVal PI_Table As String, ByVal PI_Cols() As String, ByVal PI_Set As String, ByVal PI_Keys() As String) As String
+        Dim sets As New List(Of String)
+        Dim keys As New List(Of String)
+        For i As Integer = 0 To PI_Cols.Length - 1
+            sets.Add(PI_Cols(i) & " = @P" & (i + 1))
+        Next
+        If PI_Set <> "" Then sets.Add(PI_Set)
+        For i As Integer = 0 To PI_Keys.Length - 1
+            keys.Add(PI_Keys(i) & " = @P" & (PI_Cols.Length + i + 1))
+        Next
+        Return "UPDATE " & PI_Table & " SET " & String.Join(", ", sets) & " WHERE " & String.Join(" AND ", keys)
+    End Function
+
+    ''' <summary>配列をつなぐ (列の値、条件の値の順)。</summary>
+    Friend Function Vals(ByVal PI_First() As Object, ByVal ParamArray PI_Rest() As Object) As Object()
+        Dim l As New List(Of Object)(PI_First)
+        l.AddRange(PI_Rest)
+        Return l.ToArray
+    End Function
+
     '--- DataRow の値 (NULL は空・0) ---
     Friend Function DrStr(ByVal PI_Row As DataRow, ByVal PI_Col As String) As String
         If Not PI_Row.Table.Columns.Contains(PI_Col) OrElse IsDBNull(PI_Row(PI_Col)) Then Return ""
