@@ -233,6 +233,12 @@ Public Class YayoiJournalExportTests
         Assert.That(lines.Count, [Is].EqualTo(2))
         Assert.That(lines(1)(1), [Is].EqualTo("101"))
         Assert.That(IntOf("SELECT SUM(TENSO_FL * 10 + CNTER) FROM D11_URI_HD WHERE KAISYA_CD = @P1", C_KAI), [Is].EqualTo(10))
+
+        ' 摘要を摘要名にすると伝票の摘要名１・２
+        m_cn.RunSql("UPDATE D11_URI_HD SET TEKI_NM1 = '四月分', TEKI_NM2 = '納品' WHERE KAISYA_CD = @P1 AND DATA_NO = 1001", 0, C_KAI)
+        CurrentSummaryField = YayoiJournalExport.genmTekiyou.TekiNm
+        Assert.That(Run(strErr), [Is].EqualTo(0), strErr)
+        Assert.That(ReadFile()(1)(16), [Is].EqualTo("四月分 納品"))
     End Sub
 
     <Test>
