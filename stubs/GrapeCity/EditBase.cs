@@ -118,6 +118,9 @@ namespace GrapeCity.Win.Editors
             try { base.Text = value ?? ""; } finally { _selfSet--; }
         }
 
+        /// <summary>True while the control itself sets its shown text.</summary>
+        protected bool SettingText => _selfSet > 0;
+
         protected bool IsUserEdit => _selfSet == 0 && !_initializing && ContainsFocus;
 
         protected override void OnTextChanged(EventArgs e)

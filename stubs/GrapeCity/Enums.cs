@@ -7,7 +7,7 @@ namespace GrapeCity.Win.Editors
     public enum AllowSpace { None, No, False, Disable, Narrow, Full, Both, On, Yes }
     public enum EllipsisMode { None, EllipsisEnd, Word, UserEllipsis, Char, Ellipsis, Auto }
     public enum FlatStyleEx { System, Standard, Flat, Popup, Office2003 }
-    public enum LengthUnit { Char, Character, Byte }
+    public enum LengthUnit { Default, Char, Character, Byte }
     public enum HighlightText { Disabled, Field, All }
     /// <summary>What an editor does with a value that breaks its limits.</summary>
     public enum ValueProcessOption { LeaveUnchanged, Cancel, Restore, Revert, Raise, UseDefaultValue, Clear, ClearValue, ClearInput, SetToNull, SetNull, Nullify, ApplyEmptyValue, SelectAll, Assign }

@@ -23,7 +23,8 @@ namespace GrapeCity.Win.Editors
         /// <summary>The value in its input form; while the user edits, the typed text.</summary>
         public override string Text
         {
-            get { return _editing ? base.Text : FormatInput(); }
+            // The TextBox reads Text while its text is set, and must then see what it shows.
+            get { return _editing || SettingText ? base.Text : FormatInput(); }
             set { ParseAndSet(value ?? "", true); ShowValue(); }
         }
 

@@ -43,6 +43,9 @@ namespace GrapeCity.Win.Editors
         public SubItemCollection SubItems { get; } = new SubItemCollection();
         public object Tag { get; set; }
 
+        /// <summary>A hidden item stays in Items (and keeps its index) but is not offered for choice.</summary>
+        public bool Visible { get; set; } = true;
+
         /// <summary>The text of the first sub item.</summary>
         public string Text => SubItems.Count > 0 ? SubItems[0].ToString() : "";
 
@@ -136,6 +139,7 @@ namespace GrapeCity.Win.Editors
         public ListColumnCollection ListColumns { get; private set; }
         public ListHeaderPane ListHeaderPane { get; private set; }
         public ItemStyle ListDisabledItemStyle { get; private set; }
+        public LengthUnit MaxLengthUnit { get; set; } = LengthUnit.Char;
 
         public ComboBoxStyle DropDownStyle
         {
@@ -233,7 +237,7 @@ namespace GrapeCity.Win.Editors
             for (int n = 1; n <= Items.Count; n++)
             {
                 int k = (_selectedIndex + n) % Items.Count;
-                if (Items[k].Text.StartsWith(c, StringComparison.OrdinalIgnoreCase)) { Select(k, true); break; }
+                if (Items[k].Visible && Items[k].Text.StartsWith(c, StringComparison.OrdinalIgnoreCase)) { Select(k, true); break; }
             }
         }
 
@@ -249,10 +253,14 @@ namespace GrapeCity.Win.Editors
         internal override void SpinValue(int direction)
         {
             if (ReadOnly || Items.Count == 0) return;
-            int i = _selectedIndex + direction;
-            if (i >= Items.Count) i = Spin.Wrap ? 0 : Items.Count - 1;
-            if (i < 0) i = Spin.Wrap ? Items.Count - 1 : 0;
-            Select(i, true);
+            int i = _selectedIndex;
+            for (int n = 0; n < Items.Count; n++)
+            {
+                i += direction;
+                if (i >= Items.Count) { if (!Spin.Wrap) return; i = 0; }
+                if (i < 0) { if (!Spin.Wrap) return; i = Items.Count - 1; }
+                if (Items[i].Visible) { Select(i, true); return; }
+            }
         }
 
         internal override void ClearValue() => Select(-1, true);
@@ -260,11 +268,17 @@ namespace GrapeCity.Win.Editors
         protected override Control CreateDropDownContent()
         {
             var list = new ListBox { IntegralHeight = false, BorderStyle = BorderStyle.None, Font = Font };
-            foreach (var item in Items) list.Items.Add(string.Join("  ", item.SubItems.Select(s => s.ToString())));
+            var shown = new List<int>();        // the Items index of each visible row
+            for (int k = 0; k < Items.Count; k++)
+            {
+                if (!Items[k].Visible) continue;
+                shown.Add(k);
+                list.Items.Add(string.Join("  ", Items[k].SubItems.Select(s => s.ToString())));
+            }
             list.Width = Math.Max(Width, 60);
-            list.Height = Math.Min(Math.Max(Items.Count, 1), 12) * list.ItemHeight + 4;
-            if (_selectedIndex >= 0) list.SelectedIndex = _selectedIndex;
-            Action pick = () => { if (list.SelectedIndex >= 0) Select(list.SelectedIndex, true); CloseDropDown(); Focus(); };
+            list.Height = Math.Min(Math.Max(shown.Count, 1), 12) * list.ItemHeight + 4;
+            if (shown.Contains(_selectedIndex)) list.SelectedIndex = shown.IndexOf(_selectedIndex);
+            Action pick = () => { if (list.SelectedIndex >= 0) Select(shown[list.SelectedIndex], true); CloseDropDown(); Focus(); };
             list.MouseClick += (s, e) => pick();
             list.KeyDown += (s, e) =>
             {

@@ -90,7 +90,6 @@ namespace GrapeCity.Win.Editors
         protected override bool TryParseText(string text, bool commit)
         {
             if (!TryParse(text, DateTime.Today, out DateTime? v)) return false;
-            if (v.HasValue && _value.HasValue) v = v.Value.Date + _value.Value.TimeOfDay;
             _value = v;
             return true;
         }
