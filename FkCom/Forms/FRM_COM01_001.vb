@@ -69,12 +69,18 @@ Partial Public Class FRM_COM01_001
         Dim btn As Button = GetFKeyButton(e.KeyCode)
         If btn Is Nothing OrElse Not btn.Enabled OrElse Not btn.Visible Then Exit Sub
         e.Handled = True
-        ' マウスで押した時と同じく先にフォーカスを移す(入力中の項目の検証が通らなければ押さない)。
+        ' ボタンを押した時と同じく、入力中の項目の検証(フォーカス移動で起きる)が通らなければ押さない。
+        ' 処理の後もフォーカスがボタンにあれば、入力していた項目に戻す。
+        Dim prev As Control = Me.ActiveControl
+        While TypeOf prev Is ContainerControl AndAlso CType(prev, ContainerControl).ActiveControl IsNot Nothing
+            prev = CType(prev, ContainerControl).ActiveControl
+        End While
         If Me.ContainsFocus AndAlso Not btn.Focused Then
             btn.Focus()
             If Not btn.Focused Then Exit Sub
         End If
         btnFKey_Click(btn, EventArgs.Empty)
+        If btn.Focused AndAlso prev IsNot Nothing AndAlso prev IsNot btn AndAlso prev.CanFocus Then prev.Focus()
     End Sub
 
     Private Sub btnFKey_Click(ByVal sender As Object, ByVal e As EventArgs)

@@ -10,6 +10,16 @@ Public Class BaseFormTests
         Inherits FRM_COM01_001
         Public Called As New List(Of String)
         Public HandleF5InKeyDown As Boolean
+        Public WithEvents txtCd As New TextBox()
+
+        Public Sub New()
+            pnl1.Controls.Add(txtCd)
+        End Sub
+
+        ' 入力中の項目の検証: "NG" は通さない
+        Private Sub txtCd_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtCd.Validating
+            e.Cancel = (txtCd.Text = "NG")
+        End Sub
 
         Public Sub PressKey(ByVal PI_Key As Keys)
             OnKeyDown(New KeyEventArgs(PI_Key))
@@ -68,6 +78,24 @@ Public Class BaseFormTests
             frm.Show()
             frm.PressKey(Keys.F5)
             Assert.That(frm.Called, [Is].Empty)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub KeyRunsOnlyWhenTheFieldBeingTypedPassesItsCheck()
+        Using frm As New TestForm()
+            frm.Show()
+            frm.Activate()
+            frm.txtCd.Focus()
+            Application.DoEvents()
+            Assume.That(frm.txtCd.Focused, "the form needs the keyboard focus")
+            frm.txtCd.Text = "NG"
+            frm.PressKey(Keys.F5)
+            Assert.That(frm.Called, [Is].Empty)
+            frm.txtCd.Text = "OK"
+            frm.PressKey(Keys.F5)
+            Assert.That(frm.Called, [Is].EqualTo({"F5"}))
+            Assert.That(frm.txtCd.Focused, [Is].True)
         End Using
     End Sub
 
