@@ -574,6 +574,8 @@ Public Module FK02
             If v Is DBNull.Value Then Continue For
             If f.FieldType Is GetType(String) Then
                 f.SetValue(rec, CStr(v).Trim)
+            ElseIf f.FieldType.IsEnum Then
+                f.SetValue(rec, [Enum].ToObject(f.FieldType, Convert.ToInt32(v)))
             Else
                 f.SetValue(rec, Convert.ChangeType(v, f.FieldType))
             End If

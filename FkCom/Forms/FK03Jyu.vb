@@ -1,0 +1,84 @@
+''' <summary>
+''' 受注伝票の参照。
+''' ShowSansyo は伝票の一覧を出し、選ばれた伝票を PO_SelLst に入れて 0、選ばれなければ 100、失敗は -255 を返す。
+''' </summary>
+Public Module FK03Jyu
+
+    ''' <summary>出荷の初期条件。Mi は出荷し終えていない明細のある受注。</summary>
+    Public Enum genmFK03InitialCond_SyukkaFl As Integer
+        Mi = 0
+        Any = -1
+    End Enum
+
+    ''' <summary>履歴データを対象にするか。</summary>
+    Public Enum genmFK03JyuInitialCond_LogData As Integer
+        OutOfUse = 0
+    End Enum
+    ''' <summary>承認状態のビット。</summary>
+    Public Enum genmFK03JyuApprovalStateBit As Integer
+        Save = &H1
+        Request = &H2
+        Back = &H4
+        ApproveFirst = &H8
+        ApproveEnd = &H10
+        Any = &H1F
+        Lock = &H80
+    End Enum
+
+    Public Structure gtypFK03Jyu
+        Public JDATA_NO As Integer
+        Public JYU_NO As String
+        Public MDATA_NO As Integer
+        Public MIT_NO As String
+        Public DEN_YMD As String
+        Public TOKSK_CD As String
+        Public TOKSK_NM1 As String
+        Public TOKSK_NM2 As String
+        Public KENMEI As String
+        Public TAN_CD As String
+        Public GENKAKE_FL As FKDef.genmGenKakeFl
+        Public TAX_PROC_FL As FKDef.genmTaxProcFl
+        Public TUKA_CD As String
+        Public Sub Initialize()
+            JDATA_NO = 0
+            JYU_NO = ""
+            MDATA_NO = 0
+            MIT_NO = ""
+            DEN_YMD = ""
+            TOKSK_CD = ""
+            TOKSK_NM1 = ""
+            TOKSK_NM2 = ""
+            KENMEI = ""
+            TAN_CD = ""
+            GENKAKE_FL = 0
+            TAX_PROC_FL = 0
+            TUKA_CD = ""
+        End Sub
+    End Structure
+
+    Private m_SansyoForm As FRM_FK02
+
+    ''' <summary>PI_MultiSelect・PI_CanUseDenpyoHyouji(伝票表示)は使わない(一行を選ぶ)。</summary>
+    Public Function ShowSansyo(ByRef PI_OwnerForm As Form, ByRef PO_SelLst As List(Of gtypFK03Jyu),
+                               ByVal PI_SyukkaFl As genmFK03InitialCond_SyukkaFl,
+                               ByVal PI_MultiSelect As Boolean, ByVal PI_CanUseDenpyoHyouji As Boolean,
+                               ByVal PI_LogData As genmFK03JyuInitialCond_LogData, ByVal PI_ApprovalState As genmFK03JyuApprovalStateBit) As Integer
+        Dim d As New FK03Sansyo.SlipDef
+        d.Title = "受注"
+        d.FromSql = "D06_JYU_HD H" : d.SelectSql = "H.*" : d.TableAlias = "H" : d.NoCol = "H.JYU_NO"
+        d.NameCols = {"H.TOKSK_NM1", "H.KENMEI"}
+        d.Cols = {New FRM_FK02.gtypCol("JYU_NO", "受注No", 80), New FRM_FK02.gtypCol("DEN_YMD", "受注日", 90),
+                  New FRM_FK02.gtypCol("TOKSK_NM1", "得意先名", 200), New FRM_FK02.gtypCol("KENMEI", "件名", 220)}
+        If PI_SyukkaFl = genmFK03InitialCond_SyukkaFl.Mi Then
+            d.Cond("EXISTS (SELECT 1 FROM D07_JYU_BD B WHERE B.KAISYA_CD = H.KAISYA_CD AND B.JDATA_NO = H.JDATA_NO AND B.SYUKKA_FL <> ?)", CInt(FKDef.genmSyukkaFl.All))
+        End If
+        d.ApprovalCond(PI_ApprovalState)
+        Return FK03Sansyo.ShowSlips(PI_OwnerForm, d, PO_SelLst, m_SansyoForm)
+    End Function
+
+    ''' <summary>出ている参照画面を閉じる。</summary>
+    Public Sub EndSansyo()
+        FK03Sansyo.EndSansyo(m_SansyoForm)
+    End Sub
+
+End Module
