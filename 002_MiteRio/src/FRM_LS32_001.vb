@@ -144,11 +144,11 @@ Public Class FRM_LS32_001
             Dim col As Column = sht.Columns(c - 2)
             col.Label = If(s_ColLabel.ContainsKey(nm), s_ColLabel(nm), nm)
             If PI_Dt.Columns(c).DataType Is GetType(String) Then
-                col.Width = If(nm.EndsWith("_RM") OrElse nm.EndsWith("_KM"), 160, 70)
+                col.Width = If(nm.EndsWith("_RM") OrElse nm.EndsWith("_KM"), 120, 60)
             Else
                 col.CellType = New CellType.NumberCellType With {.DecimalPlaces = 0, .ShowSeparator = True}
                 col.HorizontalAlignment = CellHorizontalAlignment.Right
-                col.Width = 90
+                col.Width = 80
             End If
         Next
         For r As Integer = 0 To PI_Dt.Rows.Count - 1

@@ -48,27 +48,27 @@ Partial Class FRM_LU32_001
         Me.pnl1.SuspendLayout()
         Me.SuspendLayout()
         '
-        '条件（見出し、位置、幅）
+        '条件（見出し、行の位置、幅）。同じ行は左から順に並べる
         '
-        AddJoken("帳票種類", Me.cboTyohyo, 10, 8, 180)
-        AddJoken("期間", Me.dtpKikanFr, 300, 8, 100)
-        AddJoken("～", Me.dtpKikanTo, 420, 8, 100)
-        AddJoken("請求先", Me.txtSeqskCdFr, 10, 36, 100)
-        AddJoken("～", Me.txtSeqskCdTo, 130, 36, 100)
-        AddJoken("事業所", Me.txtJigyouCd, 300, 36, 60)
-        AddJoken("担当者", Me.txtTanCd, 430, 36, 60)
-        AddJoken("地区", Me.txtTikuCd, 560, 36, 60)
-        AddJoken("区分1", Me.txtKbn1, 10, 64, 40)
-        AddJoken("2", Me.txtKbn2, 70, 64, 40)
-        AddJoken("3", Me.txtKbn3, 130, 64, 40)
-        AddJoken("4", Me.txtKbn4, 190, 64, 40)
-        AddJoken("5", Me.txtKbn5, 250, 64, 40)
-        AddJoken("自社取引", Me.cboJisya, 430, 64, 100)
-        AddJoken("伝区詳細", Me.chkDenkuSyosai, 10, 92, 90)
-        AddJoken("発生０除外", Me.chkJogaiHassei0, 110, 92, 100)
-        AddJoken("開始残０除外", Me.chkJogaiStartZan0, 220, 92, 110)
-        AddJoken("末残０除外", Me.chkJogaiEndZan0, 340, 92, 100)
-        AddJoken("全て０除外", Me.chkJogaiAll0, 450, 92, 100)
+        AddJoken("帳票種類", Me.cboTyohyo, 8, 180)
+        AddJoken("期間", Me.dtpKikanFr, 8, 100)
+        AddJoken("～", Me.dtpKikanTo, 8, 100)
+        AddJoken("請求先", Me.txtSeqskCdFr, 36, 100)
+        AddJoken("～", Me.txtSeqskCdTo, 36, 100)
+        AddJoken("事業所", Me.txtJigyouCd, 36, 60)
+        AddJoken("担当者", Me.txtTanCd, 36, 60)
+        AddJoken("地区", Me.txtTikuCd, 36, 60)
+        AddJoken("区分1", Me.txtKbn1, 64, 40)
+        AddJoken("2", Me.txtKbn2, 64, 40)
+        AddJoken("3", Me.txtKbn3, 64, 40)
+        AddJoken("4", Me.txtKbn4, 64, 40)
+        AddJoken("5", Me.txtKbn5, 64, 40)
+        AddJoken("自社取引", Me.cboJisya, 64, 100)
+        AddJoken("伝区詳細", Me.chkDenkuSyosai, 92, 90)
+        AddJoken("発生０除外", Me.chkJogaiHassei0, 92, 100)
+        AddJoken("開始残０除外", Me.chkJogaiStartZan0, 92, 110)
+        AddJoken("末残０除外", Me.chkJogaiEndZan0, 92, 100)
+        AddJoken("全て０除外", Me.chkJogaiAll0, 92, 100)
         '
         'spdMain
         '
@@ -78,6 +78,8 @@ Partial Class FRM_LU32_001
         Me.spdMain.Size = New System.Drawing.Size(1008, 450)
         Me.spdMain.TabIndex = 30
         Me.spdMain.Sheets.Add(New FarPoint.Win.Spread.SheetView("前受残高"))
+        Me.spdMain.Sheets(0).RowCount = 0
+        Me.spdMain.Sheets(0).ColumnCount = 0
         Me.pnl1.Controls.Add(Me.spdMain)
         '
         'FRM_LU32_001
@@ -91,20 +93,24 @@ Partial Class FRM_LU32_001
 
     End Sub
 
-    ''' <summary>条件の見出しと入力を pnl1 に置く（チェックは見出しを自分の文字にする）。</summary>
-    Private Sub AddJoken(ByVal PI_Caption As String, ByVal PI_Ctl As Control, ByVal PI_X As Integer, ByVal PI_Y As Integer, ByVal PI_Width As Integer)
-        Dim x As Integer = PI_X
+    ''' <summary>条件の見出しと入力を pnl1 の行 PI_Y に左から置く（チェックは見出しを自分の文字にする）。</summary>
+    Private Sub AddJoken(ByVal PI_Caption As String, ByVal PI_Ctl As Control, ByVal PI_Y As Integer, ByVal PI_Width As Integer)
+        If PI_Y <> m_JokenY Then m_JokenX = 10
+        m_JokenY = PI_Y
         If TypeOf PI_Ctl Is CheckBox Then
             PI_Ctl.Text = PI_Caption
         Else
-            Dim lbl As New Label With {.Text = PI_Caption, .AutoSize = True, .Location = New System.Drawing.Point(PI_X, PI_Y + 4)}
+            Dim lbl As New Label With {.Text = PI_Caption, .AutoSize = True, .Location = New System.Drawing.Point(m_JokenX, PI_Y + 4)}
             Me.pnl1.Controls.Add(lbl)
-            x += TextRenderer.MeasureText(PI_Caption, lbl.Font).Width + 4
+            m_JokenX += TextRenderer.MeasureText(PI_Caption, lbl.Font).Width + 2
         End If
-        PI_Ctl.Location = New System.Drawing.Point(x, PI_Y)
+        PI_Ctl.Location = New System.Drawing.Point(m_JokenX, PI_Y)
         PI_Ctl.Size = New System.Drawing.Size(PI_Width, 22)
         PI_Ctl.TabIndex = Me.pnl1.Controls.Count
         Me.pnl1.Controls.Add(PI_Ctl)
+        m_JokenX += PI_Width + 14
     End Sub
+
+    Private m_JokenX, m_JokenY As Integer
 
 End Class

@@ -236,11 +236,17 @@ namespace GrapeCity.Win.Editors
             return true;
         }
 
+        static readonly System.Reflection.MethodInfo s_setActiveToolStrip = typeof(ToolStripManager).GetMethod("SetActiveToolStrip",
+            System.Reflection.BindingFlags.Static | System.Reflection.BindingFlags.NonPublic, null, new[] { typeof(ToolStrip), typeof(bool) }, null);
+
         internal void CloseDropDown()
         {
             if (_dropDown == null) return;
             var d = _dropDown; _dropDown = null;
             if (d.Visible) d.Close();
+            // Mono leaves a drop-down without an owner item as the keyboard capture after Close: keys went to
+            // the hidden drop-down and the next click met it disposed. Release it as Mono's Dismiss does.
+            s_setActiveToolStrip?.Invoke(null, new object[] { null, false });
             d.Dispose();
         }
 
