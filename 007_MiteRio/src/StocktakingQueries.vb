@@ -178,7 +178,7 @@ Module StocktakingQueries
             ' A blank cost base date means no date limit; otherwise purchases up to and including
             ' that date are considered.
             If Trim(PI_GenkaKjnYmd) <> "" Then
-                sbSQL.AppendLine(" SH.DEN_YMD <= '" & ToSqlText(Com06_99toDD(PI_GenkaKjnYmd)) & "' AND ")
+                sbSQL.AppendLine(" SH.DEN_YMD <= '" & ToSqlText(Com06_DayFmt(Com06_99toDD(PI_GenkaKjnYmd))) & "' AND ")
             End If
             sbSQL.AppendLine(" SH.KAISYA_CD = '" & ToSqlText(gstrKaiCd) & "' ")
             sbSQL.AppendLine("ORDER BY ")

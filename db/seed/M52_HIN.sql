@@ -1,3 +1,7 @@
 -- One product whose changes MR52 shows (history in MR52_HIN_LOG).
 INSERT INTO M52_HIN (KAISYA_CD, HIN_NM, HIN_RM, TANI_NM, HURI_TNK_NUKI, ZAIKO_YOUHI, SIYO_KBN, HIN_CD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
 ('0001', '見本ボールペン 黒', 'ボールペン黒', 'ダース', 1200, 1, 1, '000001', '2024-04-01 10:00:00', '2024-06-10 09:30:00', '0001', 2);
+-- Two stocked products of warehouse S01 (D51 棚卸入力), valued at the last purchase price (TANA_HOU 1) and at the warehouse moving average (12).
+INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, TANI_NM, HIN_BNR_CD1, SOUKO_CD, TANA_HOU, GENKA_HOU, HGEN_TNK_NUKI, ZAIKO_YOUHI, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', '000002', '見本ノート A5', 'ノートA5', '冊', '01', 'S01', 1, 1, 80, 1, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
+('0001', '000003', '見本消しゴム', '消しゴム', '個', '01', 'S01', 12, 12, 40, 1, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
