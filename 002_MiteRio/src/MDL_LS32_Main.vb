@@ -1,4 +1,6 @@
 Imports System.Threading
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("LS32LU32.Tests")>
+
 ''' <summary>
 ''' 前払残高一覧表 スタートアップ
 ''' </summary>
