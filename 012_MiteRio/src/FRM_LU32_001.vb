@@ -86,6 +86,7 @@ Public Class FRM_LU32_001
             End If
             Me.Enabled = True
             Me.Cursor = Cursors.Default
+            Call FK01_FncToTopGamen(Me.Handle, "")
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
