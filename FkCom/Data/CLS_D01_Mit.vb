@@ -211,8 +211,8 @@ Public Class CLS_D01_Mit
             With m_Joken
                 If .DataNo_Fr <> 0 Then sql.Append(Prm(vals, " AND MH.MDATA_NO >= ", .DataNo_Fr))
                 If .DataNo_To <> 0 Then sql.Append(Prm(vals, " AND MH.MDATA_NO <= ", .DataNo_To))
-                If .MitNo_Fr <> "" Then sql.Append(Prm(vals, " AND MH.MIT_NO >= ", .MitNo_Fr.Trim))
-                If .MitNo_To <> "" Then sql.Append(Prm(vals, " AND MH.MIT_NO <= ", .MitNo_To.Trim))
+                If .MitNo_Fr <> "" Then sql.Append(Prm(vals, " AND MH.MIT_NO >= ", .MitNo_Fr.Trim.PadLeft(9)))
+                If .MitNo_To <> "" Then sql.Append(Prm(vals, " AND MH.MIT_NO <= ", .MitNo_To.Trim.PadLeft(9)))
                 If .TokskCd <> "" Then sql.Append(Prm(vals, " AND MH.TOKSK_CD = ", .TokskCd))
                 If .DenYmd_Fr <> "" Then sql.Append(Prm(vals, " AND MH.DEN_YMD >= ", .DenYmd_Fr))
                 If .DenYmd_To <> "" Then sql.Append(Prm(vals, " AND MH.DEN_YMD <= ", .DenYmd_To))
@@ -435,7 +435,7 @@ Public Class CLS_D01_Mit
     End Function
 
     Private Shared Function HdValues(ByRef h As gtypMitHd, ByVal PI_MntYmd As String) As Object()
-        Return {h.MIT_NO.Trim, CInt(h.MIT_STATE), CInt(h.APPROVAL_FL), NzStr(h.APPROVER_CD), NzStr(h.APPROVAL_YMD), NzStr(h.DEN_YMD), NzStr(h.YUKO_YMD),
+        Return {NzStr(h.MIT_NO).Trim.PadLeft(9), CInt(h.MIT_STATE), CInt(h.APPROVAL_FL), NzStr(h.APPROVER_CD), NzStr(h.APPROVAL_YMD), NzStr(h.DEN_YMD), NzStr(h.YUKO_YMD),
                 NzStr(h.TOKSK_CD), NzStr(h.TOKSK_NM1), NzStr(h.TOKSK_NM2), NzStr(h.KENMEI), NzStr(h.NOUNYU_NM1), NzStr(h.NOUNYU_NM2),
                 CInt(h.GENKAKE_FL), CInt(h.TAX_PROC_FL), NzStr(h.TAN_CD), NzStr(h.BUKA_CD), NzStr(h.JIGYOU_CD), NzStr(h.TUKA_CD), h.RATE,
                 NzStr(h.MEMO), PI_MntYmd, PI_MntYmd, gstrInpMan}

@@ -263,8 +263,8 @@ Public Class CLS_D21_Htu
             With m_Joken
                 If .DataNo_Fr <> 0 Then sql.Append(Prm(vals, " AND HH.HDATA_NO >= ", .DataNo_Fr))
                 If .DataNo_To <> 0 Then sql.Append(Prm(vals, " AND HH.HDATA_NO <= ", .DataNo_To))
-                If .HtuNo_Fr <> "" Then sql.Append(Prm(vals, " AND HH.HTU_NO >= ", .HtuNo_Fr.Trim))
-                If .HtuNo_To <> "" Then sql.Append(Prm(vals, " AND HH.HTU_NO <= ", .HtuNo_To.Trim))
+                If .HtuNo_Fr <> "" Then sql.Append(Prm(vals, " AND HH.HTU_NO >= ", .HtuNo_Fr.Trim.PadLeft(9)))
+                If .HtuNo_To <> "" Then sql.Append(Prm(vals, " AND HH.HTU_NO <= ", .HtuNo_To.Trim.PadLeft(9)))
                 If .JDataNo <> 0 Then sql.Append(Prm(vals, " AND HH.JDATA_NO = ", .JDataNo))
                 If .PDataNo <> 0 Then sql.Append(Prm(vals, " AND HH.PDATA_NO = ", .PDataNo))
                 If .SirskCd <> "" Then sql.Append(Prm(vals, " AND HH.SIRSK_CD = ", .SirskCd))
@@ -318,7 +318,7 @@ Public Class CLS_D21_Htu
         h.NOUKI_YMD = DrStr(dr, "NOUKI_YMD").Trim
         h.HTU_STATE = CType(DrInt(dr, "HTU_STATE"), FKDef.genmHtuState)
         h.JDATA_NO = DrInt(dr, "JDATA_NO")
-        h.JYU_NO = NoStr(DrStr(dr, "JYU_NO"))
+        h.JYU_NO = DrStr(dr, "JYU_NO").Trim
         h.PDATA_NO = DrInt(dr, "PDATA_NO")
         h.PDEN_NO = DrInt(dr, "PDEN_NO")
         h.SIRSK_CD = DrStr(dr, "SIRSK_CD").Trim
@@ -421,7 +421,7 @@ Public Class CLS_D21_Htu
                 b.GAI_KIN = DrDec(dr, "GAI_KIN")
                 b.BIKOU = DrStr(dr, "BIKOU")
                 b.JDATA_NO = DrInt(dr, "JDATA_NO")
-                b.JYU_NO = NoStr(DrStr(dr, "JYU_NO"))
+                b.JYU_NO = DrStr(dr, "JYU_NO").Trim
                 b.JMEI_SEQ = DrInt(dr, "JMEI_SEQ")
                 b.PDATA_NO = DrInt(dr, "PDATA_NO")
                 b.PMEI_SEQ = DrInt(dr, "PMEI_SEQ")
@@ -538,7 +538,7 @@ Public Class CLS_D21_Htu
     End Function
 
     Private Shared Function HdValues(ByRef h As gtypHtuHd, ByVal PI_MntYmd As String) As Object()
-        Return {h.HTU_NO.Trim, CInt(h.APPROVAL_FL), NzStr(h.APPROVER_CD), NzStr(h.APPROVAL_YMD), NzStr(h.DEN_YMD), NzStr(h.NOUKI_YMD),
+        Return {NoVal(h.HTU_NO), CInt(h.APPROVAL_FL), NzStr(h.APPROVER_CD), NzStr(h.APPROVAL_YMD), NzStr(h.DEN_YMD), NzStr(h.NOUKI_YMD),
                 CInt(h.HTU_STATE), h.JDATA_NO, NoVal(h.JYU_NO), h.PDATA_NO, h.PDEN_NO,
                 NzStr(h.SIRSK_CD), NzStr(h.SIRSK_NM1), NzStr(h.SIRSK_NM2), NzStr(h.GOTANTOU), NzStr(h.TIKU_CD), CInt(h.GENKAKE_FL), CInt(h.TAX_PROC_FL),
                 NzStr(h.TAN_CD), NzStr(h.BUKA_CD), NzStr(h.JIGYOU_CD), NzStr(h.PROJ_CD), NzStr(h.KENMEI), NzStr(h.CHOKUSO_NM1), NzStr(h.CHOKUSO_NM2),
@@ -555,13 +555,9 @@ Public Class CLS_D21_Htu
                 b.NYUUKA_SUR, b.NYUUKA_JUR, b.CHECK_MK, PI_MntYmd, PI_MntYmd, gstrInpMan}
     End Function
 
-    ' 受注No: 列では 0 が「なし」、構造体では空
-    Private Shared Function NoStr(ByVal PI_No As String) As String
-        Return If(PI_No.Trim = "0", "", PI_No.Trim)
-    End Function
-
+    ' 発注No・受注No は右寄せ９桁で書く (受注データと同じ)
     Private Shared Function NoVal(ByVal PI_No As String) As String
-        Return If(NzStr(PI_No).Trim = "", "0", PI_No.Trim)
+        Return NzStr(PI_No).Trim.PadLeft(9)
     End Function
 
     ' 書込みを実行する。更新・削除で 0 件なら他で削除済み (-150)。戻値 0 / -150 / -255

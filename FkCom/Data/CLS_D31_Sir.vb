@@ -396,9 +396,9 @@ Public Class CLS_D31_Sir
         h.GENKAKE_FL = CType(DrInt(dr, "GENKAKE_FL"), FKDef.genmGenKakeFl)
         h.TAX_PROC_FL = CType(DrInt(dr, "TAX_PROC_FL"), FKDef.genmTaxProcFl)
         h.HDATA_NO = DrInt(dr, "HDATA_NO")
-        h.HTU_NO = NoStr(DrStr(dr, "HTU_NO"))
+        h.HTU_NO = DrStr(dr, "HTU_NO").Trim
         h.JDATA_NO = DrInt(dr, "JDATA_NO")
-        h.JYU_NO = NoStr(DrStr(dr, "JYU_NO"))
+        h.JYU_NO = DrStr(dr, "JYU_NO").Trim
         h.TAN_CD = DrStr(dr, "TAN_CD").Trim
         h.BUKA_CD = DrStr(dr, "BUKA_CD").Trim
         h.JIGYOU_CD = DrStr(dr, "JIGYOU_CD").Trim
@@ -490,11 +490,11 @@ Public Class CLS_D31_Sir
                 b.GAI_KIN = DrDec(dr, "GAI_KIN")
                 b.BIKOU = DrStr(dr, "BIKOU")
                 b.HDATA_NO = DrInt(dr, "HDATA_NO")
-                b.HTU_NO = NoStr(DrStr(dr, "HTU_NO"))
+                b.HTU_NO = DrStr(dr, "HTU_NO").Trim
                 b.HMEI_SEQ = DrInt(dr, "HMEI_SEQ")
                 b.HLINE_NO = DrInt(dr, "HLINE_NO")
                 b.JDATA_NO = DrInt(dr, "JDATA_NO")
-                b.JYU_NO = NoStr(DrStr(dr, "JYU_NO"))
+                b.JYU_NO = DrStr(dr, "JYU_NO").Trim
                 b.JMEI_SEQ = DrInt(dr, "JMEI_SEQ")
                 b.UDATA_NO = DrInt(dr, "UDATA_NO")
                 b.UMEI_SEQ = DrInt(dr, "UMEI_SEQ")
@@ -763,13 +763,9 @@ Public Class CLS_D31_Sir
                 b.CHECK_MK, PI_MntYmd, PI_MntYmd, gstrInpMan}
     End Function
 
-    ' 番号: 列では 0 が「なし」、構造体では空
-    Private Shared Function NoStr(ByVal PI_No As String) As String
-        Return If(PI_No.Trim = "0", "", PI_No.Trim)
-    End Function
-
+    ' 発注No・受注No は右寄せ９桁で書く (受注データと同じ)
     Private Shared Function NoVal(ByVal PI_No As String) As String
-        Return If(NzStr(PI_No).Trim = "", "0", PI_No.Trim)
+        Return NzStr(PI_No).Trim.PadLeft(9)
     End Function
 
     ' 書込みを実行する。更新・削除で 0 件なら他で削除済み (-150、PI_NeedRow のとき)。戻値 0 / -150 / -255

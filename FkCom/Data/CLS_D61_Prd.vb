@@ -110,12 +110,12 @@ Public Class CLS_D61_Prd
         Public JYU_NO As String
         Public JLINE_NO As Integer
         Public CNTER_Jyu As Integer
-        Public MIT_NO As Integer
+        Public MIT_NO As String
         Public TOKSK_NM1 As String
         Public KENMEI As String
         Public CHOKUSO_NM1 As String
         Public HDATA_NO As Integer          '発注 (この生産から発注したもの)
-        Public HTU_NO As Integer
+        Public HTU_NO As String
         Public SIRSK_NM1 As String
         Public TRK_YMD As String
         Public MNT_YMD As String
@@ -128,8 +128,8 @@ Public Class CLS_D61_Prd
             KAISYA_CD = "" : DATA_NO = 0 : DEN_NO = 0 : DEN_YMD = "" : PRD_STATE = FKDef.genmPrdState.Mi : YOTEI_YMD = "" : START_YMD = "" : END_YMD = ""
             NOUKI_YMD = "" : KANSEIHIN_CD = "" : KANSEIHIN_NM1 = "" : KANSEIHIN_KIKAKU = "" : KANSEIHIN_KNG_HSU_FL = 0
             SOUKO_CD = "" : SOUKO_RM = "" : SUR = 0 : KIN = 0 : TAN_CD = "" : TAN_RM = "" : BUKA_CD = "" : JIGYOU_CD = "" : JIGYOU_RM = ""
-            MEMO = "" : CHECK_FL = 0 : DENH_FL = 0 : JDATA_NO = 0 : JMEI_SEQ = 0 : JYU_NO = "" : JLINE_NO = 0 : CNTER_Jyu = -1 : MIT_NO = 0 : TOKSK_NM1 = "" : KENMEI = "" : CHOKUSO_NM1 = ""
-            HDATA_NO = 0 : HTU_NO = 0 : SIRSK_NM1 = "" : TRK_YMD = "" : MNT_YMD = "" : CHG_YMD = "" : INPMAN = "" : CNTER = -1
+            MEMO = "" : CHECK_FL = 0 : DENH_FL = 0 : JDATA_NO = 0 : JMEI_SEQ = 0 : JYU_NO = "" : JLINE_NO = 0 : CNTER_Jyu = -1 : MIT_NO = "" : TOKSK_NM1 = "" : KENMEI = "" : CHOKUSO_NM1 = ""
+            HDATA_NO = 0 : HTU_NO = "" : SIRSK_NM1 = "" : TRK_YMD = "" : MNT_YMD = "" : CHG_YMD = "" : INPMAN = "" : CNTER = -1
             KousinSiji = enmKouSiji.Skip
             Bd = New List(Of gtypPrdBd)
         End Sub
@@ -258,10 +258,10 @@ Public Class CLS_D61_Prd
         h.DENH_FL = DrInt(dr, "DENH_FL")
         h.JDATA_NO = DrInt(dr, "JDATA_NO")
         h.JMEI_SEQ = DrInt(dr, "JMEI_SEQ")
-        h.JYU_NO = If(DrInt(dr, "JYU_NO") = 0, "", CStr(DrInt(dr, "JYU_NO")))
+        h.JYU_NO = DrStr(dr, "JYU_NO").Trim
         h.JLINE_NO = DrInt(dr, "JLINE_NO")
         h.CNTER_Jyu = DrInt(dr, "CNTER_Jyu")
-        h.MIT_NO = DrInt(dr, "MIT_NO")
+        h.MIT_NO = DrStr(dr, "MIT_NO").Trim
         h.TOKSK_NM1 = DrStr(dr, "TOKSK_NM1")
         h.KENMEI = DrStr(dr, "KENMEI")
         h.CHOKUSO_NM1 = DrStr(dr, "CHOKUSO_NM1")
@@ -275,7 +275,7 @@ Public Class CLS_D61_Prd
             Dim ds As DataSet = Nothing
             Try
                 If SqlRead(m_Com01, "SELECT H.HTU_NO, H.SIRSK_NM1 FROM D21_HTU_HD AS H WHERE H.KAISYA_CD = @P1 AND H.HDATA_NO = @P2", ds, h.KAISYA_CD, h.HDATA_NO) = Com01Def.Com01Err.Ok Then
-                    h.HTU_NO = DrInt(ds.Tables(0).Rows(0), "HTU_NO")
+                    h.HTU_NO = DrStr(ds.Tables(0).Rows(0), "HTU_NO").Trim
                     h.SIRSK_NM1 = DrStr(ds.Tables(0).Rows(0), "SIRSK_NM1")
                 End If
             Finally

@@ -162,6 +162,26 @@ namespace SqlServer.Tests
         }
 
         [Test]
+        public void IsNull_WithABlankDefault_IsZeroForANumber_TheBlankForAText()
+        {
+            Assert.That(One("SELECT SUM(ISNULL(SUR, '')) FROM TST_HD"), Is.EqualTo(6));
+            Assert.That(One("SELECT ISNULL(B.KIN, ' ') + 1 FROM TST_HD AS H LEFT JOIN TST_BD AS B ON B.CD = H.CD WHERE H.CD = 'A003'"), Is.EqualTo(1));
+            Assert.That(One("SELECT '[' + ISNULL(NM, ' ') + ']' FROM TST_HD WHERE CD = 'A003'"), Is.EqualTo("[ ]"));
+            Assert.That(One("SELECT ISNULL(NM, '') FROM TST_HD WHERE CD = 'A002'"), Is.EqualTo("two"));
+        }
+
+        [Test]
+        public void TextComparedWithANumber_ComparesAsNumbers_WithAQuotedLiteralAsTexts()
+        {
+            m_cn.Execute("UPDATE TST_BD SET INPMAN = '0001' WHERE SEQ = 1");
+            m_cn.Execute("UPDATE TST_BD SET INPMAN = ' 10' WHERE SEQ = 2");
+            Assert.That(One("SELECT COUNT(*) FROM TST_BD WHERE INPMAN = 1"), Is.EqualTo(2));
+            Assert.That(One("SELECT SEQ FROM TST_BD WHERE INPMAN >= 2"), Is.EqualTo(2));
+            Assert.That(One("SELECT COUNT(*) FROM TST_BD WHERE INPMAN = '1'"), Is.EqualTo(0));
+            Assert.That(One("SELECT COUNT(*) FROM TST_BD WHERE INPMAN < '2'"), Is.EqualTo(3), "as texts: ' 10' < '2'");
+        }
+
+        [Test]
         public void RTrim_OnANumberComparesAsTheNumber_OnTextTrims()
         {
             Assert.That(One("SELECT COUNT(*) FROM TST_HD WHERE RTRIM(SUR) <> 0 AND RTRIM(SUR) <> 2"), Is.EqualTo(2));

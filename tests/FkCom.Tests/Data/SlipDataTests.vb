@@ -35,7 +35,7 @@ Public Class SlipDataTests
                     "('TS', 7, 2, 2, 'A91', 'M2', '資材2', 'S1', 3), ('TS', 7, 1, 1, 'A90', 'M1', '資材1', 'S1', 5)")
         m_cn.RunSql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_RM) VALUES ('TS', 'S1', '本社倉庫')")
         m_cn.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, TANI_JUR) VALUES ('TS', 'M1', '資材1', 2.5)")
-        m_cn.RunSql("INSERT INTO D21_HTU_HD (KAISYA_CD, HDATA_NO, HTU_NO, SIRSK_NM1) VALUES ('TS', 3, 303, '仕入先')")
+        m_cn.RunSql("INSERT INTO D21_HTU_HD (KAISYA_CD, HDATA_NO, HTU_NO, SIRSK_NM1) VALUES ('TS', 3, '      303', '仕入先')")
         m_cn.RunSql("INSERT INTO D22_HTU_BD (KAISYA_CD, HDATA_NO, HMEI_SEQ, PDATA_NO, PMEI_SEQ) VALUES ('TS', 3, 1, 7, 1)")
 
         Dim cls As New CLS_D61_Prd(m_cn)
@@ -51,7 +51,7 @@ Public Class SlipDataTests
         Dim hd As New CLS_D61_Prd.gtypPrdHd
         Assert.That(cls.GetOneDenpyo(7, hd, msg, False), [Is].EqualTo(0), msg)
         Assert.That(hd.SOUKO_RM, [Is].EqualTo("本社倉庫"))
-        Assert.That(hd.HTU_NO, [Is].EqualTo(303))
+        Assert.That(hd.HTU_NO, [Is].EqualTo("303"))
         Assert.That(hd.SIRSK_NM1, [Is].EqualTo("仕入先"))
         Assert.That(hd.Bd.Select(Function(b) b.LINE_NO), [Is].EqualTo({1, 2}), "lines in line order")
         Assert.That(hd.Bd(0).Hin_TANI_JUR, [Is].EqualTo(2.5D))
