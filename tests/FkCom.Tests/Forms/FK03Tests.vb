@@ -14,7 +14,7 @@ Public Class FK03Tests
         FK01.gcnnMain.RunSql("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, APPROVAL_FL, GENKAKE_FL) VALUES" &
                              " ('T1', 1, 901, '2024/04/01', 'C1', '得意先一', 4, 1), ('T1', 2, 902, '2024/04/02', 'C1', '得意先一', 0, 1)," &
                              " ('T1', 3, 903, '2024/04/03', 'C1', '得意先一', 4, 1)")
-        FK01.gcnnMain.RunSql("INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, MEI_SEQ, SYUKKA_FL) VALUES" &
+        FK01.gcnnMain.RunSql("INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, SYUKKA_FL) VALUES" &
                              " ('T1', 1, 1, 2), ('T1', 1, 2, 1), ('T1', 2, 1, 0), ('T1', 3, 1, 2)")
     End Sub
 
