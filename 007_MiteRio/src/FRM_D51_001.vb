@@ -1,5 +1,7 @@
 Imports FarPoint.Win.Spread.CellType
 
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("D51.Tests")>
+
 ''' <summary>
 ''' 棚卸入力の画面: 倉庫・棚卸日 (と商品・分類の絞り込み) を m_Joken に入れ、「表示」でこの端末の棚卸ワークを作り直し、
 ''' 倉庫の商品ごとに帳簿数・最終仕入単価・倉庫平均単価と棚卸ワークの合計を一覧に出す。
