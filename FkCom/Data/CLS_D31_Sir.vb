@@ -652,7 +652,7 @@ Public Class CLS_D31_Sir
             Select Case PI_Syori
                 Case enmKouSiji.Add
                     ret = RunWrite(InsertSql("D31_SIR_HD", C_HD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "DATA_NO"}).ToArray),
-                                   Vals(HdValues(PI_HdStruct, PI_MntYmd), PI_MntYmd, 0, hdKeys), "仕入データヘッダ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg)
+                                   Vals(HdValues(PI_HdStruct, PI_MntYmd), PI_MntYmd, 0, PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO), "仕入データヘッダ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg)
                 Case enmKouSiji.Upd
                     ret = RunWrite(UpdateSql("D31_SIR_HD", C_HD_COLS, "CNTER = CNTER + 1", {"KAISYA_CD", "DATA_NO"}),
                                    Vals(HdValues(PI_HdStruct, PI_MntYmd), hdKeys), "仕入データヘッダ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg)
@@ -672,7 +672,7 @@ Public Class CLS_D31_Sir
                     Select Case If(PI_Syori = enmKouSiji.Add, enmKouSiji.Add, b.KousinSiji)
                         Case enmKouSiji.Add
                             ret = RunWrite(InsertSql("D32_SIR_BD", C_BD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "DATA_NO", "MEI_SEQ"}).ToArray),
-                                           Vals(BdValues(b, PI_MntYmd), PI_MntYmd, 0, keys), "仕入データボディ", PI_HdStruct.DATA_NO, b.MEI_SEQ, PO_ErrMsg)
+                                           Vals(BdValues(b, PI_MntYmd), PI_MntYmd, 0, PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, b.MEI_SEQ), "仕入データボディ", PI_HdStruct.DATA_NO, b.MEI_SEQ, PO_ErrMsg)
                         Case enmKouSiji.Upd
                             ret = RunWrite(UpdateSql("D32_SIR_BD", C_BD_COLS, "CNTER = CNTER + 1", {"KAISYA_CD", "DATA_NO", "MEI_SEQ"}),
                                            Vals(BdValues(b, PI_MntYmd), keys), "仕入データボディ", PI_HdStruct.DATA_NO, b.MEI_SEQ, PO_ErrMsg)
