@@ -165,4 +165,40 @@ Public Class SalesDataTests
         Assert.That(cls.DeleteOneDenpyo(rd, C_MNT, True, msg), [Is].EqualTo(-150), "deleted elsewhere")
     End Sub
 
+    <Test>
+    Public Sub LumpTaxSale_AddedChangedDeleted_WithItsReceivables()
+        Dim cls As New CLS_D11_Uri(m_cn)
+        Dim hd As New CLS_D11_Uri.gtypUriHd
+        hd.Initialize()
+        hd.KAISYA_CD = C_KAI
+        hd.DEN_NO = 999999999
+        hd.DEN_YMD = "20240420"
+        hd.SEQSK_CD = "T1"
+        hd.TOKSK_CD = "T1"
+        hd.TAN_CD = "0001"
+        hd.SIME_YMD = "20240420"
+        hd.KEIJO_FL = genmKeijoFl.Sumi
+        hd.CNTER_Tok = 0
+        m_cn.RunSql("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, URIK_FUGO) VALUES (@P1, '991', '消費税', 1)", 0, C_KAI)
+        Dim b As New CLS_D11_Uri.gtypUriBd
+        b.Initialize()
+        b.MEI_SEQ = 1 : b.LINE_NO = 999 : b.DENKU_CD = "991" : b.HIN_CD = "ZEI" : b.ZEIRIT = 10 : b.IKKATUZEI = 120
+        hd.Bd.Add(b)
+        Dim msg As String = "", wrn As String = ""
+        Assert.That(cls.InsertOneDenpyo_IkkatuZei(hd, C_MNT, True, msg, wrn), [Is].EqualTo(0), msg)
+        Assert.That({hd.DATA_NO, hd.DEN_NO}, [Is].EqualTo({201, 999999999}), "the data key numbered, the slip number kept")
+        Assert.That(CDec(One("SELECT SUM(IKKATUZEI) FROM R11_URINYUKN WHERE KAISYA_CD = @P1")), [Is].EqualTo(120D))
+
+        Dim rd As New CLS_D11_Uri.gtypUriHd
+        Assert.That(cls.GetOneDenpyo(201, rd, msg, False), [Is].EqualTo(0), msg)
+        Dim u = rd.Bd(0) : u.IKKATUZEI = 130 : u.KousinSiji = CLS_D11_Uri.enmKouSiji.Upd : rd.Bd(0) = u
+        Assert.That(cls.UpdateOneDenpyo_IkkatuZei(rd, C_MNT, True, msg), [Is].EqualTo(0), msg)
+        Assert.That(CDec(One("SELECT SUM(IKKATUZEI) FROM R11_URINYUKN WHERE KAISYA_CD = @P1")), [Is].EqualTo(130D))
+
+        Assert.That(cls.GetOneDenpyo(201, rd, msg, False), [Is].EqualTo(0), msg)
+        Assert.That(cls.DeleteOneDenpyo_IkkatuZei(rd, C_MNT, True, msg), [Is].EqualTo(0), msg)
+        Assert.That(cls.GetOneDenpyo(201, rd, msg, False), [Is].EqualTo(15), "deleted")
+        Assert.That(CInt(One("SELECT COUNT(*) FROM R11_URINYUKN WHERE KAISYA_CD = @P1")), [Is].EqualTo(0))
+    End Sub
+
 End Class
