@@ -25,6 +25,7 @@ Public Class HistoryTests
                                  "M52_HIN WHERE HIN_CD", "MR52_HIN_LOG WHERE HIN_CD", "M50_SOUKO WHERE SOUKO_CD"}
             Sql("DELETE FROM " & t & " LIKE 'MRT%'")
         Next
+        Sql("DELETE FROM C14_ACTIVE_PG WHERE PG_ID IN ('MR32', 'MR42', 'MR52')")
     End Sub
 
     Private Shared Sub Sql(ByVal PI_Sql As String, ParamArray PI_Params() As Object)
