@@ -259,8 +259,8 @@ namespace FarPoint.Win.Spread
             ColFooterRows.Items.Add(new AxisItem());
             Rows.Default.Resizable = true;
             ColHeader.Sync(); RowHeader.Sync(); ColFooter.Sync();
-            SetRowCount(3);
-            SetColumnCount(4);
+            SetRowCount(500);
+            SetColumnCount(500);
         }
 
         public void SetRowCount(int n)

@@ -187,7 +187,7 @@ namespace FarPoint.Win.Spread.CellType
         public Color CalendarSurroundingDaysColor { get; set; } = Color.Gray;
         public DateTime DateDefault { get; set; } = DateTime.Today;
         public DateTime TimeDefault { get; set; }
-        public DateTime MaximumTime { get; set; } = new DateTime(1, 1, 1, 23, 59, 59);
+        public TimeSpan MaximumTime { get; set; } = new TimeSpan(23, 59, 59);
         public DateTime MinimumDate { get; set; } = new DateTime(1, 1, 1);
         public DateTime MaximumDate { get; set; } = new DateTime(9999, 12, 31);
 
