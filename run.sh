@@ -11,7 +11,7 @@ TANMATU_NAME=${TANMATU_NAME:-$(hostname)}
 command -v mono >/dev/null || { apt-get update && DEBIAN_FRONTEND=noninteractive apt-get install -y mono-complete; }
 bash db/setup.sh
 dotnet build MiteRio.sln -nologo -v q
-export MONO_IOMAP=all
+export MONO_IOMAP=all FONTCONFIG_FILE="$PWD/fonts.conf"
 exe=bin/FkHb_${1:-Menu}.exe
 [ -f "$exe" ] || { echo "$exe is not built"; exit 1; }
 cd bin

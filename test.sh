@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # Installs what is missing, sets up the database, builds MiteRio.sln and runs every test project.
 set -euo pipefail
-export MONO_IOMAP=all
+export MONO_IOMAP=all FONTCONFIG_FILE="$(cd "$(dirname "$0")" && pwd)/fonts.conf"
 cd "$(dirname "$0")"
 need=()
 command -v mono >/dev/null || need+=(mono-complete)
