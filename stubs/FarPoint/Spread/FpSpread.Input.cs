@@ -86,7 +86,7 @@ namespace FarPoint.Win.Spread
             editing = true;
             editor.Text = replace ? text ?? "" : (ct is GeneralCellType ? GeneralCellType.FormatGeneral(cd?.Value, cd?.ParseFormatInfo, cd?.ParseFormatString) : ct.EditText(cd?.Value));
             PlaceEditor();
-            editor.Focus();
+            FocusInside(editor);
             editor.SelectionStart = editor.TextLength;
             Invalidate();
             EditModeOn?.Invoke(this, EventArgs.Empty);
@@ -118,7 +118,7 @@ namespace FarPoint.Win.Spread
             }
             bool hadFocus = editor.Focused;
             editing = false;
-            if (hadFocus) Focus();
+            if (hadFocus) FocusInside(this);
             editor.Visible = false;
             Invalidate();
             EditModeOff?.Invoke(this, EventArgs.Empty);
@@ -275,6 +275,19 @@ namespace FarPoint.Win.Spread
                 ButtonClicked?.Invoke(this, new EditorNotifyEventArgs(View, null, r, c));
         }
 
+        bool focusInside;
+
+        /// <summary>Moves the focus between the grid and its editor without Leave/Enter of the grid.</summary>
+        void FocusInside(Control target)
+        {
+            focusInside = true;
+            try { target.Focus(); }
+            finally { focusInside = false; }
+        }
+
+        protected override void OnEnter(EventArgs e) { if (!focusInside) base.OnEnter(e); }
+        protected override void OnLeave(EventArgs e) { if (!focusInside) base.OnLeave(e); }
+
         protected override void OnGotFocus(EventArgs e) { base.OnGotFocus(e); Invalidate(); }
         protected override void OnLostFocus(EventArgs e) { base.OnLostFocus(e); Invalidate(); }
 
@@ -372,9 +385,24 @@ namespace FarPoint.Win.Spread
             return -1;
         }
 
+        /// <summary>A click on the grid raises MouseDown before the grid takes the focus (and raises Enter).</summary>
+        protected override void WndProc(ref Message m)
+        {
+            const int WM_LBUTTONDOWN = 0x201, WM_RBUTTONDOWN = 0x204, WM_MBUTTONDOWN = 0x207;
+            if ((m.Msg == WM_LBUTTONDOWN || m.Msg == WM_RBUTTONDOWN || m.Msg == WM_MBUTTONDOWN) && !ContainsFocus)
+            {
+                SetStyle(ControlStyles.Selectable, false);
+                try { base.WndProc(ref m); }
+                finally { SetStyle(ControlStyles.Selectable, true); }
+                return;
+            }
+            base.WndProc(ref m);
+        }
+
         protected override void OnMouseDown(MouseEventArgs e)
         {
             base.OnMouseDown(e);
+            SetStyle(ControlStyles.Selectable, true);
             var s = ActiveSheet;
             if (!Focused && !editor.Focused) Focus();
             if (s == null) return;
