@@ -59,6 +59,31 @@ Public Class CdBoxTests
     End Sub
 
     <Test>
+    Public Sub LookupPutsTheChosenCodeAndRaisesSansyoSelected()
+        Dim selected As New List(Of String)
+        AddHandler m_Cd.SansyoSelected, Sub(ByRef s As Object, cd As String) selected.Add(cd)
+        ' 参照画面が開いたら 02 の行を選んで OK を押す
+        Dim tmr As New Windows.Forms.Timer() With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 Dim dlg As FRM_FK02 = Application.OpenForms.OfType(Of FRM_FK02)().FirstOrDefault()
+                                 If dlg Is Nothing OrElse dlg.dgvList.Rows.Count = 0 Then Exit Sub
+                                 tmr.Stop()
+                                 For Each row As DataGridViewRow In dlg.dgvList.Rows
+                                     If CStr(row.Cells(0).Value).Trim() = "02" Then dlg.dgvList.CurrentCell = row.Cells(0)
+                                 Next
+                                 dlg.btnOK.PerformClick()
+                             End Sub
+        m_Form.Show()
+        tmr.Start()
+        m_Cd.ShowSansyo(New KeyEventArgs(Keys.F4))
+        tmr.Dispose()
+        Assert.That(selected, [Is].EqualTo({"02"}))
+        Assert.That(m_Cd.Text, [Is].EqualTo("02"))
+        Assert.That(m_LblRm.Text, [Is].EqualTo("関西"))
+        Assert.That(m_Cd.Modified, [Is].True)
+    End Sub
+
+    <Test>
     Public Sub LeavingTheBoxChecksTheTypedCode()
         m_Form.Show()
         m_Cd.Focus()
