@@ -127,7 +127,7 @@ Public Class FRM_DL02_002
                     , MDL_DL02_Main.m_iniKeyPrinterNm(i) _
                     , m_cboPrinter(i).SelectedItem.Text)
 
-                MDL_DL02_Main.m_iniKeyInsatuOn(i) = "0"
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL02_Main.m_iniKeyInsatuOn(i), If(m_chkInsatuOn(i).Checked, "1", "0"))
             Next
 
             '共有設定を書き込む。

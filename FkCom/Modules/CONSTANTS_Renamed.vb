@@ -10,5 +10,9 @@ Public Module CONSTANTS_Renamed
     Public Const C_ERR_DB_LOCK_ERR As Integer = -100
     Public Const RTN_SEARCH_NO_DATA As Integer = -150
     Public Const C_ERR As Integer = -255
+    Public Const cFRS_NORMAL As Integer = 0
+    Public Const cERR_TRAP As Integer = -255
+    ''' <summary>整数の偽 (区分列の 0)</summary>
+    Public Const cINT_FALSE As Integer = 0
 
 End Module

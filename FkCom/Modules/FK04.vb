@@ -145,19 +145,10 @@ Public Module FK04
         Return 0
     End Function
 
-    ''' <summary>このパソコンのプリンタ名の一覧。PO_Default に既定のプリンタ。</summary>
+    ''' <summary>このパソコンのプリンタ名の一覧 (Com02 と同じプリンタ)。PO_Default に既定のプリンタ。</summary>
     Public Function FK04_GetPrinter(ByRef PO_Default As String) As String()
-        Dim names As New List(Of String)
-        PO_Default = ""
-        Try
-            For Each p As String In Drawing.Printing.PrinterSettings.InstalledPrinters
-                names.Add(p)
-            Next
-            PO_Default = New Drawing.Printing.PrinterSettings().PrinterName
-        Catch
-        End Try
-        If PO_Default Is Nothing Then PO_Default = ""
-        Return names.ToArray
+        PO_Default = Global.Printers.PrinterSpool.DefaultPrinter
+        Return Global.Printers.PrinterSpool.InstalledPrinters
     End Function
 
 End Module

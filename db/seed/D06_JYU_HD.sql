@@ -1,0 +1,4 @@
+-- Two orders not yet on a shipping instruction (DL02 出荷指示書), numbered apart from C05's numbering.
+INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, DEN_YMD, NOUKI_YMD, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, TAN_CD, INPMAN, APPROVAL_FL, TAX_PROC_FL, KENMEI, TOKSK_TNO, GOTANTOU, NOUNYU_NM1, POST_NO, ADR1, TELNO, TEKI_NM1, MEMO, DENHA_FL, TOTAL_KIN, LINE_CNT, CHG_YMD, TRK_YMD, MNT_YMD, CNTER) VALUES
+('0001', 90001, '    90001', '2024/07/01', '2024/07/10', '2001', 'サンプル商店', '株式会社サンプル商店', '0001', '0001', 4, 1, '事務用品 7月分', 'PO-7001', '山田', '株式会社サンプル商店 倉庫', '150-0001', '東京都渋谷区神宮前1-1', '03-1111-1111', '午前着', '', 0, 2300, 3, '2024-07-01 09:00:00', '2024-07-01 09:00:00', '2024-07-01 09:00:00', 0),
+('0001', 90002, '    90002', '2024/07/02', '2024/07/12', '2002', 'みなと電機', 'みなと電機株式会社', '0001', '0001', 4, 1, '', '', '', '', '', '', '', '', '', 0, 1200, 1, '2024-07-02 09:00:00', '2024-07-02 09:00:00', '2024-07-02 09:00:00', 0);
