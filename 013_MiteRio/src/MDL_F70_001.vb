@@ -2415,7 +2415,7 @@ Module MDL_F70_001
 			ds = New DataSet
 			Dim sta As Com01Def.Com01Err = gcnnMain.ExecuteAdapter(wkSQL, ds, "")
 			Select Case sta
-				Case Com01.Com01Def.Com01Err.Ok, Com01.Com01Def.Com01Err.Inv
+				Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
 					With ds.Tables(0)
 						'ロック掛けながら変更
 						For i As Integer = 0 To .Rows.Count - 1
@@ -2508,21 +2508,21 @@ Module MDL_F70_001
 					wkSQL += " B." & PI_Col & "  = '" & PI_OldCd & "' AND "
 					wkSQL += " B.JDATA_NO = H.JDATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' "
 					wkSQL += "WHERE H.KAISYA_CD = '" & gstrKaiCd & "' "
-				Case "D22 HTU_BD"
+				Case "D22_HTU_BD"
 					wkSQL = "SELECT H.CNTER FROM D21_HTU_HD AS H WITH (UPDLOCK) "
 					wkSQL += "INNER JOIN " & PI_Table & " AS B ON "
 					wkSQL += " B." & PI_Col & "  = '" & PI_OldCd & "' AND "
 					wkSQL += " B.HDATA_NO = H.HDATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' "
 					wkSQL += "WHERE "
 					wkSQL += " H.KAISYA_CD = '" & gstrKaiCd & "' "
-				Case "D11_URI_BD", "D32 SIR_BD", "D42_NYUSYU_BD", "D72_NYUKN_BD", "D81_SHA_HD"
+				Case "D12_URI_BD", "D32_SIR_BD", "D42_NYUSYU_BD", "D72_NYUKN_BD", "D81_SHA_HD"
 					'支払先コードで読む場合、D81_SHA_HBのUPDATEでD81_SHA_BDが一律更新されてしまい
 					'元の値に戻せないため、SHA_HDのみ変更し、SHA_BD、SHA_HBは触らないようにした
 					Dim wkTanNm As String
 					Select Case PI_Table
-						Case "D11_URI_BD"
+						Case "D12_URI_BD"
 							wkTanNm = "D11_URI_HD"
-						Case "D32 SIR_BD"
+						Case "D32_SIR_BD"
 							wkTanNm = "D31_SIR_HD"
 						Case "D42_NYUSYU_BD"
 							wkTanNm = "D41_NYUSYU_HD"
@@ -2559,11 +2559,11 @@ Module MDL_F70_001
 				' Inv counts as success alongside Ok, the way ReadRireki treats it as an empty
 				' result. A table holding no row with the old code therefore does not stop the
 				' rename.
-				Case Com01.Com01Def.Com01Err.Ok, Com01.Com01Def.Com01Err.Inv
+				Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
 					ds.Dispose()
 					ds = Nothing
 					Return 0
-				Case Com01.Com01Def.Com01Err.LockErr
+				Case Com01Def.Com01Err.LockErr
 					PO_ErrMsg = "他の端末または他の処理で処理中のためロックできません。(" & PI_TableJpn & ")"
 					Exit Function
 				Case Else
@@ -2634,8 +2634,8 @@ Module MDL_F70_001
 			Dim sta As Com01Def.Com01Err
 			sta = gcnnMain.RunSql(wkSQL, 0)
 			Select Case sta
-				Case Com01.Com01Def.Com01Err.Ok, Com01.Com01Def.Com01Err.Inv
-				Case Com01.Com01Def.Com01Err.LockErr
+				Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
+				Case Com01Def.Com01Err.LockErr
 					PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。(" & PI_TableJpn & ")"
 					Exit Function
 				Case Else
@@ -2783,7 +2783,7 @@ Module MDL_F70_001
 			ds = New DataSet
 			Dim sta As Com01Def.Com01Err = gcnnMain.ExecuteAdapter(wkSQL, ds, "")
 			Select Case sta
-				Case Com01.Com01Def.Com01Err.Ok
+				Case Com01Def.Com01Err.Ok
 					With ds.Tables(0)
 						For i As Integer = 0 To .Rows.Count - 1
 							PO_Date_Inpman.Add(.Rows(i).Item("BIKOU_1").ToString.Trim)
@@ -2793,9 +2793,9 @@ Module MDL_F70_001
 						GoTo EndSub
 					End With
 				' No rows: returns 0 with the three lists left empty.
-				Case Com01.Com01Def.Com01Err.Inv
+				Case Com01Def.Com01Err.Inv
 					Return 0
-				Case Com01.Com01Def.Com01Err.LockErr
+				Case Com01Def.Com01Err.LockErr
 					PO_ErrMsg = "他の端末または他の処理で処理中のため履歴の取得に失敗しました。"
 					Exit Function
 				Case Else

@@ -629,12 +629,12 @@ Public Module FK01
         End Try
     End Function
 
-    ''' <summary>運用設定を一件書く (あれば更新、なければ追加)。</summary>
+    ''' <summary>運用設定を一件書く (あれば更新、なければ追加)。備考１～３は F70 が履歴の日時・担当者と名称を書き、ReadRireki が読む欄。</summary>
     Public Function FK01_WriteUnyoInfo(ByVal PI_PgId As String, ByVal PI_TanCd As String, ByVal PI_Key As String,
                                        ByVal PI_Val As String, ByRef PO_ErrMsg As String,
                                        ByVal PI_HenkoOk As Boolean, ByVal PI_HyojiOk As Boolean,
-                                       ByVal PI_KeyNm As String, ByVal PI_Bikou1 As String, ByVal PI_Bikou2 As String,
-                                       Optional ByVal PI_Bikou3 As String = "") As Integer
+                                       ByVal PI_Bikou1 As String, ByVal PI_Bikou2 As String, ByVal PI_Bikou3 As String,
+                                       Optional ByVal PI_KeyNm As String = "") As Integer
         PO_ErrMsg = ""
         Try
             Dim now As String = gcnnMain.GetSvrTime(False)

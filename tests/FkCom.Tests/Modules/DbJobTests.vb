@@ -149,8 +149,8 @@ Public Class DbJobTests
         FK01_ReadUnyo_SaveLogMonth(m)
         Assert.That(m, [Is].EqualTo("6"))
 
-        Assert.That(FK01_WriteUnyoInfo("D11", "0001", "FormFontSize", "10.5", msg, True, True, "文字の大きさ", "", ""), [Is].EqualTo(0), msg)
-        Assert.That(FK01_WriteUnyoInfo("D11", "0001", "FormFontSize", "12", msg, True, True, "文字の大きさ", "", ""), [Is].EqualTo(0), msg)
+        Assert.That(FK01_WriteUnyoInfo("D11", "0001", "FormFontSize", "10.5", msg, True, True, "", "", "", "文字の大きさ"), [Is].EqualTo(0), msg)
+        Assert.That(FK01_WriteUnyoInfo("D11", "0001", "FormFontSize", "12", msg, True, True, "", "", "", "文字の大きさ"), [Is].EqualTo(0), msg)
         Dim v As String = "", keyNm As String = ""
         Assert.That(FK01_GetUnyoInfoOne("D11", "0001", "FormFontSize", v, msg, keyNm), [Is].EqualTo(0))
         Assert.That({v, keyNm}, [Is].EqualTo({"12", "文字の大きさ"}))

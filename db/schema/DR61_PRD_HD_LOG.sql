@@ -1,0 +1,9 @@
+-- 生産履歴ボディ: the columns that F70 (code change) renames; the programs that use it add theirs.
+CREATE TABLE DR61_PRD_HD_LOG (
+    KAISYA_CD VARCHAR(10) NOT NULL,
+    KANSEIHIN_CD VARCHAR(200) NOT NULL DEFAULT '',
+    SOUKO_CD VARCHAR(200) NOT NULL DEFAULT '',
+    JIGYOU_CD VARCHAR(200) NOT NULL DEFAULT '',
+    BUKA_CD VARCHAR(200) NOT NULL DEFAULT '',
+    TAN_CD VARCHAR(10) NOT NULL DEFAULT ''
+);

@@ -1,0 +1,6 @@
+-- 得意先別商品単価マスタ: the columns that F70 (code change) renames; the programs that use it add theirs.
+CREATE TABLE M54_TOKSK_HIN_TNK (
+    KAISYA_CD VARCHAR(10) NOT NULL,
+    TOKSK_CD VARCHAR(200) NOT NULL DEFAULT '',
+    HIN_CD VARCHAR(200) NOT NULL DEFAULT ''
+);
