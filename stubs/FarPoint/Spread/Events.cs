@@ -6,22 +6,12 @@ using FarPoint.Win.Spread.Model;
 
 namespace FarPoint.Win.Spread
 {
-    /// <summary>The view in which an event happened: the grid and the sheet it shows.</summary>
-    public sealed class SpreadView
-    {
-        internal SpreadView(FpSpread owner, SheetView sheet) { Owner = owner; Sheet = sheet; }
-        public FpSpread Owner { get; }
-        internal SheetView Sheet { get; }
-        public SheetView GetSheetView() => Sheet;
-    }
-
     public class CellClickEventArgs : EventArgs
     {
-        public CellClickEventArgs(SpreadView view, int row, int column, int x, int y, MouseButtons button, bool columnHeader, bool rowHeader)
+        public CellClickEventArgs(int row, int column, int x, int y, MouseButtons button, bool columnHeader, bool rowHeader)
         {
-            View = view; Row = row; Column = column; X = x; Y = y; Button = button; ColumnHeader = columnHeader; RowHeader = rowHeader;
+            Row = row; Column = column; X = x; Y = y; Button = button; ColumnHeader = columnHeader; RowHeader = rowHeader;
         }
-        public SpreadView View { get; }
         public int Row { get; }
         public int Column { get; }
         public int X { get; }
@@ -34,19 +24,17 @@ namespace FarPoint.Win.Spread
 
     public class EnterCellEventArgs : EventArgs
     {
-        public EnterCellEventArgs(SpreadView view, int row, int column) { View = view; Row = row; Column = column; }
-        public SpreadView View { get; }
+        public EnterCellEventArgs(int row, int column) { Row = row; Column = column; }
         public int Row { get; }
         public int Column { get; }
     }
 
     public class LeaveCellEventArgs : EventArgs
     {
-        public LeaveCellEventArgs(SpreadView view, int row, int column, int newRow, int newColumn)
+        public LeaveCellEventArgs(int row, int column, int newRow, int newColumn)
         {
-            View = view; Row = row; Column = column; NewRow = newRow; NewColumn = newColumn;
+            Row = row; Column = column; NewRow = newRow; NewColumn = newColumn;
         }
-        public SpreadView View { get; }
         public int Row { get; }
         public int Column { get; }
         public int NewRow { get; }
@@ -55,39 +43,28 @@ namespace FarPoint.Win.Spread
         public bool Cancel { get; set; }
     }
 
-    /// <summary>Arguments of ButtonClicked, EditChange and ComboSelChange: the cell and its editing control.</summary>
+    /// <summary>Arguments of ButtonClicked: the cell and its editing control (none for check box and button cells).</summary>
     public class EditorNotifyEventArgs : EventArgs
     {
-        public EditorNotifyEventArgs(SpreadView view, Control editingControl, int row, int column)
+        public EditorNotifyEventArgs(Control editingControl, int row, int column)
         {
-            View = view; EditingControl = editingControl; Row = row; Column = column;
+            EditingControl = editingControl; Row = row; Column = column;
         }
-        public SpreadView View { get; }
         public Control EditingControl { get; }
-        public int Row { get; }
-        public int Column { get; }
-    }
-
-    public class ChangeEventArgs : EventArgs
-    {
-        public ChangeEventArgs(SpreadView view, int row, int column) { View = view; Row = row; Column = column; }
-        public SpreadView View { get; }
         public int Row { get; }
         public int Column { get; }
     }
 
     public class TopChangeEventArgs : EventArgs
     {
-        public TopChangeEventArgs(int rowViewportIndex, int oldTop, int newTop) { RowViewportIndex = rowViewportIndex; OldTop = oldTop; NewTop = newTop; }
-        public int RowViewportIndex { get; }
+        public TopChangeEventArgs(int oldTop, int newTop) { OldTop = oldTop; NewTop = newTop; }
         public int OldTop { get; }
         public int NewTop { get; }
     }
 
     public class LeftChangeEventArgs : EventArgs
     {
-        public LeftChangeEventArgs(int columnViewportIndex, int oldLeft, int newLeft) { ColumnViewportIndex = columnViewportIndex; OldLeft = oldLeft; NewLeft = newLeft; }
-        public int ColumnViewportIndex { get; }
+        public LeftChangeEventArgs(int oldLeft, int newLeft) { OldLeft = oldLeft; NewLeft = newLeft; }
         public int OldLeft { get; }
         public int NewLeft { get; }
     }
@@ -121,8 +98,7 @@ namespace FarPoint.Win.Spread
 
     public class SelectionChangedEventArgs : EventArgs
     {
-        public SelectionChangedEventArgs(SpreadView view, CellRange range) { View = view; Range = range; }
-        public SpreadView View { get; }
+        public SelectionChangedEventArgs(CellRange range) { Range = range; }
         public CellRange Range { get; }
     }
 
@@ -130,7 +106,6 @@ namespace FarPoint.Win.Spread
     public delegate void EnterCellEventHandler(object sender, EnterCellEventArgs e);
     public delegate void LeaveCellEventHandler(object sender, LeaveCellEventArgs e);
     public delegate void EditorNotifyEventHandler(object sender, EditorNotifyEventArgs e);
-    public delegate void ChangeEventHandler(object sender, ChangeEventArgs e);
     public delegate void TopChangeEventHandler(object sender, TopChangeEventArgs e);
     public delegate void LeftChangeEventHandler(object sender, LeftChangeEventArgs e);
     public delegate void ColumnWidthChangedEventHandler(object sender, ColumnWidthChangedEventArgs e);

@@ -35,10 +35,6 @@ namespace FarPoint.Win.Spread
         void InitEditor()
         {
             editor = new CellEditor { Visible = false, BorderStyle = BorderStyle.None, Multiline = false };
-            editor.TextChanged += (s, e) =>
-            {
-                if (editing) EditChange?.Invoke(this, new EditorNotifyEventArgs(View, editor, editRow, editCol));
-            };
             editor.KeyDown += (s, e) => HandleKey(e, true);
             editor.KeyPress += (s, e) =>
             {
@@ -89,7 +85,6 @@ namespace FarPoint.Win.Spread
             FocusInside(editor);
             editor.SelectionStart = editor.TextLength;
             Invalidate();
-            EditModeOn?.Invoke(this, EventArgs.Empty);
             return true;
         }
 
@@ -121,8 +116,6 @@ namespace FarPoint.Win.Spread
             if (hadFocus) FocusInside(this);
             editor.Visible = false;
             Invalidate();
-            EditModeOff?.Invoke(this, EventArgs.Empty);
-            if (changed) Change?.Invoke(this, new ChangeEventArgs(View, editRow, editCol));
             return ok;
         }
 
@@ -136,7 +129,7 @@ namespace FarPoint.Win.Spread
             int oldRow = s.ActiveRowIndex, oldCol = s.ActiveColumnIndex;
             if (editing) EndEdit(true);
             if (row == oldRow && column == oldCol) { ShowCell(row, column, VerticalPosition.Nearest, HorizontalPosition.Nearest); return true; }
-            var leave = new LeaveCellEventArgs(View, oldRow, oldCol, row, column);
+            var leave = new LeaveCellEventArgs(oldRow, oldCol, row, column);
             LeaveCell?.Invoke(this, leave);
             if (leave.Cancel) return false;
             s.Model.ActiveRow = row;
@@ -150,7 +143,7 @@ namespace FarPoint.Win.Spread
             }
             ShowCell(row, column, VerticalPosition.Nearest, HorizontalPosition.Nearest);
             Invalidate();
-            EnterCell?.Invoke(this, new EnterCellEventArgs(View, row, column));
+            EnterCell?.Invoke(this, new EnterCellEventArgs(row, column));
             return true;
         }
 
@@ -177,7 +170,7 @@ namespace FarPoint.Win.Spread
             {
                 if (editing || !s.IsEditable(r, c)) return false;
                 var cd = s.Model.Data.Find(r, c);
-                if (cd?.Value != null) { cd.Value = null; Invalidate(); Change?.Invoke(this, new ChangeEventArgs(View, r, c)); }
+                if (cd?.Value != null) { cd.Value = null; Invalidate(); }
                 return true;
             }
             if (action == SpreadActions.MoveToNextRow) { for (int i = r + 1; i < rows; i++) if (Focusable(s, i, c, false)) return MoveActive(i, c); return false; }
@@ -268,11 +261,10 @@ namespace FarPoint.Win.Spread
                 var cd = s.Model.Data.Get(r, c);
                 cd.Value = !CheckBoxCellType.IsChecked(cd.Value);
                 Invalidate();
-                ButtonClicked?.Invoke(this, new EditorNotifyEventArgs(View, null, r, c));
-                Change?.Invoke(this, new ChangeEventArgs(View, r, c));
+                ButtonClicked?.Invoke(this, new EditorNotifyEventArgs(null, r, c));
             }
             else if (ct.Kind == EditorKind.Button)
-                ButtonClicked?.Invoke(this, new EditorNotifyEventArgs(View, null, r, c));
+                ButtonClicked?.Invoke(this, new EditorNotifyEventArgs(null, r, c));
         }
 
         bool focusInside;
@@ -432,7 +424,7 @@ namespace FarPoint.Win.Spread
                                 selecting = true; anchorRow = row; anchorCol = col; Capture = true;
                             }
                         }
-                        var click = new CellClickEventArgs(View, row, col, e.X, e.Y, e.Button, false, false);
+                        var click = new CellClickEventArgs(row, col, e.X, e.Y, e.Button, false, false);
                         CellClick?.Invoke(this, click);
                         if (!click.Cancel && e.Button == MouseButtons.Left && s.IsEditable(row, col))
                         {
@@ -452,7 +444,7 @@ namespace FarPoint.Win.Spread
                             RaiseSelectionChanged(s, s.Model.Selections[0]);
                         }
                     }
-                    CellClick?.Invoke(this, new CellClickEventArgs(View, row, col, e.X, e.Y, e.Button, true, false));
+                    CellClick?.Invoke(this, new CellClickEventArgs(row, col, e.X, e.Y, e.Button, true, false));
                     break;
                 case HitArea.RowHeader:
                     if (e.Button == MouseButtons.Left && (SelectionBlockOptions & SelectionBlockOptions.Rows) != 0 && s.ColumnCount > 0)
@@ -464,7 +456,7 @@ namespace FarPoint.Win.Spread
                             RaiseSelectionChanged(s, s.Model.Selections[0]);
                         }
                     }
-                    CellClick?.Invoke(this, new CellClickEventArgs(View, row, col, e.X, e.Y, e.Button, false, true));
+                    CellClick?.Invoke(this, new CellClickEventArgs(row, col, e.X, e.Y, e.Button, false, true));
                     break;
             }
             Invalidate();
@@ -563,7 +555,7 @@ namespace FarPoint.Win.Spread
             if (s == null) return;
             var hit = HitTest(e.Location, out int row, out int col);
             if (hit != HitArea.Data && hit != HitArea.ColumnHeader && hit != HitArea.RowHeader) return;
-            var args = new CellClickEventArgs(View, row, col, e.X, e.Y, e.Button, hit == HitArea.ColumnHeader, hit == HitArea.RowHeader);
+            var args = new CellClickEventArgs(row, col, e.X, e.Y, e.Button, hit == HitArea.ColumnHeader, hit == HitArea.RowHeader);
             CellDoubleClick?.Invoke(this, args);
             if (!args.Cancel && hit == HitArea.Data && e.Button == MouseButtons.Left && row == s.ActiveRowIndex && col == s.ActiveColumnIndex)
                 StartCellEditing(null, false);

@@ -179,7 +179,7 @@ namespace FarPoint.Win.Spread
             SyncBars();
             PlaceEditor();
             Invalidate();
-            TopChange?.Invoke(this, new TopChangeEventArgs(0, old, TopRow));
+            TopChange?.Invoke(this, new TopChangeEventArgs(old, TopRow));
         }
 
         void SetLeft(int column)
@@ -192,7 +192,7 @@ namespace FarPoint.Win.Spread
             SyncBars();
             PlaceEditor();
             Invalidate();
-            LeftChange?.Invoke(this, new LeftChangeEventArgs(0, old, LeftColumn));
+            LeftChange?.Invoke(this, new LeftChangeEventArgs(old, LeftColumn));
         }
 
         void ShowCell(int row, int column, VerticalPosition vertical, HorizontalPosition horizontal)
@@ -422,9 +422,6 @@ namespace FarPoint.Win.Spread
                         box.X = AlignX(st.HAlign ?? CellHorizontalAlignment.Center, cellRect, box.Width);
                         box.Y = cellRect.Y + (cellRect.Height - box.Height) / 2;
                         ControlPaint.DrawCheckBox(g, box, ButtonState.Flat | (CheckBoxCellType.IsChecked(value) ? ButtonState.Checked : ButtonState.Normal));
-                        var cap = ((CheckBoxCellType)ct).Caption;
-                        if (!string.IsNullOrEmpty(cap))
-                            DrawText(g, cap, font, fore, Rectangle.FromLTRB(box.Right + 2, cellRect.Y, cellRect.Right, cellRect.Bottom), CellHorizontalAlignment.Left, CellVerticalAlignment.Center);
                         break;
                     }
                 case EditorKind.Button:

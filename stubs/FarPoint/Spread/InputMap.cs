@@ -12,8 +12,8 @@ namespace FarPoint.Win.Spread
     public sealed class Keystroke : IEquatable<Keystroke>
     {
         public Keystroke(Keys keyCode, Keys modifiers) { KeyCode = keyCode & Keys.KeyCode; Modifiers = modifiers & Keys.Modifiers; }
-        public Keys KeyCode { get; }
-        public Keys Modifiers { get; }
+        internal Keys KeyCode { get; }
+        internal Keys Modifiers { get; }
         public bool Equals(Keystroke o) => o != null && o.KeyCode == KeyCode && o.Modifiers == Modifiers;
         public override bool Equals(object obj) => Equals(obj as Keystroke);
         public override int GetHashCode() => (int)KeyCode ^ ((int)Modifiers >> 8);
@@ -41,20 +41,12 @@ namespace FarPoint.Win.Spread
         public static readonly object ClearCell = "ClearCell";
     }
 
-    /// <summary>Keys to actions; a key not mapped here is looked up in the parent map.</summary>
+    /// <summary>Keys to actions.</summary>
     public class InputMap
     {
         readonly Dictionary<Keystroke, object> map = new Dictionary<Keystroke, object>();
         public InputMap() { }
-        public InputMap Parent { get; set; }
         public void Put(Keystroke keystroke, object action) => map[keystroke] = action;
-        public void Remove(Keystroke keystroke) => map.Remove(keystroke);
-        public void Clear() => map.Clear();
-
-        public object Get(Keystroke keystroke)
-        {
-            if (map.TryGetValue(keystroke, out var a)) return a;
-            return Parent?.Get(keystroke);
-        }
+        internal object Get(Keystroke keystroke) => map.TryGetValue(keystroke, out var a) ? a : null;
     }
 }

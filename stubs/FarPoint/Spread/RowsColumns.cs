@@ -69,7 +69,6 @@ namespace FarPoint.Win.Spread
         internal override Axis Axis => Area.RowAxis;
         internal override StyleData StyleOf(int i) => Area.RowStyle(i);
         public float Height { get => Axis.SizeOf(First); set => SetItem(x => x.Size = value); }
-        public void Remove() { if (First >= 0) Sheet.RemoveRows(First, Last - First + 1); }
     }
 
     public sealed class Column : AxisEntry
@@ -80,7 +79,6 @@ namespace FarPoint.Win.Spread
         public float Width { get => Axis.SizeOf(First); set => SetItem(x => x.Size = value); }
         /// <summary>Name of the data field the column would show when the sheet is bound.</summary>
         public string DataField { get => Item.DataField ?? ""; set => SetItem(x => x.DataField = value); }
-        public void Remove() { if (First >= 0) Sheet.RemoveColumns(First, Last - First + 1); }
     }
 
     public sealed class Rows
@@ -104,8 +102,6 @@ namespace FarPoint.Win.Spread
                 else { SheetModel.SetAxisCount(area.RowAxis, value, area); sheet.LayoutChanged(); }
             }
         }
-        public void Add(int row, int count) => sheet.AddRows(row, count);
-        public void Remove(int row, int count) => sheet.RemoveRows(row, count);
     }
 
     public sealed class Columns
@@ -129,8 +125,6 @@ namespace FarPoint.Win.Spread
                 else sheet.ColumnCount = value;
             }
         }
-        public void Add(int column, int count) => sheet.AddColumns(column, count);
-        public void Remove(int column, int count) => sheet.RemoveColumns(column, count);
     }
 
     /// <summary>The headers and footer: an area of cells with its own rows (column header/footer) or columns (row header).</summary>

@@ -99,9 +99,7 @@ namespace FarPoint.Win.Spread
         public SelectionUnit SelectionUnit { get => model.SelectionUnit; set => model.SelectionUnit = value; }
         public Color GrayAreaBackColor { get => model.GrayAreaBackColor; set { model.GrayAreaBackColor = value; Changed(); } }
         public GridLine HorizontalGridLine { get => model.HorizontalGridLine; set { model.HorizontalGridLine = value; Changed(); } }
-        public GridLine VerticalGridLine { get => model.VerticalGridLine; set { model.VerticalGridLine = value; Changed(); } }
         public VisualStyles VisualStyles { get => model.VisualStyles; set => model.VisualStyles = value; }
-        public Color SelectionBackColor { get => model.SelectionBackColor; set { model.SelectionBackColor = value; Changed(); } }
 
         // ---- active cell -------------------------------------------------------------------------------------
 
@@ -118,8 +116,6 @@ namespace FarPoint.Win.Spread
         }
 
         public Cell ActiveCell => RowCount > 0 && ColumnCount > 0 ? Cells[model.ActiveRow, model.ActiveColumn] : null;
-        public Row ActiveRow => RowCount > 0 ? Rows[model.ActiveRow] : null;
-        public Column ActiveColumn => ColumnCount > 0 ? Columns[model.ActiveColumn] : null;
 
         /// <summary>Moves the active cell (no events fire; an open editor is closed first).</summary>
         public void SetActiveCell(int row, int column) => SetActiveCell(row, column, true);
@@ -138,28 +134,11 @@ namespace FarPoint.Win.Spread
 
         public void AddRows(int row, int count) { Owner?.EndEditIfActive(this); model.InsertRows(row, count); LayoutChanged(); }
         public void RemoveRows(int row, int count) { Owner?.EndEditIfActive(this); model.RemoveRows(row, count); LayoutChanged(); }
-        public void AddColumns(int column, int count) { Owner?.EndEditIfActive(this); model.InsertCols(column, count); LayoutChanged(); }
-        public void RemoveColumns(int column, int count) { Owner?.EndEditIfActive(this); model.RemoveCols(column, count); LayoutChanged(); }
 
         // ---- values ---------------------------------------------------------------------------------------------
 
-        public object GetValue(int row, int column) => Cells[row, column].Value;
-        public void SetValue(int row, int column, object value) => Cells[row, column].Value = value;
         public string GetText(int row, int column) => Cells[row, column].Text;
         public void SetText(int row, int column, string value) => Cells[row, column].Text = value;
-
-        /// <summary>Clears the values (and, unless dataOnly, the cell styles) of a block.</summary>
-        public void ClearRange(int row, int column, int rowCount, int columnCount, bool dataOnly)
-        {
-            foreach (var (r, c) in Block(row, column, rowCount, columnCount))
-            {
-                var cd = model.Data.Find(r, c);
-                if (cd == null) continue;
-                cd.Value = null;
-                if (!dataOnly) { cd.Style = null; cd.Note = null; cd.Tag = null; }
-            }
-            Changed();
-        }
 
         /// <summary>The cells of a block; -1 as a start means all rows or all columns.</summary>
         internal IEnumerable<(int, int)> Block(int row, int column, int rowCount, int columnCount)
@@ -199,7 +178,6 @@ namespace FarPoint.Win.Spread
 
         public CellRange[] GetSelections() => model.Selections.ToArray();
         public int SelectionCount => model.Selections.Count;
-        public CellRange GetSelection(int index) => model.Selections[index];
 
         public void AddSelection(int row, int column, int rowCount, int columnCount)
         {
@@ -226,8 +204,6 @@ namespace FarPoint.Win.Spread
         // ---- spans and borders ------------------------------------------------------------------------------------
 
         public void AddSpanCell(int row, int column, int rowCount, int columnCount) { model.Data.SetSpan(row, column, rowCount, columnCount); LayoutChanged(); }
-        public void RemoveSpanCell(int row, int column) { model.Data.SetSpan(row, column, 1, 1); LayoutChanged(); }
-        public CellRange GetSpanCell(int row, int column) => model.Data.SpanAt(row, column);
 
         /// <summary>Draws the given sides around the outside of the block.</summary>
         public void SetOutlineBorder(CellRange range, ComplexBorder border)

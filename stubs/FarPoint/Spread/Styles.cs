@@ -52,11 +52,12 @@ namespace FarPoint.Win.Spread
         {
             if (style == null) throw new ArgumentNullException(nameof(style));
             if (string.IsNullOrEmpty(style.Name)) throw new ArgumentException("a named style needs a name");
-            if (Find(style.Name) != null) throw new ArgumentException("a named style \"" + style.Name + "\" already exists");
             style.OnChange = OnChange;
-            items.Add(style);
+            int i = IndexOf(style.Name);
+            if (i >= 0) items[i] = style; // a style of the same name is replaced
+            else { items.Add(style); i = items.Count - 1; }
             OnChange?.Invoke();
-            return items.Count - 1;
+            return i;
         }
 
         public void AddRange(NamedStyle[] styles) { foreach (var s in styles) Add(s); }
@@ -70,7 +71,6 @@ namespace FarPoint.Win.Spread
 
         public int IndexOf(string name) => items.FindIndex(s => string.Equals(s.Name, name, StringComparison.Ordinal));
         public void Remove(NamedStyle style) { items.Remove(style); OnChange?.Invoke(); }
-        public void Clear() { items.Clear(); OnChange?.Invoke(); }
 
         public IEnumerator<NamedStyle> GetEnumerator() => items.GetEnumerator();
         IEnumerator IEnumerable.GetEnumerator() => items.GetEnumerator();
@@ -96,28 +96,28 @@ namespace FarPoint.Win.Spread
             DataAreaParent = dataAreaParent; CornerParent = cornerParent;
         }
 
-        public string Name { get; }
-        public Color BackColor { get; }
-        public Color CellBackColor { get; }
-        public Color CellForeColor { get; }
-        public Color GridLineColor { get; }
-        public GridLines GridLines { get; }
-        public Color HeaderBackColor { get; }
-        public Color FooterBackColor { get; }
-        public Color HeaderForeColor { get; }
-        public Color FooterForeColor { get; }
-        public Color SelectionBackColor { get; }
-        public Color SelectionForeColor { get; }
-        public Color EvenRowBackColor { get; }
-        public Color OddRowBackColor { get; }
-        public bool HeaderFontBold { get; }
-        public bool ShowColumnHeader { get; }
-        public bool ShowColumnFooter { get; }
-        public bool ShowRowHeader { get; }
-        public string ColumnHeaderParent { get; }
-        public string RowHeaderParent { get; }
-        public string DataAreaParent { get; }
-        public string CornerParent { get; }
+        internal string Name { get; }
+        internal Color BackColor { get; }
+        internal Color CellBackColor { get; }
+        internal Color CellForeColor { get; }
+        internal Color GridLineColor { get; }
+        internal GridLines GridLines { get; }
+        internal Color HeaderBackColor { get; }
+        internal Color FooterBackColor { get; }
+        internal Color HeaderForeColor { get; }
+        internal Color FooterForeColor { get; }
+        internal Color SelectionBackColor { get; }
+        internal Color SelectionForeColor { get; }
+        internal Color EvenRowBackColor { get; }
+        internal Color OddRowBackColor { get; }
+        internal bool HeaderFontBold { get; }
+        internal bool ShowColumnHeader { get; }
+        internal bool ShowColumnFooter { get; }
+        internal bool ShowRowHeader { get; }
+        internal string ColumnHeaderParent { get; }
+        internal string RowHeaderParent { get; }
+        internal string DataAreaParent { get; }
+        internal string CornerParent { get; }
 
         /// <summary>Puts the skin's settings on the sheet.</summary>
         internal void Apply(SheetModel m)

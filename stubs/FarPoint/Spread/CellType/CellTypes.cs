@@ -15,7 +15,7 @@ namespace FarPoint.Win.SuperEdit
 namespace FarPoint.Win.Spread.CellType
 {
     public enum LeadingZero { UseRegional = 0, Yes = 1, No = 2 }
-    public enum DateTimeFormat { ShortDate = 0, LongDate = 1, ShortDateWithTime = 2, TimeOnly = 3, UserDefined = 4 }
+    public enum DateTimeFormat { ShortDate = 0, LongDate = 1, ShortDateWithTime = 2 }
     public enum CharacterSet { Ascii = 0, AllIME = 1 }
 
     internal enum EditorKind { Text, CheckBox, Button }
@@ -98,12 +98,10 @@ namespace FarPoint.Win.Spread.CellType
         public int DecimalPlaces { get; set; } = 2;
         public bool ShowSeparator { get; set; }
         public string Separator { get; set; } = ",";
-        public string DecimalSeparator { get; set; } = ".";
         public double MinimumValue { get; set; } = -99999999999999;
         public double MaximumValue { get; set; } = 99999999999999;
         public bool NegativeRed { get; set; }
         public LeadingZero LeadingZero { get; set; } = LeadingZero.UseRegional;
-        public bool FixedPoint { get; set; } = true;
 
         protected virtual string Symbol => "";
 
@@ -139,8 +137,6 @@ namespace FarPoint.Win.Spread.CellType
             var abs = Math.Abs(d);
             var text = abs.ToString((display && ShowSeparator ? "N" : "F") + places, CultureInfo.InvariantCulture);
             if (display && ShowSeparator && Separator != ",") text = text.Replace(",", Separator ?? "");
-            if (!FixedPoint && text.Contains(".")) text = text.TrimEnd('0').TrimEnd('.');
-            if (DecimalSeparator != "." && !string.IsNullOrEmpty(DecimalSeparator)) text = text.Replace(".", DecimalSeparator);
             if (LeadingZero == LeadingZero.No && abs < 1 && abs > 0 && text.StartsWith("0")) text = text.Substring(1);
             return (neg ? "-" : "") + (display ? Symbol : "") + text;
         }
@@ -153,7 +149,6 @@ namespace FarPoint.Win.Spread.CellType
             var t = text.Trim();
             if (!string.IsNullOrEmpty(Symbol)) t = t.Replace(Symbol, "");
             if (!string.IsNullOrEmpty(Separator)) t = t.Replace(Separator, "");
-            if (!string.IsNullOrEmpty(DecimalSeparator) && DecimalSeparator != ".") t = t.Replace(DecimalSeparator, ".");
             if (!decimal.TryParse(t, NumberStyles.Float, CultureInfo.InvariantCulture, out var d))
                 throw new FormatException("\"" + text + "\" is not a number");
             return (double)Math.Round(d, Math.Max(0, DecimalPlaces), MidpointRounding.AwayFromZero);
@@ -174,22 +169,18 @@ namespace FarPoint.Win.Spread.CellType
     {
         public CurrencyCellType() { DecimalPlaces = 0; ShowSeparator = true; }
         public bool ShowCurrencySymbol { get; set; } = true;
-        public string CurrencySymbol { get; set; } = "¥";
-        protected override string Symbol => ShowCurrencySymbol ? CurrencySymbol : "";
+        protected override string Symbol => ShowCurrencySymbol ? "¥" : "";
     }
 
     [Serializable]
     public class DateTimeCellType : BaseCellType
     {
         public DateTimeFormat DateTimeFormat { get; set; } = DateTimeFormat.ShortDate;
-        public string UserDefinedFormat { get; set; }
         public Calendar Calendar { get; set; }
         public Color CalendarSurroundingDaysColor { get; set; } = Color.Gray;
         public DateTime DateDefault { get; set; } = DateTime.Today;
         public DateTime TimeDefault { get; set; }
         public TimeSpan MaximumTime { get; set; } = new TimeSpan(23, 59, 59);
-        public DateTime MinimumDate { get; set; } = new DateTime(1, 1, 1);
-        public DateTime MaximumDate { get; set; } = new DateTime(9999, 12, 31);
 
         internal string Pattern
         {
@@ -199,8 +190,6 @@ namespace FarPoint.Win.Spread.CellType
                 {
                     case DateTimeFormat.LongDate: return "yyyy年M月d日";
                     case DateTimeFormat.ShortDateWithTime: return "yyyy/MM/dd H:mm";
-                    case DateTimeFormat.TimeOnly: return "H:mm:ss";
-                    case DateTimeFormat.UserDefined: return string.IsNullOrEmpty(UserDefinedFormat) ? "yyyy/MM/dd" : UserDefinedFormat;
                     default: return "yyyy/MM/dd";
                 }
             }
@@ -224,10 +213,7 @@ namespace FarPoint.Win.Spread.CellType
         {
             if (string.IsNullOrEmpty(text?.Trim())) return null;
             if (DateTime.TryParseExact(text.Trim(), Pattern, Ja, DateTimeStyles.None, out var d) || TryDate(text, out d))
-            {
-                if (d < MinimumDate || d > MaximumDate) throw new FormatException("date out of range");
                 return d;
-            }
             throw new FormatException("\"" + text + "\" is not a date");
         }
 
@@ -237,9 +223,6 @@ namespace FarPoint.Win.Spread.CellType
     [Serializable]
     public class CheckBoxCellType : BaseCellType
     {
-        public string Caption { get; set; }
-        public bool ThreeState { get; set; }
-
         internal static bool IsChecked(object value)
         {
             if (IsBlank(value)) return false;
