@@ -173,6 +173,7 @@ namespace FarPoint.Win.Spread
         {
             var s = ActiveSheet;
             if (s == null) return;
+            if (initDepth > 0) { s.ViewTop = row; return; }
             int old = TopRow;
             s.ViewTop = Math.Max(FrozenRows(s), Math.Min(row, MaxTop(s)));
             if (TopRow == old) return;
@@ -186,6 +187,7 @@ namespace FarPoint.Win.Spread
         {
             var s = ActiveSheet;
             if (s == null) return;
+            if (initDepth > 0) { s.ViewLeft = column; return; }
             int old = LeftColumn;
             s.ViewLeft = Math.Max(FrozenCols(s), Math.Min(column, MaxLeft(s)));
             if (LeftColumn == old) return;
