@@ -108,24 +108,24 @@ Partial Public Class ProductProfitLossForm
                     .Cell("**並び順").Value = "並び順：利益率"
                 End If
 
-                ' KikanFr and KikanTo must be yyyyMMdd strings of at least 8 characters, or
-                ' Substring throws. For example, yyyyMMdd is shown as yyyy年MM月dd日.
+                ' KikanFr and KikanTo must be yyyy/MM/dd strings of at least 10 characters, or
+                ' Substring throws. For example, yyyy/MM/dd is shown as yyyy年MM月dd日.
                 .Cell("**出力期間").Value = m_Joken.KikanFr.Substring(0, 4) & "年" &
-                                             m_Joken.KikanFr.Substring(4, 2) & "月" &
-                                             m_Joken.KikanFr.Substring(6, 2) & "日 ～ " &
+                                             m_Joken.KikanFr.Substring(5, 2) & "月" &
+                                             m_Joken.KikanFr.Substring(8, 2) & "日 ～ " &
                                              m_Joken.KikanTo.Substring(0, 4) & "年" &
-                                             m_Joken.KikanTo.Substring(4, 2) & "月" &
-                                             m_Joken.KikanTo.Substring(6, 2) & "日"
+                                             m_Joken.KikanTo.Substring(5, 2) & "月" &
+                                             m_Joken.KikanTo.Substring(8, 2) & "日"
 
                 ' InvariantInfo keeps "/" as the separator, because in a custom format "/" is
                 ' otherwise replaced by the current culture's date separator.
                 .Cell("**作成日").Value = Now().ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
 
-                .Cell("**商品区分").Value = "商品区分： " & m_Joken.HinKbn1 & " " & m_Joken.HinKbn1 & " " & m_Joken.HinKbn2 & " " & m_Joken.HinKbn2 & " " & m_Joken.HinKbn3 & " " & m_Joken.HinKbn3 & " " & m_Joken.HinKbn4 & " " & m_Joken.HinKbn4 & " " & m_Joken.HinKbn5 & " " & m_Joken.HinKbn5 & " "
+                .Cell("**商品区分").Value = "商品区分： " & m_Joken.ProductClass1 & " " & m_Joken.ProductClass1 & " " & m_Joken.ProductClass2 & " " & m_Joken.ProductClass2 & " " & m_Joken.ProductClass3 & " " & m_Joken.ProductClass3 & " " & m_Joken.ProductClass4 & " " & m_Joken.ProductClass4 & " " & m_Joken.ProductClass5 & " " & m_Joken.ProductClass5 & " "
 
                 If m_Joken.Ritubasui Then
                     If m_Joken.Ritubasui Then
-                        If m_Joken.RituSwitch = RituSw.Ue Then
+                        If m_Joken.RituSwitch = RituSwitch.Over Then
                             msg4 &= "[利益率 " & CStr(m_Joken.Ritu) & "％以上を出力] "
                         Else
                             msg4 &= "[利益率 " & CStr(m_Joken.Ritu) & "％以下を出力] "
@@ -141,13 +141,13 @@ Partial Public Class ProductProfitLossForm
                 .Cell("**表示").Value = "表示：" & DisplayCombo.Text
 
                 .Cell("**前月在庫ﾀｲﾄﾙ").Value = m_Joken.KikanFrZen.Substring(0, 4) & "年" &
-                                             m_Joken.KikanFrZen.Substring(4, 2) & "月" &
-                                             m_Joken.KikanFrZen.Substring(6, 2) & "日在庫"
+                                             m_Joken.KikanFrZen.Substring(5, 2) & "月" &
+                                             m_Joken.KikanFrZen.Substring(8, 2) & "日在庫"
                 .Cell("**当月在庫ﾀｲﾄﾙ").Value = m_Joken.KikanTo.Substring(0, 4) & "年" &
-                                             m_Joken.KikanTo.Substring(4, 2) & "月" &
-                                             m_Joken.KikanTo.Substring(6, 2) & "日在庫"
+                                             m_Joken.KikanTo.Substring(5, 2) & "月" &
+                                             m_Joken.KikanTo.Substring(8, 2) & "日在庫"
 
-                Select Case m_Joken.Tyohyo
+                Select Case m_Joken.VoucherKind
                     Case ReportKind.Banner1
                         .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = gstrHIN_BNR1 & "ｺｰﾄﾞ"
                         .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = gstrHIN_BNR1 & "名"

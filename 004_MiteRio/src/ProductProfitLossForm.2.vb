@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports FarPoint.Win.Spread
 Partial Public Class ProductProfitLossForm
-    Inherits MiteRio.BaseReportForm
+    Inherits BaseReportForm
 
     Private m_prtJoken As New System.Text.StringBuilder
 
@@ -174,7 +174,7 @@ Partial Public Class ProductProfitLossForm
             ' 初期表示位置
             txtKikanFr.Text = Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
             ' The To date reuses the From year and month with day "99" passed to Com06_99toDD.
-            txtKikanTo.Text = Com06_99toDD(txtKikanFr.Text.Substring(0, 6) & "99")
+            txtKikanTo.Text = Com06_99toDD(txtKikanFr.Text.Replace("/", "").Substring(0, 6) & "99")
 
             txtHinCdFr.Text = "" : txtHinCdFr.CdCheck()
             txtHinCdTo.Text = "" : txtHinCdTo.CdCheck()
@@ -298,7 +298,7 @@ Partial Public Class ProductProfitLossForm
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Sort", m_Joken.Sort)
 
         '帳票の種類の開始
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "TyohyoSyu", m_Joken.Tyohyo)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "TyohyoSyu", m_Joken.VoucherKind)
 
     End Sub
 

@@ -33,25 +33,25 @@ Partial Public Class ProductProfitLossForm
             Dim dateTmp As Date
             dateTmp = Com06_ToDate(Com06_99toDD(txtKikanFr.Text), DATESTR_TYPE.YMD)
             dateTmp = DateAdd(DateInterval.Day, -1, Com06_ToDate(txtKikanFr.Text, DATESTR_TYPE.YMD))
-            ' The invariant culture keeps the yyyyMMdd text in the Gregorian calendar whatever the
+            ' The invariant culture keeps the yyyy/MM/dd text in the Gregorian calendar whatever the
             ' user's regional settings are. For example, a period starting on the 1st of a month
             ' gives the last day of the previous month.
-            strKikanFrZen = dateTmp.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+            strKikanFrZen = dateTmp.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
 
             '抽出条件 格納
-            m_Joken.Tyohyo = AggregationCombo.SelectedIndex
+            m_Joken.VoucherKind = AggregationCombo.SelectedIndex
             ' The category number is the grouping index plus one, so grouping index 2 gives
             ' category number 3.
-            m_Joken.HinBnrNo = m_Joken.Tyohyo + 1
+            m_Joken.ProductBannerNo = m_Joken.VoucherKind + 1
             m_Joken.KikanFrZen = strKikanFrZen
             m_Joken.KikanFr = Trim(txtKikanFr.Text)
             m_Joken.KikanTo = Trim(txtKikanTo.Text)
-            m_Joken.HinCdFr = Trim(txtHinCdFr.Text)
-            m_Joken.HinCdTo = Trim(txtHinCdTo.Text)
-            m_Joken.Hyoji = DisplayCombo.SelectedIndex
+            m_Joken.ProductCodeFrom = Trim(txtHinCdFr.Text)
+            m_Joken.ProductCodeTo = Trim(txtHinCdTo.Text)
+            m_Joken.DisplayMode = DisplayCombo.SelectedIndex
             ' Only the Choku display mode sets the Choku flag. Every other display mode falls back
             ' to StockOnlyMode.
-            If (m_Joken.Hyoji = DisplayMode.Choku) Then
+            If (m_Joken.DisplayMode = DisplayMode.Choku) Then
                 m_Joken.ZaiChokuFl = ZaiChoku.Choku
             Else
                 m_Joken.ZaiChokuFl = ZaiChoku.StockOnlyMode
@@ -78,10 +78,10 @@ Partial Public Class ProductProfitLossForm
             _dataSet = New DataSet()
 
             'データ取得
-            Select Case m_Joken.Tyohyo
+            Select Case m_Joken.VoucherKind
                 Case ReportKind.Product
 
-                    If (m_Joken.Hyoji = DisplayMode.TowLine) Then
+                    If (m_Joken.DisplayMode = DisplayMode.TowLine) Then
                         intRtn = GetData_Hin_2(_dataSet, strRec)
                     Else
                         intRtn = GetData_Hin(_dataSet, strRec)
@@ -92,7 +92,7 @@ Partial Public Class ProductProfitLossForm
                 ' to 5, the product branch still wins.
                 Case 0 To 5
 
-                    If (m_Joken.Hyoji = DisplayMode.TowLine) Then
+                    If (m_Joken.DisplayMode = DisplayMode.TowLine) Then
                         intRtn = GetData_Bnr_2(_dataSet, strRec)
                     Else
                         intRtn = GetData_Bnr(_dataSet, strRec)
@@ -467,7 +467,7 @@ Partial Public Class ProductProfitLossForm
             Call _groupTotals.Initialize()
 
             If (m_Joken.Reyout = Reyout.Keiri) Then
-                If m_Joken.Hyoji = DisplayMode.TowLine Then
+                If m_Joken.DisplayMode = DisplayMode.TowLine Then
                     '計理に表示
                     intRtn = ShowDataKeiri_2Line()
                 Else
@@ -478,7 +478,7 @@ Partial Public Class ProductProfitLossForm
                     Exit Try
                 End If
             Else
-                If m_Joken.Hyoji = DisplayMode.TowLine Then
+                If m_Joken.DisplayMode = DisplayMode.TowLine Then
                     '営業に表示
                     intRtn = ShowDataEigyo_2Line()
                 Else

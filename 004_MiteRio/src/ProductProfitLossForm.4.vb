@@ -47,7 +47,7 @@ Partial Public Class ProductProfitLossForm
 
             ' There is no Case Else, so a report kind not listed keeps whatever header text the
             ' template already had.
-            Select Case m_Joken.Tyohyo
+            Select Case m_Joken.VoucherKind
 
                 Case ProductProfitSql.ReportKind.Banner1
 
@@ -197,7 +197,7 @@ Partial Public Class ProductProfitLossForm
                     .Cells(iGyoIdx, 1).Text = tblTmp.Rows(iDtIdx)("NM").ToString                                            '商品名
                     ' The shelf name in column 2 is filled only for the Product report. Other
                     ' kinds hide the column.
-                    If MDL_LZ21_Main.m_Joken.Tyohyo <> ProductProfitSql.ReportKind.Product Then
+                    If MDL_LZ21_Main.m_Joken.VoucherKind <> ProductProfitSql.ReportKind.Product Then
                         .Columns(2).Visible = False
                     Else
                         .Cells(iGyoIdx, 2).Text = tblTmp.Rows(iDtIdx)("TANA_HOU_NM").ToString          '棚方名
@@ -272,7 +272,7 @@ Partial Public Class ProductProfitLossForm
             ' Runs once after the loop and only on the last sheet index, so the templates keep
             ' these columns. In this layout 9 and 10 are production, so Choku mode hides
             ' production here.
-            If m_Joken.Hyoji = DisplayMode.Choku Then
+            If m_Joken.DisplayMode = DisplayMode.Choku Then
                 '前在庫数量,前在庫金額
                 spdMain.Sheets(iSheetIdx).Columns(3).Visible = False
                 spdMain.Sheets(iSheetIdx).Columns(4).Visible = False
@@ -346,7 +346,7 @@ Partial Public Class ProductProfitLossForm
             ' below.
             sheet2.SheetName = "損益一覧表"
 
-            Select Case m_Joken.Tyohyo
+            Select Case m_Joken.VoucherKind
 
                 Case ProductProfitSql.ReportKind.Banner1
 
@@ -482,7 +482,7 @@ Partial Public Class ProductProfitLossForm
                     ' データ挿入
                     .Cells(iGyoIdx, 0).Text = tblTmp.Rows(iDtIdx)("CD").ToString
                     .Cells(iGyoIdx, 1).Text = tblTmp.Rows(iDtIdx)("NM").ToString
-                    If MDL_LZ21_Main.m_Joken.Tyohyo <> ProductProfitSql.ReportKind.Product Then
+                    If MDL_LZ21_Main.m_Joken.VoucherKind <> ProductProfitSql.ReportKind.Product Then
                         .Columns(2).Visible = False
                     Else
                         .Cells(iGyoIdx, 2).Text = tblTmp.Rows(iDtIdx)("TANA_HOU_NM").ToString                  '棚方名
@@ -543,7 +543,7 @@ Partial Public Class ProductProfitLossForm
             Next
             ' In this layout 9 and 10 are transfers, so Choku mode hides transfers here and keeps
             ' production at 11 and 12, unlike ShowDataKeiri.
-            If m_Joken.Hyoji = DisplayMode.Choku Then
+            If m_Joken.DisplayMode = DisplayMode.Choku Then
                 '前在庫数量,前在庫金額
                 spdMain.Sheets(iSheetIdx).Columns(5).Visible = False
                 spdMain.Sheets(iSheetIdx).Columns(6).Visible = False

@@ -1,7 +1,7 @@
 Imports MiteRio.ProductProfitSql
 
 Partial Public Class ProductProfitLossForm
-    Inherits MiteRio.BaseReportForm
+    Inherits BaseReportForm
 
     ''-------------------------------------------------------------------------------
     ''　機能：商品帳票共通合計の計算と印字実行(２行)
@@ -35,7 +35,7 @@ Partial Public Class ProductProfitLossForm
 
             w_sheet001.SheetName = "損益一覧表"
 
-            Dim v_Tyohyo As ReportKind = MDL_LZ21_Main.m_Joken.Tyohyo
+            Dim v_Tyohyo As ReportKind = MDL_LZ21_Main.m_Joken.VoucherKind
             ' A ReportKind not listed here keeps the header text the template already has.
             Select Case v_Tyohyo
                 Case ReportKind.Banner1
@@ -166,7 +166,7 @@ Partial Public Class ProductProfitLossForm
                         End If
 
                         If x = 0 Then
-                            If MDL_LZ21_Main.m_Joken.Tyohyo <> ReportKind.Product Then
+                            If MDL_LZ21_Main.m_Joken.VoucherKind <> ReportKind.Product Then
 
                                 w_sheet.Cells(gyo, 0).Text = w_dt.Rows(i)("CD").ToString()
                                 w_sheet.Cells(gyo, 1).Text = w_dt.Rows(i)("NM").ToString()

@@ -21,7 +21,7 @@ Partial Public Class ProductProfitLossForm
 			With spdMain.Sheets(0)
 				.Visible = False
 
-				Select Case m_Joken.Tyohyo
+				Select Case m_Joken.VoucherKind
 					Case ReportKind.Banner1
 						.ColumnHeader.Cells(0, 0).Text = gstrHIN_BNR1 & "コード"
 						.ColumnHeader.Cells(0, 1).Text = gstrHIN_BNR1 & "名"
@@ -133,7 +133,7 @@ Partial Public Class ProductProfitLossForm
 						If iLine = 0 Then
 							'・非強調行
 							'非強調行項目設定
-							If m_Joken.Tyohyo <> ReportKind.Product Then
+							If m_Joken.VoucherKind <> ReportKind.Product Then
 								'商品以外
 								.Cells(irow, 0).Text = tbl.Rows(iAllRec)("CD").ToString
 								.Cells(irow, 1).Text = tbl.Rows(iAllRec)("NM").ToString

@@ -28,12 +28,12 @@ Partial Public Class ProductProfitLossForm
         ' PI_shtSur must be the index of an existing sheet in spdMain.
         SV1 = Me.spdMain.Sheets(PI_shtSur)
 
-        ' RECALC_NONE uses the layout with opening stock in columns 3 and 4 and sales in 11 and
+        ' Keiri uses the layout with opening stock in columns 3 and 4 and sales in 11 and
         ' 12. Every other layout puts sales in 3 and 4 and shifts opening, purchases, transfers
         ' and production two columns right. When a column moves, its style line and value line
         ' must move together.
-        If m_Joken.Reyout = ReyOutFl.RECALC_NONE Then '<None
-            If m_Joken.Hyoji = ProductProfitSql.DisplayMode.TowLine Then '2行表示
+        If m_Joken.Reyout = ProductProfitSql.Reyout.Keiri Then '<None
+            If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.TowLine Then '2行表示
                 Dim intI As Integer
 
                 ' Styles three consecutive rows. The row moves only from the second pass on, so
@@ -190,7 +190,7 @@ Partial Public Class ProductProfitLossForm
                     End If
                 End With
             End If
-        ElseIf m_Joken.Hyoji = ProductProfitSql.DisplayMode.TowLine Then '2行表示
+        ElseIf m_Joken.DisplayMode = ProductProfitSql.DisplayMode.TowLine Then '2行表示
             Dim intI As Integer
 
             For intI = 0 To 2 Step 1

@@ -263,14 +263,14 @@ Partial Public Class ProductProfitLossForm
                 'レイアウト設定  棚卸在庫評価（棚卸だけは帳票として表示できるので判定が違う）
                 If m_Joken.Reyout = 0 Then
                     '1行レイアウト
-                    If m_Joken.Hyoji = ProductProfitSql.DisplayMode.Choku Then
+                    If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.Choku Then
                         'デザイン選択  1行
                         m_Design_Rows = 1
                         m_Design_ShtNm = C_XLS_SHEET_NM_HIN_CHOKU
                         m_Design_Cols = 12
 
                     Else
-                        If m_Joken.Hyoji = ProductProfitSql.DisplayMode.TowLine Then
+                        If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.TowLine Then
                             'デザイン選択  2行
                             m_Design_Rows = 2
                             m_Design_ShtNm = C_XLS_SHEET_NM_HIN_2
@@ -288,13 +288,13 @@ Partial Public Class ProductProfitLossForm
                 Else
                     '2行レイアウト
                     '2行(端数改行あり)
-                    If m_Joken.Hyoji = ProductProfitSql.DisplayMode.Choku Then
+                    If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.Choku Then
                         'デザイン選択  1行
                         m_Design_Rows = 1
                         m_Design_ShtNm = C_XLS_SHEET_NM_HIN_EIGYO_CHOKU
                         m_Design_Cols = 12
                     Else
-                        If m_Joken.Hyoji = ProductProfitSql.DisplayMode.TowLine Then
+                        If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.TowLine Then
                             'デザイン選択  2行
                             m_Design_Rows = 2
                             m_Design_ShtNm = C_XLS_SHEET_NM_HIN_EIGYO_2
@@ -315,14 +315,14 @@ Partial Public Class ProductProfitLossForm
                 ' EIGYO sheets. m_Design_Rows is 2 only for TowLine.
                 If m_Joken.Reyout = 0 Then
                     '1行レイアウト
-                    If m_Joken.Hyoji = ProductProfitSql.DisplayMode.Choku Then
+                    If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.Choku Then
                         'デザイン選択  1行
                         m_Design_Rows = 1
                         m_Design_ShtNm = C_XLS_SHEET_NM_BNR_CHOKU
                         m_Design_Cols = 11
 
                     Else
-                        If m_Joken.Hyoji = ProductProfitSql.DisplayMode.TowLine Then
+                        If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.TowLine Then
                             'デザイン選択  2行
                             m_Design_Rows = 2
                             m_Design_ShtNm = C_XLS_SHEET_NM_BNR_2
@@ -340,13 +340,13 @@ Partial Public Class ProductProfitLossForm
                 Else
                     '2行レイアウト
                     '2行(端数改行あり)
-                    If m_Joken.Hyoji = ProductProfitSql.DisplayMode.Choku Then
+                    If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.Choku Then
                         'デザイン選択  1行
                         m_Design_Rows = 1
                         m_Design_ShtNm = C_XLS_SHEET_NM_BNR_EIGYO_CHOKU
                         m_Design_Cols = 11
                     Else
-                        If m_Joken.Hyoji = ProductProfitSql.DisplayMode.TowLine Then
+                        If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.TowLine Then
                             'デザイン選択  2行
                             m_Design_Rows = 2
                             m_Design_ShtNm = C_XLS_SHEET_NM_BNR_EIGYO_2
@@ -366,7 +366,7 @@ Partial Public Class ProductProfitLossForm
 
             ' TowLine output goes to PrintProfitLossData, so PrintData only ever runs with
             ' m_Design_Rows = 1.
-            If m_Joken.Hyoji = ProductProfitSql.DisplayMode.TowLine Then
+            If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.TowLine Then
                 If PrintProfitLossData(PI_ForExcel) < 0 Then
                     Exit Try
 
@@ -443,18 +443,18 @@ Partial Public Class ProductProfitLossForm
             End If
 
             '出力期間を格納
-            ReportMain.Cell("**出力期間", 0, 0).Value = m_Joken.KikanFr.Substring(0, 4) & "年" & m_Joken.KikanFr.Substring(4, 2) & "月" & m_Joken.KikanFr.Substring(6, 2) & "日 ～ " & m_Joken.KikanTo.Substring(0, 4) & "年" & m_Joken.KikanTo.Substring(4, 2) & "月" & m_Joken.KikanTo.Substring(6, 2) & "日"
+            ReportMain.Cell("**出力期間", 0, 0).Value = m_Joken.KikanFr.Substring(0, 4) & "年" & m_Joken.KikanFr.Substring(5, 2) & "月" & m_Joken.KikanFr.Substring(8, 2) & "日 ～ " & m_Joken.KikanTo.Substring(0, 4) & "年" & m_Joken.KikanTo.Substring(5, 2) & "月" & m_Joken.KikanTo.Substring(8, 2) & "日"
 
             '作成日
             ReportMain.Cell("**作成日", 0, 0).Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
 
             '商品区分を格納
-            ReportMain.Cell("**商品区分", 0, 0).Value = "商品区分： " & m_Joken.HinKbn1 & " " & m_Joken.HinKbn1 & " " & m_Joken.HinKbn2 & " " & m_Joken.HinKbn2 & " " & m_Joken.HinKbn3 & " " & m_Joken.HinKbn3 & " " & m_Joken.HinKbn4 & " " & m_Joken.HinKbn4 & " " & m_Joken.HinKbn5 & " " & m_Joken.HinKbn5 & " "
+            ReportMain.Cell("**商品区分", 0, 0).Value = "商品区分： " & m_Joken.ProductClass1 & " " & m_Joken.ProductClass1 & " " & m_Joken.ProductClass2 & " " & m_Joken.ProductClass2 & " " & m_Joken.ProductClass3 & " " & m_Joken.ProductClass3 & " " & m_Joken.ProductClass4 & " " & m_Joken.ProductClass4 & " " & m_Joken.ProductClass5 & " " & m_Joken.ProductClass5 & " "
 
             '利益率を格納
             If m_Joken.Ritubasui AndAlso m_Joken.Ritubasui Then
-                ' Any value other than RituUeMsg is labelled 以下.
-                If m_Joken.RituSwitch = ProductProfitSql.RituSwitch.RituUeMsg Then
+                ' Any value other than Over is labelled 以下.
+                If m_Joken.RituSwitch = ProductProfitSql.RituSwitch.Over Then
                     strJoken &= "[利益率 " & m_Joken.Ritu & "％以上を出力] "
                 Else
                     strJoken &= "[利益率 " & m_Joken.Ritu & "％以下を出力] "
@@ -471,12 +471,12 @@ Partial Public Class ProductProfitLossForm
             ReportMain.Cell("**表示", 0, 0).Value = "表示：" & DisplayCombo.Text
 
             '先月在庫のタイトルを格納
-            ReportMain.Cell("**前月在庫ﾀｲﾄﾙ", 0, 0).Value = m_Joken.KikanFrZen.Substring(0, 4) & "年" & m_Joken.KikanFrZen.Substring(4, 2) & "月" & m_Joken.KikanFrZen.Substring(6, 2) & "日在庫"
+            ReportMain.Cell("**前月在庫ﾀｲﾄﾙ", 0, 0).Value = m_Joken.KikanFrZen.Substring(0, 4) & "年" & m_Joken.KikanFrZen.Substring(5, 2) & "月" & m_Joken.KikanFrZen.Substring(8, 2) & "日在庫"
 
             '当月在庫のタイトルを格納
-            ReportMain.Cell("**当月在庫ﾀｲﾄﾙ", 0, 0).Value = m_Joken.KikanTo.Substring(0, 4) & "年" & m_Joken.KikanTo.Substring(4, 2) & "月" & m_Joken.KikanTo.Substring(6, 2) & "日在庫"
+            ReportMain.Cell("**当月在庫ﾀｲﾄﾙ", 0, 0).Value = m_Joken.KikanTo.Substring(0, 4) & "年" & m_Joken.KikanTo.Substring(5, 2) & "月" & m_Joken.KikanTo.Substring(8, 2) & "日在庫"
 
-            Select Case m_Joken.Tyohyo
+            Select Case m_Joken.VoucherKind
                 Case ProductProfitSql.ReportKind.Banner1
                     'ボタンによってコードタイトルと略名タイトルを変更
                     ReportMain.Cell("**ｺｰﾄﾞﾀｲﾄﾙ", 0, 0).Value = gstrHIN_BNR1 & "ｺｰﾄﾞ"
@@ -518,7 +518,7 @@ Partial Public Class ProductProfitLossForm
                 row = m_xlsOutRowCount  '％低減のため
 
                 ' Choku layouts get no stock columns, neither format nor value.
-                If Not m_Joken.Hyoji = ProductProfitSql.DisplayMode.Choku Then
+                If Not m_Joken.DisplayMode = ProductProfitSql.DisplayMode.Choku Then
                     '書式設定
                     ReportMain.Cell("**前月在庫数量", 0, row).Attr.Format = gstrFmtSurSyosuDisp         '前月在庫数量
                     ReportMain.Cell("**前月在庫金額", 0, row).Attr.Format = "#,##0"         '前月在庫金額
@@ -547,7 +547,7 @@ Partial Public Class ProductProfitLossForm
                     ReportMain.Cell("**棚卸評価法", 0, row).Value = oDt1.Rows(i)("TANA_HOU_NM")
 
                 End If
-                If Not m_Joken.Hyoji = ProductProfitSql.DisplayMode.Choku Then
+                If Not m_Joken.DisplayMode = ProductProfitSql.DisplayMode.Choku Then
                     '前月在庫数量格納
                     ReportMain.Cell("**前月在庫数量", 0, row).Value = oDt1.Rows(i)("ZEN_ZAN_SUR")
                     '前月在庫金額格納

@@ -47,7 +47,7 @@ Partial Public Class ProductProfitLossForm
                 .Cell("**帳票種類").Value = AggregationCombo.Text
 
                 '並び順
-                If m_Joken.Sort = ProductProfitSql.Sort.Cd Then
+                If m_Joken.Sort = ProductProfitSql.Sort.ByCode Then
                     .Cell("**並び順").Value = "並び順：ｺｰﾄﾞ順"
                 ElseIf m_Joken.Sort = ProductProfitSql.Sort.SonekiKin Then
                     .Cell("**並び順").Value = "並び順：損益金額"
@@ -56,21 +56,21 @@ Partial Public Class ProductProfitLossForm
                 End If
 
                 '出力期間
-                .Cell("**出力期間").Value = m_Joken.KikanFr.Substring(0, 4) + "年" + m_Joken.KikanFr.Substring(4, 2) + "月" + m_Joken.KikanFr.Substring(6, 2) + "日 ～ " +
-                                            m_Joken.KikanTo.Substring(0, 4) + "年" + m_Joken.KikanTo.Substring(4, 2) + "月" + m_Joken.KikanTo.Substring(6, 2) + "日"
+                .Cell("**出力期間").Value = m_Joken.KikanFr.Substring(0, 4) + "年" + m_Joken.KikanFr.Substring(5, 2) + "月" + m_Joken.KikanFr.Substring(8, 2) + "日 ～ " +
+                                            m_Joken.KikanTo.Substring(0, 4) + "年" + m_Joken.KikanTo.Substring(5, 2) + "月" + m_Joken.KikanTo.Substring(8, 2) + "日"
 
                 '作成日
                 .Cell("**作成日").Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) + "作成"
 
                 '商品区分
-                .Cell("**商品区分").Value = "商品区分： " + m_Joken.HinKbn1 + " " + m_Joken.HinKbn1 + " " _
-                                          + m_Joken.HinKbn2 + " " + m_Joken.HinKbn2 + " " _
-                                          + m_Joken.HinKbn3 + " " + m_Joken.HinKbn3 + " " _
-                                          + m_Joken.HinKbn4 + " " + m_Joken.HinKbn4 + " " _
-                                          + m_Joken.HinKbn5 + " " + m_Joken.HinKbn5 + " "
+                .Cell("**商品区分").Value = "商品区分： " + m_Joken.ProductClass1 + " " + m_Joken.ProductClass1 + " " _
+                                          + m_Joken.ProductClass2 + " " + m_Joken.ProductClass2 + " " _
+                                          + m_Joken.ProductClass3 + " " + m_Joken.ProductClass3 + " " _
+                                          + m_Joken.ProductClass4 + " " + m_Joken.ProductClass4 + " " _
+                                          + m_Joken.ProductClass5 + " " + m_Joken.ProductClass5 + " "
                 '抜粋条件
                 If m_Joken.Ritubasui = True AndAlso m_Joken.Ritubasui = True Then
-                    If m_Joken.RituSwitch = ProductProfitSql.RituSwitchhyoji.Ue Then
+                    If m_Joken.RituSwitch = ProductProfitSql.RituSwitch.Over Then
                         ' Ritu is concatenated as it stands, followed by ％. No rounding or
                         ' formatting is applied.
                         extraStr &= "[利益率 " & m_Joken.Ritu & "％以上を出力] "
@@ -87,7 +87,7 @@ Partial Public Class ProductProfitLossForm
                 '表示
                 .Cell("**表示").Value = "表示：" + DisplayCombo.Text
                 '帳票指定に従いヘッダ項目を制御
-                Select Case m_Joken.Tyohyo
+                Select Case m_Joken.VoucherKind
                     Case ProductProfitSql.ReportKind.Banner1
                         .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = SessionContext.gstrHIN_BNR1 + "ｺｰﾄﾞ"
                         .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = SessionContext.gstrHIN_BNR1 + "名"
@@ -113,11 +113,11 @@ Partial Public Class ProductProfitLossForm
                         .Cell("**商品範囲").Value = "商品範囲：[" & Me.txtHinCdFr.Text & "] " & Me.ProductNameFromLabel.Text _
                                                     & " ～ [" & Me.txtHinCdTo.Text & "] " & Me.ProductNameToLabel.Text
                 End Select
-                ' KikanFrZen and KikanTo must be yyyyMMdd strings of at least 8 characters. A
+                ' KikanFrZen and KikanTo must be yyyy/MM/dd strings of at least 10 characters. A
                 ' shorter string makes Substring throw, which ends the report with the exception
                 ' message.
-                .Cell("**前月在庫ﾀｲﾄﾙ").Value = m_Joken.KikanFrZen.Substring(0, 4) + "年" + m_Joken.KikanFrZen.Substring(4, 2) + "月" + m_Joken.KikanFrZen.Substring(6, 2) + "日在庫"
-                .Cell("**当月在庫ﾀｲﾄﾙ").Value = m_Joken.KikanTo.Substring(0, 4) + "年" + m_Joken.KikanTo.Substring(4, 2) + "月" + m_Joken.KikanTo.Substring(6, 2) + "日在庫"
+                .Cell("**前月在庫ﾀｲﾄﾙ").Value = m_Joken.KikanFrZen.Substring(0, 4) + "年" + m_Joken.KikanFrZen.Substring(5, 2) + "月" + m_Joken.KikanFrZen.Substring(8, 2) + "日在庫"
+                .Cell("**当月在庫ﾀｲﾄﾙ").Value = m_Joken.KikanTo.Substring(0, 4) + "年" + m_Joken.KikanTo.Substring(5, 2) + "月" + m_Joken.KikanTo.Substring(8, 2) + "日在庫"
 
                 '明細印刷処理
                 m_xlsOutRowCount = 0

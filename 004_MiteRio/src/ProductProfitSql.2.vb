@@ -113,11 +113,11 @@ Partial Module ProductProfitSql
             strSQL.AppendLine(" WLZ21.HIN_BNR_NM")
 
             ' The margin expression is repeated because a SELECT alias cannot be used in HAVING.
-            ' Ue keeps rows at or above the threshold, and every other switch value keeps rows at
+            ' Over keeps rows at or above the threshold, and every other switch value keeps rows at
             ' or below it. The boundary value is included either way.
             If m_Joken.Ritubasui = True Then
                 Select Case m_Joken.RituSwitch
-                    Case RitubasuiSwitch.Ue
+                    Case RituSwitch.Over
                         strSQL.AppendLine(" HAVING ROUND(ISNULL((SUM(WLZ21.URI_KIN)-(SUM(WLZ21.ZEN_ZAN_KIN) + SUM(WLZ21.SIR_KIN) - SUM(WLZ21.KON_ZAN_KIN)))/NULLIF(SUM(WLZ21.URI_KIN),0),0),3)*100 >=" + CStr(m_Joken.Ritu) + " ")
                     Case Else
                         strSQL.AppendLine(" HAVING ROUND(ISNULL((SUM(WLZ21.URI_KIN)-(SUM(WLZ21.ZEN_ZAN_KIN) + SUM(WLZ21.SIR_KIN) - SUM(WLZ21.KON_ZAN_KIN)))/NULLIF(SUM(WLZ21.URI_KIN),0),0),3)*100 <=" + CStr(m_Joken.Ritu) + " ")
@@ -128,7 +128,7 @@ Partial Module ProductProfitSql
             ' falls back to margin, descending.
             strSQL.AppendLine(" ORDER BY ")
             Select Case m_Joken.Sort
-                Case Sort.ShohinCd
+                Case Sort.ByCode
                     strSQL.AppendLine(" WLZ21.HIN_BNR_CD")
                 Case Sort.SonekiKin
                     strSQL.AppendLine(" SONEKI DESC")
@@ -397,7 +397,7 @@ Partial Module ProductProfitSql
             ' the boundary value is included.
             If m_Joken.Ritubasui = True Then
                 Select Case m_Joken.RituSwitch
-                    Case RitubasuiSwitch.Ue
+                    Case RituSwitch.Over
                         strSQL.AppendLine(" AND ROUND(ISNULL(((Z_URI_KIN + C_URI_KIN)-((Z_ZEN_ZAN_KIN + C_ZEN_ZAN_KIN) + (Z_SIR_KIN + C_SIR_KIN)- (Z_KON_ZAN_KIN + C_KON_ZAN_KIN)))/NULLIF((Z_URI_KIN + C_URI_KIN ),0),0),3)*100 >=" + CStr(m_Joken.Ritu) + " ")
                     Case Else
                         strSQL.AppendLine(" AND ROUND(ISNULL(((Z_URI_KIN + C_URI_KIN)-((Z_ZEN_ZAN_KIN + C_ZEN_ZAN_KIN) + (Z_SIR_KIN + C_SIR_KIN)- (Z_KON_ZAN_KIN + C_KON_ZAN_KIN)))/NULLIF((Z_URI_KIN + C_URI_KIN ),0),0),3)*100 <=" + CStr(m_Joken.Ritu) + " ")
@@ -406,7 +406,7 @@ Partial Module ProductProfitSql
 
             strSQL.AppendLine(" ORDER BY ")
             Select Case m_Joken.Sort
-                Case Sort.ShohinCd
+                Case Sort.ByCode
                     ' Sorts by the category code carried through from the derived table.
                     strSQL.AppendLine(" HIN_BNR_CD ASC")
                 Case Sort.SonekiKin

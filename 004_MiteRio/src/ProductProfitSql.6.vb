@@ -613,13 +613,4 @@ ExitFunction:
 
     End Function
 
-    '================================================
-    ' 処 理 名 : SQL文字列リテラル用に引用符を二重化
-    '================================================
-    Private Function FncSqlStr(ByVal PI_Value As String) As String
-        ' Doubles single quotes so a value can be placed inside '...' in the SQL text, turning
-        ' ab'c into ab''c. Nothing becomes "".
-        If PI_Value Is Nothing Then Return ""
-        Return PI_Value.Replace("'", "''")
-    End Function
 End Module

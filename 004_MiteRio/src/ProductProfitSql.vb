@@ -171,7 +171,7 @@ Partial Module ProductProfitSql
 
             ' Case Else also catches any sort value not listed, ordering by rate.
             Select Case m_Joken.Sort
-                Case Sort.Cd
+                Case Sort.ByCode
                     strSQL.AppendLine(" CD ASC")
                 Case Sort.SonekiKin
                     strSQL.AppendLine(" SONEKI DESC")
@@ -429,7 +429,7 @@ Partial Module ProductProfitSql
             strSQL.AppendLine(" ORDER BY ")
 
             Select Case m_Joken.Sort
-                Case Sort.Cd
+                Case Sort.ByCode
                     strSQL.AppendLine(" WK.HIN_CD ASC")
                 Case Sort.SonekiKin
                     strSQL.AppendLine(" SONEKI DESC")
