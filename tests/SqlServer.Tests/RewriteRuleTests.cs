@@ -249,6 +249,17 @@ namespace SqlServer.Tests
         }
 
         [Test]
+        public void UpdateFrom_TheTargetLeftJoined()
+        {
+            Assert.That(m_cn.Execute("UPDATE TST_HD SET NM = ISNULL(B.INPMAN, 'none') FROM TST_HD AS H LEFT JOIN TST_BD AS B ON B.CD = H.CD AND B.SEQ = 2"),
+                        Is.EqualTo(3));
+            Assert.That(m_cn.Execute("UPDATE TST_HD SET SUR = (SUR + 10) FROM TST_HD AS H LEFT JOIN TST_BD AS B ON B.CD = H.CD AND B.SEQ = 1 WHERE B.KIN > 50 AND H.NM = 'none'"),
+                        Is.EqualTo(1));
+            Assert.That(Query("SELECT NM, SUR FROM TST_HD ORDER BY CD").Rows.Cast<DataRow>().Select(r => r[0] + " " + r[1]),
+                        Is.EqualTo(new[] { "none 11", "none 2", "none 3" }));
+        }
+
+        [Test]
         public void Parameters_AreReadAsTheColumnNeeds()
         {
             Assert.That(m_cn.Execute("INSERT INTO TST_HD (CD, NM, SUR, YMD) VALUES (@P1, @P2, @P3, @P4)", "C001", "名前", "12", "2024/06/07 08:09:10"), Is.EqualTo(1));

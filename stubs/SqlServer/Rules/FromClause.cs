@@ -52,15 +52,30 @@ namespace SqlServer.Rules
                     f.Others.Add(itemText);
                     f.Conditions.Add(cond);
                 }
+                else if (f.Others.Count > 0)
+                    f.Others[f.Others.Count - 1] += " " + kind + " JOIN " + itemText + " ON " + cond;
                 else
                 {
-                    if (f.Others.Count == 0) return null;
-                    f.Others[f.Others.Count - 1] += " " + kind + " JOIN " + itemText + " ON " + cond;
+                    // An outer join on the first table itself: the first table joined again in a derived table that
+                    // bears the joined table's name, each row matched to the first table's own row by ctid.
+                    if (kind != "LEFT" && kind != "LEFTOUTER") return null;
+                    string alias = t[LastWord(t, item, on)].Text;
+                    f.Others.Add("(SELECT " + f.FirstAlias + ".ctid AS tsql_ctid, " + alias + ".* FROM " + f.First + " LEFT JOIN " + itemText
+                                 + " ON " + cond + ") AS " + alias);
+                    f.Conditions.Add(f.FirstAlias + ".ctid = " + alias + ".tsql_ctid");
                 }
                 i = e2;
             }
             if (t.Is(i, "WHERE")) f.Where = t.Text(t.Next(i), f.End).Trim();
             return f;
+        }
+
+        // The last word of a table as written ("T AS a" → a, "T" → T).
+        static int LastWord(TokenList t, int i, int end)
+        {
+            int last = i;
+            for (; i < end; i = t.Next(i)) if (t[i].Kind == TokenKind.Word) last = i;
+            return last;
         }
 
         // The end of a table or condition: the next JOIN word, comma (for a table) or WHERE at depth 0.

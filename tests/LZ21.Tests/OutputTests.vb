@@ -1,0 +1,113 @@
+Imports System.IO
+Imports System.Threading
+Imports ClosedXML.Excel
+Imports NUnit.Framework
+Imports Printers
+
+''' <summary>F10 印刷、F11 Excel 出力、閉じるときの ini。</summary>
+<TestFixture, Apartment(ApartmentState.STA)>
+Public Class OutputTests
+    Inherits LZ21TestBase
+
+    Private m_SavedSetting As String
+
+    <SetUp>
+    Public Sub SetUp()
+        File.WriteAllLines(Path.Combine(m_Dir, "Printers.ini"), {"[Printers]", "事務所=out"})
+        m_SavedSetting = PrinterSpool.SettingFile
+        PrinterSpool.SettingFile = Path.Combine(m_Dir, "Printers.ini")
+        PrinterSpool.Reload()
+    End Sub
+
+    <TearDown>
+    Public Sub TearDown()
+        PrinterSpool.SettingFile = m_SavedSetting
+        PrinterSpool.Reload()
+    End Sub
+
+    <Test>
+    Public Sub F10_PrintsTheFilledTemplate_OnTheDefaultPrinter()
+        OpenForm()
+        Ctl(Of Ctl_ColorCheck)(m_Form, "chkPreview").Checked = False
+        Search("2024/07/01", "2024/07/31")
+        PressKey(Keys.F10)
+        Dim printed() As String = Directory.GetFiles(Path.Combine(m_Dir, "out"), "*.xlsx")
+        Assert.That(printed.Length, [Is].EqualTo(1))
+        Using wb As New XLWorkbook(printed(0))
+            Dim ws As IXLWorksheet = wb.Worksheet("商品損益一覧表_商品別")
+            Assert.That(ws.Cell("A2").GetString(), [Is].EqualTo("会社：[0001] サンプル商事"))
+            Assert.That(ws.Cell("G3").GetString(), [Is].EqualTo("2024年07月01日 ～ 2024年07月31日"))
+            Assert.That(ws.Cell("D8").GetString(), [Is].EqualTo("2024年06月30日在庫"))
+            Assert.That({ws.Cell("A9").GetString(), ws.Cell("A10").GetString(), ws.Cell("A11").GetString()}, [Is].EqualTo({"TP001", "TP002", "TP003"}))
+            Assert.That(ws.Cell("O9").GetDouble(), [Is].EqualTo(1600))
+            ' 計の行は会社名と合計
+            Assert.That(ws.Cell("B12").GetString(), [Is].EqualTo("サンプル商事"))
+            Assert.That(ws.Cell("O12").GetDouble(), [Is].EqualTo(3500))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub F11_SavesTheWorkbookWhereTheUserChose_AndRunsTheMacroStep()
+        OpenForm()
+        Search("2024/07/01", "2024/07/31", 6, 3)
+        ' 保存ダイアログは既定の名前 (一時フォルダの 商品損益一覧表.xlsx) のまま保存
+        Dim t As New System.Windows.Forms.Timer() With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               Dim dlg As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.AcceptButton IsNot Nothing AndAlso f IsNot m_Form)
+                               If dlg Is Nothing Then Exit Sub
+                               t.Stop()
+                               dlg.AcceptButton.PerformClick()
+                           End Sub
+        t.Start()
+        ' 保存とマクロの後、ブックはシステムに渡す (Mono 6.8 の Process.Start は文書を開けず "Access denied" を出す)
+        Using mb As New MessageCatcher()
+            PressKey(Keys.F11)
+            Assert.That(mb.Texts, Has.None.Contains("マクロ").And.None.Contains("デザインファイル"))
+        End Using
+        t.Dispose()
+        Dim saved As String = Path.Combine(m_Dir, "商品損益一覧表.xlsx")
+        Assert.That(File.Exists(saved), [Is].True)
+        Using wb As New XLWorkbook(saved)
+            Dim ws As IXLWorksheet = wb.Worksheet("商品損益一覧表_商品別2行")
+            ' 2行: 在庫分 (9 行目) と在庫分以外 (10 行目)
+            Assert.That(ws.Cell("A9").GetString(), [Is].EqualTo("TP001"))
+            Assert.That(ws.Cell("P9").GetDouble(), [Is].EqualTo(1600))
+            Assert.That(ws.Cell("P12").GetDouble(), [Is].EqualTo(900))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub F10_WithNoPrinterAndNoPreview_Stops()
+        File.WriteAllLines(Path.Combine(m_Dir, "Printers.ini"), {"[Printers]"})
+        PrinterSpool.Reload()
+        OpenForm()
+        Ctl(Of Ctl_ColorCheck)(m_Form, "chkPreview").Checked = False
+        Search("2024/07/01", "2024/07/31")
+        Using mb As New MessageCatcher()
+            PressKey(Keys.F10)
+            Assert.That(mb.Texts.Single(), Does.StartWith("使えるプリンタがありませんでした"))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub Closing_SavesTheWindowAndConditions_AndTheNextStartReadsThem()
+        OpenForm()
+        Search("2024/07/01", "2024/07/31", 2)
+        m_Form.Width = 900
+        m_Form.Close()
+        Assert.That(IniValue("TyohyoSyu"), [Is].EqualTo("2"))
+        Assert.That(IniValue("GamenWidth"), [Is].EqualTo("900"))
+        Assert.That(IniValue("Preview"), [Is].EqualTo("1"))
+        m_Form.Dispose()
+        OpenForm()
+        Assert.That(Ctl(Of Ctl_GcColorCombo)(m_Form, "AggregationCombo").SelectedIndex, [Is].EqualTo(2))
+        Assert.That(m_Form.Width, [Is].EqualTo(900))
+    End Sub
+
+    Private Function IniValue(ByVal PI_Key As String) As String
+        Dim v As String = ""
+        Com05_IniGet(gstrMyPgIniFullPath, "FRM_LZ21_001", PI_Key, v)
+        Return v
+    End Function
+
+End Class

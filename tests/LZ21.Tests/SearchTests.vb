@@ -1,0 +1,143 @@
+Imports System.Threading
+Imports NUnit.Framework
+Imports FarPoint.Win.Spread
+
+''' <summary>F1 / 検索: 作業表を作り直して一覧を出す、詳細条件、入力の誤り。</summary>
+<TestFixture, Apartment(ApartmentState.STA)>
+Public Class SearchTests
+    Inherits LZ21TestBase
+
+    ' 経理様式の列: 0 ｺｰﾄﾞ 1 名 2 棚卸評価法 3/4 前月在庫 5/6 仕入 7/8 入出庫 9/10 生産 11/12 売上 13/14 当月在庫 15 原価 16 損益 17 利益率
+
+    <Test>
+    Public Sub F1_ListsEachProductWithItsPeriodFigures_AndTheCompanyTotal()
+        OpenForm()
+        Search("2024/07/01", "2024/07/31")
+        Dim rows As List(Of String()) = ResultRows()
+        Assert.That(rows.Select(Function(r) r(0)), [Is].EqualTo({"TP001", "TP002", "TP003", ""}))
+        ' TP001 標準原価 100: 前月末 10+5 = 15 → 1500、当月末 15+20-8 = 27 → 2700、原価 1500+2000-2700 = 800
+        Assert.That(rows(0)(2), [Is].EqualTo("標準原価"))
+        Assert.That({Num(rows(0)(3)), Num(rows(0)(4)), Num(rows(0)(5)), Num(rows(0)(6)), Num(rows(0)(11)), Num(rows(0)(12)),
+                     Num(rows(0)(13)), Num(rows(0)(14)), Num(rows(0)(15)), Num(rows(0)(16)), Num(rows(0)(17))},
+                    [Is].EqualTo({15D, 1500D, 20D, 2000D, 8D, 1600D, 27D, 2700D, 800D, 800D, 50D}))
+        ' TP002 在庫外: 仕入 600、売上 900、在庫なし
+        Assert.That({Num(rows(1)(4)), Num(rows(1)(6)), Num(rows(1)(12)), Num(rows(1)(14)), Num(rows(1)(15)), Num(rows(1)(16))},
+                    [Is].EqualTo({0D, 600D, 900D, 0D, 600D, 300D}))
+        ' 会社計
+        Assert.That(rows(3)(1), [Is].EqualTo("＊ サンプル商事 計"))
+        Assert.That({Num(rows(3)(6)), Num(rows(3)(12)), Num(rows(3)(16)), Num(rows(3)(17))}, [Is].EqualTo({3800D, 3500D, 1800D, 1800D / 3500D * 100D}))
+        Assert.That(m_Form.btnF10.Enabled AndAlso m_Form.btnF11.Enabled, [Is].True)
+    End Sub
+
+    <Test>
+    Public Sub LastPurchaseValuation_TakesThePriceOfTheLastPurchaseUpToEachDate()
+        OpenForm()
+        Search("2024/07/01", "2024/07/31")
+        Dim tp003 As String() = ResultRows()(2)
+        ' 前月末 10 個は 6/20 の 90 円、当月末 15 個は 7/20 の 120 円
+        Assert.That(tp003(2), [Is].EqualTo("最終仕入"))
+        Assert.That({Num(tp003(3)), Num(tp003(4)), Num(tp003(13)), Num(tp003(14)), Num(tp003(15)), Num(tp003(16))},
+                    [Is].EqualTo({10D, 900D, 15D, 1800D, 300D, 700D}))
+    End Sub
+
+    <Test>
+    Public Sub Category_SumsItsProducts_AndLocksTheProductRange()
+        OpenForm()
+        Ctl(Of Ctl_GcColorCombo)(m_Form, "AggregationCombo").SelectedIndex = 6
+        Ctl(Of Ctl_GcCdBox)(m_Form, "txtHinCdFr").Text = "TP001"
+        Search("2024/07/01", "2024/07/31", 0)
+        Assert.That(Ctl(Of Ctl_GcCdBox)(m_Form, "txtHinCdFr").ReadOnly, [Is].True)
+        Assert.That(Ctl(Of Ctl_GcCdBox)(m_Form, "txtHinCdFr").Text, [Is].EqualTo(""))
+        Dim rows As List(Of String()) = ResultRows()
+        Assert.That(rows.Select(Function(r) r(0) & " " & r(1)), [Is].EqualTo({"TB1 果物", "TB2 雑貨", " ＊ サンプル商事 計"}))
+        ' 果物 = TP001 + TP003: 売上 1600 + 1000、原価 800 + 300
+        Assert.That({Num(rows(0)(12)), Num(rows(0)(15)), Num(rows(0)(16))}, [Is].EqualTo({2600D, 1100D, 1500D}))
+    End Sub
+
+    <Test>
+    Public Sub TwoLines_PutStockAboveAndTheRestBelow()
+        OpenForm()
+        Search("2024/07/01", "2024/07/31", 6, 3)
+        Dim rows As List(Of String()) = ResultRows()
+        ' 商品ごとに 2 行 (在庫分、在庫分以外)、最後に 3 行の計
+        Assert.That(rows.Count, [Is].EqualTo(3 * 2 + 3))
+        Assert.That({Num(rows(0)(12)), Num(rows(1)(12))}, [Is].EqualTo({1600D, 0D}))
+        Assert.That({Num(rows(2)(12)), Num(rows(3)(12))}, [Is].EqualTo({0D, 900D}))
+        Assert.That({rows(6)(0), rows(7)(0), rows(8)(1)}, [Is].EqualTo({"（在庫分）", "（在庫分以外）", "＊ サンプル商事 計"}))
+        Assert.That({Num(rows(6)(12)), Num(rows(7)(12)), Num(rows(8)(12))}, [Is].EqualTo({2600D, 900D, 3500D}))
+    End Sub
+
+    <Test>
+    Public Sub Search_RebuildsOnlyThisTerminalsWorkRows()
+        Sql("INSERT INTO WLZ21_SONEKI (TANID, KAISYA_CD, HIN_CD) VALUES ('PC01','0001','OLD'), ('PC99','0001','OTHER')")
+        Sql("INSERT INTO WLZ21_SONEKI_2 (TANID, KAISYA_CD, HIN_CD, URI_KIN) VALUES ('PC01','0001','OLD',1), ('PC99','0001','OTHER',1)")
+        OpenForm()
+        Search("2024/07/01", "2024/07/31")
+        Dim ds As New DataSet
+        gcnnMain.ExecuteAdapter("SELECT TANID, HIN_CD FROM WLZ21_SONEKI_2 WHERE HIN_CD IN ('OLD','OTHER') " &
+                                "UNION ALL SELECT TANID, HIN_CD FROM WLZ21_SONEKI WHERE HIN_CD IN ('OLD','OTHER')", ds, "")
+        Assert.That(ds.Tables(0).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("TANID")).Trim & " " & CStr(r("HIN_CD"))),
+                    [Is].EqualTo({"PC99 OTHER", "PC99 OTHER"}))
+        Assert.That(ResultRows().Select(Function(r) r(0)), Has.No.Member("OLD"))
+    End Sub
+
+    <Test>
+    Public Sub WrongPeriodOrRange_GivesTheMessage_AndShowsNoList()
+        OpenForm()
+        Using mb As New MessageCatcher()
+            Search("2024/07/31", "2024/07/01")
+            Ctl(Of Ctl_GcCdBox)(m_Form, "txtHinCdFr").Text = "TP003"
+            Ctl(Of Ctl_GcCdBox)(m_Form, "txtHinCdTo").Text = "TP001"
+            Search("2024/07/01", "2024/07/31")
+            Ctl(Of Ctl_GcCdBox)(m_Form, "txtHinCdFr").Text = "ZZ001"
+            Ctl(Of Ctl_GcCdBox)(m_Form, "txtHinCdTo").Text = "ZZ999"
+            Search("2024/07/01", "2024/07/31")
+            Assert.That(mb.Texts, [Is].EqualTo({"期間の範囲指定が不正です", "商品の範囲指定が不正です", "該当するデータはありませんでした"}))
+        End Using
+        Assert.That(Grid.Visible, [Is].False)
+        Assert.That(m_Form.btnF10.Enabled, [Is].False)
+    End Sub
+
+    <Test>
+    Public Sub Detail_OK_KeepsTheConditions_AndSearchesAgain()
+        OpenForm()
+        Search("2024/07/01", "2024/07/31")
+        ' 詳細: 利益率 60% 以上、損益金額順
+        Dim t As New System.Windows.Forms.Timer() With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               Dim dlg As FRM_LZ21_002 = Application.OpenForms.OfType(Of FRM_LZ21_002)().FirstOrDefault()
+                               If dlg Is Nothing OrElse Not dlg.Visible Then Exit Sub
+                               t.Stop()
+                               Ctl(Of Ctl_ColorCheck)(dlg, "chkRitu").Checked = True
+                               Ctl(Of Ctl_GcColorNum)(dlg, "txtRitu").Value = 60
+                               Ctl(Of Ctl_ColorRadio)(dlg, "rdoOver").Checked = True
+                               Ctl(Of Ctl_ColorRadio)(dlg, "rdoSortKin").Checked = True
+                               Ctl(Of Button)(dlg, "btnOk").PerformClick()
+                           End Sub
+        t.Start()
+        Ctl(Of Button)(m_Form, "btnSyosai").PerformClick()
+        t.Dispose()
+        ' 利益率 50% の TP001 と 33.3% の TP002 は外れる
+        Assert.That(ResultRows().Select(Function(r) r(0)), [Is].EqualTo({"TP003", ""}))
+    End Sub
+
+    <Test>
+    Public Sub Detail_Cancel_ChangesNothing()
+        OpenForm()
+        Search("2024/07/01", "2024/07/31")
+        Dim t As New System.Windows.Forms.Timer() With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               Dim dlg As FRM_LZ21_002 = Application.OpenForms.OfType(Of FRM_LZ21_002)().FirstOrDefault()
+                               If dlg Is Nothing OrElse Not dlg.Visible Then Exit Sub
+                               t.Stop()
+                               Ctl(Of Ctl_ColorCheck)(dlg, "chkJogaiZero").Checked = True
+                               Ctl(Of Ctl_ColorRadio)(dlg, "rdoSortRitu").Checked = True
+                               Ctl(Of Button)(dlg, "btnCancel").PerformClick()
+                           End Sub
+        t.Start()
+        Ctl(Of Button)(m_Form, "btnSyosai").PerformClick()
+        t.Dispose()
+        Assert.That(ResultRows().Select(Function(r) r(0)), [Is].EqualTo({"TP001", "TP002", "TP003", ""}))
+    End Sub
+
+End Class
