@@ -43,6 +43,7 @@ Partial Class FRM_DL02_001
         AddJoken("", Me.btnSyosai, 36, 90)
         Me.btnSyosai.Text = "詳細設定"
         Me.btnSyosai.UseVisualStyleBackColor = True
+        Me.cboHakkoKbn.DropDownStyle = ComboBoxStyle.DropDownList
         Me.txtJyuNoFr.MaxLength = 9
         Me.txtJyuNoTo.MaxLength = 9
         '

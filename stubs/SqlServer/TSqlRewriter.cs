@@ -21,6 +21,7 @@ namespace SqlServer
         /// <summary>The rules in the order they run. A new rule: a class in Rules/, added here, with its test.</summary>
         public static readonly IList<RewriteRule> Rules = new List<RewriteRule>
         {
+            new WideSpaceRule(),
             new QuotedNameRule(),
             new NationalStringRule(),
             new DeleteJoinRule(),

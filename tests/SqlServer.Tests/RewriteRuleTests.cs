@@ -85,6 +85,12 @@ namespace SqlServer.Tests
         }
 
         [Test]
+        public void WideSpaces_SeparateWords()
+        {
+            Assert.That(One("SELECT COUNT(*) FROM TST_HD WHERE SUR\u3000IN (1, 2)"), Is.EqualTo(2));
+        }
+
+        [Test]
         public void Top_InAQueryAndInASubquery()
         {
             var t = Query("SELECT TOP 1 CD FROM TST_HD ORDER BY CD DESC");
