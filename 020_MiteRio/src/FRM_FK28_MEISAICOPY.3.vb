@@ -332,7 +332,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
         Dim strMsg As String = ""
         Dim lngRec As Integer
 
-        Dim MyList As New List(Of EstimateData.EstimateHeader)
+        Dim MyList As New List(Of CLS_D01_Mit.gtypMitHd)
 
         ' Only edited text is looked up, so validating an unchanged box never queries again.
         If txtMitNo.Modified = True Then
@@ -446,7 +446,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
         Dim strMsg As String = ""
         Dim lngRec As Integer
 
-        Dim MyList As New List(Of OrderData.OrderHeader)
+        Dim MyList As New List(Of CLS_D06_Jyu.gtypJyuHd)
 
         If OrderNoBox.Modified = True Then
             If Trim(OrderNoBox.Text) = "" Then

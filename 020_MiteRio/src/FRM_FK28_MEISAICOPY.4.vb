@@ -13,7 +13,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
     Private Sub txtHtuNo_Validating(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtHtuNo.Validating
         Dim strErrInf As String = ""
         Dim lngRtn As Integer
-        Dim PL_HtuHd As New System.Collections.Generic.List(Of PurchaseOrderData.PurchaseOrderHeader) '発注データ取得用
+        Dim PL_HtuHd As New System.Collections.Generic.List(Of CLS_D21_Htu.gtypHtuHd) '発注データ取得用
 
         ' Validating fires on every focus leave. Only a changed value triggers a query, and the
         ' reset at the end stops the same value being searched twice.
@@ -149,7 +149,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
     Private Sub txtSirNo_Validating(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSirNo.Validating
         Dim strErrInf As String = ""
         Dim lngRtn As Integer
-        Dim PL_SirHd As New System.Collections.Generic.List(Of PurchaseData.PurchaseHeader) '仕入データ取得用
+        Dim PL_SirHd As New System.Collections.Generic.List(Of CLS_D31_Sir.gtypSirHd) '仕入データ取得用
 
         If txtSirNo.Modified = False Then Exit Sub
 
@@ -597,7 +597,7 @@ SetShortcutsAll_Exit:
     '----------------------------------------------------------------------
     ' 見積データを検索  
     '----------------------------------------------------------------------
-    Private Function ShowSansyoForMitNo(ByVal PI_DataLst As System.Collections.Generic.List(Of EstimateData.EstimateHeader), ByRef PO_SelIdx As Integer) As Integer
+    Private Function ShowSansyoForMitNo(ByVal PI_DataLst As System.Collections.Generic.List(Of CLS_D01_Mit.gtypMitHd), ByRef PO_SelIdx As Integer) As Integer
 
         Dim intRtn As Integer = Pub.RtnCode.PROGRAM_ERROR
         Dim strErrInf As String = ""

@@ -18,7 +18,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
     ''' <param name="PI_DataLst">データリスト</param>
     ''' <param name="PO_SelIdx">選択されたインデックス</param>
     ''' <returns>0:参照OK， 0以外：エラー</returns>
-    Private Function ShowSansyoForJyuNo(ByVal PI_DataLst As List(Of OrderData.OrderHeader), ByRef PO_SelIdx As Integer) As Integer
+    Private Function ShowSansyoForJyuNo(ByVal PI_DataLst As List(Of CLS_D06_Jyu.gtypJyuHd), ByRef PO_SelIdx As Integer) As Integer
 
         Dim iRtn As Integer = -255
         Dim sMsg As String = ""
@@ -140,7 +140,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
 
             ' A nonzero result leaves iRtn at -255 and shows no message, since sMsg is still
             ' empty.
-            If ShowSansyo(Me, "受注No", uColStyles, uDataLst, PO_SelIdx) <> 0 Then Exit Try
+            If FK05.ShowSansyo(Me, "受注No", uColStyles, uDataLst, PO_SelIdx) <> 0 Then Exit Try
 
             iRtn = 0
 
@@ -272,7 +272,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
                 Next
             End With
 
-            If ShowSansyo(Me, "売上伝票No", uColStyles, uDataLst, PO_SelIdx) <> 0 Then Exit Try
+            If FK05.ShowSansyo(Me, "売上伝票No", uColStyles, uDataLst, PO_SelIdx) <> 0 Then Exit Try
 
             iRtn = 0
 
@@ -299,7 +299,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
     ''' <param name="PI_DataLst">データリスト</param>
     ''' <param name="PO_SelIdx">選択されたインデックス</param>
     ''' <returns>0:参照OK， 0以外：エラー</returns>
-    Private Function ShowSansyoForHtuNo(ByVal PI_DataLst As List(Of PurchaseOrderData.PurchaseOrderHeader), ByRef PO_SelIdx As Integer) As Integer
+    Private Function ShowSansyoForHtuNo(ByVal PI_DataLst As List(Of CLS_D21_Htu.gtypHtuHd), ByRef PO_SelIdx As Integer) As Integer
 
         Dim iRtn As Integer = -255
         Dim sMsg As String = ""
@@ -402,7 +402,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
                 Next
             End With
 
-            If ShowSansyo(Me, "発注No", uColStyles, uDataLst, PO_SelIdx) <> 0 Then Exit Try
+            If FK05.ShowSansyo(Me, "発注No", uColStyles, uDataLst, PO_SelIdx) <> 0 Then Exit Try
 
             iRtn = 0
 
@@ -429,7 +429,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
     ''' <param name="PI_DataLst">データリスト</param>
     ''' <param name="PO_SelIdx">選択されたインデックス</param>
     ''' <returns>0:参照OK， 0以外：エラー</returns>
-    Private Function ShowSansyoForSirNo(ByVal PI_DataLst As List(Of PurchaseData.PurchaseHeader), ByRef PO_SelIdx As Integer) As Integer
+    Private Function ShowSansyoForSirNo(ByVal PI_DataLst As List(Of CLS_D31_Sir.gtypSirHd), ByRef PO_SelIdx As Integer) As Integer
 
         Dim iRtn As Integer = -255
         Dim sMsg As String = ""
@@ -534,7 +534,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
 
             End With
 
-            If ShowSansyo(Me, "仕入伝票No", uColStyles, uDataLst, PO_SelIdx) <> 0 Then Exit Try
+            If FK05.ShowSansyo(Me, "仕入伝票No", uColStyles, uDataLst, PO_SelIdx) <> 0 Then Exit Try
 
             iRtn = 0
 

@@ -12,7 +12,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
     ''' row and shows the customer or supplier name. Whatever the outcome, it enables the form
     ''' again, sets focus and reports any message.
     ''' </summary>
-    Private Sub bgwKnsk_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwKnsk.RunWorkerCompleted
+    Private Sub bgwKnsk_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles SearchWorker.RunWorkerCompleted
         Dim sMsg As String = ""                       '表示エラーメッセージ
         Dim bExcept As Boolean = False
         Try
@@ -310,7 +310,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
         ' exception therefore both report failure.
         SetHyojiData_FromMit = -255
 
-        Dim clsSet As New EstimateData.EstimateHeader
+        Dim clsSet As New CLS_D01_Mit.gtypMitHd
         Dim lngCnt As Integer
 
         Try
@@ -417,7 +417,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
         ' exception.
         SetHyojiData_FromJyu = -255
 
-        Dim clsSet As New OrderData.OrderHeader
+        Dim clsSet As New CLS_D06_Jyu.gtypJyuHd
         Dim lngCnt As Integer
 
         Try

@@ -206,6 +206,9 @@ Public Module OrderDetailLookup
         ''' Lock uses the high bit, apart from the value bits, so it can be OR'ed onto any value.
         ''' </summary>
         Lock = &H80
+
+        ''' <summary>未出荷のみ、変更不可 (売上入力の受注行Noの参照)。</summary>
+        Mbc7 = Unshipped Or Lock
     End Enum
 
     Public Enum genmFK03JyuMei_KanseiOnlyBit

@@ -137,7 +137,7 @@ Partial Public Class SalesInputForm
                         m_MeisaiInput_Hin.Initialize()
                     ElseIf strCtrlValue_String = m_MeisaiInput_Hin.HIN_CD Then
                     Else
-                        If ConsigneeTypes.FK02_Search_Hin(strCtrlValue_String, False, ConsigneeTypes.StaffActiveKind.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0) = 0 Then
+                        If ConsigneeTypes.FK02_Search_Hin(strCtrlValue_String, False, ConsigneeTypes.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0) = 0 Then
                             m_MeisaiInput_Hin = ConsigneeTypes.gusrFK02_Hin
                         Else
                             ' On a failed lookup the editor is emptied and its Modified flag
@@ -164,7 +164,7 @@ Partial Public Class SalesInputForm
                     ' txtEditorStr_Cd rather than the captured editor value. When a warehouse is
                     ' already cached, that one is written as is.
                     If m_MeisaiInput_Souko.SOUKO_CD.Trim = "" Then
-                        ConsigneeTypes.FK02_Search_Souko(txtEditorStr_Cd.Text.Trim, False, ConsigneeTypes.StaffActiveKind.SiyoAll, "")
+                        ConsigneeTypes.FK02_Search_Souko(txtEditorStr_Cd.Text.Trim, False, ConsigneeTypes.FK02Siyokbn.SiyoAll, "")
                         m_MeisaiInput_Souko.SOUKO_CD = ConsigneeTypes.gusrFK02_Souko.SOUKO_CD
                         m_MeisaiInput_Souko.SOUKO_RM = ConsigneeTypes.gusrFK02_Souko.SOUKO_RM
                         m_MeisaiInput_Souko.Souko_JIGYOU_CD = ConsigneeTypes.gusrFK02_Souko.JIGYOU_CD
@@ -273,7 +273,7 @@ Partial Public Class SalesInputForm
                         m_MeisaiInput_Sirsk.Initialize()
                     ElseIf strCtrlValue_String = m_MeisaiInput_Sirsk.SIRSK_CD Then
                     Else
-                        If ConsigneeTypes.FK02_Search_Sirsk(strCtrlValue_String, False, ConsigneeTypes.StaffActiveKind.SiyoOn, "", 0, 0) = 0 Then
+                        If ConsigneeTypes.FK02_Search_Sirsk(strCtrlValue_String, False, ConsigneeTypes.FK02Siyokbn.SiyoOn, "", 0, 0) = 0 Then
                             m_MeisaiInput_Sirsk = ConsigneeTypes.gusrFK02_Sirsk
                         Else
                             CType(m_curEditor, Ctl_GcColorText).Text = ""

@@ -104,92 +104,92 @@ Partial Public Class SalesInputForm
                 Select Case intPst
                     '▼明細部
 
-                    Case D11_001.Spread.SprID.Row_Sakuj                             ' 行削除
+                    Case fldId.DelChk                             ' 行削除
                         Me.lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい"
 
-                    Case D11_001.Spread.SprID.Jyorder_Juno                          ' 受注No＆行No
+                    Case fldId.JYU_NO                          ' 受注No＆行No
                         Me.lblSetumei.Text = "【(明細)受注No＆受注行No】明細ごとに異なる受注伝票からのリレー入力を行う場合に入力します。" & _
                                              "F4(space)=受注明細検索画面"
 
                     ' Empty arms list the columns that get no guidance; the label stays blank from
                     ' the clear above.
-                    Case D11_001.Spread.SprID.Dendate                               ' 日付
-                    Case D11_001.Spread.SprID.Dencd                                 ' 伝区
+                    Case fldId.JLINE_NO                               ' 日付
+                    Case fldId.DENKU_RM                                 ' 伝区
                         Me.lblSetumei.Text = "【伝区】リストから選択して下さい"
-                    Case D11_001.Spread.SprID.Syukakbn                              ' 出荷区分
+                    Case fldId.SYUKKA_RM                              ' 出荷区分
                         Me.lblSetumei.Text = "【出荷区分】受注明細に紐付く明細の場合のみ入力可能です。売上数量の入力時に自動変更されますので、通常は入力不要です"
 
-                    Case D11_001.Spread.SprID.Shocd                                 ' 商品コード
+                    Case fldId.HIN_CD                                 ' 商品コード
                         Me.lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります"
 
-                    Case D11_001.Spread.SprID.Shonm                                 ' 品名
+                    Case fldId.HIN_NM1                                 ' 品名
                         Me.lblSetumei.Text = "【品名】商品コード入力時にマスタの品名１が自動設定されます"
-                    Case D11_001.Spread.SprID.Kataban                               ' 型番・規格
+                    Case fldId.KIKAKU                               ' 型番・規格
                         Me.lblSetumei.Text = "【型番・規格】商品コード入力時にマスタの品名２が自動設定されます"
                     ' The code column and name column share one text. Text appears only when
                     ' warehouse use is set to Ari; otherwise the label stays blank.
-                    Case D11_001.Spread.SprID.SokoCd, D11_001.Spread.SprID.SokoNm   ' 倉庫(コードは非表示列)
+                    Case fldId.SOUKO_CD, fldId.SOUKO_RM   ' 倉庫(コードは非表示列)
                         If (ConfigSettings.gunyUSE_SOUKO = CommonDefinitions2.genmKyokaKbn.Ari) Then
                             Me.lblSetumei.Text = "【倉庫】商品コード入力時にマスタの倉庫が自動設定されます"
                         End If
                     ' Shown only when pack quantity and case use is set to Ari.
-                    Case D11_001.Spread.SprID.Irisu                                 ' 入数
+                    Case fldId.IRI_SUR                                 ' 入数
                         If (ConfigSettings.gunyUSE_IRISU_CASE = CommonDefinitions2.genmKyokaKbn.Ari) Then
                             Me.lblSetumei.Text = "【入数】商品コード入力時にマスタの標準入数が自動設定されます"
                         End If
                     ' Same setting as the pack quantity column; both stay blank when it is off.
-                    Case D11_001.Spread.SprID.Kesu                                  ' ケース数
+                    Case fldId.CASE_SUR                                  ' ケース数
                         If (ConfigSettings.gunyUSE_IRISU_CASE = CommonDefinitions2.genmKyokaKbn.Ari) Then
                             Me.lblSetumei.Text = "【ケース数】商品コード入力時に1が自動設定されます"
                         End If
-                    Case D11_001.Spread.SprID.Shusyu                                ' 商品種別
+                    Case fldId.HIN_SYU_RM                                ' 商品種別
                         Me.lblSetumei.Text = "【商品種別】商品コード入力時にマスタの商品種別が自動設定されます"
 
-                    Case D11_001.Spread.SprID.SuryoU                                ' 売上数量
+                    Case fldId.SUR                                ' 売上数量
                         Me.lblSetumei.Text = "【売上数量】入力すると原価および金額が自動的に再計算されます"
-                    Case D11_001.Spread.SprID.Tani                                  ' 単位
+                    Case fldId.TANI_NM                                  ' 単位
                         Me.lblSetumei.Text = "【単位】商品コード入力時にマスタの単位が自動設定されます"
 
-                    Case D11_001.Spread.SprID.Kazei                                 ' 課税区分
+                    Case fldId.KAZEI_RM                                 ' 課税区分
                         Me.lblSetumei.Text = "【課税区分】商品コード入力時にマスタの売上用課税区分が自動設定されます"
 
-                    Case D11_001.Spread.SprID.Utan                                  ' 売上原単価
+                    Case fldId.GENTANKA                                  ' 売上原単価
                         Me.lblSetumei.Text = "【売上原単価】商品コード入力時にマスタの原価計算法に応じて自動設定されます"
-                    Case D11_001.Spread.SprID.Ugen                                  ' 売上原価
+                    Case fldId.GENKA                                  ' 売上原価
                         Me.lblSetumei.Text = "【売上原価】自動的に計算されますので基本的には入力不要です"
-                    Case D11_001.Spread.SprID.Utani                                 ' 売上単価
+                    Case fldId.TANKA                                 ' 売上単価
                         Me.lblSetumei.Text = "【売上単価】商品コード入力時に運用設定や得意先の単価種類などに応じて自動設定されます。" & _
                                              "F3=売上単価履歴画面、F4(space)=売上単価計算画面"
-                    Case D11_001.Spread.SprID.Ukin                                  ' 売上金額
+                    Case fldId.KIN                                  ' 売上金額
                         Me.lblSetumei.Text = "【売上金額】自動的に計算されますので基本的には入力不要です"
-                    Case D11_001.Spread.SprID.GTanka                                ' 外貨単価
+                    Case fldId.GAI_TANKA                                ' 外貨単価
                         Me.lblSetumei.Text = "【外貨単価】商品コード入力時に運用設定や得意先の単価種類などに応じて自動設定されます。" & _
                                              "F4(space)=売上単価計算画面"
-                    Case D11_001.Spread.SprID.GKingk                                ' 外貨金額
+                    Case fldId.GAI_KIN                                ' 外貨金額
                         Me.lblSetumei.Text = "【外貨金額】自動的に計算されますので基本的には入力不要です"
-                    Case D11_001.Spread.SprID.Biko                                  ' 備考
+                    Case fldId.BIKOU                                  ' 備考
                         Me.lblSetumei.Text = "【備考】この明細に関するコメント等を入力します"
-                    Case D11_001.Spread.SprID.SireCd                                ' 仕入先
+                    Case fldId.SIRSK_CD                                ' 仕入先
                         Me.lblSetumei.Text = "【仕入先】この明細の商品の仕入先を入力します。仕入先を入力することで同時仕入処理の対象になります"
-                    Case D11_001.Spread.SprID.OpTag                                 ' チェックマーク
+                    Case fldId.CHECK_MK                                 ' チェックマーク
                         Me.lblSetumei.Text = "【チェックマーク】付箋代わりとして利用します"
-                    Case D11_001.Spread.SprID.SirYmKbn
+                    Case fldId.SIR_UMU
                         Me.lblSetumei.Text = "【仕入有無】この売上明細に紐付く仕入明細がある場合のみ「有」と表示されます。" & _
                                              "（親の受注明細に紐付く仕入明細がある場合も「有」と表示します）"
 
                     ' Hidden columns, listed so they produce no text.
-                    Case D11_001.Spread.SprID.ShoNm1                                ' 品名1   ' これは非表示
-                    Case D11_001.Spread.SprID.ShoNm2                                ' 品名2   ' これは非表示
+                    Case fldId.Count_All                                ' 品名1   ' これは非表示
+                    Case fldId.Count_All                                ' 品名2   ' これは非表示
 
                     ' Free text and free number columns have no guidance.
-                    Case D11_001.Spread.SprID.Ftext1                                ' フリーテキスト１
-                    Case D11_001.Spread.SprID.Ftext2                                ' フリーテキスト２
-                    Case D11_001.Spread.SprID.Ftext3                                ' フリーテキスト３
-                    Case D11_001.Spread.SprID.Ftext4                                ' フリーテキスト４
-                    Case D11_001.Spread.SprID.Ftext5                                ' フリーテキスト５
-                    Case D11_001.Spread.SprID.Ftext6                                ' フリーテキスト６
-                    Case D11_001.Spread.SprID.Fnumber1                              ' フリー数値１
-                    Case D11_001.Spread.SprID.Fnumber2                              ' フリー数値２
+                    Case fldId.Count_All                                ' フリーテキスト１
+                    Case fldId.Count_All                                ' フリーテキスト２
+                    Case fldId.Count_All                                ' フリーテキスト３
+                    Case fldId.Count_All                                ' フリーテキスト４
+                    Case fldId.Count_All                                ' フリーテキスト５
+                    Case fldId.Count_All                                ' フリーテキスト６
+                    Case fldId.Count_All                              ' フリー数値１
+                    Case fldId.Count_All                              ' フリー数値２
 
             End Select
 

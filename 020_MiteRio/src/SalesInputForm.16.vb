@@ -74,7 +74,7 @@ Partial Public Class SalesInputForm
                 End With
 
                 '担当者名称
-                If ConsigneeTypes.FK02_Search_Tanto(txtTanCd.Text, False, ConsigneeTypes.StaffActiveKind.SiyoAll, "", "") < 0 Then
+                If ConsigneeTypes.FK02_Search_Tanto(txtTanCd.Text, False, ConsigneeTypes.FK02Siyokbn.SiyoAll, "", "") < 0 Then
                     '検索処理失敗
                     Exit Sub
                 End If
@@ -362,7 +362,7 @@ Partial Public Class SalesInputForm
 
 
             '請求データであれば続きから修正用の項目を表示
-            spd1_Main.Columns(m_SpdInfo.Fld(D11Col.Joken).Retu).Visible = (m_Target.JDATA_NO <> 0)
+            spd1_Main.Columns(m_SpdInfo.Fld(fldId.JYU_NO).Retu).Visible = (m_Target.JDATA_NO <> 0)
 			'明細部の初期化
             If SetSpdFromList(m_UriNew.Bd, strMSG) <> 0 Then
 				' The grid loader's message in strMSG is shown by the Finally block.
@@ -703,7 +703,7 @@ Partial Public Class SalesInputForm
 
 
             '請求データであれば続きから修正用の項目を表示
-            spd1_Main.Columns(m_SpdInfo.Fld(D11Col.Joken).Retu).Visible = (m_Target.JDATA_NO <> 0)
+            spd1_Main.Columns(m_SpdInfo.Fld(fldId.JYU_NO).Retu).Visible = (m_Target.JDATA_NO <> 0)
 
 
             If SetSpdFromList(m_UriNew.Bd, strMSG) <> 0 Then

@@ -191,7 +191,7 @@ Partial Public Class SalesInputForm
                             ' The found record is read from the shared
                             ' ConsigneeTypes.gusrFK02_Tanto, so it must be taken right after
                             ' this call and before any other search.
-                            nRet = ConsigneeTypes.FK02_Search_Tanto(.TAN_CD, False, ConsigneeTypes.StaffActiveKind.SiyoAll, "", "")
+                            nRet = ConsigneeTypes.FK02_Search_Tanto(.TAN_CD, False, ConsigneeTypes.FK02Siyokbn.SiyoAll, "", "")
                             If nRet < 0 Then
                                 Exit Sub
                             Else

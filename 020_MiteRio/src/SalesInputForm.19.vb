@@ -233,7 +233,7 @@ Partial Public Class SalesInputForm
 
         Dim lstUri As New List(Of CLS_D11_Uri.gtypUriHd)
 
-        Dim clsJyu_HD As OrderData.OrderHeader = New OrderData.OrderHeader
+        Dim clsJyu_HD As CLS_D06_Jyu.gtypJyuHd = New CLS_D06_Jyu.gtypJyuHd
 
         Try
             PO_FocusCtl = Nothing

@@ -13,7 +13,7 @@ Partial Public Class SalesInputForm
     ''' Builds a sales slip from an order slip. Returns 0 on success and -255 on any failure, with
     ''' the reason in PO_ErrMsg. Lines added before a failure stay in PO_UriData.Bd.
     ''' </summary>
-    Private Function MakeUriData_From_JyuData(ByRef PI_JyuData As OrderData.OrderHeader, ByRef PO_UriData As CLS_D11_Uri.gtypUriHd, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeUriData_From_JyuData(ByRef PI_JyuData As CLS_D06_Jyu.gtypJyuHd, ByRef PO_UriData As CLS_D11_Uri.gtypUriHd, ByRef PO_ErrMsg As String) As Integer
 
         ' Every Exit Try leaves this at -255, so any early exit reports failure. Only the end of a
         ' full run sets it to 0.

@@ -185,7 +185,7 @@ Partial Public Class SalesInputForm
 
                     ' The item fields below are read from gusrFK02_Hin after this call. The call
                     ' must stay ahead of them.
-                    FK02_Search_Hin(RowWork.HIN_CD, False, ConsigneeTypes.StaffActiveKind.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0)
+                    FK02_Search_Hin(RowWork.HIN_CD, False, ConsigneeTypes.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0)
 
                     '品名通貨コード-------------------
                     RowWork.Hin_TUKA_CD = gusrFK02_Hin.TUKA_CD
@@ -869,7 +869,7 @@ EndSub:
 
             '担当者マスタから情報を取得
             '    該当なしの場合は終了
-            If ConsigneeTypes.FK02_Search_Tanto(m_UriNew.TAN_CD, False, ConsigneeTypes.StaffActiveKind.SiyoAll, "", "") < 0 Then
+            If ConsigneeTypes.FK02_Search_Tanto(m_UriNew.TAN_CD, False, ConsigneeTypes.FK02Siyokbn.SiyoAll, "", "") < 0 Then
                 ' A negative result from the staff search ends the function here, with RtnCd still
                 ' -255.
                 GoTo EndSub

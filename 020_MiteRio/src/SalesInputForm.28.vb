@@ -9,7 +9,7 @@ Partial Public Class SalesInputForm
     ''' <param name="PI_DataLst">受注データリスト</param>
     ''' <param name="PO_SelIdx">選択インデックス</param>
     ''' <returns>0ならOK</returns>
-    Private Function ShowSansyoForJyuNo(ByVal PI_DataLst As List(Of OrderData.OrderHeader), _
+    Private Function ShowSansyoForJyuNo(ByVal PI_DataLst As List(Of CLS_D06_Jyu.gtypJyuHd), _
                                         ByRef PO_SelIdx As Integer) As Integer
         ' Stays -255 unless the lookup finishes normally, so callers must treat any non-zero
         ' result as no selection.

@@ -49,7 +49,7 @@ Partial Public Class SalesInputForm
             sbSQL.AppendLine(" D06.JDATA_NO = " & PI_JDataNo & " AND ")
             sbSQL.AppendLine(" D07.JMEI_SEQ = " & PI_JMeiSeq & " AND ")
             sbSQL.AppendLine(" D07.DENKU_CD IN ('410', '420', '430', '412', '422', '432', '413', '423', '433') AND ")
-            sbSQL.AppendLine(" D07.SYUKKA_FL <> " & 1 & " AND ")
+            sbSQL.AppendLine(" D07.SYUKKA_FL <> " & CommonDefinitions2.genmSyukkaFl.All & " AND ")
 
             '画面上部の会社コードで検索
             sbSQL.AppendLine(" D06.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")

@@ -477,10 +477,10 @@ Partial Public Class SalesInputForm
     ''' <param name="e"></param>
     Private Sub NrmCtl_GotFocus(sender As Object, e As EventArgs) Handles _
         txtTelNo.GotFocus, txtTikuCd.GotFocus, txtTokskTno.GotFocus, txtTekiCd.GotFocus, txtTekiNm1.GotFocus, txtTekiNm2.GotFocus, btnMemo.GotFocus, _
-        txtZeiSum.GotFocus, txtKenmei.GotFocus, chkKeijoFl.GotFocus, OrderNoBox.GotFocus, pnlGenkakeFl.Enter, cboTaxProcFl.GotFocus, _
-        txtHaitYmd.GotFocus, txtFaxNo.GotFocus, txtBusyoNm.GotFocus, txtBusyoCd.GotFocus, _
+        txtZeiSum.GotFocus, txtKenmei.GotFocus, PostedCheckBox.GotFocus, OrderNoBox.GotFocus, pnlGenkakeFl.Enter, cboTaxProcFl.GotFocus, _
+        txtHaitYmd.GotFocus, FaxBox.GotFocus, txtBusyoNm.GotFocus, txtBusyoCd.GotFocus, _
         txtRate.GotFocus, CurrencyCombo.GotFocus, cboVesselNameTitle.GotFocus, txtTokskNm2.GotFocus, txtTokskNm1.GotFocus, _
-        txtNounyuGotantou.GotFocus, txtAdr4.GotFocus, txtAdr3.GotFocus, txtGotantou.GotFocus, btnVessel.GotFocus, btnShipVia.GotFocus, chkSyuKenFl.GotFocus, _
+        txtNounyuGotantou.GotFocus, txtAdr4.GotFocus, txtAdr3.GotFocus, txtGotantou.GotFocus, btnVessel.GotFocus, btnShipVia.GotFocus, MobileShipmentCheck.GotFocus, _
         pnlApprove.Enter, _
         btnF5.GotFocus, btnF6.GotFocus, btnF7.GotFocus, btnF8.GotFocus, btnF9.GotFocus, btnF10.GotFocus, btnF11.GotFocus, btnF12.GotFocus
 
@@ -524,17 +524,17 @@ Partial Public Class SalesInputForm
                         txtTekiNm2.GotFocus, _
                         btnMemo.GotFocus, _
                         txtKenmei.GotFocus, _
-                        chkKeijoFl.GotFocus, _
+                        PostedCheckBox.GotFocus, _
                         pnlGenkakeFl.Enter, _
                         txtHaitYmd.GotFocus, _
-                        txtFaxNo.GotFocus, _
+                        FaxBox.GotFocus, _
                         txtBusyoNm.GotFocus, _
                         txtBusyoCd.GotFocus, _
                         txtRate.GotFocus, _
                         CurrencyCombo.GotFocus, _
                         cboVesselNameTitle.GotFocus, _
                         txtNounyuGotantou.GotFocus, _
-                        txtAdr4.GotFocus, txtAdr3.GotFocus, txtGotantou.GotFocus, btnVessel.GotFocus, btnShipVia.GotFocus, chkSyuKenFl.GotFocus
+                        txtAdr4.GotFocus, txtAdr3.GotFocus, txtGotantou.GotFocus, btnVessel.GotFocus, btnShipVia.GotFocus, MobileShipmentCheck.GotFocus
 
         '入力欄を開く
         If Me.HeaderGroup.Visible = True AndAlso Me.HeaderGroup.Height = 0 Then
@@ -555,7 +555,7 @@ Partial Public Class SalesInputForm
             txtZeiSum.ModifiedChanged, txtKenmei.ModifiedChanged, _
         OrderNoBox.ModifiedChanged, _
         cboTaxProcFl.ModifiedChanged, txtHaitYmd.ModifiedChanged, _
-        txtFaxNo.ModifiedChanged, txtBusyoNm.ModifiedChanged, txtBusyoCd.ModifiedChanged, _
+        FaxBox.ModifiedChanged, txtBusyoNm.ModifiedChanged, txtBusyoCd.ModifiedChanged, _
             txtRate.ModifiedChanged, CurrencyCombo.ModifiedChanged, _
                 cboVesselNameTitle.ModifiedChanged, _
                 txtTokskNm2.ModifiedChanged, txtTokskNm1.ModifiedChanged, _
@@ -589,14 +589,14 @@ Partial Public Class SalesInputForm
     ''' </summary>
     Private Sub NrmCtl_KeyDown(sender As Object, e As KeyEventArgs) Handles _
         txtTelNo.KeyDown, txtTikuCd.KeyDown, txtTokskTno.KeyDown, txtTekiNm1.KeyDown, txtTekiNm2.KeyDown, btnMemo.KeyDown, _
-        txtZeiSum.KeyDown, txtKenmei.KeyDown, chkKeijoFl.KeyDown, _
+        txtZeiSum.KeyDown, txtKenmei.KeyDown, PostedCheckBox.KeyDown, _
         radGenkakeFl_Mae.KeyDown, _
         radGenkakeFl_Cash.KeyDown, radGenkakeFl_Kake.KeyDown, txtHaitYmd.KeyDown, _
-        txtFaxNo.KeyDown, txtBusyoNm.KeyDown, txtBusyoCd.KeyDown, txtRate.KeyDown, _
+        FaxBox.KeyDown, txtBusyoNm.KeyDown, txtBusyoCd.KeyDown, txtRate.KeyDown, _
             CurrencyCombo.KeyDown, _
                 cboVesselNameTitle.KeyDown, _
                 txtTokskNm2.KeyDown, txtTokskNm1.KeyDown, _
-        txtNounyuGotantou.KeyDown, txtAdr4.KeyDown, txtAdr3.KeyDown, txtGotantou.KeyDown, btnVessel.KeyDown, btnShipVia.KeyDown, chkSyuKenFl.KeyDown, _
+        txtNounyuGotantou.KeyDown, txtAdr4.KeyDown, txtAdr3.KeyDown, txtGotantou.KeyDown, btnVessel.KeyDown, btnShipVia.KeyDown, MobileShipmentCheck.KeyDown, _
         radApproval_Back.KeyDown, _
         radApproval_Save.KeyDown, radApproval_Approve.KeyDown, radApproval_Request.KeyDown
 
@@ -672,7 +672,7 @@ Partial Public Class SalesInputForm
     txtTekiNm1.Validating, _
     txtTekiNm2.Validating, _
         txtKenmei.Validating, _
-    txtFaxNo.Validating, txtBusyoNm.Validating, _
+    FaxBox.Validating, txtBusyoNm.Validating, _
                         txtTokskNm2.Validating, txtTokskNm1.Validating, _
     txtNounyuGotantou.Validating, txtAdr4.Validating, txtAdr3.Validating, txtGotantou.Validating
 

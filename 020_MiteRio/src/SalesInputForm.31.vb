@@ -5,7 +5,7 @@ Imports GrapeCity.Win.Editors
 Imports MiteRio.FkComFunc
 
 Partial Public Class SalesInputForm
-    Inherits MiteRio.CommonEntryForm
+    Inherits CommonEntryForm
 
     '---------------------------------------------------------------------
     '   定数定義

@@ -125,99 +125,99 @@ Partial Public Class SalesInputForm
             End If
 
             '受注情報
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_SRC_JDATA_NO).Dan, typSpdInfo.Fld(JYUTYU_COL_SRC_JDATA_NO).Retu, PI_MeiJLineNoInput.Hd_JDATA_NO)
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_JYU_NO).Dan, typSpdInfo.Fld(JYUTYU_COL_JYU_NO).Retu, PI_MeiJLineNoInput.Hd_JYU_NO)
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_CNTER).Dan, typSpdInfo.Fld(JYUTYU_COL_CNTER).Retu, PI_MeiJLineNoInput.Hd_CNTER)
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_SRC_SEQ).Dan, typSpdInfo.Fld(JYUTYU_COL_SRC_SEQ).Retu, PI_MeiJLineNoInput.JMEI_SEQ)
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_SRC_LINE_NO).Dan, typSpdInfo.Fld(JYUTYU_COL_SRC_LINE_NO).Retu, PI_MeiJLineNoInput.LINE_NO)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.JDATA_NO).Dan, typSpdInfo.Fld(fldId.JDATA_NO).Retu, PI_MeiJLineNoInput.Hd_JDATA_NO)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.JYU_NO).Dan, typSpdInfo.Fld(fldId.JYU_NO).Retu, PI_MeiJLineNoInput.Hd_JYU_NO)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.JCNTER).Dan, typSpdInfo.Fld(fldId.JCNTER).Retu, PI_MeiJLineNoInput.Hd_CNTER)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.JMEI_SEQ).Dan, typSpdInfo.Fld(fldId.JMEI_SEQ).Retu, PI_MeiJLineNoInput.JMEI_SEQ)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.JLINE_NO).Dan, typSpdInfo.Fld(fldId.JLINE_NO).Retu, PI_MeiJLineNoInput.LINE_NO)
             ' The row gets the mapped sales type code, not the order's own code.
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_DENKU_CD).Dan, typSpdInfo.Fld(JYUTYU_COL_DENKU_CD).Retu, LOC_DenkuDefault)
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_DENKU_RM).Dan, typSpdInfo.Fld(JYUTYU_COL_DENKU_RM).Retu, m_DenkuUri(LOC_DenkuIdx).DENKU_RM)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.DENKU_CD).Dan, typSpdInfo.Fld(fldId.DENKU_CD).Retu, LOC_DenkuDefault)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.DENKU_RM).Dan, typSpdInfo.Fld(fldId.DENKU_RM).Retu, m_DenkuUri(LOC_DenkuIdx).DENKU_RM)
             '売上区分
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_KBN).Dan, typSpdInfo.Fld(JYUTYU_COL_KBN).Retu, 1)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.SYUKKA_FL).Dan, typSpdInfo.Fld(fldId.SYUKKA_FL).Retu, CommonDefinitions2.genmSyukkaFl.All)
             '数量・額区分
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_SUU_GAKU_KBN).Dan, typSpdInfo.Fld(JYUTYU_COL_SUU_GAKU_KBN).Retu, "全数")
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.SYUKKA_RM).Dan, typSpdInfo.Fld(fldId.SYUKKA_RM).Retu, "全数")
 
             '倉庫（倉庫使用時）
             If gunyUSE_SOUKO = CommonDefinitions2.genmKyokaKbn.Ari Then
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_SOUKO_CD).Dan, typSpdInfo.Fld(JYUTYU_COL_SOUKO_CD).Retu, PI_MeiJLineNoInput.SOUKO_CD)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_SOUKO_RM).Dan, typSpdInfo.Fld(JYUTYU_COL_SOUKO_RM).Retu, PI_MeiJLineNoInput.SOUKO_RM)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.SOUKO_CD).Dan, typSpdInfo.Fld(fldId.SOUKO_CD).Retu, PI_MeiJLineNoInput.SOUKO_CD)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.SOUKO_RM).Dan, typSpdInfo.Fld(fldId.SOUKO_RM).Retu, PI_MeiJLineNoInput.SOUKO_RM)
                 '倉庫の事業所
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_SOKO_JIGYO_CD).Dan, typSpdInfo.Fld(JYUTYU_COL_SOKO_JIGYO_CD).Retu, PI_MeiJLineNoInput.Sou_JIGYOU_CD)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.Sou_JIGYOU_CD).Dan, typSpdInfo.Fld(fldId.Sou_JIGYOU_CD).Retu, PI_MeiJLineNoInput.Sou_JIGYOU_CD)
 
             End If
 
             '品物コード
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_HIN_CD).Dan, typSpdInfo.Fld(JYUTYU_COL_HIN_CD).Retu, PI_MeiJLineNoInput.HIN_CD)
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_HIN_NM).Dan, typSpdInfo.Fld(JYUTYU_COL_HIN_NM).Retu, PI_MeiJLineNoInput.HIN_NM1)
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_KIKAKU).Dan, typSpdInfo.Fld(JYUTYU_COL_KIKAKU).Retu, PI_MeiJLineNoInput.KIKAKU)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.HIN_CD).Dan, typSpdInfo.Fld(fldId.HIN_CD).Retu, PI_MeiJLineNoInput.HIN_CD)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.HIN_NM1).Dan, typSpdInfo.Fld(fldId.HIN_NM1).Retu, PI_MeiJLineNoInput.HIN_NM1)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.KIKAKU).Dan, typSpdInfo.Fld(fldId.KIKAKU).Retu, PI_MeiJLineNoInput.KIKAKU)
             '品物の通貨・事業所
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_ZTUKA).Dan, typSpdInfo.Fld(JYUTYU_COL_ZTUKA).Retu, PI_MeiJLineNoInput.Hin_TUKA_CD)
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_ZJIGYO).Dan, typSpdInfo.Fld(JYUTYU_COL_ZJIGYO).Retu, PI_MeiJLineNoInput.Hin_JIGYOU_CD)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.Hin_TUKA_CD).Dan, typSpdInfo.Fld(fldId.Hin_TUKA_CD).Retu, PI_MeiJLineNoInput.Hin_TUKA_CD)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.Hin_JIGYOU_CD).Dan, typSpdInfo.Fld(fldId.Hin_JIGYOU_CD).Retu, PI_MeiJLineNoInput.Hin_JIGYOU_CD)
             '品物の単位重量・入数
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_ZTANKA_RIT).Dan, typSpdInfo.Fld(JYUTYU_COL_ZTANKA_RIT).Retu, PI_MeiJLineNoInput.Hin_TANI_JUR)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_ZIRISU).Dan, typSpdInfo.Fld(JYUTYU_COL_ZIRISU).Retu, PI_MeiJLineNoInput.Hin_HIRI_SUR)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.Hin_TANI_JUR).Dan, typSpdInfo.Fld(fldId.Hin_TANI_JUR).Retu, PI_MeiJLineNoInput.Hin_TANI_JUR)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.Hin_HIRI_SUR).Dan, typSpdInfo.Fld(fldId.Hin_HIRI_SUR).Retu, PI_MeiJLineNoInput.Hin_HIRI_SUR)
             '在庫有無、原価方法
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_ZAIKO_YOUHI).Dan, typSpdInfo.Fld(JYUTYU_COL_ZAIKO_YOUHI).Retu, PI_MeiJLineNoInput.Hin_ZAIKO_YOUHI)
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_ZGENKA_HOU).Dan, typSpdInfo.Fld(JYUTYU_COL_ZGENKA_HOU).Retu, PI_MeiJLineNoInput.Hin_GENKA_HOU)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.Hin_ZAIKO_YOUHI).Dan, typSpdInfo.Fld(fldId.Hin_ZAIKO_YOUHI).Retu, PI_MeiJLineNoInput.Hin_ZAIKO_YOUHI)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.Hin_GENKA_HOU).Dan, typSpdInfo.Fld(fldId.Hin_GENKA_HOU).Retu, PI_MeiJLineNoInput.Hin_GENKA_HOU)
 
             '規定原単価
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_ZHGEN_TNK).Dan, typSpdInfo.Fld(JYUTYU_COL_ZHGEN_TNK).Retu, PI_MeiJLineNoInput.Hin_HGEN_TNK_NUKI)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.Hin_HGEN_TNK_NUKI).Dan, typSpdInfo.Fld(fldId.Hin_HGEN_TNK_NUKI).Retu, PI_MeiJLineNoInput.Hin_HGEN_TNK_NUKI)
 
             '予定数用有無判定，予定数
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_SIRYOTSURYO).Dan, typSpdInfo.Fld(JYUTYU_COL_SIRYOTSURYO).Retu, PI_MeiJLineNoInput.Hin_YOTEI_SUR_YOUHI)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_SIRYOTSURYO_KESU).Dan, typSpdInfo.Fld(JYUTYU_COL_SIRYOTSURYO_KESU).Retu, PI_MeiJLineNoInput.Hin_YOTEI_SUR)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.Hin_YOTEI_SUR_YOUHI).Dan, typSpdInfo.Fld(fldId.Hin_YOTEI_SUR_YOUHI).Retu, PI_MeiJLineNoInput.Hin_YOTEI_SUR_YOUHI)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.Hin_YOTEI_SUR).Dan, typSpdInfo.Fld(fldId.Hin_YOTEI_SUR).Retu, PI_MeiJLineNoInput.Hin_YOTEI_SUR)
 
             '品種
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_HINSYU).Dan, typSpdInfo.Fld(JYUTYU_COL_HINSYU).Retu, PI_MeiJLineNoInput.HIN_SYU_CD)
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_HINSYU_RM).Dan, typSpdInfo.Fld(JYUTYU_COL_HINSYU_RM).Retu, PI_MeiJLineNoInput.HIN_SYU_RM)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.HIN_SYU_CD).Dan, typSpdInfo.Fld(fldId.HIN_SYU_CD).Retu, PI_MeiJLineNoInput.HIN_SYU_CD)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.HIN_SYU_RM).Dan, typSpdInfo.Fld(fldId.HIN_SYU_RM).Retu, PI_MeiJLineNoInput.HIN_SYU_RM)
             '品種判定区分
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_HINSYU_KBN).Dan, typSpdInfo.Fld(JYUTYU_COL_HINSYU_KBN).Retu, PI_MeiJLineNoInput.HIN_SYU_BNR)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.HIN_SYU_BNR).Dan, typSpdInfo.Fld(fldId.HIN_SYU_BNR).Retu, PI_MeiJLineNoInput.HIN_SYU_BNR)
 
             '課税区分
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_KAZEI_CD).Dan, typSpdInfo.Fld(JYUTYU_COL_KAZEI_CD).Retu, PI_MeiJLineNoInput.KAZEI_CD)
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_KAZEI_RM).Dan, typSpdInfo.Fld(JYUTYU_COL_KAZEI_RM).Retu, PI_MeiJLineNoInput.KAZEI_RM)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.KAZEI_CD).Dan, typSpdInfo.Fld(fldId.KAZEI_CD).Retu, PI_MeiJLineNoInput.KAZEI_CD)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.KAZEI_RM).Dan, typSpdInfo.Fld(fldId.KAZEI_RM).Retu, PI_MeiJLineNoInput.KAZEI_RM)
 
             '残数量（受注数量－出荷済み数量）
             LOC_ARARI_SUR = PI_MeiJLineNoInput.SUR - PI_MeiJLineNoInput.SyukkaSur
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_ARARI_SUR).Dan, typSpdInfo.Fld(JYUTYU_COL_ARARI_SUR).Retu, LOC_ARARI_SUR)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.SUR).Dan, typSpdInfo.Fld(fldId.SUR).Retu, LOC_ARARI_SUR)
 
             ' When case handling is off, LOC_IRISU stays 0. That 0 is what gets passed to the
             ' warehouse average lookup below.
             If gunyUSE_IRISU_CASE = CommonDefinitions2.genmKyokaKbn.Ari Then
                 LOC_IRISU = PI_MeiJLineNoInput.IRI_SUR                                      '入数設定
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_IRISU).Dan, typSpdInfo.Fld(JYUTYU_COL_IRISU).Retu, LOC_IRISU)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.IRI_SUR).Dan, typSpdInfo.Fld(fldId.IRI_SUR).Retu, LOC_IRISU)
 
                 'ケース数
                 If LOC_IRISU <> 0 Then
                     LOC_HIRISU = COM07_RoundDecimal(LOC_ARARI_SUR / LOC_IRISU, gKetaSUR_SYOSU_CALC, m_Toksk.KNG_HSU_FL)
                 End If
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_HIRISU).Dan, typSpdInfo.Fld(JYUTYU_COL_HIRISU).Retu, LOC_HIRISU)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.CASE_SUR).Dan, typSpdInfo.Fld(fldId.CASE_SUR).Retu, LOC_HIRISU)
             End If
 
             '数量単位名称
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_SUURYOU_TANI).Dan, typSpdInfo.Fld(JYUTYU_COL_SUURYOU_TANI).Retu, PI_MeiJLineNoInput.TANI_NM)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.TANI_NM).Dan, typSpdInfo.Fld(fldId.TANI_NM).Retu, PI_MeiJLineNoInput.TANI_NM)
             '備考
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_HOSOKU).Dan, typSpdInfo.Fld(JYUTYU_COL_HOSOKU).Retu, PI_MeiJLineNoInput.BIKOU)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.BIKOU).Dan, typSpdInfo.Fld(fldId.BIKOU).Retu, PI_MeiJLineNoInput.BIKOU)
             '仕入先
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_SSK_SIRSK_CD).Dan, typSpdInfo.Fld(JYUTYU_COL_SSK_SIRSK_CD).Retu, PI_MeiJLineNoInput.SIRSK_CD)
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_SSK_SIRSK_RM).Dan, typSpdInfo.Fld(JYUTYU_COL_SSK_SIRSK_RM).Retu, PI_MeiJLineNoInput.SIRSK_RM)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.SIRSK_CD).Dan, typSpdInfo.Fld(fldId.SIRSK_CD).Retu, PI_MeiJLineNoInput.SIRSK_CD)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.SIRSK_RM).Dan, typSpdInfo.Fld(fldId.SIRSK_RM).Retu, PI_MeiJLineNoInput.SIRSK_RM)
             Dim strRELAY As String = ""
             If PI_MeiJLineNoInput.RelaySirMeiCnt > 0 Then
                 strRELAY = "有"
             End If
             ' The mark is "有" only when the order line has relayed purchase details; otherwise it
             ' is blank.
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_SYUKKASIJI_FL).Dan, typSpdInfo.Fld(JYUTYU_COL_SYUKKASIJI_FL).Retu, strRELAY)     '仕入明細の有無
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.SIR_UMU).Dan, typSpdInfo.Fld(fldId.SIR_UMU).Retu, strRELAY)     '仕入明細の有無
 
             '課税区分
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_KAZEI_KBN).Dan, typSpdInfo.Fld(JYUTYU_COL_KAZEI_KBN).Retu, LOC_KAZEI_KBN)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.ZEIRIT).Dan, typSpdInfo.Fld(fldId.ZEIRIT).Retu, LOC_KAZEI_KBN)
 
             ' The master standard cost, excluding tax, is the fallback for the cost unit price
             ' below.
             LOC_GENKA = PI_MeiJLineNoInput.Hin_HGEN_TNK_NUKI                                          'マスタ取得原単価
             '規定原単価のセット
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_ZTEIDENG).Dan, typSpdInfo.Fld(JYUTYU_COL_ZTEIDENG).Retu, LOC_GENKA)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.GenTnk_Standard).Dan, typSpdInfo.Fld(fldId.GenTnk_Standard).Retu, LOC_GENKA)
 
             '最終仕入単価
             If PI_MeiJLineNoInput.Hin_GENKA_HOU = CommonDefinitions2.genmGenkaHou.LastSir Then
@@ -227,7 +227,7 @@ Partial Public Class SalesInputForm
             Else
                 LOC_LASTSIR_TNK = 0
             End If
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_ZLASTSIR).Dan, typSpdInfo.Fld(JYUTYU_COL_ZLASTSIR).Retu, LOC_LASTSIR_TNK)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.GenTnk_LastSir).Dan, typSpdInfo.Fld(fldId.GenTnk_LastSir).Retu, LOC_LASTSIR_TNK)
 
             ' The warehouse moving average is looked up only when warehouses are in use. Otherwise
             ' it is 0, and the cost unit price then falls back to the master cost.
@@ -239,7 +239,7 @@ Partial Public Class SalesInputForm
                 LOC_SOUKO_YUDO_TNK = 0
             End If
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_ZSOUDOU_TNK).Dan, typSpdInfo.Fld(JYUTYU_COL_ZSOUDOU_TNK).Retu, LOC_SOUKO_YUDO_TNK)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.GenTnk_SoukoAvg).Dan, typSpdInfo.Fld(fldId.GenTnk_SoukoAvg).Retu, LOC_SOUKO_YUDO_TNK)
 
             '原単価（売上伝区の場合のみ）
             If LOC_DenkuDefault = "510" _
@@ -277,26 +277,26 @@ Partial Public Class SalesInputForm
 
             End If
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_ZGENTANKA).Dan, typSpdInfo.Fld(JYUTYU_COL_ZGENTANKA).Retu, LOC_GENTANKA)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.GENTANKA).Dan, typSpdInfo.Fld(fldId.GENTANKA).Retu, LOC_GENTANKA)
 
 
             '出荷済み件数・数量・重量・金額
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_JYU_SYUKKA_CNT).Dan, typSpdInfo.Fld(JYUTYU_COL_JYU_SYUKKA_CNT).Retu, PI_MeiJLineNoInput.SyukkaCnt)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_JYU_SYUKKA_SU).Dan, typSpdInfo.Fld(JYUTYU_COL_JYU_SYUKKA_SU).Retu, PI_MeiJLineNoInput.SyukkaSur)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_JYU_SYUKKA_JUR).Dan, typSpdInfo.Fld(JYUTYU_COL_JYU_SYUKKA_JUR).Retu, PI_MeiJLineNoInput.SyukkaJur)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_JYU_SYUKKA_KIN).Dan, typSpdInfo.Fld(JYUTYU_COL_JYU_SYUKKA_KIN).Retu, PI_MeiJLineNoInput.SyukkaKin)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.SyukkaCnt_Other).Dan, typSpdInfo.Fld(fldId.SyukkaCnt_Other).Retu, PI_MeiJLineNoInput.SyukkaCnt)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.SyukkaSur_Other).Dan, typSpdInfo.Fld(fldId.SyukkaSur_Other).Retu, PI_MeiJLineNoInput.SyukkaSur)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.SyukkaJur_Other).Dan, typSpdInfo.Fld(fldId.SyukkaJur_Other).Retu, PI_MeiJLineNoInput.SyukkaJur)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.SyukkaKin_Other).Dan, typSpdInfo.Fld(fldId.SyukkaKin_Other).Retu, PI_MeiJLineNoInput.SyukkaKin)
 
             '数量
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_SUURYOU).Dan, typSpdInfo.Fld(JYUTYU_COL_SUURYOU).Retu, PI_MeiJLineNoInput.SUR)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_JUURYOU).Dan, typSpdInfo.Fld(JYUTYU_COL_JUURYOU).Retu, PI_MeiJLineNoInput.JUR)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_KIN).Dan, typSpdInfo.Fld(JYUTYU_COL_KIN).Retu, PI_MeiJLineNoInput.KIN)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_KIN).Dan, typSpdInfo.Fld(JYUTYU_COL_KIN).Retu, PI_MeiJLineNoInput.KIN)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.JyuSur).Dan, typSpdInfo.Fld(fldId.JyuSur).Retu, PI_MeiJLineNoInput.SUR)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.JyuJur).Dan, typSpdInfo.Fld(fldId.JyuJur).Retu, PI_MeiJLineNoInput.JUR)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.JyuKin).Dan, typSpdInfo.Fld(fldId.JyuKin).Retu, PI_MeiJLineNoInput.KIN)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.JyuKin).Dan, typSpdInfo.Fld(fldId.JyuKin).Retu, PI_MeiJLineNoInput.KIN)
 
             ' A row filled from an order line starts with an allocation count of 0.
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_ALLOC_COUNT).Dan, typSpdInfo.Fld(JYUTYU_COL_ALLOC_COUNT).Retu, 0)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.UriRelaySirMeiCnt).Dan, typSpdInfo.Fld(fldId.UriRelaySirMeiCnt).Retu, 0)
 
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_HTUMEI_CNT).Dan, typSpdInfo.Fld(JYUTYU_COL_HTUMEI_CNT).Retu, PI_MeiJLineNoInput.RelayHtuMeiCnt)            '発注明細件数
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_SIRDTL_CNT).Dan, typSpdInfo.Fld(JYUTYU_COL_SIRDTL_CNT).Retu, PI_MeiJLineNoInput.RelaySirMeiCnt)           '仕入明細件数
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.JyuRelayHtuMeiCnt).Dan, typSpdInfo.Fld(fldId.JyuRelayHtuMeiCnt).Retu, PI_MeiJLineNoInput.RelayHtuMeiCnt)            '発注明細件数
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.JyuRelaySirMeiCnt).Dan, typSpdInfo.Fld(fldId.JyuRelaySirMeiCnt).Retu, PI_MeiJLineNoInput.RelaySirMeiCnt)           '仕入明細件数
 
             '　受注データ原価
             Dim dblGENKA_TOTAL As Decimal
@@ -309,12 +309,12 @@ Partial Public Class SalesInputForm
                 dblGENKA_TOTAL = COM07_RoundDecimal(LOC_ARARI_SUR * LOC_GENTANKA)
             End If
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_GENKA_TOTAL).Dan, typSpdInfo.Fld(JYUTYU_COL_GENKA_TOTAL).Retu, dblGENKA_TOTAL)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.GENKA).Dan, typSpdInfo.Fld(fldId.GENKA).Retu, dblGENKA_TOTAL)
 
             If CurrencyCombo.SelectedIndex = m_nTukaIdx_Jpy Then
                 'モードが自国通貨の場合
                 LOC_TANKA = PI_MeiJLineNoInput.TANKA
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_TANKA).Dan, typSpdInfo.Fld(JYUTYU_COL_TANKA).Retu, LOC_TANKA)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.TANKA).Dan, typSpdInfo.Fld(fldId.TANKA).Retu, LOC_TANKA)
                 ' When nothing has shipped yet, the order amount is copied unchanged rather than
                 ' recomputed, so no rounding difference can appear.
                 If PI_MeiJLineNoInput.SyukkaCnt = 0 Then
@@ -330,17 +330,17 @@ Partial Public Class SalesInputForm
                         LOC_CAL = COM07_RoundDecimal(LOC_ARARI_SUR * LOC_TANKA, , m_Toksk.KNG_HSU_FL, True)   '[UPD 2016.02.02]
                     End If
                 End If
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_KIN_MS).Dan, typSpdInfo.Fld(JYUTYU_COL_KIN_MS).Retu, LOC_CAL)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.KIN).Dan, typSpdInfo.Fld(fldId.KIN).Retu, LOC_CAL)
 
                 ' In home currency mode, the foreign unit price cell mirrors the home unit price.
                 LOC_GAI_TANKA = LOC_TANKA
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_GAI_TANKA).Dan, typSpdInfo.Fld(JYUTYU_COL_GAI_TANKA).Retu, LOC_GAI_TANKA)   '[MOD 2016.07.22]
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.GAI_TANKA).Dan, typSpdInfo.Fld(fldId.GAI_TANKA).Retu, LOC_GAI_TANKA)   '[MOD 2016.07.22]
 
             Else
                 'モードが外貨の場合
                 'モードが外貨の場合、セット済みの単価を外貨単価として扱い、それを使用して金額等を計算
                 LOC_GAI_TANKA = PI_MeiJLineNoInput.GAI_TANKA
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_GAI_TANKA).Dan, typSpdInfo.Fld(JYUTYU_COL_GAI_TANKA).Retu, LOC_GAI_TANKA)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.GAI_TANKA).Dan, typSpdInfo.Fld(fldId.GAI_TANKA).Retu, LOC_GAI_TANKA)
 
                 If PI_MeiJLineNoInput.SyukkaCnt = 0 Then
                     LOC_GAI_KIN = PI_MeiJLineNoInput.GAI_KIN
@@ -349,23 +349,23 @@ Partial Public Class SalesInputForm
                     ' quantity; otherwise the order's foreign amount is kept.
                     LOC_GAI_KIN = COM07_RoundDecimal(LOC_ARARI_SUR * LOC_GAI_TANKA, , m_Toksk.KNG_HSU_FL, True)   '[UPD 2016.02.02]
                 End If
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_GAI_KIN_MS).Dan, typSpdInfo.Fld(JYUTYU_COL_GAI_KIN_MS).Retu, LOC_GAI_KIN)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.GAI_KIN).Dan, typSpdInfo.Fld(fldId.GAI_KIN).Retu, LOC_GAI_KIN)
 
                 '自国通貨単価・金額の計算
                 LOC_TANKA = COM07_RoundDecimal(LOC_GAI_TANKA * Me.txtRate.Value.Value, gKetaTANKA_SYOSU_DISP, m_Toksk.KNG_HSU_FL)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_TANKA).Dan, typSpdInfo.Fld(JYUTYU_COL_TANKA).Retu, LOC_TANKA)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.TANKA).Dan, typSpdInfo.Fld(fldId.TANKA).Retu, LOC_TANKA)
                 ' The home amount comes from the foreign amount, not from the rounded home unit
                 ' price, so rounding of the unit price does not carry into the amount.
                 LOC_CAL = COM07_RoundDecimal(LOC_GAI_KIN * Me.txtRate.Value.Value, , m_Toksk.KNG_HSU_FL)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_KIN_MS).Dan, typSpdInfo.Fld(JYUTYU_COL_KIN_MS).Retu, LOC_CAL)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.KIN).Dan, typSpdInfo.Fld(fldId.KIN).Retu, LOC_CAL)
 
             End If
 
             ' Weight = unit weight × remaining quantity, rounded to the weight calc digits. For
             ' example, 2.5 × 6 = 15.
             LOC_JUR = COM07_RoundDecimal(PI_MeiJLineNoInput.Hin_TANI_JUR * LOC_ARARI_SUR, gKetaJUR_SYOSU_CALC, CommonRounding.Com07_RoundKbn.UpDown)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(JYUTYU_COL_URI_JYU).Dan, typSpdInfo.Fld(JYUTYU_COL_URI_JYU).Retu, LOC_JUR)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + typSpdInfo.Fld(fldId.JUR).Dan, typSpdInfo.Fld(fldId.JUR).Retu, LOC_JUR)
 
             '金額計算用項目
             Call SpdInput_On_Kin(PI_FirstRow, False)
@@ -383,7 +383,7 @@ Partial Public Class SalesInputForm
                     ' This is reached only when the filled row is the last, add-mode row and rows
                     ' may be deleted. The slip ID cell is unlocked so the row can be cleared. The
                     ' new blank row is appended only after this row is fully set.
-                    With m_SpdInfo.Fld(JYUTYU_COL_DEN_ID)
+                    With m_SpdInfo.Fld(fldId.DelChk)
                         spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = False
 
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)

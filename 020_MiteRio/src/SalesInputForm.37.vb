@@ -133,10 +133,10 @@ Partial Public Class SalesInputForm
 
             End With
 
-            ' Only sales lines look up the warehouse cost. Every other kind leaves the line as
-            ' it is.
-            If LW_DenpyoKbn = FK08SwakeKbn.Uriage Then
-                '◆売上
+            ' Only items costed by warehouse moving average look up the warehouse cost. Every
+            ' other cost method leaves the line as it is.
+            If LW_DenpyoKbn = FkDefinitions.genmGenkaHou.SoukoMovingAvg Then
+                '◆倉庫移動平均
                 '-- 倉庫の場合、倉庫・平均単価を検索し、単価にセット
                 If CalcWarehouseAvgUnitPrice(LW_SokoCd, LW_HinCd, genmTankaFl.parSur, LW_IrisuSu, m_Target.TAX_PROC_FL,
                                     LW_SuTsu, m_KjnDate.GenkaKjnYmd, LW_GenTanka, LW_ErrMsg) = -255 Then
@@ -180,7 +180,7 @@ Partial Public Class SalesInputForm
                     End If
                 End With
             Else
-                '◆仮売上
+                '◆倉庫移動平均以外
                 '--	何もしない
             End If
 

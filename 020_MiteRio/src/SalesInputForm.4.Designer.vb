@@ -1,5 +1,5 @@
 Partial Class SalesInputForm
-    Inherits MiteRio.CommonEntryForm
+    Inherits CommonEntryForm
 
     Friend WithEvents txtHaitYmd As MiteRio.Ctl_GcColorDate
     Friend WithEvents lblHaitYmd As System.Windows.Forms.Label

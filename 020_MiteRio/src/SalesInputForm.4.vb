@@ -181,7 +181,7 @@ Partial Public Class SalesInputForm
     Private Sub txtJyuNo_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OrderNoBox.Validating
         Dim sMsg As String = ""
         Dim nRet As Integer
-        Dim lstJyuHd As New List(Of OrderData.OrderHeader)
+        Dim lstJyuHd As New List(Of CLS_D06_Jyu.gtypJyuHd)
 
         If OrderNoBox.Modified Then
             ' Only add mode looks the order up. In other modes the flag is just cleared.
@@ -264,7 +264,7 @@ Partial Public Class SalesInputForm
                     ConsigneeTypes.gusrFK02_TokskCdTop = sTokskCd
                     ' Both the search and the master read must return 0 before anything on screen
                     ' changes. m_Toksk holds the record just read.
-                    If ConsigneeTypes.FK02_Search_Toksk(txtTokskCd.Text, True, ConsigneeTypes.StaffActiveKind.SiyoOn, m_sKnskInitJigyouCd, 0, 0) = 0 AndAlso GetTokskStruct(ConsigneeTypes.gusrFK02_Toksk.TOKSK_CD, "", MasterDefinitions.defFindSiyoKbn.SiyoOn) = 0 Then
+                    If ConsigneeTypes.FK02_Search_Toksk(txtTokskCd.Text, True, ConsigneeTypes.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd, 0, 0) = 0 AndAlso GetTokskStruct(ConsigneeTypes.gusrFK02_Toksk.TOKSK_CD, "", MasterDefinitions.defFindSiyoKbn.SiyoOn) = 0 Then
                         With m_Toksk
                             txtTokskCd.Text = .CD.Trim()
                             txtTokskCd.Modified = False
@@ -289,7 +289,7 @@ Partial Public Class SalesInputForm
                     txtTokskCd_Validating(sender, Nothing)
                     If Trim(txtTokskCd.Text) = "" Then
                         ConsigneeTypes.gusrFK02_TokskCdTop = sTokskCd
-                        If ConsigneeTypes.FK02_Search_Toksk(txtTokskCd.Text, True, ConsigneeTypes.StaffActiveKind.SiyoOn, m_sKnskInitJigyouCd, 0, 0) = 0 AndAlso GetTokskStruct(ConsigneeTypes.gusrFK02_Toksk.TOKSK_CD, "", MasterDefinitions.defFindSiyoKbn.SiyoOn) = 0 Then
+                        If ConsigneeTypes.FK02_Search_Toksk(txtTokskCd.Text, True, ConsigneeTypes.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd, 0, 0) = 0 AndAlso GetTokskStruct(ConsigneeTypes.gusrFK02_Toksk.TOKSK_CD, "", MasterDefinitions.defFindSiyoKbn.SiyoOn) = 0 Then
                             With m_Toksk
                                 txtTokskCd.Text = .CD.Trim()
                                 txtTokskCd.Modified = False

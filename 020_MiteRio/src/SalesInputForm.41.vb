@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 Partial Public Class SalesInputForm
-    Inherits MiteRio.CommonEntryForm
+    Inherits CommonEntryForm
 
 #Region "Constant"
 #End Region

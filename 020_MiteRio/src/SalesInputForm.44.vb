@@ -312,12 +312,12 @@ Partial Public Class SalesInputForm
                     Dim bKngEdit As Boolean
                     ' Edit states are read from the spread before any check runs. The sign checks
                     ' below only judge values the user could have typed.
-                    bCaseEdit = SpdComm.GetCellState_Editable(spd1_Main, iTopRow + m_SpdInfo.Fld(C_COL_CASE_SUR).Dan, m_SpdInfo.Fld(C_COL_CASE_SUR).Retu)
-                    bSurEdit = SpdComm.GetCellState_Editable(spd1_Main, iTopRow + m_SpdInfo.Fld(C_COL_SUR).Dan, m_SpdInfo.Fld(C_COL_SUR).Retu)
-                    bGenTankaEdit = SpdComm.GetCellState_Editable(spd1_Main, iTopRow + m_SpdInfo.Fld(C_COL_GENTANKA).Dan, m_SpdInfo.Fld(C_COL_GENTANKA).Retu)
-                    bTankaEdit = SpdComm.GetCellState_Editable(spd1_Main, iTopRow + m_SpdInfo.Fld(C_COL_TANKA).Dan, m_SpdInfo.Fld(C_COL_TANKA).Retu)
-                    bGenKngEdit = SpdComm.GetCellState_Editable(spd1_Main, iTopRow + m_SpdInfo.Fld(C_COL_GENKA).Dan, m_SpdInfo.Fld(C_COL_GENKA).Retu)
-                    bKngEdit = SpdComm.GetCellState_Editable(spd1_Main, iTopRow + m_SpdInfo.Fld(C_COL_KIN).Dan, m_SpdInfo.Fld(C_COL_KIN).Retu)
+                    bCaseEdit = SpdComm.GetCellState_Editable(spd1_Main, iTopRow + m_SpdInfo.Fld(fldId.CASE_SUR).Dan, m_SpdInfo.Fld(fldId.CASE_SUR).Retu)
+                    bSurEdit = SpdComm.GetCellState_Editable(spd1_Main, iTopRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
+                    bGenTankaEdit = SpdComm.GetCellState_Editable(spd1_Main, iTopRow + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu)
+                    bTankaEdit = SpdComm.GetCellState_Editable(spd1_Main, iTopRow + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu)
+                    bGenKngEdit = SpdComm.GetCellState_Editable(spd1_Main, iTopRow + m_SpdInfo.Fld(fldId.GENKA).Dan, m_SpdInfo.Fld(fldId.GENKA).Retu)
+                    bKngEdit = SpdComm.GetCellState_Editable(spd1_Main, iTopRow + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu)
 
                     ' A GENKAKE_FL of 0 on the denku entry, or one equal to the slip's own
                     ' GENKAKE_FL, is accepted. Any other value rejects the line.
@@ -325,8 +325,8 @@ Partial Public Class SalesInputForm
                         Case 0, m_Target.GENKAKE_FL
 
                         Case Else
-                            PO_ErrRow = iTopRow + m_SpdInfo.Fld(C_COL_DENKU).Dan
-                            PO_ErrCol = m_SpdInfo.Fld(C_COL_DENKU).Retu
+                            PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.DENKU_RM).Dan
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
 
                             PO_ErrMsg = "この伝票の現掛区分では、伝区に「" & m_DenkuUri(iDenkuIdx).DENKU_RM & "」を指定することはできません。"
                             Exit Function
@@ -342,8 +342,8 @@ Partial Public Class SalesInputForm
                                  "512", "522", "532", _
                                  "513", "523", "533"
                             If (Trim(m_UriNew.Bd(iHyouIdx).HIN_CD) = "") Then
-                                PO_ErrRow = iTopRow + m_SpdInfo.Fld(C_COL_HIN_CD).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(C_COL_HIN_CD).Retu
+                                PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                 PO_ErrMsg = "商品コードを入力して下さい。"
                                 Exit Function
                             End If
@@ -353,10 +353,10 @@ Partial Public Class SalesInputForm
 
                         ' A result of 15 gets its own message. Any other non-zero result exits
                         ' without setting a message here.
-                        iRet = ConsigneeTypes.FK02_Search_Hin(m_UriNew.Bd(iHyouIdx).HIN_CD, False, ConsigneeTypes.StaffActiveKind.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0)
+                        iRet = ConsigneeTypes.FK02_Search_Hin(m_UriNew.Bd(iHyouIdx).HIN_CD, False, ConsigneeTypes.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0)
                         If (iRet <> 0) Then
-                            PO_ErrRow = iTopRow + m_SpdInfo.Fld(C_COL_HIN_CD).Dan
-                            PO_ErrCol = m_SpdInfo.Fld(C_COL_HIN_CD).Retu
+                            PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
 
                             If (iRet = 15) Then
                                 PO_ErrMsg = "この商品コードは他の端末により割り込み削除されました。"
@@ -365,8 +365,8 @@ Partial Public Class SalesInputForm
                         Else
                             ' This is read only after the lookup above returned 0.
                             If (ConsigneeTypes.gusrFK02_Hin.SYOKEIHI_FL = 1) Then
-                                PO_ErrRow = iTopRow + m_SpdInfo.Fld(C_COL_HIN_CD).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(C_COL_HIN_CD).Retu
+                                PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                 PO_ErrMsg = "この商品コードは仕入経費用商品のため、受注・売上伝票では入力できません。"
                                 Exit Function
                             End If
@@ -380,8 +380,8 @@ Partial Public Class SalesInputForm
                                     Case "510", "520", "530", _
                                             "511", "521", "531", _
                                              "512", "522", "532"
-                                        PO_ErrRow = iTopRow + m_SpdInfo.Fld(C_COL_SOUKO_CD).Dan
-                                        PO_ErrCol = m_SpdInfo.Fld(C_COL_SOUKO_CD).Retu
+                                        PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.SOUKO_CD).Dan
+                                        PO_ErrCol = m_SpdInfo.Fld(fldId.SOUKO_CD).Retu
 
                                         PO_ErrMsg = "この明細の商品は在庫管理要否＝要のため、倉庫を入力して下さい。"
                                         Exit Function
@@ -415,8 +415,8 @@ Partial Public Class SalesInputForm
                         Next
 
                         If (bFound = False) Then
-                            PO_ErrRow = iTopRow + m_SpdInfo.Fld(C_COL_HIN_CD).Dan
-                            PO_ErrCol = m_SpdInfo.Fld(C_COL_HIN_CD).Retu
+                            PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                             ' The form is re-enabled only while the offending cell takes focus and
                             ' its editor opens for the dialog. It is then disabled again for the
                             ' rest of the run.
@@ -447,8 +447,8 @@ Partial Public Class SalesInputForm
 
                         '　画面の売上日が税区分コードの施行日以降でない時
                         If (txtDenYmd.Text < strSekou) Then
-                            PO_ErrRow = iTopRow + m_SpdInfo.Fld(C_COL_ZEIRIT).Dan
-                            PO_ErrCol = m_SpdInfo.Fld(C_COL_ZEIRIT).Retu
+                            PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.KAZEI_RM).Retu
                             PO_ErrMsg = "指定した税区分の施工日(" & Com06_DayFmt(strSekou) & ")より売上日が古い日付になっているため、登録できません。"
                             Exit Function
 
@@ -456,8 +456,8 @@ Partial Public Class SalesInputForm
                             ' With no tax calculation, any tax code with a non-zero rate is
                             ' refused.
                             If m_UriNew.Bd(iHyouIdx).ZEIRIT <> 0 Then
-                                PO_ErrRow = iTopRow + m_SpdInfo.Fld(C_COL_ZEIRIT).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(C_COL_ZEIRIT).Retu
+                                PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.KAZEI_RM).Retu
                                 PO_ErrMsg = "税処理区分が「税計算なし」の場合は課税対象の税区分を登録できません。"
                                 Exit Function
                             End If
@@ -486,14 +486,14 @@ Partial Public Class SalesInputForm
                                             Case 100
                                             Case 200
                                             Case Else
-                                                PO_ErrRow = iTopRow + m_SpdInfo.Fld(C_COL_HIN_CD).Dan
-                                                PO_ErrCol = m_SpdInfo.Fld(C_COL_HIN_CD).Retu
+                                                PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                                 Exit Function
                                         End Select
                                         If (iRet = 100 OrElse iRet = 200) Then
                                             If (AppContext.gunyCHECK_ZAIKO = genmCheck3Type.Warning) Then
-                                                PO_ErrRow = iTopRow + m_SpdInfo.Fld(C_COL_HIN_CD).Dan
-                                                PO_ErrCol = m_SpdInfo.Fld(C_COL_HIN_CD).Retu
+                                                PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                                 Me.Enabled = True
                                                 HideEditor()
                                                 SalesSpread.Focus()
@@ -515,8 +515,8 @@ Partial Public Class SalesInputForm
                                                     Exit Function
                                                 End If
                                             Else
-                                                PO_ErrRow = iTopRow + m_SpdInfo.Fld(C_COL_HIN_CD).Dan
-                                                PO_ErrCol = m_SpdInfo.Fld(C_COL_HIN_CD).Retu
+                                                PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                                 Exit Function
                                             End If
 
@@ -694,8 +694,8 @@ Partial Public Class SalesInputForm
                         ' One confirmation per line covers all six values. Declining exits with no
                         ' message, leaving the row and column on the line's denku cell.
                         If (bMinus = True) Then
-                            PO_ErrRow = iTopRow + m_SpdInfo.Fld(C_COL_DENKU).Dan
-                            PO_ErrCol = m_SpdInfo.Fld(C_COL_DENKU).Retu
+                            PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.DENKU_RM).Dan
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
                             Me.Enabled = True
                             HideEditor()
                             SalesSpread.Focus()
@@ -732,8 +732,8 @@ Partial Public Class SalesInputForm
                                 ' level blocks.
                                 If (m_UriNew.Bd(iHyouIdx).GENKA > m_UriNew.Bd(iHyouIdx).KIN) Then
                                     If (AppContext.gunyCHECK_GENKAWARE = genmCheck3Type.Warning) Then
-                                        PO_ErrRow = iTopRow + m_SpdInfo.Fld(C_COL_GENKA).Dan
-                                        PO_ErrCol = m_SpdInfo.Fld(C_COL_GENKA).Retu
+                                        PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.GENKA).Dan
+                                        PO_ErrCol = m_SpdInfo.Fld(fldId.GENKA).Retu
                                         Me.Enabled = True
                                         HideEditor()
                                         SalesSpread.Focus()
@@ -754,8 +754,8 @@ Partial Public Class SalesInputForm
                                             Exit Function
                                         End If
                                     Else
-                                        PO_ErrRow = iTopRow + m_SpdInfo.Fld(C_COL_GENKA).Dan
-                                        PO_ErrCol = m_SpdInfo.Fld(C_COL_GENKA).Retu
+                                        PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.GENKA).Dan
+                                        PO_ErrCol = m_SpdInfo.Fld(fldId.GENKA).Retu
                                         PO_ErrMsg = "売上原価が売上金額を超えています。（行No＝" & m_UriNew.Bd(iHyouIdx).LINE_NO & "）"
                                         Exit Function
                                     End If
@@ -769,8 +769,8 @@ Partial Public Class SalesInputForm
 
                                 iRet = StockData.GetUriRuiSur(m_UriNew.Bd(iHyouIdx).HIN_CD, dblRuiSur, dblDenpRuiSur, PO_ErrMsg)
                                 If (iRet <> 0) Then
-                                    PO_ErrRow = iTopRow + m_SpdInfo.Fld(C_COL_SUR).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(C_COL_SUR).Retu
+                                    PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.SUR).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.SUR).Retu
                                     Exit Function
                                 End If
                                 ' This line's quantity is added to the recorded cumulative total
@@ -783,8 +783,8 @@ Partial Public Class SalesInputForm
                                 ' quantity, not only when it passes it. Focus goes to the unit
                                 ' price column because the question is about keeping the price.
                                 If (m_UriNew.Bd(iHyouIdx).Hin_YOTEI_SUR <= dblRuiSur) Then
-                                    PO_ErrRow = iTopRow + m_SpdInfo.Fld(C_COL_TANKA).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(C_COL_TANKA).Retu
+                                    PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.TANKA).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.TANKA).Retu
                                     Me.Enabled = True
                                     HideEditor()
                                     SalesSpread.Focus()
@@ -825,8 +825,8 @@ Partial Public Class SalesInputForm
             ' at the first line's product cell.
             If (m_BdTotal.LineCnt = 0) Then
                 '明細なし
-                PO_ErrRow = 0 + m_SpdInfo.Fld(C_COL_HIN_CD).Dan
-                PO_ErrCol = m_SpdInfo.Fld(C_COL_HIN_CD).Retu
+                PO_ErrRow = 0 + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                 PO_ErrMsg = "明細を1行以上入力して下さい。"
                 ' Outside add mode, the message also explains how to delete the slip instead.
                 If (m_Mode <> MyMode.AddCancelToCustomer) Then
@@ -836,8 +836,8 @@ Partial Public Class SalesInputForm
                 Exit Function
 
             ElseIf (m_BdTotal.LineCnt > 255) Then
-                PO_ErrRow = (m_UriNew.Bd.Count - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld(C_COL_DENKU).Dan
-                PO_ErrCol = m_SpdInfo.Fld(C_COL_DENKU).Retu
+                PO_ErrRow = (m_UriNew.Bd.Count - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.DENKU_RM).Dan
+                PO_ErrCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
                 PO_ErrMsg = "明細が" & 255 & "行を超えています。"
                 Exit Function
 

@@ -201,6 +201,7 @@ Partial Public Class SalesInputForm
         ''' InitErr is 0, the value an unassigned MyMode field holds.
         ''' </summary>
         InitErr = 0
+        None = InitErr
         AddNew = 1
         EditingSlip = 2
         DeletingSlip = 3
@@ -227,6 +228,9 @@ Partial Public Class SalesInputForm
         Ok
         Warikomi
         Err
+        DupErr      '伝票Noが重複して登録できなかった
+        NG          '登録できなかった
+        KenGen      '権限なし
     End Enum
 
     'バックグラウンド処理種別

@@ -418,7 +418,7 @@ Partial Public Class SalesInputForm
                                 gusrFK02_HinCdTop = sKeyOKFocus
                                 iRetCD = ConsigneeTypes.FK02_Search_Hin(txtEditorStr_Cd.Text,
                                                                         True,
-                                                                        ConsigneeTypes.StaffActiveKind.SiyoOn,
+                                                                        ConsigneeTypes.FK02Siyokbn.SiyoOn,
                                                                         typHinKnskInitJoken.TokskCd,
                                                                         "",
                                                                         typHinKnskInitJoken.JigyouCd,
@@ -476,7 +476,7 @@ Partial Public Class SalesInputForm
                                 gusrFK02_SirskCdTop = sKeyOKFocus
                                 iRetCD = ConsigneeTypes.FK02_Search_Sirsk(txtEditorStr_Cd.Text,
                                                                           True,
-                                                                          ConsigneeTypes.StaffActiveKind.SiyoOn,
+                                                                          ConsigneeTypes.FK02Siyokbn.SiyoOn,
                                                                           m_sKnskInitJigyouCd,
                                                                           0,
                                                                           0)
@@ -545,7 +545,7 @@ Partial Public Class SalesInputForm
                                 gusrFK02_HinCdTop = sKeyOKFocus
                                 iRetCD = ConsigneeTypes.FK02_Search_Hin(txtEditorStr_Cd.Text,
                                                                         True,
-                                                                        ConsigneeTypes.StaffActiveKind.SiyoOn,
+                                                                        ConsigneeTypes.FK02Siyokbn.SiyoOn,
                                                                         typHinKnskInitJoken.TokskCd,
                                                                         "",
                                                                         typHinKnskInitJoken.JigyouCd,

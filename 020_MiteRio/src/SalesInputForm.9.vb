@@ -34,8 +34,8 @@ Partial Public Class SalesInputForm
                 .DanSuu = 2
                 .ColCnt_Dsp = 0
                 .ColCnt_All = 0
-                .FldCnt_Dsp = fldId.BUHIN_KOSEI_CD + 1
-                .FldCnt_All = fldId.GAI_KIN_YOUTEI + 1
+                .FldCnt_Dsp = fldId.KAZEI_RM + 1
+                .FldCnt_All = fldId.GenTnk_SoukoAvg + 1
 
                 ' Sized to cover every fldId up to GAI_KIN_YOUTEI, so the visible range (0 to
                 ' BUHIN_KOSEI_CD) and the hidden range (kotei01 to GAI_KIN_YOUTEI) must both lie
@@ -49,7 +49,7 @@ Partial Public Class SalesInputForm
 
                 ' Every enum value in this range must have its own Case below; an unmatched value
                 ' hits Case Else and aborts the whole setup.
-                For i = 0 To fldId.BUHIN_KOSEI_CD
+                For i = 0 To fldId.KAZEI_RM
 
                     With Me.m_SpdInfo.Fld(i)
 
@@ -64,47 +64,47 @@ Partial Public Class SalesInputForm
 
                         Select Case i
 
-                            Case fldId.chk
+                            Case fldId.DelChk
                                 ' Spans both rows of column 0, so no other field may use Retu 0.
                                 .Retu = 0 : .Dan = 0 : .RowSpan = 2 : .IsSkip = True
                                 .CellStyleNm = C_STYLENAME_CHK
                                 .ValueAsNewRow = False
 
-                            Case fldId.no
+                            Case fldId.JYU_NO
                                 .Retu = 1 : .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.denpyoId
+                            Case fldId.JLINE_NO
                                 .Retu = 1 : .Dan = 1
                                 .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO
                                 .ValueAsNewRow = 0
 
-                            Case fldId.LOT
+                            Case fldId.DENKU_RM
                                 .Retu = 2 : .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
                                 .CanEditAsNewRow = True
 
-                            Case fldId.LOT_HYOJI
+                            Case fldId.SYUKKA_RM
                                 .Retu = 2 : .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.SHOHIN
+                            Case fldId.HIN_CD
                                 .Retu = 3 : .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
                                 .CanEditAsNewRow = True
 
-                            Case fldId.SHOHIN_NM
+                            Case fldId.HIN_NM1
                                 ' Spans columns 3 and 4 of the lower row, under SHOHIN and
                                 ' KIKAKU_TITLE, so nothing else may sit at Retu 4 Dan 1.
                                 .Retu = 3 : .Dan = 1 : .ColSpan = 2
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.KIKAKU_TITLE
+                            Case fldId.KIKAKU
                                 .Retu = 4 : .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
@@ -114,54 +114,54 @@ Partial Public Class SalesInputForm
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.SOUKO
+                            Case fldId.SOUKO_RM
                                 .Retu = 5 : .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.IRISU
+                            Case fldId.IRI_SUR
                                 .Retu = 6 : .Dan = 0
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.IRISU_TANI
+                            Case fldId.CASE_SUR
                                 .Retu = 7 : .Dan = 0
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.TANI
+                            Case fldId.HIN_SYU_RM
                                 .Retu = 8 : .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.SURYO_PNL
+                            Case fldId.SUR
                                 ' Spans columns 6 and 7 of the lower row, under IRISU and
                                 ' IRISU_TANI, so nothing else may sit at Retu 7 Dan 1.
                                 .Retu = 6 : .Dan = 1 : .ColSpan = 2
                                 .CellStyleNm = C_STYLENAME_SUR
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.TANI_PNL
+                            Case fldId.TANI_NM
                                 .Retu = 8 : .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.TANKA
+                            Case fldId.GENTANKA
                                 .Retu = 9 : .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.KIN
+                            Case fldId.GENKA
                                 .Retu = 10 : .Dan = 0
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.TANKA_PNL
+                            Case fldId.TANKA
                                 .Retu = 9 : .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.KIN_PNL
+                            Case fldId.KIN
                                 .Retu = 10 : .Dan = 1
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = Decimal.Zero
@@ -176,17 +176,17 @@ Partial Public Class SalesInputForm
                                 .CellStyleNm = C_STYLENAME_GAI_KIN
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.CHUMON_DENPYO_NO
+                            Case fldId.SIRSK_CD
                                 .Retu = 12 : .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.CHUMON_DENPYO_NO_F
+                            Case fldId.SIRSK_RM
                                 .Retu = 12 : .Dan = 1 : .IsSkip = True
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.BUHIN_KOSEI
+                            Case fldId.BIKOU
                                 ' Spans columns 13 and 14 of the upper row, while LOT_NO_SYOKI
                                 ' takes column 14 of the lower row.
                                 .Retu = 13 : .Dan = 0 : .ColSpan = 2
@@ -194,18 +194,18 @@ Partial Public Class SalesInputForm
                                 .ValueAsNewRow = ""
                                 .CanEditAsNewRow = True
 
-                            Case fldId.BUHIN_KOSEI_CD
+                            Case fldId.KAZEI_RM
                                 .Retu = 13 : .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.LOT_NO_SYOKI
+                            Case fldId.CHECK_MK
                                 .Retu = 14 : .Dan = 1
                                 .CellStyleNm = C_STYLENAME_CHK
                                 .ValueAsNewRow = False
                                 .CanEditAsNewRow = True
 
-                            Case fldId.MST_CTRL
+                            Case fldId.SIR_UMU
                                 .Retu = 15 : .Dan = 0 : .IsSkip = True
                                 .CellStyleNm = C_STYLENAME_TEXT_MID
                                 .ValueAsNewRow = ""
@@ -236,7 +236,7 @@ Partial Public Class SalesInputForm
                 ' Hidden fields are packed two per column, rows 0 then 1. For example, if
                 ' ColCnt_Dsp is 16, kotei01 goes to (16, 0), kotei02 to (16, 1) and kotei03 to
                 ' (17, 0).
-                For i = fldId.kotei01 To fldId.GAI_KIN_YOUTEI
+                For i = fldId.MEI_SEQ To fldId.GenTnk_SoukoAvg
 
                     pnlColId += 1
 
@@ -258,59 +258,59 @@ Partial Public Class SalesInputForm
 
                         Select Case i
 
-                            Case fldId.kotei01
+                            Case fldId.MEI_SEQ
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case fldId.kotei02
+                            Case fldId.JDATA_NO
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case fldId.kotei03
+                            Case fldId.JCNTER
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = -1
 
-                            Case fldId.kotei04
+                            Case fldId.JMEI_SEQ
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case fldId.kotei05
+                            Case fldId.DENKU_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.ZAIKO_SOUKO
+                            Case fldId.Sou_JIGYOU_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.kotei07
+                            Case fldId.KAZEI_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.FLAG
+                            Case fldId.ZEIRIT
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case fldId.ZAIKO_TANKA
+                            Case fldId.ZEIOFF
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.ZENGETU_SURYO
+                            Case fldId.ZEI
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.ZENGETU_KIN
+                            Case fldId.GEN_ZEIOFF
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.TOUGETU_SURYO
+                            Case fldId.GEN_ZEI
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.KOUTEI01_NM
+                            Case fldId.HIN_SYU_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.KOUTEI02_NM
+                            Case fldId.HIN_SYU_BNR
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
@@ -318,95 +318,95 @@ Partial Public Class SalesInputForm
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = genmSyukkaFl.Mi
 
-                            Case fldId.CHUMON_DENPYO_ID
+                            Case fldId.SyukkaCnt_Other
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case fldId.TOUGETU_SUR
+                            Case fldId.SyukkaSur_Other
                                 .CellStyleNm = C_STYLENAME_SUR
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.TOUGETU_JUR
+                            Case fldId.SyukkaJur_Other
                                 .CellStyleNm = C_STYLENAME_JUR
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.TOUGETU_KIN
+                            Case fldId.SyukkaKin_Other
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.ZAIKO_SUR
+                            Case fldId.JyuSur
                                 .CellStyleNm = C_STYLENAME_SUR
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.ZAIKO_JUR
+                            Case fldId.JyuJur
                                 .CellStyleNm = C_STYLENAME_JUR
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.ZAIKO_KIN
+                            Case fldId.JyuKin
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.KOUTEI01_TANI
+                            Case fldId.Hin_TUKA_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.KOUTEI02_TANI
+                            Case fldId.Hin_JIGYOU_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.TANA_SUR_KBN
+                            Case fldId.UriRelaySirMeiCnt
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case fldId.ZAIKO_TANI_KBN
+                            Case fldId.JyuRelayHtuMeiCnt
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case fldId.HANEI_KIN_KBN
+                            Case fldId.JyuRelaySirMeiCnt
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case fldId.TANA_JUR
+                            Case fldId.Hin_TANI_JUR
                                 .CellStyleNm = C_STYLENAME_JUR
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.TANA_SUR
+                            Case fldId.Hin_HIRI_SUR
                                 .CellStyleNm = C_STYLENAME_SUR
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.ZAIKO_YOU_KBN
+                            Case fldId.Hin_ZAIKO_YOUHI
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = StockNeedFlag.NotNeed
 
-                            Case fldId.HYOUJUN_GENKA_KBN
+                            Case fldId.Hin_GENKA_HOU
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = genmGenkaHou.StandardCost
 
-                            Case fldId.GENKA_KIJUN_TANKA
+                            Case fldId.Hin_HGEN_TNK_NUKI
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.ZAIKO_SUR_YOU
+                            Case fldId.Hin_YOTEI_SUR_YOUHI
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = genmYoteiSurYouhi.NotNeed
 
-                            Case fldId.ZAIKO_SUR_YOUTEI
+                            Case fldId.Hin_YOTEI_SUR
                                 .CellStyleNm = C_STYLENAME_SUR
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.ZAIKO_JUR_YOUTEI
+                            Case fldId.JUR
                                 .CellStyleNm = C_STYLENAME_JUR
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.ZAIKO_KIN_YOUTEI
+                            Case fldId.GenTnk_Standard
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.KIHON_KIN_YOUTEI
+                            Case fldId.GenTnk_LastSir
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.GAI_KIN_YOUTEI
+                            Case fldId.GenTnk_SoukoAvg
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = Decimal.Zero
 
@@ -499,7 +499,7 @@ FuncEnd:
                 End With
             End If
 
-            With m_SpdInfo.Fld(fldId.KIKAKU_TITLE)
+            With m_SpdInfo.Fld(fldId.KIKAKU)
                 ' The header uses the same two-row layout as the fields, so a field's Dan and Retu
                 ' also address its header cell.
                 Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = gstrKIKAKU_TITLE
@@ -509,7 +509,7 @@ FuncEnd:
             If gunyUSE_SOUKO <> genmKyokaKbn.Ari Then
 
                 ' SOUKO loses validity, display and tab stop, and its header cell is cleared.
-                With m_SpdInfo.Fld(fldId.SOUKO)
+                With m_SpdInfo.Fld(fldId.SOUKO_RM)
                     .IsYuko = False : .IsDisp = False : .IsSkip = True
                     Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
@@ -517,7 +517,7 @@ FuncEnd:
                 ' SOUKO_CD and ZAIKO_SOUKO are only marked not valid here; their display and skip
                 ' settings stay as SetSpdInfo left them.
                 Me.m_SpdInfo.Fld(fldId.SOUKO_CD).IsYuko = False
-                Me.m_SpdInfo.Fld(fldId.ZAIKO_SOUKO).IsYuko = False
+                Me.m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD).IsYuko = False
 
             End If
 
@@ -525,12 +525,12 @@ FuncEnd:
             If gunyUSE_IRISU_CASE <> genmKyokaKbn.Ari Then
                 ' Both IRISU and IRISU_TANI are switched off together, and their header cells in
                 ' the upper row are cleared.
-                With Me.m_SpdInfo.Fld(fldId.IRISU)
+                With Me.m_SpdInfo.Fld(fldId.IRI_SUR)
                     .IsYuko = False : .IsDisp = False : .IsSkip = True
                     Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
 
-                With Me.m_SpdInfo.Fld(fldId.IRISU_TANI)
+                With Me.m_SpdInfo.Fld(fldId.CASE_SUR)
                     .IsYuko = False : .IsDisp = False : .IsSkip = True
                     Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With

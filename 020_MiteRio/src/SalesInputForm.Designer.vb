@@ -1134,7 +1134,7 @@ Partial Public Class SalesInputForm
         Me.txtTikuCd.orgNeedKeyDownSansyo = True
         Me.txtTikuCd.orgNeedValidCheck = True
         Me.txtTikuCd.orgNeedZaikoYou = False
-        Me.txtTikuCd.orgSiyoFlg = ConsigneeTypes.StaffActiveKind.SiyoOn
+        Me.txtTikuCd.orgSiyoFlg = ConsigneeTypes.FK02Siyokbn.SiyoOn
         Me.txtTikuCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tiku
         Me.txtTikuCd.Size = New System.Drawing.Size(75, 19)
         Me.txtTikuCd.TabIndex = 2

@@ -90,9 +90,9 @@ Public Class CLS_M32_Toksk
         Public JIGYOU_CD As String
         Public JIGYOU_RM As String
         Public TAX_PROC_FL As Integer
-        Public GENKAKE_FL As Integer
-        Public TAX_HSU_FL As Integer
-        Public KNG_HSU_FL As Integer
+        Public GENKAKE_FL As FKDef.genmGenKakeFl
+        Public TAX_HSU_FL As FKDef.genmTaxHsuFl
+        Public KNG_HSU_FL As FKDef.genmKngHsuFl
         Public OYA_FL As Integer
         Public SEQSK_CD As String
         Public SEQSK_RM As String
@@ -144,8 +144,8 @@ Public Class CLS_M32_Toksk
         Public MIT_PRN_FL As Integer
         Public NHN_PRN_FL As Integer
         Public GAI_JYU_PRN_FL As Integer
-        Public TKA_SYURUI As Integer
-        Public TKA_KAKE_RATE As Decimal
+        Public TKA_SYURUI As FKDef.genmTokskTkaSyurui
+        Public TKA_KAKE_RATE As Integer
         Public TIKU_CD As String
         Public TIKU_NM As String
         Public TOKSK_BNR_CD1 As String

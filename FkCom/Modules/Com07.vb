@@ -21,9 +21,9 @@ Public Module Com07
 
     ''' <summary>
     ''' 小数 PI_Digits 桁に丸める。PI_Abs なら絶対値で丸めて符号を戻す (-1.5 の切捨は -1)、
-    ''' そうでなければ数直線の向きで丸める (-1.5 の切捨は -2)。
+    ''' そうでなければ数直線の向きで丸める (-1.5 の切捨は -2)。桁と区分の既定は 0 桁・四捨五入。
     ''' </summary>
-    Public Function COM07_RoundDecimal(ByVal PI_Val As Decimal, ByVal PI_Digits As Integer, ByVal PI_Kbn As Com07_RoundKbn, Optional ByVal PI_Abs As Boolean = True) As Decimal
+    Public Function COM07_RoundDecimal(ByVal PI_Val As Decimal, Optional ByVal PI_Digits As Integer = 0, Optional ByVal PI_Kbn As Com07_RoundKbn = Com07_RoundKbn.UpDown, Optional ByVal PI_Abs As Boolean = True) As Decimal
         Dim scale As Decimal = 1D
         For i As Integer = 1 To Math.Abs(PI_Digits)
             scale *= 10D
@@ -57,6 +57,12 @@ Public Module Com07
             PO_Zei = COM07_RoundDecimal(PI_Kin * PI_Zeirit / 100D, 0, PI_HsuKbn, True)
             PO_ZeiOff = PI_Kin
         End If
+    End Sub
+
+    ''' <summary>TaxKind で税の扱いを、端数区分 (金額・消費税端数区分の値) を数で渡す形。</summary>
+    Public Sub COM07_CalcZeiOff(ByVal PI_Kin As Decimal, ByVal PI_Zeirit As Decimal, ByVal PI_ZeiKbn As TaxKind,
+                                ByVal PI_HsuKbn As Integer, ByRef PO_ZeiOff As Decimal, ByRef PO_Zei As Decimal)
+        COM07_CalcZeiOff(PI_Kin, PI_Zeirit, CType(PI_ZeiKbn, Com07_Zeikbn), CType(PI_HsuKbn, Com07_RoundKbn), PO_ZeiOff, PO_Zei)
     End Sub
 
 End Module

@@ -12,7 +12,7 @@ Public Module FK07
         Public URIK_FUGO As Integer
         Public MUKE_FUGO As Integer
         Public MHAR_FUGO As Integer
-        Public TANKA_UPD_FL As Integer
+        Public TANKA_UPD_FL As FKDef.genmTankaUpdFl
         Public GENKAKE_FL As Integer
         Public SIWAKE_FL As Integer
         Public ZEIDEN_FL As Integer

@@ -52,8 +52,8 @@ Public Module MDL_FK14
     End Function
 
     ''' <summary>課税区分の、日付 PI_Ymd に施行されている税率 (施行日が PI_Ymd 以前で最新のもの、なければ 0)。</summary>
-    Public Function FK14_GetZeirit(ByRef PI_Kazei() As gtypFK14Kazei, ByVal PI_KazeiCd As String, ByVal PI_Ymd As String) As Decimal
-        If PI_Kazei Is Nothing Then Return 0D
+    Public Function FK14_GetZeirit(ByRef PI_Kazei() As gtypFK14Kazei, ByVal PI_KazeiCd As String, ByVal PI_Ymd As String) As Integer
+        If PI_Kazei Is Nothing Then Return 0
         Dim ymd As String = DigitsOf(PI_Ymd)
         Dim best As String = Nothing
         Dim rit As Decimal = 0D
@@ -66,11 +66,11 @@ Public Module MDL_FK14
                 End If
             End If
         Next
-        Return rit
+        Return CInt(rit)
     End Function
 
-    Public Function FK14_GetZeirit(ByRef PI_Kazei() As TaxRate, ByVal PI_KazeiCd As String, ByVal PI_Ymd As String) As Decimal
-        If PI_Kazei Is Nothing Then Return 0D
+    Public Function FK14_GetZeirit(ByRef PI_Kazei() As TaxRate, ByVal PI_KazeiCd As String, ByVal PI_Ymd As String) As Integer
+        If PI_Kazei Is Nothing Then Return 0
         Dim a() As gtypFK14Kazei = Array.ConvertAll(PI_Kazei, Function(k) New gtypFK14Kazei With {.KAZEI_CD = k.KAZEI_CD, .SEKOU_YMD = k.SEKOU_YMD, .ZEIRIT = k.ZEIRIT})
         Return FK14_GetZeirit(a, PI_KazeiCd, PI_Ymd)
     End Function
