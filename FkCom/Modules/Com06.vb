@@ -168,10 +168,37 @@ Public Module Com06
         Return True
     End Function
 
-    ''' <summary>金額表示 (#,##0)。</summary>
+    ''' <summary>
+    ''' 金額表示 (#,##0)。文字列で小数部があれば、その小数部 (桁と末尾の空白) はそのまま付ける: "1200.50" → "1,200.50"。
+    ''' </summary>
     Public Function ToCurrency(ByVal PI_Val As Object) As String
-        If PI_Val Is Nothing OrElse IsDBNull(PI_Val) OrElse Not IsNumeric(PI_Val) Then Return "0"
+        If PI_Val Is Nothing OrElse IsDBNull(PI_Val) Then Return "0"
+        If TypeOf PI_Val Is String Then
+            Dim body As String = CStr(PI_Val).Trim
+            Dim pad As String = CStr(PI_Val).TrimStart.Substring(body.Length)
+            Dim i As Integer = body.IndexOf("."c)
+            Dim d As Decimal
+            If Not Decimal.TryParse(If(i >= 0, body.Substring(0, i), body), NumberStyles.Number, Inv, d) Then Return "0"
+            Return If(body.StartsWith("-"), "-", "") & Decimal.Truncate(Math.Abs(d)).ToString("#,##0", Inv) & If(i >= 0, body.Substring(i), "") & pad
+        End If
+        If Not IsNumeric(PI_Val) Then Return "0"
         Return CDec(PI_Val).ToString("#,##0", Inv)
+    End Function
+
+    ''' <summary>数値 PI_Val を小数 PI_Keta 桁に丸め、0 で埋める: ("12.5", 2) → "12.50"。数値でなければ "0"。</summary>
+    Public Function ToEffectiveDigit_Zero(ByVal PI_Val As String, ByVal PI_Keta As Integer) As String
+        Dim d As Decimal
+        If Not Decimal.TryParse(If(PI_Val, "").Trim, NumberStyles.Number, Inv, d) Then d = 0
+        Return Math.Round(d, Math.Max(PI_Keta, 0), MidpointRounding.AwayFromZero).ToString("F" & Math.Max(PI_Keta, 0), Inv)
+    End Function
+
+    ''' <summary>ToEffectiveDigit_Zero の小数部の末尾の 0 を空白にする (桁はそろう): ("12.5", 2) → "12.5 "、("3", 2) → "3   "。</summary>
+    Public Function ToEffectiveDigit(ByVal PI_Val As String, ByVal PI_Keta As Integer) As String
+        Dim s As String = ToEffectiveDigit_Zero(PI_Val, PI_Keta)
+        If PI_Keta <= 0 Then Return s
+        Dim body As String = s.TrimEnd("0"c)
+        If body.EndsWith(".") Then body = body.Substring(0, body.Length - 1)
+        Return body.PadRight(s.Length)
     End Function
 
     Public Function Com06_ToCurrency(ByVal PI_Val As Object) As String

@@ -1,4 +1,4 @@
--- 得意先別商品印字: the code and names a customer's slips print for a product (出荷指示書 DL02).
+-- 得意先別商品印字: the code and names a customer's slips print for a product (出荷指示書 DL02, 請求書 DL18).
 CREATE TABLE M09_TOKSK_HIN_INSATU (
     KAISYA_CD VARCHAR(10) NOT NULL,
     TOKSK_CD VARCHAR(200) NOT NULL,

@@ -48,3 +48,6 @@ INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, KEY_NM, UNYO_VAL, TRK_
 ('0001', '', '', 'HIN_BNR4', '品目分類4', '分類4', '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
 ('0001', '', '', 'HIN_BNR5', '品目分類5', '分類5', '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
 ('0001', '', '', 'HIN_BNR6', '品目分類6', '分類6', '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
+-- Invoices (DL18) may also be written as CSV (F9).
+INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, KEY_NM, UNYO_VAL, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', '', '', 'SEIQ_CSV', '請求書CSV出力', '1', '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0);

@@ -109,10 +109,18 @@ namespace SqlServer
                     DataTable table = ds.Tables.Contains(tn) ? ds.Tables[tn] : ds.Tables.Add(tn);
                     int n = rd.FieldCount;
                     var cols = new DataColumn[n];
+                    var used = new HashSet<string>(StringComparer.OrdinalIgnoreCase);
                     for (int i = 0; i < n; i++)
                     {
                         string pgName = rd.GetName(i);
                         string name = pgName == "?column?" ? "" : names.TryGetValue(pgName, out var w) ? w : pgName.ToUpperInvariant();
+                        // A name that this result already gave an earlier column gets a number, as ADO.NET's Fill does (NM, NM1).
+                        if (name.Length > 0 && !used.Add(name))
+                        {
+                            int k = 1;
+                            while (!used.Add(name + k)) k++;
+                            name += k;
+                        }
                         Type type = rd.GetFieldType(i);
                         // SQL Server's COUNT and SUM of int give int where PostgreSQL gives bigint.
                         if (type == typeof(long)) type = typeof(int);

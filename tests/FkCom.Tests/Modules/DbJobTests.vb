@@ -299,7 +299,7 @@ Public Class DbJobTests
         gusrFK26_Joken.HakkoKbn = enmFk26HakkoKbn.All
         Assert.That(FK26_GetData_Seqsk(msg), [Is].EqualTo(0), msg)
         Assert.That(gdtFK26_Seqsk.Rows.Count, [Is].EqualTo(2))
-        Assert.That(gdtFK26_Seqsk.Select("Sumi = 0").Length, [Is].EqualTo(2))
+        Assert.That(gdtFK26_Seqsk.Columns.Contains("Sumi"), [Is].False)       '請求書の画面が選んだ行の表に足す
         gusrFK26_Joken.HakkoKbn = enmFk26HakkoKbn.Yet
         FK26_GetData_Seqsk(msg)
         Assert.That(gdtFK26_Seqsk.Rows.Count, [Is].EqualTo(1))
