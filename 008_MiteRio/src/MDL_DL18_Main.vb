@@ -1,4 +1,5 @@
 Option Explicit On
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("DL18.Tests")>
 
 ''' <summary>請求書 (DL18) の起動と、画面・印刷処理が共に使う変数</summary>
 Module MDL_DL18_Main
