@@ -1,4 +1,4 @@
-Imports GrapeCity.Win.Editors
+﻿Imports GrapeCity.Win.Editors
 
 Partial Public Class FRM_LS10_001
     Inherits FRM_COM01_001
@@ -120,11 +120,14 @@ Partial Public Class FRM_LS10_001
         DENPYO_CNT
         SHA_SIM_YMD
         MI_APPROVAL_CNT
+        SYOKEI_SIRE             '(非表示)
         ''' <summary>
-        ''' ColCnt follows the last column, so it equals the column count (6). The order of the
+        ''' ColCnt follows the last column, so it equals the column count (7). The order of the
         ''' members above must match the result grid.
         ''' </summary>
         ColCnt
+        Max = ColCnt - 1        '最終列
+        SIRE_SYONIN = MI_APPROVAL_CNT   '仕入承認 (未承認の伝票)
     End Enum
 #End Region
 
