@@ -383,9 +383,7 @@ Partial Public Class FRM_LS10_001
                     w_Zeirit = PI_SelData.lstZeirit(i).ZEIRIT
 
                     ' The unfiltered call gives the rounded total for the rate and its rounding
-                    ' difference. w_BeforeZeiritIkkatuZei is overwritten on each pass, so after
-                    ' the loop it holds the last rate's difference, and that is the value added at
-                    ' 496.
+                    ' difference, which goes on this rate's line as its ZEI.
                     w_ret = CalcIkkatuZei(PI_SelData, w_KazeiCd, w_Zeirit, genmGenKakeFl.Kake, w_IkkatuZeiKake, w_BeforeZeiritIkkatuZei, PO_ErrMsg)
                     If w_ret < 0 Then
                         Exit Try
@@ -535,19 +533,20 @@ Partial Public Class FRM_LS10_001
 
             ' The credit-purchase total is the full total minus the 114 share. Example: 10000
             ' total and 3000 share gives 7000. The rounding differences on the 995 and 997 lines
-            ' are then added to each side.
+            ' are then added to each side and to the total.
             w_KakeHaraiYoteiGoukei = w_OlkHaraiYoteiGoukei - w_MihaHaraiYoteiGoukei
-            w_OlkHaraiYoteiGoukei = w_OlkHaraiYoteiGoukei + w_BeforeZeiritIkkatuZei
 
             If w_lstZeiGen.Count > 0 Then
                 For i As Integer = 0 To w_lstZeiGen.Count - 1
                     w_KakeHaraiYoteiGoukei = w_KakeHaraiYoteiGoukei + w_lstZeiGen(i).ZEI
+                    w_OlkHaraiYoteiGoukei = w_OlkHaraiYoteiGoukei + w_lstZeiGen(i).ZEI
                 Next
             End If
 
             If w_lstZeiMiha.Count > 0 Then
                 For i As Integer = 0 To w_lstZeiMiha.Count - 1
                     w_MihaHaraiYoteiGoukei = w_MihaHaraiYoteiGoukei + w_lstZeiMiha(i).ZEI
+                    w_OlkHaraiYoteiGoukei = w_OlkHaraiYoteiGoukei + w_lstZeiMiha(i).ZEI
                 Next
             End If
 
@@ -813,7 +812,7 @@ Partial Public Class FRM_LS10_001
             End If
 
             '一括税データは除く
-            sb.AppendLine(" SB.LINE_NO <> " & CStr(gunyTAX_LAST_LINE_NO) & " AND ")
+            sb.AppendLine(" SB.LINE_NO < " & CStr(gunyTAX_LAST_LINE_NO) & " AND ")
 
             sb.AppendLine(" SB.ZEIRIT = " & CStr(PI_Zeirit) & " AND ")
             sb.AppendLine(" SB.KAZEI_CD = '" & Replace(PI_KazeiCd, "'", "''") & "' AND ")

@@ -304,8 +304,8 @@ Partial Public Class FRM_LS10_001
             If txtKariSimeYmd.Value.HasValue Then
                 sb.AppendLine(" SH.DEN_YMD <= '" & Replace(txtKariSimeYmd.Text, "'", "''") & "' AND ")          '伝票日付
             End If
-            ' The line numbered FK01.gunyTAX_LAST_LINE_NO is left out of the total.
-            sb.AppendLine(" SB.LINE_NO <> " & FK01.gunyTAX_LAST_LINE_NO & " AND ")
+            ' The tax lines, numbered from FK01.gunyTAX_LAST_LINE_NO on, are left out of the total.
+            sb.AppendLine(" SB.LINE_NO < " & FK01.gunyTAX_LAST_LINE_NO & " AND ")
             sb.AppendLine(" SH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
 

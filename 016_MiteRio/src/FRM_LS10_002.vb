@@ -9,15 +9,15 @@ Public Class FRM_LS10_002
     Private Const C_GAMEN_NAME As String = "支払額参考"
     Private Const C_IKKATUZEI_DEN_NO As Integer = 999999999     '支払締の一括税伝票の伝票番号
 
-    Private ReadOnly lblSihsk As New Label()
-    Private ReadOnly lblKaisiYmd As New Label()
-    Private ReadOnly lblKaisiKin As New Label()
-    Private ReadOnly lblSimeYmd As New Label()
-    Private ReadOnly lblSirKin As New Label()
-    Private ReadOnly lblZei As New Label()
-    Private ReadOnly lblShaKin As New Label()
-    Private ReadOnly lblKonKin As New Label()
-    Private WithEvents btnClose As New Button()
+    Private ReadOnly lblSihsk As New Label With {.Name = "lblSihsk"}
+    Private ReadOnly lblKaisiYmd As New Label With {.Name = "lblKaisiYmd"}
+    Private ReadOnly lblKaisiKin As New Label With {.Name = "lblKaisiKin"}
+    Private ReadOnly lblSimeYmd As New Label With {.Name = "lblSimeYmd"}
+    Private ReadOnly lblSirKin As New Label With {.Name = "lblSirKin"}
+    Private ReadOnly lblZei As New Label With {.Name = "lblZei"}
+    Private ReadOnly lblShaKin As New Label With {.Name = "lblShaKin"}
+    Private ReadOnly lblKonKin As New Label With {.Name = "lblKonKin"}
+    Private WithEvents btnClose As New Button With {.Name = "btnClose"}
 
     Public Sub New()
         MyBase.New()

@@ -1099,7 +1099,7 @@ Public Module FK01
     ''' <summary>
     ''' 伝票日付と締形式から締日を出す (yyyyMMdd、入力がスラッシュ区切りなら yyyy/MM/dd)。
     ''' 月締: 締日(1～3) のうち伝票日付以後の最初 (なければ翌月の最初)。"99" は月末。
-    ''' 週締: 締日(1) の曜日 (0:日～6:土) の伝票日付以後の最初。都度: 伝票日付。
+    ''' 週締: 締日(1) の曜日 (0:日～6:土、マスタの 91:月～97:日) の伝票日付以後の最初。都度: 伝票日付。
     ''' 手形決済月日 (MMdd) が伝票日付とその締日の間にあればそれを締日とする。
     ''' </summary>
     Public Function FK01_CalcSimeYmd(ByVal PI_DenYmd As String, ByVal PI_SimeType As Integer,
@@ -1114,7 +1114,7 @@ Public Module FK01
             Case genmSimeType.Syu
                 Dim dow As Integer = 0
                 If PI_SimeYmd Is Nothing OrElse PI_SimeYmd.Length < 2 OrElse Not Integer.TryParse(PI_SimeYmd(1), dow) Then Return -1
-                sime = den.AddDays(((dow Mod 7) - CInt(den.DayOfWeek) + 7) Mod 7)
+                sime = den.AddDays((WeekDayOf(dow) - CInt(den.DayOfWeek) + 7) Mod 7)
             Case Else
                 Dim days As New List(Of Integer)
                 If PI_SimeYmd IsNot Nothing Then
@@ -1175,7 +1175,7 @@ Public Module FK01
 
     ''' <summary>
     ''' 締日がその得意先の締日か調べ、その締日の回収方法を返す。
-    ''' 0: 正しい締日。-1: 締日ではない (PO_ErrMsg)。
+    ''' 0: 正しい締日。-1: 日付ではない、-100: その締日ではない (PO_ErrMsg)。
     ''' </summary>
     Public Function FK01_CheckSimeYmd(ByVal PI_SimeYmd As String, ByRef PI_Args As gtypSimeYmdChkArgs,
                                       ByRef PO_KaisyuCd As String, ByRef PO_KaisyuNm As String, ByRef PO_ErrMsg As String) As Integer
@@ -1211,7 +1211,7 @@ Public Module FK01
                 Return 0
             Case genmSimeType.Syu
                 Dim dow As Integer
-                If Integer.TryParse(Item(PI_Args.SIME_YMD, 1), dow) AndAlso (dow Mod 7) = CInt(sime.DayOfWeek) Then
+                If Integer.TryParse(Item(PI_Args.SIME_YMD, 1), dow) AndAlso WeekDayOf(dow) = CInt(sime.DayOfWeek) Then
                     PO_KaisyuCd = Item(PI_Args.KAISYU_CD, 1)
                     PO_KaisyuNm = Item(PI_Args.KAISYU_NM, 1)
                     PI_Args.Stat = 0 : PI_Args.Msg = ""
@@ -1230,8 +1230,14 @@ Public Module FK01
                 Next
         End Select
         PO_ErrMsg = "指定された日付は締日ではありません。"
-        PI_Args.Stat = -1 : PI_Args.Msg = PO_ErrMsg
-        Return -1
+        PI_Args.Stat = -100 : PI_Args.Msg = PO_ErrMsg
+        Return -100
+    End Function
+
+    ''' <summary>週締の締日の曜日 (0:日～6:土)。マスタの 91:月～97:日 もその曜日にする。</summary>
+    Private Function WeekDayOf(ByVal PI_Dow As Integer) As Integer
+        If PI_Dow > 90 Then PI_Dow -= 90
+        Return PI_Dow Mod 7
     End Function
 
     Private Function Item(ByVal PI_Arr() As String, ByVal PI_Idx As Integer) As String

@@ -1,9 +1,11 @@
--- 支払先残高: each payee's carried-over balances (payable from ST_KAZN_YMD, prepaid ST_MAZN_KIN).
+-- 支払先残高: each payee's carried-over balances (payable from ST_KAZN_YMD, prepaid ST_MAZN_KIN, payment closing from ST_SHZN_YMD).
 CREATE TABLE M64_SIHSK_ZAN (
     KAISYA_CD   VARCHAR(10)    NOT NULL,
     SIHSK_CD    VARCHAR(200)   NOT NULL DEFAULT '',
     ST_KAZN_YMD VARCHAR(10)    NOT NULL DEFAULT '',
     ST_MAZN_KIN NUMERIC(19,4)  NOT NULL DEFAULT 0,
+    ST_SHZN_YMD VARCHAR(10)    NOT NULL DEFAULT '',
+    ST_SHZN_KIN NUMERIC(19,4)  NOT NULL DEFAULT 0,
     TRK_YMD     TIMESTAMP,
     MNT_YMD     TIMESTAMP,
     INPMAN      VARCHAR(200)   NOT NULL DEFAULT '',

@@ -6,3 +6,8 @@ INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIRSK_KM, SIHSK
 ('0001', '1001', '株式会社サンプル部品', 'サンプル部品', 'ｻﾝﾌﾟﾙﾌﾞﾋﾝ', '1001', '0001', '01', '01', 0, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
 ('0001', '1002', '東京資材株式会社', '東京資材', 'ﾄｳｷｮｳｼｻﾞｲ', '1002', '0001', '01', '02', 0, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
 ('0001', '1003', '大阪機工株式会社', '大阪機工', 'ｵｵｻｶｷｺｳ', '1003', '0001', '02', '01', 0, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
+-- Two payees that close at month end (closing 99, payment method 01) on credit with the tax reckoned at the closing
+-- (LS10); 2002 has an unapproved slip.
+INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, TIKU_CD, SIRSK_BNR_CD1, GENKAKE_FL, TAX_PROC_FL, TAX_HSU_FL, SIME_TYPE, SIME_YMD1, KAISYU_CD1, SIYO_KBN, SHA_SIM_YMD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', '2001', '株式会社月末商会', '月末商会', '2001', '0001', '01', '01', 1, 0, 0, 0, 99, '01', 1, '20240499', '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
+('0001', '2002', '西日本資材株式会社', '西日本資材', '2002', '0001', '02', '02', 1, 0, 0, 0, 99, '01', 1, '20240499', '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);

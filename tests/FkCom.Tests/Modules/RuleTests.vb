@@ -79,9 +79,9 @@ Public Class RuleTests
         Dim cd As String = "", nm As String = "", msg As String = ""
         Assert.That(FK01_CheckSimeYmd("20240229", a, cd, nm, msg), [Is].EqualTo(0))
         Assert.That(cd & nm, [Is].EqualTo("K2回収2"))
-        Assert.That(FK01_CheckSimeYmd("20240228", a, cd, nm, msg), [Is].EqualTo(-1))
+        Assert.That(FK01_CheckSimeYmd("20240228", a, cd, nm, msg), [Is].EqualTo(-100))
         Assert.That(msg, [Is].Not.Empty)
-        Assert.That(a.Stat, [Is].EqualTo(-1))
+        Assert.That(a.Stat, [Is].EqualTo(-100))
         a.KET_MD(1) = "0228" : a.KET_KAISYU_CD(1) = "T1"
         Assert.That(FK01_CheckSimeYmd("20240228", a, cd, nm, msg), [Is].EqualTo(0))
         Assert.That(cd, [Is].EqualTo("T1"))
