@@ -122,7 +122,8 @@ namespace FarPoint.Win.Spread
 
         public void SetActiveCell(int row, int column, bool clearSelection)
         {
-            if (row < 0 || column < 0) throw new ArgumentOutOfRangeException(row < 0 ? nameof(row) : nameof(column));
+            // A form passes -1 while it has no current row yet (D11's font change at start): the first cell.
+            row = Math.Max(0, row); column = Math.Max(0, column);
             Owner?.EndEditIfActive(this);
             model.ActiveRow = Math.Min(row, Math.Max(0, RowCount - 1));
             model.ActiveColumn = Math.Min(column, Math.Max(0, ColumnCount - 1));
