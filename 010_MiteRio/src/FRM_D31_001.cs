@@ -443,18 +443,16 @@ namespace MiteRio
                             // ●「採番管理チェック」を行なう
                             bErrNashi = false;
 
-                            // Delete mode checks HDATA_NO against the numbering range, while edit
-                            // mode checks DATA_NO.
                             if (m_Saiban.MAX_NO != 0)
                             {
-                                if (m_Saiban.MIN_NO > m_SirNew.HDATA_NO || m_SirNew.HDATA_NO > m_Saiban.MAX_NO)
+                                if (m_Saiban.MIN_NO > m_SirNew.DATA_NO || m_SirNew.DATA_NO > m_Saiban.MAX_NO)
                                 {
                                     bErrNashi = true;
                                 }
                             }
                             else
                             {
-                                if (m_Saiban.MIN_NO > m_SirNew.HDATA_NO)
+                                if (m_Saiban.MIN_NO > m_SirNew.DATA_NO)
                                 {
                                     bErrNashi = true;
                                 }

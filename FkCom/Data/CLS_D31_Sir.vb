@@ -543,6 +543,35 @@ Public Class CLS_D31_Sir
         Return WriteOne(enmKouSiji.Upd, False, PI_HdStruct, PI_MntYmd, PI_CanCommit, PO_ErrMsg, True, PI_AutoUpdate_HtuNyuukaFl)
     End Function
 
+    ''' <summary>
+    ''' 仕入伝票を１件追加する（一括税伝票を除く）。データNoは採番(伝票分類 1 = 仕入)し、伝票番号は採番方法が入力でなければ採番の値。
+    ''' </summary>
+    ''' <param name="PO_SaiWrnMsg">採番範囲の上限が近いときの警告</param>
+    ''' <returns>0:正常, -100:他で更新済み, -150:他で削除済み, -255:エラー</returns>
+    Public Function InsertOneDenpyo(ByRef PI_HdStruct As gtypSirHd, ByVal PI_MntYmd As String, ByVal PI_CanCommit As Boolean,
+                                    ByRef PO_ErrMsg As String, ByRef PO_SaiWrnMsg As String) As Integer
+        PO_ErrMsg = ""
+        PO_SaiWrnMsg = ""
+        If PI_HdStruct.DEN_NO = C_IKKATUZEI_DEN_NO Then
+            PO_ErrMsg = "支払時一括消費税伝票の追加処理をこの関数で行うことはできません。"
+            Return -255
+        End If
+        Return WriteOne(enmKouSiji.Add, False, PI_HdStruct, PI_MntYmd, PI_CanCommit, PO_ErrMsg, True, True, PO_SaiWrnMsg)
+    End Function
+
+    ''' <summary>仕入伝票を１件削除する（一括税伝票を除く。明細・倉庫品目入出庫累計・支払予定も、元の発注明細の入荷数は作り直す）</summary>
+    ''' <returns>0:正常, -100:他で更新済み, -150:他で削除済み, -255:エラー</returns>
+    Public Function DeleteOneDenpyo(ByRef PI_HdStruct As gtypSirHd, ByVal PI_MntYmd As String, ByVal PI_CanCommit As Boolean,
+                                    ByRef PO_ErrMsg As String) As Integer
+        PO_ErrMsg = ""
+        If PI_HdStruct.DEN_NO = C_IKKATUZEI_DEN_NO Then
+            PO_ErrMsg = "支払時一括消費税伝票の削除処理をこの関数で行うことはできません。" & vbCrLf &
+                        "DeleteOneDenpyo_IkkatuZei関数の方を利用してください。（データNo = " & PI_HdStruct.DATA_NO & "）"
+            Return -255
+        End If
+        Return WriteOne(enmKouSiji.Del, False, PI_HdStruct, PI_MntYmd, PI_CanCommit, PO_ErrMsg, True, True)
+    End Function
+
     ''' <summary>支払時一括消費税伝票(伝票番号 999999999)の更新（１伝票）</summary>
     ''' <param name="PI_NeedSirskLock">False: 支払先のロックは呼出し元で済んでいる</param>
     ''' <returns>0:正常, -100:他で更新済み, -150:他で削除済み, -255:エラー</returns>
@@ -622,10 +651,11 @@ Public Class CLS_D31_Sir
             End If
 
             If PI_Syori = enmKouSiji.Add Then
-                '採番（仕入）: データNoだけ取り、一括税伝票の伝票番号はそのまま
+                '採番（仕入）: データNoを取る。伝票番号は一括税伝票と入力採番ではそのまま
                 ret = FK01_GetSaiban(True, C_DEN_BNR, PI_HdStruct.DEN_YMD, saiban.SAIBANHOU, saiban.DATA_NO, saiban.DEN_NO, PO_ErrMsg, saiban.MIN_NO, saiban.MAX_NO)
                 If ret <> 0 Then Exit Try
                 PI_HdStruct.DATA_NO = saiban.DATA_NO
+                If Not PI_IsIkkatuZei AndAlso saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then PI_HdStruct.DEN_NO = saiban.DEN_NO
             End If
 
             If PI_NeedSirskLock Then
