@@ -88,7 +88,7 @@ namespace MiteRio
             txtNounyuGotantou = NewText("txtNounyuGotantou", 160, 40);
             txtAdr3 = NewText("txtAdr3", 260, 60);
             txtAdr4 = NewText("txtAdr4", 260, 60);
-            btnShipVia = new Button { Name = "btnShipVia", Text = "Ship Via", Size = new Size(80, 21) };
+            btnShipVia = new Button { Name = "btnShipVia", Text = "Ship Via", Size = new Size(100, 24) };
             cboVesselNameTitle = NewCombo("cboVesselNameTitle", 120);
             cboVesselNameTitle.AddList("Vessel Name", 0);
             cboVesselNameTitle.AddList("Tracking Number", 1);
@@ -103,6 +103,8 @@ namespace MiteRio
             txtTorihikiNm = NewText("txtTorihikiNm", 200, 40);
             cboTuka = NewCombo("cboTuka", 80);
             txtRate = new Ctl_GcColorNum { Name = "txtRate", Size = new Size(100, 21) };
+            txtRate.SetInputFields(6, 4, "#,##0");
+            txtRate.SetDisplayFields(4, ",");
             txtNounyuBasyoCd = NewText("txtNounyuBasyoCd", 50, 4);
             txtNounyuBasyoNm = NewText("txtNounyuBasyoNm", 200, 40);
             txtYukoKigenCd = NewText("txtYukoKigenCd", 50, 4);
@@ -149,6 +151,8 @@ namespace MiteRio
 
             // 下部: 説明、内/外税計、即時発行
             txtZeiSum = new Ctl_GcColorNum { Name = "txtZeiSum", Size = new Size(120, 21) };
+            txtZeiSum.SetInputFields(12, 0, "#,##0");
+            txtZeiSum.SetDisplayFields(0, ",");
             chkSokuden_Mit = new Ctl_ColorCheck { Name = "chkSokuden_Mit", Text = "即時発行", Size = new Size(90, 21) };
             lblSetumei = new Label { Name = "lblSetumei", Dock = DockStyle.Bottom, Height = 21, TextAlign = ContentAlignment.MiddleLeft, BorderStyle = BorderStyle.FixedSingle };
             var zeiLine = Line(0, "内/外税計", txtZeiSum, null, chkSokuden_Mit);
@@ -188,7 +192,7 @@ namespace MiteRio
         /// <summary>一行のパネル: 見出し (null は見出しなし) と部品を左から並べる</summary>
         private Panel Line(int PI_No, params object[] PI_Items)
         {
-            var pnl = new Panel { Name = PI_No > 0 ? "pnlHdLine_" + PI_No : "", Size = new Size(960, C_HD_PANEL_HEIGHT + 3), Margin = new Padding(0) };
+            var pnl = new Panel { Name = PI_No > 0 ? "pnlHdLine_" + PI_No : "", Size = new Size(960, C_HD_PANEL_HEIGHT + 4), Margin = new Padding(0) };
             m_LineLeft = 4;
             for (int i = 0; i < PI_Items.Length; i += 2)
             {

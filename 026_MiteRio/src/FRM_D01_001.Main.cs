@@ -68,6 +68,7 @@ namespace MiteRio
         // 明細の入力位置
         private int m_curRow = 0;
         private int m_curCol = 0;
+        private int m_MenuRow = -1;
         // 基本情報の高さ (明細拡大から戻すとき)
         private int m_grpHdHeight;
         private bool m_IsMeisaiKakudai = false;
@@ -114,6 +115,7 @@ namespace MiteRio
                 cboTuka.SelectedIndexChanged += cboTuka_SelectedIndexChanged;
                 spd1.EnterCell += spd1_EnterCell;
                 spd1.CellClick += spd1_CellClick;
+                cmsSpd.Opening += cmsSpd_Opening;
                 foreach (Control c in new Control[] { pnlKey, grpHd, pnlBottom })
                 {
                     AddEnterHandler(c);
@@ -261,7 +263,7 @@ namespace MiteRio
             }
 
             // 明細: 追加できるときは入力用の空の明細を 1 件
-            HideEditor(false);
+            HideEditor(true);
             spd1_Main.RowCount = 0;
             if (m_GamenKyoka.RowAdd)
             {
@@ -486,12 +488,10 @@ namespace MiteRio
             if (PI_Focus) spd1.Focus();
         }
 
-        /// <summary>明細のセルの入力を終える (PI_Update: 入力した値を残す)</summary>
+        /// <summary>明細のセルの入力を終える (PI_Update: 入力した値をセルに残す)</summary>
         private void HideEditor(bool PI_Update)
         {
-            if (!spd1.EditMode) return;
             if (PI_Update) spd1.StopCellEditing();
-            else spd1.CancelCellEditing();
         }
 
         private void spd1_EnterCell(object sender, FarPoint.Win.Spread.EnterCellEventArgs e)
@@ -501,12 +501,20 @@ namespace MiteRio
             ShowSetumei(spd1.Name, e.Row, e.Column);
         }
 
-        // 右クリック: その明細で使えるメニューにする
+        // 右クリックした明細の行 (メニューを開くときに使う)
         private void spd1_CellClick(object sender, FarPoint.Win.Spread.CellClickEventArgs e)
         {
             if (e.ColumnHeader || e.RowHeader || e.Button != MouseButtons.Right) return;
+            m_MenuRow = e.Row;
+        }
+
+        // メニュー: 右クリックした明細 (なければ入力位置の明細) で使えるものにする
+        private void cmsSpd_Opening(object sender, System.ComponentModel.CancelEventArgs e)
+        {
             string msg = "";
-            if (ChangeMenuEnabled(e.Row, ref msg) != 0)
+            int row = m_MenuRow >= 0 ? m_MenuRow : m_curRow;
+            m_MenuRow = -1;
+            if (ChangeMenuEnabled(row, ref msg) != 0)
             {
                 MessageBox.Show(msg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
             }

@@ -96,7 +96,7 @@ Public Class CLS_M32_Toksk
         Public OYA_FL As Integer
         Public SEQSK_CD As String
         Public SEQSK_RM As String
-        Public NYUKIN_GRP_KBN As Integer
+        Public NYUKIN_GRP_KBN As String
         Public SIME_TYPE As Integer
         Public KAISYU_CD_TUDO As String
         Public KAISYU_NM_TUDO As String
@@ -209,7 +209,7 @@ Public Class CLS_M32_Toksk
             OYA_FL = 0
             SEQSK_CD = ""
             SEQSK_RM = ""
-            NYUKIN_GRP_KBN = 0
+            NYUKIN_GRP_KBN = ""
             SIME_TYPE = 0
             KAISYU_CD_TUDO = ""
             KAISYU_NM_TUDO = ""
@@ -430,7 +430,7 @@ Public Class CLS_M32_Toksk
         r.OYA_FL = DrInt(PI_Row, "OYA_FL")
         r.SEQSK_CD = DrStr(PI_Row, "SEQSK_CD")
         r.SEQSK_RM = DrStr(PI_Row, "SEQSK_RM")
-        r.NYUKIN_GRP_KBN = DrInt(PI_Row, "NYUKIN_GRP_KBN")
+        r.NYUKIN_GRP_KBN = DrStr(PI_Row, "NYUKIN_GRP_KBN")
         r.SIME_TYPE = DrInt(PI_Row, "SIME_TYPE")
         r.KAISYU_CD_TUDO = DrStr(PI_Row, "KAISYU_CD_TUDO")
         r.KAISYU_NM_TUDO = DrStr(PI_Row, "KAISYU_NM_TUDO")
@@ -579,7 +579,7 @@ Public Class CLS_M32_Toksk
             v.Add(CInt(.KNG_HSU_FL))
             v.Add(CInt(.OYA_FL))
             v.Add(NzStr(.SEQSK_CD))
-            v.Add(CInt(.NYUKIN_GRP_KBN))
+            v.Add(NzStr(.NYUKIN_GRP_KBN))
             v.Add(CInt(.SIME_TYPE))
             v.Add(NzStr(.KAISYU_CD_TUDO))
             v.Add(CInt(.SIME_YMD1))
