@@ -4,11 +4,12 @@ Imports NUnit.Framework
 Imports FarPoint.Win.Spread
 
 ''' <summary>
-''' LZ21 の画面を、プログラムの起動と同じ globals と seed の会社 0001・端末 PC01 で開く。商品と伝票の行は
-''' 取引の中で入れ、終わりに戻す。期間は 2024/07/01～2024/07/31、前月末は 2024/06/30。
+''' LZ21 の画面を、プログラムの起動と同じ globals で、テスト用の会社 T21 (運用設定と伝区は seed の 0001 の写し)・
+''' 端末 PC01 で開く。商品と伝票の行は取引の中で入れ、終わりに戻す。期間は 2024/07/01～2024/07/31、前月末は 2024/06/30。
 ''' </summary>
 Public MustInherit Class LZ21TestBase
 
+    Protected Const C_KAI As String = "T21"
     Protected m_Dir As String
     Protected m_Form As ProductProfitLossForm
 
@@ -18,15 +19,19 @@ Public MustInherit Class LZ21TestBase
         m_Dir = Path.Combine(Path.GetTempPath(), "lz21_" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(m_Dir)
         gstrPgID = "LZ21"
-        Assert.That(FK01_SetCommandLine({"0001", "0001", "PC01", "テスト端末"}, msg), [Is].EqualTo(0), msg)
+        Assert.That(FK01_SetCommandLine({C_KAI, "0001", "PC01", "テスト端末"}, msg), [Is].EqualTo(0), msg)
         Assert.That(FK01_SetDirectories(TestContext.CurrentContext.TestDirectory, msg), [Is].EqualTo(0), msg)
         gstrMyPgIniFullPath = Path.Combine(m_Dir, "FkHb_LZ21.ini")
         gstrMyTmpDirNm = m_Dir
         Assert.That(FK01_OpenDb(msg), [Is].EqualTo(0), msg)
+        gcnnMain.BeginTrans()
+        Sql("INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, KEY_NM, CAPTION, UNYO_VAL) " &
+            "SELECT '" & C_KAI & "', PG_ID, TAN_CD, UNYO_KEY, KEY_NM, CAPTION, UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = '0001'")
+        Sql("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, SUR_FUGO, ZAIK_FUGO, URIK_FUGO, MUKE_FUGO, TANKA_UPD_FL) " &
+            "SELECT '" & C_KAI & "', DENKU_CD, DENKU_RM, SUR_FUGO, ZAIK_FUGO, URIK_FUGO, MUKE_FUGO, TANKA_UPD_FL FROM C06_DENKU WHERE KAISYA_CD = '0001'")
         Assert.That(FK01_GetUnyoInfoComm(msg), [Is].GreaterThanOrEqualTo(0), msg)
         gstrPgNm = "商品損益一覧表"
         gstrKaiRyk = "サンプル商事"
-        gcnnMain.BeginTrans()
         InsertRows()
     End Sub
 
@@ -49,24 +54,24 @@ Public MustInherit Class LZ21TestBase
     ''' TP003 在庫品・最終仕入: 6/20 仕入 10 @90、7/20 仕入 10 @120、7/25 売上 5 (1000)。
     ''' </summary>
     Private Sub InsertRows()
-        Sql("INSERT INTO M51_HIN_BNR (KAISYA_CD, HIN_BNR_KBN, HIN_BNR_CD, HIN_BNR_NM) VALUES ('0001','1','TB1','果物'), ('0001','1','TB2','雑貨')")
+        Sql("INSERT INTO M51_HIN_BNR (KAISYA_CD, HIN_BNR_KBN, HIN_BNR_CD, HIN_BNR_NM) VALUES ('T21','1','TB1','果物'), ('T21','1','TB2','雑貨')")
         Sql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, HIN_BNR_CD1, HIN_KBN1, ZAIKO_YOUHI, TANA_HOU, HGEN_TNK_NUKI) VALUES " &
-            "('0001','TP001','りんご','りんご','TB1',1,1,0,100), ('0001','TP002','かご','かご','TB2',2,0,0,150), ('0001','TP003','ぶどう','ぶどう','TB1',1,1,1,50)")
+            "('T21','TP001','りんご','りんご','TB1',1,1,0,100), ('T21','TP002','かご','かご','TB2',2,0,0,150), ('T21','TP003','ぶどう','ぶどう','TB1',1,1,1,50)")
         Sql("INSERT INTO M53_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, ST_KAZN_YMD, ST_KAZN_SUR, ST_KAZN_KIN_NUKI) VALUES " &
-            "('0001','S1','TP001','2024/05/31',10,1000), ('0001','S1','TP003','2024/05/31',0,0)")
+            "('T21','S1','TP001','2024/05/31',10,1000), ('T21','S1','TP003','2024/05/31',0,0)")
         Sql("INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, DEN_YMD, KEIJO_FL, CHG_YMD) VALUES " &
-            "('0001',9001,'2024/06/10',1,'2024-06-10 10:00'), ('0001',9002,'2024/07/05',1,'2024-07-05 10:00'), ('0001',9003,'2024/07/12',1,'2024-07-12 10:00'), " &
-            "('0001',9004,'2024/06/20',1,'2024-06-20 10:00'), ('0001',9005,'2024/07/20',1,'2024-07-20 10:00')")
+            "('T21',9001,'2024/06/10',1,'2024-06-10 10:00'), ('T21',9002,'2024/07/05',1,'2024-07-05 10:00'), ('T21',9003,'2024/07/12',1,'2024-07-12 10:00'), " &
+            "('T21',9004,'2024/06/20',1,'2024-06-20 10:00'), ('T21',9005,'2024/07/20',1,'2024-07-20 10:00')")
         Sql("INSERT INTO D32_SIR_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, SOUKO_CD, DENKU_CD, SUR, TANKA, KIN) VALUES " &
-            "('0001',9001,1,1,'TP001','S1','110',5,100,500), ('0001',9002,1,1,'TP001','S1','110',20,100,2000), ('0001',9003,1,1,'TP002','','110',3,200,600), " &
-            "('0001',9004,1,1,'TP003','S1','110',10,90,900), ('0001',9005,1,1,'TP003','S1','110',10,120,1200)")
-        Sql("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_YMD, KEIJO_FL) VALUES ('0001',9001,'2024/07/10',1), ('0001',9002,'2024/07/15',1), ('0001',9003,'2024/07/25',1)")
+            "('T21',9001,1,1,'TP001','S1','110',5,100,500), ('T21',9002,1,1,'TP001','S1','110',20,100,2000), ('T21',9003,1,1,'TP002','','110',3,200,600), " &
+            "('T21',9004,1,1,'TP003','S1','110',10,90,900), ('T21',9005,1,1,'TP003','S1','110',10,120,1200)")
+        Sql("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_YMD, KEIJO_FL) VALUES ('T21',9001,'2024/07/10',1), ('T21',9002,'2024/07/15',1), ('T21',9003,'2024/07/25',1)")
         Sql("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, SOUKO_CD, DENKU_CD, SUR, KIN) VALUES " &
-            "('0001',9001,1,1,'TP001','S1','510',8,1600), ('0001',9002,1,1,'TP002','','510',3,900), ('0001',9003,1,1,'TP003','S1','510',5,1000)")
+            "('T21',9001,1,1,'TP001','S1','510',8,1600), ('T21',9002,1,1,'TP002','','510',3,900), ('T21',9003,1,1,'TP003','S1','510',5,1000)")
         Sql("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DENKU_CD, DATA_NO, SUR, ZEIOFF) VALUES " &
-            "('0001','S1','TP001','2024/06/10','2024/06/10','110',9001,5,500), ('0001','S1','TP001','2024/07/05','2024/07/05','110',9002,20,2000), " &
-            "('0001','S1','TP001','2024/07/10','2024/07/10','510',9001,-8,-800), ('0001','S1','TP003','2024/06/20','2024/06/20','110',9004,10,900), " &
-            "('0001','S1','TP003','2024/07/20','2024/07/20','110',9005,10,1200), ('0001','S1','TP003','2024/07/25','2024/07/25','510',9003,-5,-600)")
+            "('T21','S1','TP001','2024/06/10','2024/06/10','110',9001,5,500), ('T21','S1','TP001','2024/07/05','2024/07/05','110',9002,20,2000), " &
+            "('T21','S1','TP001','2024/07/10','2024/07/10','510',9001,-8,-800), ('T21','S1','TP003','2024/06/20','2024/06/20','110',9004,10,900), " &
+            "('T21','S1','TP003','2024/07/20','2024/07/20','110',9005,10,1200), ('T21','S1','TP003','2024/07/25','2024/07/25','510',9003,-5,-600)")
     End Sub
 
     '---------------------------------------------------------------- 画面

@@ -35,7 +35,7 @@ Public Class OutputTests
         Assert.That(printed.Length, [Is].EqualTo(1))
         Using wb As New XLWorkbook(printed(0))
             Dim ws As IXLWorksheet = wb.Worksheet("商品損益一覧表_商品別")
-            Assert.That(ws.Cell("A2").GetString(), [Is].EqualTo("会社：[0001] サンプル商事"))
+            Assert.That(ws.Cell("A2").GetString(), [Is].EqualTo("会社：[T21] サンプル商事"))
             Assert.That(ws.Cell("G3").GetString(), [Is].EqualTo("2024年07月01日 ～ 2024年07月31日"))
             Assert.That(ws.Cell("D8").GetString(), [Is].EqualTo("2024年06月30日在庫"))
             Assert.That({ws.Cell("A9").GetString(), ws.Cell("A10").GetString(), ws.Cell("A11").GetString()}, [Is].EqualTo({"TP001", "TP002", "TP003"}))

@@ -69,8 +69,8 @@ Public Class SearchTests
 
     <Test>
     Public Sub Search_RebuildsOnlyThisTerminalsWorkRows()
-        Sql("INSERT INTO WLZ21_SONEKI (TANID, KAISYA_CD, HIN_CD) VALUES ('PC01','0001','OLD'), ('PC99','0001','OTHER')")
-        Sql("INSERT INTO WLZ21_SONEKI_2 (TANID, KAISYA_CD, HIN_CD, URI_KIN) VALUES ('PC01','0001','OLD',1), ('PC99','0001','OTHER',1)")
+        Sql("INSERT INTO WLZ21_SONEKI (TANID, KAISYA_CD, HIN_CD) VALUES ('PC01','T21','OLD'), ('PC99','T21','OTHER')")
+        Sql("INSERT INTO WLZ21_SONEKI_2 (TANID, KAISYA_CD, HIN_CD, URI_KIN) VALUES ('PC01','T21','OLD',1), ('PC99','T21','OTHER',1)")
         OpenForm()
         Search("2024/07/01", "2024/07/31")
         Dim ds As New DataSet
