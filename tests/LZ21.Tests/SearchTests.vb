@@ -68,6 +68,20 @@ Public Class SearchTests
     End Sub
 
     <Test>
+    Public Sub StockOnlyOrTheRestOnly_ListTheirOwnProducts_TheRestWithoutStockColumns()
+        OpenForm()
+        Search("2024/07/01", "2024/07/31", 6, 1)
+        Assert.That(ResultRows().Select(Function(r) r(0)), [Is].EqualTo({"TP001", "TP003", ""}))
+        ' 在庫分以外のみ: 残高の作業表は作らず、在庫と生産の列を隠す
+        Search("2024/07/01", "2024/07/31", 6, 2)
+        Dim rows As List(Of String()) = ResultRows()
+        Assert.That(rows.Select(Function(r) r(0)), [Is].EqualTo({"TP002", ""}))
+        Assert.That({Num(rows(0)(6)), Num(rows(0)(12)), Num(rows(0)(16))}, [Is].EqualTo({600D, 900D, 300D}))
+        Dim sv As SheetView = Grid.Sheets(Grid.Sheets.Count - 1)
+        Assert.That({sv.Columns(3).Visible, sv.Columns(14).Visible, sv.Columns(9).Visible, sv.Columns(12).Visible}, [Is].EqualTo({False, False, False, True}))
+    End Sub
+
+    <Test>
     Public Sub Search_RebuildsOnlyThisTerminalsWorkRows()
         Sql("INSERT INTO WLZ21_SONEKI (TANID, KAISYA_CD, HIN_CD) VALUES ('PC01','T21','OLD'), ('PC99','T21','OTHER')")
         Sql("INSERT INTO WLZ21_SONEKI_2 (TANID, KAISYA_CD, HIN_CD, URI_KIN) VALUES ('PC01','T21','OLD',1), ('PC99','T21','OTHER',1)")
