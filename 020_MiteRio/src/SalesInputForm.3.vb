@@ -729,7 +729,7 @@ Partial Public Class SalesInputForm
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    Private Sub txtDenNo_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub txtDenNo_KeyDown(sender As Object, e As KeyEventArgs) Handles txtDenNo.KeyDown
 
         Dim typSelRec As New List(Of FK03Uri.gtypFK03Uri)
         Dim rtn As Integer

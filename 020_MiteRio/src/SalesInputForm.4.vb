@@ -5,7 +5,7 @@ Partial Public Class SalesInputForm
     Private Const C_TOKMST_PGID As String = "M32"
     Private Const C_TOKMST_EXENAME As String = "FkHb_M32.exe"
 
-    Private Sub txtDenNo_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtDenNo_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtDenNo.Validating
         Dim sMsg As String = ""
         Dim nRet As Integer
         Dim lstUriHd As New List(Of CLS_D11_Uri.gtypUriHd)
@@ -239,7 +239,7 @@ Partial Public Class SalesInputForm
         End If
     End Sub
 
-    Private Sub txtTokskCd_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtTokskCd_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTokskCd.DoubleClick
         ' Opens the customer master for the entered code without waiting for it to close, only
         ' when the user may use that master.
         If txtTokskCd.Text.Trim() <> "" AndAlso AppContext.FK01_Kengen_CanUse(m_nKyokaKbn_TokMst) Then
@@ -247,7 +247,7 @@ Partial Public Class SalesInputForm
         End If
     End Sub
 
-    Private Sub txtTokskCd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtTokskCd_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtTokskCd.KeyDown
         Dim sTokskCd As String = txtTokskCd.Text
 
         Select Case e.KeyCode
@@ -317,7 +317,7 @@ Partial Public Class SalesInputForm
         End Select
     End Sub
 
-    Private Sub txtTokskCd_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtTokskCd_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtTokskCd.Validating
         If txtTokskCd.Modified Then
             If txtTokskCd.Text <> "" Then
                 If GetTokskStruct(txtTokskCd.Text, "", MasterDefinitions.defFindSiyoKbn.SiyoOn) = 0 Then
@@ -478,7 +478,7 @@ Partial Public Class SalesInputForm
         End Try
     End Sub
 
-    Private Sub txtDenYmd_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtDenYmd_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDenYmd.Validated
         Dim sSimeYmd As String = ""
 
         If txtDenYmd.Modified Then
@@ -497,7 +497,7 @@ Partial Public Class SalesInputForm
         End If
     End Sub
 
-    Private Sub txtSimeYmd_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtSimeYmd_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSimeYmd.MouseEnter
         Dim nRet As Integer
         Dim sErrMsg As String = ""
         Dim sKaisyu As String = ""
@@ -517,7 +517,7 @@ Partial Public Class SalesInputForm
         lblSetumei.Text = sKaisyu
     End Sub
 
-    Private Sub txtSimeYmd_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtSimeYmd_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSimeYmd.MouseLeave
         ' Restores the description for whichever control and grid cell had focus before the
         ' pointer entered.
         ShowSetumei(Me.ActiveControl.Name, m_curRow, m_curCol)

@@ -200,7 +200,7 @@ Partial Public Class SalesInputForm
     '　　　： e                            : イベントデータを格納しているオブジェクト
     '　戻値：なし
     '---------------------------------------------------------------------------------
-    Private Sub txtTanCd_KeyDown(ByVal sender As System.Object, ByVal e As KeyEventArgs)
+    Private Sub txtTanCd_KeyDown(ByVal sender As System.Object, ByVal e As KeyEventArgs) Handles txtTanCd.KeyDown
 
         ' Enter and Space only move the focus. F4 also opens the search. Any other key exits
         ' without setting Handled.
@@ -267,7 +267,7 @@ Partial Public Class SalesInputForm
     '　　　 : e                            : イベントデータを格納しているオブジェクト
     '　戻値:  なし
     '---------------------------------------------------------------------------------
-    Private Sub txtTanCd_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtTanCd_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtTanCd.Validating
 
         If Me.txtTanCd.Modified = False Then
 
@@ -418,7 +418,7 @@ Partial Public Class SalesInputForm
     '　　　： e                            : イベントデータを格納しているオブジェクト
     '　戻値：なし
     '---------------------------------------------------------------------------------
-    Private Sub txtNounyuCd_KeyDown(ByVal sender As System.Object, ByVal e As KeyEventArgs)
+    Private Sub txtNounyuCd_KeyDown(ByVal sender As System.Object, ByVal e As KeyEventArgs) Handles txtNounyuCd.KeyDown
 
         ' Search conditions are rebuilt on each key press, so no filter carries over.
         Dim nounyuKnskInitJoken As New typNounyuKnskInitJoken                   'V4.6.0.2 Add 2019/02/20
@@ -506,7 +506,7 @@ Partial Public Class SalesInputForm
     '　　　 : e                            : イベントデータを格納しているオブジェクト
     '　戻値:  なし
     '---------------------------------------------------------------------------------
-    Private Sub txtNounyuCd_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtNounyuCd_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtNounyuCd.Validating
 
         If Me.txtNounyuCd.Modified = False Then
 
