@@ -11,7 +11,7 @@ Public Module MDL_FK25
         Public TANKA_KETA As Integer
     End Class
 
-    ''' <summary>通貨の一覧を読み、コンボに通貨コードを詰める。PO_JpyIdx に円の位置。</summary>
+    ''' <summary>通貨の一覧を読み、コンボに通貨コードを詰めて円を選ぶ。PO_JpyIdx に円の位置。</summary>
     Public Function FK25_SetTukaLst(ByRef PO_List As List(Of CurrencyInfo), ByRef PO_JpyIdx As Integer, ByRef PO_ErrMsg As String,
                                     Optional ByVal PI_Combo As Object = Nothing) As Integer
         PO_ErrMsg = ""
@@ -37,6 +37,8 @@ Public Module MDL_FK25
                 For Each c As CurrencyInfo In PO_List
                     PI_Combo.AddList(c.TUKA_CD, c.TUKA_CD)
                 Next
+                ' 初期表示は日本円
+                If PO_JpyIdx >= 0 Then PI_Combo.SelectedIndex = PO_JpyIdx
             End If
             Return 0
         Catch ex As Exception
