@@ -97,7 +97,7 @@ Public Module FK07
         End Try
     End Function
 
-    ''' <summary>伝票分類 PI_DenBnr で使う品種を読み PO_List とコンボに入れる。</summary>
+    ''' <summary>伝票分類 PI_DenBnr で使う品種を読み PO_List とコンボに入れる。PI_Blank なら両方の先頭に空白の行。</summary>
     Public Function FK07_SetHinsyuLst(ByVal PI_DenBnr As String, ByRef PO_List() As gtypFK07Hinsyu, ByVal PI_Combo As Object,
                                       ByRef PO_ErrMsg As String, ByVal PI_Where As String, ByVal PI_Blank As Boolean) As Integer
         PO_ErrMsg = ""
@@ -115,6 +115,8 @@ Public Module FK07
             End If
             Dim lst As New List(Of gtypFK07Hinsyu)
             Dim items As New List(Of KeyValuePair(Of String, String))
+            ' 空白の行もコンボと同じ位置に持つ (コンボの選択位置が一覧の位置)
+            If PI_Blank Then lst.Add(New gtypFK07Hinsyu With {.HIN_SYU_CD = "", .HIN_SYU_RM = ""})
             If ret = Com01Def.Com01Err.Ok Then
                 For Each r As DataRow In ds.Tables(0).Rows
                     Dim h As New gtypFK07Hinsyu
