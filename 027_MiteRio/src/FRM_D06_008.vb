@@ -749,7 +749,7 @@ Public Class FRM_D06_008
 
             oFpObject = Nothing
 
-            spd1.ActiveSheetIndex = 1
+            spd1.ActiveSheetIndex = 0
 
             ShowData = 0
 
