@@ -4,3 +4,7 @@ INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_YMD, DEN_NO, SEQSK_CD, TOKSK_CD,
 ('0001', 90002, '2024/05/20', 1002, '3001', '3001', '株式会社みらい工業', '経理部', '', '20240599', 1, 1, 1, 5184, 1, '0001', '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0),
 ('0001', 90003, '2024/05/12', 1003, '3002', '3002', '有限会社ひかり文具', '', '', '20240599', 1, 1, 1, 4400, 1, '0001', '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0),
 ('0001', 90004, '2024/05/25', 1004, '3003', '3003', 'ひかり文具 栄店', '', '', '20240599', 1, 1, 1, 6600, 1, '0001', '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0);
+-- The sales input (D11) reads every slip's change date (CHG_YMD) and currency: the seeded slips take their
+-- maintenance date, and those without a currency are in yen.
+UPDATE D11_URI_HD SET CHG_YMD = MNT_YMD WHERE CHG_YMD IS NULL;
+UPDATE D11_URI_HD SET TUKA_CD = 'JPY' WHERE TUKA_CD = '';
