@@ -158,11 +158,11 @@ Public Class CLS_M32_Toksk
         Public TOKSK_BNR_NM3 As String
         Public TOKSK_BNR_NM4 As String
         Public TOKSK_BNR_NM5 As String
-        Public TOKSK_KBN1 As Integer
-        Public TOKSK_KBN2 As Integer
-        Public TOKSK_KBN3 As Integer
-        Public TOKSK_KBN4 As Integer
-        Public TOKSK_KBN5 As Integer
+        Public TOKSK_KBN1 As String
+        Public TOKSK_KBN2 As String
+        Public TOKSK_KBN3 As String
+        Public TOKSK_KBN4 As String
+        Public TOKSK_KBN5 As String
         Public UNSOU_CD As String
         Public SOUFU_CD As String
         Public SIYO_KBN As Integer
@@ -271,11 +271,11 @@ Public Class CLS_M32_Toksk
             TOKSK_BNR_NM3 = ""
             TOKSK_BNR_NM4 = ""
             TOKSK_BNR_NM5 = ""
-            TOKSK_KBN1 = 0
-            TOKSK_KBN2 = 0
-            TOKSK_KBN3 = 0
-            TOKSK_KBN4 = 0
-            TOKSK_KBN5 = 0
+            TOKSK_KBN1 = ""
+            TOKSK_KBN2 = ""
+            TOKSK_KBN3 = ""
+            TOKSK_KBN4 = ""
+            TOKSK_KBN5 = ""
             UNSOU_CD = ""
             SOUFU_CD = ""
             SIYO_KBN = 0
@@ -492,11 +492,11 @@ Public Class CLS_M32_Toksk
         r.TOKSK_BNR_NM3 = DrStr(PI_Row, "TOKSK_BNR_NM3")
         r.TOKSK_BNR_NM4 = DrStr(PI_Row, "TOKSK_BNR_NM4")
         r.TOKSK_BNR_NM5 = DrStr(PI_Row, "TOKSK_BNR_NM5")
-        r.TOKSK_KBN1 = DrInt(PI_Row, "TOKSK_KBN1")
-        r.TOKSK_KBN2 = DrInt(PI_Row, "TOKSK_KBN2")
-        r.TOKSK_KBN3 = DrInt(PI_Row, "TOKSK_KBN3")
-        r.TOKSK_KBN4 = DrInt(PI_Row, "TOKSK_KBN4")
-        r.TOKSK_KBN5 = DrInt(PI_Row, "TOKSK_KBN5")
+        r.TOKSK_KBN1 = DrStr(PI_Row, "TOKSK_KBN1")
+        r.TOKSK_KBN2 = DrStr(PI_Row, "TOKSK_KBN2")
+        r.TOKSK_KBN3 = DrStr(PI_Row, "TOKSK_KBN3")
+        r.TOKSK_KBN4 = DrStr(PI_Row, "TOKSK_KBN4")
+        r.TOKSK_KBN5 = DrStr(PI_Row, "TOKSK_KBN5")
         r.UNSOU_CD = DrStr(PI_Row, "UNSOU_CD")
         r.SOUFU_CD = DrStr(PI_Row, "SOUFU_CD")
         r.SIYO_KBN = DrInt(PI_Row, "SIYO_KBN")
@@ -627,11 +627,11 @@ Public Class CLS_M32_Toksk
             v.Add(NzStr(.TOKSK_BNR_CD3))
             v.Add(NzStr(.TOKSK_BNR_CD4))
             v.Add(NzStr(.TOKSK_BNR_CD5))
-            v.Add(CInt(.TOKSK_KBN1))
-            v.Add(CInt(.TOKSK_KBN2))
-            v.Add(CInt(.TOKSK_KBN3))
-            v.Add(CInt(.TOKSK_KBN4))
-            v.Add(CInt(.TOKSK_KBN5))
+            v.Add(NzStr(.TOKSK_KBN1))
+            v.Add(NzStr(.TOKSK_KBN2))
+            v.Add(NzStr(.TOKSK_KBN3))
+            v.Add(NzStr(.TOKSK_KBN4))
+            v.Add(NzStr(.TOKSK_KBN5))
             v.Add(NzStr(.UNSOU_CD))
             v.Add(NzStr(.SOUFU_CD))
             v.Add(CInt(.SIYO_KBN))

@@ -148,11 +148,11 @@ Public Class CLS_M42_Sirsk
         Public SIRSK_BNR_NM3 As String
         Public SIRSK_BNR_NM4 As String
         Public SIRSK_BNR_NM5 As String
-        Public SIRSK_KBN1 As Integer
-        Public SIRSK_KBN2 As Integer
-        Public SIRSK_KBN3 As Integer
-        Public SIRSK_KBN4 As Integer
-        Public SIRSK_KBN5 As Integer
+        Public SIRSK_KBN1 As String
+        Public SIRSK_KBN2 As String
+        Public SIRSK_KBN3 As String
+        Public SIRSK_KBN4 As String
+        Public SIRSK_KBN5 As String
         Public SIYO_KBN As Integer
         Public SHA_FL As Integer
         Public SHA_SIM_YMD As String
@@ -245,11 +245,11 @@ Public Class CLS_M42_Sirsk
             SIRSK_BNR_NM3 = ""
             SIRSK_BNR_NM4 = ""
             SIRSK_BNR_NM5 = ""
-            SIRSK_KBN1 = 0
-            SIRSK_KBN2 = 0
-            SIRSK_KBN3 = 0
-            SIRSK_KBN4 = 0
-            SIRSK_KBN5 = 0
+            SIRSK_KBN1 = ""
+            SIRSK_KBN2 = ""
+            SIRSK_KBN3 = ""
+            SIRSK_KBN4 = ""
+            SIRSK_KBN5 = ""
             SIYO_KBN = 0
             SHA_FL = 0
             SHA_SIM_YMD = ""
@@ -448,11 +448,11 @@ Public Class CLS_M42_Sirsk
         r.SIRSK_BNR_NM3 = DrStr(PI_Row, "SIRSK_BNR_NM3")
         r.SIRSK_BNR_NM4 = DrStr(PI_Row, "SIRSK_BNR_NM4")
         r.SIRSK_BNR_NM5 = DrStr(PI_Row, "SIRSK_BNR_NM5")
-        r.SIRSK_KBN1 = DrInt(PI_Row, "SIRSK_KBN1")
-        r.SIRSK_KBN2 = DrInt(PI_Row, "SIRSK_KBN2")
-        r.SIRSK_KBN3 = DrInt(PI_Row, "SIRSK_KBN3")
-        r.SIRSK_KBN4 = DrInt(PI_Row, "SIRSK_KBN4")
-        r.SIRSK_KBN5 = DrInt(PI_Row, "SIRSK_KBN5")
+        r.SIRSK_KBN1 = DrStr(PI_Row, "SIRSK_KBN1")
+        r.SIRSK_KBN2 = DrStr(PI_Row, "SIRSK_KBN2")
+        r.SIRSK_KBN3 = DrStr(PI_Row, "SIRSK_KBN3")
+        r.SIRSK_KBN4 = DrStr(PI_Row, "SIRSK_KBN4")
+        r.SIRSK_KBN5 = DrStr(PI_Row, "SIRSK_KBN5")
         r.SIYO_KBN = DrInt(PI_Row, "SIYO_KBN")
         r.SHA_FL = DrInt(PI_Row, "SHA_FL")
         r.SHA_SIM_YMD = DrStr(PI_Row, "SHA_SIM_YMD")
@@ -572,11 +572,11 @@ Public Class CLS_M42_Sirsk
             v.Add(NzStr(.SIRSK_BNR_CD3))
             v.Add(NzStr(.SIRSK_BNR_CD4))
             v.Add(NzStr(.SIRSK_BNR_CD5))
-            v.Add(CInt(.SIRSK_KBN1))
-            v.Add(CInt(.SIRSK_KBN2))
-            v.Add(CInt(.SIRSK_KBN3))
-            v.Add(CInt(.SIRSK_KBN4))
-            v.Add(CInt(.SIRSK_KBN5))
+            v.Add(NzStr(.SIRSK_KBN1))
+            v.Add(NzStr(.SIRSK_KBN2))
+            v.Add(NzStr(.SIRSK_KBN3))
+            v.Add(NzStr(.SIRSK_KBN4))
+            v.Add(NzStr(.SIRSK_KBN5))
             v.Add(CInt(.SIYO_KBN))
             v.Add(CInt(.SHA_FL))
             v.Add(NzStr(.SHA_SIM_YMD))

@@ -82,11 +82,11 @@ Public Class CLS_M52_Hin
         Public HIN_BNR_NM4 As String
         Public HIN_BNR_NM5 As String
         Public HIN_BNR_NM6 As String
-        Public HIN_KBN1 As Integer
-        Public HIN_KBN2 As Integer
-        Public HIN_KBN3 As Integer
-        Public HIN_KBN4 As Integer
-        Public HIN_KBN5 As Integer
+        Public HIN_KBN1 As String
+        Public HIN_KBN2 As String
+        Public HIN_KBN3 As String
+        Public HIN_KBN4 As String
+        Public HIN_KBN5 As String
         Public TUKA_CD As String
         Public SYOKEIHI_FL As Integer
         Public YAYOI_KARI_KMK As String
@@ -185,11 +185,11 @@ Public Class CLS_M52_Hin
             HIN_BNR_NM4 = ""
             HIN_BNR_NM5 = ""
             HIN_BNR_NM6 = ""
-            HIN_KBN1 = 0
-            HIN_KBN2 = 0
-            HIN_KBN3 = 0
-            HIN_KBN4 = 0
-            HIN_KBN5 = 0
+            HIN_KBN1 = ""
+            HIN_KBN2 = ""
+            HIN_KBN3 = ""
+            HIN_KBN4 = ""
+            HIN_KBN5 = ""
             TUKA_CD = ""
             SYOKEIHI_FL = 0
             YAYOI_KARI_KMK = ""
@@ -395,11 +395,11 @@ Public Class CLS_M52_Hin
         r.HIN_BNR_NM4 = DrStr(PI_Row, "HIN_BNR_NM4")
         r.HIN_BNR_NM5 = DrStr(PI_Row, "HIN_BNR_NM5")
         r.HIN_BNR_NM6 = DrStr(PI_Row, "HIN_BNR_NM6")
-        r.HIN_KBN1 = DrInt(PI_Row, "HIN_KBN1")
-        r.HIN_KBN2 = DrInt(PI_Row, "HIN_KBN2")
-        r.HIN_KBN3 = DrInt(PI_Row, "HIN_KBN3")
-        r.HIN_KBN4 = DrInt(PI_Row, "HIN_KBN4")
-        r.HIN_KBN5 = DrInt(PI_Row, "HIN_KBN5")
+        r.HIN_KBN1 = DrStr(PI_Row, "HIN_KBN1")
+        r.HIN_KBN2 = DrStr(PI_Row, "HIN_KBN2")
+        r.HIN_KBN3 = DrStr(PI_Row, "HIN_KBN3")
+        r.HIN_KBN4 = DrStr(PI_Row, "HIN_KBN4")
+        r.HIN_KBN5 = DrStr(PI_Row, "HIN_KBN5")
         r.TUKA_CD = DrStr(PI_Row, "TUKA_CD")
         r.SYOKEIHI_FL = DrInt(PI_Row, "SYOKEIHI_FL")
         r.YAYOI_KARI_KMK = DrStr(PI_Row, "YAYOI_KARI_KMK")
@@ -531,11 +531,11 @@ Public Class CLS_M52_Hin
             v.Add(NzStr(.HIN_BNR_CD4))
             v.Add(NzStr(.HIN_BNR_CD5))
             v.Add(NzStr(.HIN_BNR_CD6))
-            v.Add(CInt(.HIN_KBN1))
-            v.Add(CInt(.HIN_KBN2))
-            v.Add(CInt(.HIN_KBN3))
-            v.Add(CInt(.HIN_KBN4))
-            v.Add(CInt(.HIN_KBN5))
+            v.Add(NzStr(.HIN_KBN1))
+            v.Add(NzStr(.HIN_KBN2))
+            v.Add(NzStr(.HIN_KBN3))
+            v.Add(NzStr(.HIN_KBN4))
+            v.Add(NzStr(.HIN_KBN5))
             v.Add(NzStr(.TUKA_CD))
             v.Add(CInt(.SYOKEIHI_FL))
             v.Add(NzStr(.YAYOI_KARI_KMK))

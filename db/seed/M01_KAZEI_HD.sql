@@ -7,3 +7,8 @@ INSERT INTO M01_KAZEI_HD (KAISYA_CD, KAZEI, KAZEI_RM, ZEIBUN, SIYO_KBN, TRK_YMD,
 INSERT INTO M01_KAZEI_HD (KAISYA_CD, KAZEI, KAZEI_RM, ZEIBUN, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
 ('0001', 'A3', '軽減', 0, 1, '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0),
 ('0001', 'A9', '非課税', 1, 1, '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0);
+-- The taxed sales (A2, ZEIBUN 1) and taxed purchase (Q2, ZEIBUN 2) classes: the product master import (F01) gives them to
+-- products whose file names none.
+INSERT INTO M01_KAZEI_HD (KAISYA_CD, KAZEI, KAZEI_RM, ZEIBUN, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', 'A2', '課税売上', 1, 1, '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0),
+('0001', 'Q2', '課税仕入', 2, 1, '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0);
