@@ -118,11 +118,11 @@ PROC_EXIT:
                 Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.MeiSoto
 
                     ' DenSoto and MeiSoto share the same tax-exclusive split per line.
-                    COM07_CalcZeiOff(PI_Kin, PI_Zeirit, Com07_Zeikbn.Soto, PI_TaxHsuFl, udtNuki, udtZei)
+                    COM07_CalcZeiOff(PI_Kin, PI_Zeirit, Com07_Zeikbn.Soto, CType(PI_TaxHsuFl, Com07_RoundKbn), udtNuki, udtZei)
 
                 Case FKDef.genmTaxProcFl.DenUti
 
-                    COM07_CalcZeiOff(PI_Kin, PI_Zeirit, Com07_Zeikbn.Uti, PI_TaxHsuFl, udtNuki, udtZei)
+                    COM07_CalcZeiOff(PI_Kin, PI_Zeirit, Com07_Zeikbn.Uti, CType(PI_TaxHsuFl, Com07_RoundKbn), udtNuki, udtZei)
 
                 Case Else
 

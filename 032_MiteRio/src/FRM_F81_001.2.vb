@@ -438,10 +438,7 @@ Partial Public Class FRM_F81_001
 #End Region
 
 #Region "状態切替"
-    Private Sub FRM_F81_001_EnabledChanged(sender As Object, e As EventArgs) Handles Me.EnabledChanged
-
-    End Sub
-
+    ' FRM_F81_001_EnabledChanged: FRM_F81_001.7.vb
 #End Region
 
 #Region "伝票選択"

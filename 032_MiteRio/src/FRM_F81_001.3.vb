@@ -295,7 +295,7 @@ Partial Public Class FRM_F81_001
                         Case Else : WK_str = ""
                     End Select
 
-                    SpdComm.SetCellValue_String(spd1_Main, intRowIdx, enmCol.ApprovalNm, WK_str, False)
+                    SpdComm.SetCellValue_String(spd1_Main, intRowIdx, enmCol.Jyokyo, WK_str, False)
                     SpdComm.SetCellValue_String(spd1_Main, intRowIdx, enmCol.DenNo, wkRow.Item("DEN_NO"), False)
                     SpdComm.SetCellValue_String(spd1_Main, intRowIdx, enmCol.DenYmd, Com06_DayFmt(wkRow.Item("DEN_YMD")), False)
                     SpdComm.SetCellValue_String(spd1_Main, intRowIdx, enmCol.TorisakiNm, wkRow.Item("TORIHIKI_NM"), False)
@@ -323,8 +323,8 @@ Partial Public Class FRM_F81_001
 
                     SpdComm.SetCellValue_String(spd1_Main, intRowIdx, enmCol.ApprovalYmd, Com06_DayFmt(wkRow.Item("APPROVAL_YMD")), False)
                     ' This column holds the action chosen above (enm), not the slip's current
-                    ' status. The current status is shown in ApprovalNm.
-                    SpdComm.SetCellValue_String(spd1_Main, intRowIdx, enmCol.ApprovalFl, enm, False)
+                    ' status. The current status is shown in Jyokyo.
+                    SpdComm.SetCellValue_String(spd1_Main, intRowIdx, enmCol.Sinsei, enm, False)
                     SpdComm.SetCellValue_String(spd1_Main, intRowIdx, enmCol.Cnter, wkRow.Item("CNTER"), False)
                     SpdComm.SetCellValue_String(spd1_Main, intRowIdx, enmCol.Data_No, wkRow.Item("DATA_NO"), False)
                     m_frmSyori.CountUp(0)

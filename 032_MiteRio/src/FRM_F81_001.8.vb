@@ -153,6 +153,14 @@ Partial Public Class FRM_F81_001
         Sinsei = 14
         Cnter = 15
         DataNo = 16
+        'SetSpdFromDs の名前
+        No = ApprovalFl
+        Print = ApprovalNm
+        MailAtesaki = MailText
+        TorisakiNm = TokskNm1
+        Kingaku = Zeioff
+        GEN_ZEIOFF = Genka
+        Data_No = DataNo
     End Enum
 
     ''' <summary>

@@ -715,9 +715,24 @@ Public Module FKDef
         Public ZEI As Decimal
         Public IKKATUZEI As Decimal
         Public HasuuZei As Decimal
+        '掛仕入・諸経費の内訳 (FK22_CalcDenpyoZei_Sir, FK22_AddToTotalByZeirit_Sir)
+        Public Kake_LineCnt As Integer
+        Public Kake_KIN As Decimal
+        Public Kake_ZEIOFF As Decimal
+        Public Kake_ZEI As Decimal
+        Public Kake_IKKATUZEI As Decimal
+        Public Kake_HasuuZei As Decimal
+        Public Syokeihi_LineCnt As Integer
+        Public Syokeihi_KIN As Decimal
+        Public Syokeihi_ZEIOFF As Decimal
+        Public Syokeihi_ZEI As Decimal
+        Public Syokeihi_IKKATUZEI As Decimal
+        Public Syokeihi_HasuuZei As Decimal
 
         Public Sub Initialize()
             ZEIRIT = 0 : KIN = 0 : ZEIOFF = 0 : ZEI = 0 : IKKATUZEI = 0 : HasuuZei = 0
+            Kake_LineCnt = 0 : Kake_KIN = 0 : Kake_ZEIOFF = 0 : Kake_ZEI = 0 : Kake_IKKATUZEI = 0 : Kake_HasuuZei = 0
+            Syokeihi_LineCnt = 0 : Syokeihi_KIN = 0 : Syokeihi_ZEIOFF = 0 : Syokeihi_ZEI = 0 : Syokeihi_IKKATUZEI = 0 : Syokeihi_HasuuZei = 0
             KAZEI_CD = ""
             KAZEI_RM = ""
         End Sub
