@@ -34,7 +34,7 @@ Partial Public Class FRM_C15_001
     '
     ' 備　考 :
     '---------------------------------------------------------------------------
-    Private Sub RadioButton1_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub RadioButton1_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton1.CheckedChanged, RadioButton2.CheckedChanged, RadioButton3.CheckedChanged
         ' Every branch sets all three panels and button colours, so exactly one page is visible
         ' and highlighted. The last branch also runs when neither of the first two buttons is
         ' checked.
@@ -79,7 +79,7 @@ Partial Public Class FRM_C15_001
     '
     ' 備　考 :
     '---------------------------------------------------------------------------
-    Private Sub cboKAIKEI_SOFT_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub cboKAIKEI_SOFT_KeyDown(sender As Object, e As KeyEventArgs) Handles cboKAIKEI_SOFT.KeyDown
         ' The tilde key unlocks the combo and reveals the hidden display-items page button.
         If e.KeyCode = Keys.Oemtilde Then
             cboKAIKEI_SOFT.ReadOnly = False
@@ -98,7 +98,7 @@ Partial Public Class FRM_C15_001
     '
     ' 備　考 :
     '---------------------------------------------------------------------------
-    Private Sub cboKAIKEI_SOFT_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cboKAIKEI_SOFT_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboKAIKEI_SOFT.SelectedIndexChanged
         ' The selected item's Tag must convert to an integer matching a genmKaikeiSoft value.
         Dim enmKaikei As FKDef.genmKaikeiSoft = CType(CInt(cboKAIKEI_SOFT.SelectedItem.Tag), FKDef.genmKaikeiSoft)
 

@@ -143,7 +143,7 @@ Partial Public Class FRM_C15_001
 #Region "一覧用テキスト"
     ''' <summary>一覧用テキスト</summary>
     ''' <remarks></remarks>
-    Private Sub txtJigyouCd_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub txtJigyouCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranStr.KeyDown, txtItiranNum.KeyDown, txtItiranDate.KeyDown, txtItiranMstCd.KeyDown, cboItiranCombo.KeyDown
         Call FncItiranKeyDown(sender, e)
     End Sub
     Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean

@@ -664,12 +664,12 @@ Public Module FK01
         End Try
     End Function
 
-    ''' <summary>操作ログの保存月数 (運用設定 SAVE_LOG_MONTH)。なければ ""。</summary>
+    ''' <summary>操作ログの保存月数 (運用設定 LOGSAVE_MONTH、C15 が書く)。なければ ""。</summary>
     Public Sub FK01_ReadUnyo_SaveLogMonth(ByRef PO_SaveLogMonth As String)
         PO_SaveLogMonth = ""
         Dim msg As String = ""
         Dim v As String = ""
-        If FK01_GetUnyoInfoOne("", "", "SAVE_LOG_MONTH", v, msg) = 0 AndAlso IsNumeric(v) Then
+        If FK01_GetUnyoInfoOne("", "", "LOGSAVE_MONTH", v, msg) = 0 AndAlso IsNumeric(v) Then
             PO_SaveLogMonth = v.Trim
         End If
     End Sub

@@ -136,7 +136,7 @@ Public Class DbJobTests
     Public Sub Settings_CompanyWideLoadAndPerScreenWriteRead()
         m_cn.RunSql("INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL) VALUES " &
                     "(@P1, '', '', 'KAIKEI_SOFT', '3'), (@P1, '', '', 'USE_SOUKO', '1'), (@P1, '', '', 'SUR_SYOSU_DISP', '2'), " &
-                    "(@P1, '', '', 'INP_MIN_YMD', '20240401'), (@P1, '', '', 'SAVE_LOG_MONTH', '6'), (@P1, '', '', 'HIN_BNR1', '大分類')", 0, C_KAI)
+                    "(@P1, '', '', 'INP_MIN_YMD', '20240401'), (@P1, '', '', 'LOGSAVE_MONTH', '6'), (@P1, '', '', 'HIN_BNR1', '大分類')", 0, C_KAI)
         Dim msg As String = ""
         Assert.That(FK01_GetUnyoInfoComm(msg), [Is].EqualTo(0), msg)
         Assert.That(gunyKAIKEI_SOFT, [Is].EqualTo(genmKaikeiSoft.Bugyo_i))
