@@ -128,6 +128,18 @@ Partial Public Class FRM_COM01_001
         MyBase.OnLoad(e)
     End Sub
 
+    ''' <summary>
+    ''' Mono では Application.Run の画面を読込中 (Load) に使用不可にすると、ウィンドウが使用不可のまま残り
+    ''' Enabled = True でも戻らない (クリックがすべて画面自体に行く)。使用可に戻った時にウィンドウにも伝える。
+    ''' </summary>
+    Protected Overrides Sub OnEnabledChanged(ByVal e As EventArgs)
+        MyBase.OnEnabledChanged(e)
+        If Not Me.Enabled OrElse Not Me.IsHandleCreated Then Exit Sub
+        Dim xplat As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI")
+        Dim mi As Reflection.MethodInfo = If(xplat Is Nothing, Nothing, xplat.GetMethod("EnableWindow", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public))
+        If mi IsNot Nothing Then mi.Invoke(Nothing, New Object() {Me.Handle, True})
+    End Sub
+
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
             If disposing AndAlso components IsNot Nothing Then components.Dispose()
