@@ -529,13 +529,11 @@ Public Class FRM_D06_005
                                     ' waiting to be committed.
                                     Me.m_MeisaiInput_SirMei.Initialize()
 
-                                    ' 仕入データが読み込めなかった場合の処理メッセージ
+                                    ' 仕入データが読み込めなかった場合の処理メッセージ (Finally で表示)
                                     If drRet = 15 Then
                                         strMsg = "選択した仕入明細は、他端末もしくは自端末により割り込み更新されたため、在庫割り当て対象ではなくなりました。" & vbCrLf & _
                                             "再度、仕入明細検索画面で検索し、選択し直してください。"
                                     End If
-
-                                    MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                 End If
                             End If
                     End Select
