@@ -564,7 +564,7 @@ Partial Public Class SalesInputForm
             '原価計上期間指定無の場合は、原価計上期間を無視する
             If Trim(PI_GenkaKjnYmd) <> "" Then
                 '原価計上期間-TO
-                strSQL += " SH.DEN_YMD <= '" & DateUtil.Com06_99toDD(PI_GenkaKjnYmd) & "' AND"
+                strSQL += " SH.DEN_YMD <= '" & DateUtil.Com06_DayFmt(PI_GenkaKjnYmd) & "' AND"
             End If
 
             strSQL += " SH.KAISYA_CD = '" & ConfigSettings.gstrKaiCd & "' "			'会社コード
