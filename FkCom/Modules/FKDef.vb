@@ -430,9 +430,10 @@ Public Module FKDef
         Ari = 1
     End Enum
 
+    ''' <summary>伝区の単価更新フラグ (C06_DENKU.TANKA_UPD_FL: 1 で単価を更新する、genmTankaUpdFl と同じ値)</summary>
     Public Enum genmTankaUpdFlKbn As Integer
-        UpdTnk = 0
-        NoTnkUpd = 1
+        NoTnkUpd = 0
+        UpdTnk = 1
     End Enum
 
     Public Enum genmTnkKsnKbn As Integer
