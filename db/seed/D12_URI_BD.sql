@@ -6,3 +6,6 @@ INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, 
 ('0001', 90004, 1, 1, '510', '000001', '見本ボールペン 黒', '0.5mm', '10', 10, 5, 'ダース', 1200, 6000, 6000, 600, 600, '', '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0);
 -- The sales input (D11) reads every line's change date (CHG_YMD): the seeded lines take their maintenance date.
 UPDATE D12_URI_BD SET CHG_YMD = MNT_YMD WHERE CHG_YMD IS NULL;
+-- The line of the sale waiting for approval (D11_URI_HD 81001).
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_NM1, SUR, TANKA, KIN, ZEIOFF, GEN_ZEIOFF, CHG_YMD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', 81001, 1, 1, '保守作業', 1, 30000, 30000, 30000, 20000, '2024-07-05 09:00:00', '2024-07-05 09:00:00', '2024-07-05 09:00:00', '0002', 0);
