@@ -1603,7 +1603,7 @@ Module OrderImport
             '-- 原価試算基準日付が指定されている場合
             If Trim(PI_GenkaKjnYmd) <> "" Then
                 '-- 仕入データの伝票日付が原価試算基準日付以前のもの
-                ssql += " SH.DEN_YMD <= '" & Com06_99toDD(PI_GenkaKjnYmd).Replace("'", "''") & "' AND "
+                ssql += " SH.DEN_YMD <= '" & Com06_DayFmt(Com06_99toDD(PI_GenkaKjnYmd)).Replace("'", "''") & "' AND "
             End If
 
             '-- 会社コードが自社のもの

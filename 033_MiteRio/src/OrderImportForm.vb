@@ -1408,10 +1408,7 @@ Public Class OrderImportForm
                         '#843 リードタイムから回答納期を計算する（リードタイムの加算基準日＝発注日）
                         Dim tmpDate As Date = CDate(.Cells(i, 6).Text)
                         tmpDate = tmpDate.AddDays(CInt(.Cells(i, 20).Value))
-                        ' CStr formats the date with the current culture's short date pattern.
-                        ' SubF5Syori strips '/' from this text, so it yields eight digits only
-                        ' when that pattern is yyyy/MM/dd.
-                        .Cells(i, enmCol.KaitoNouki).Text = CStr(tmpDate)             '回答納期
+                        .Cells(i, enmCol.KaitoNouki).Text = tmpDate.ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture)             '回答納期
 
                         .Cells(i, enmCol.TaniJur).Value = CStr(m_ds.Tables(0).Rows(i)("TANI_JUR")) '単位重量
 
@@ -1516,8 +1513,8 @@ Public Class OrderImportForm
             ' ImportQuery.m_Joken, so they must be set before GetCartList.
             ImportQuery.m_Joken.TokskCdFrom = Trim(txtTokskCdFrom.Text)
             ImportQuery.m_Joken.TokskCdTo = Trim(txtTokskCdTo.Text)
-            ImportQuery.m_Joken.HtuYmdFrom = Trim(txtHtuYmdFrom.Text)
-            ImportQuery.m_Joken.HtuYmdTo = Trim(txtHtuYmdTo.Text)
+            ImportQuery.m_Joken.HtuYmdFrom = DateFormatHelper.Com06_99toDD(Trim(txtHtuYmdFrom.Text))
+            ImportQuery.m_Joken.HtuYmdTo = DateFormatHelper.Com06_99toDD(Trim(txtHtuYmdTo.Text))
             ImportQuery.m_Joken.MitNoAimam = Trim(txtMitNoAimai.Text)
 
             MDL_F90_Main.m_frmSyori.SetBarValue(2, 0, 0)
@@ -1616,10 +1613,9 @@ Public Class OrderImportForm
                     dr("KIN") = CDec(.Cells(idx, enmCol.Kin).Value)
                     dr("LEAD_TIME") = CDec(.Cells(idx, enmCol.LeadTime).Value)
                     dr("KIBOU_NOUKI_YMD") = Trim(.Cells(idx, enmCol.KibouNouki).Text)
-                    ' The slashes are removed so the reply date is stored as digits only, for
-                    ' example "yyyy/MM/dd" becomes "yyyyMMdd". This matches the way ShowEditor
-                    ' and CellUpdateFromEditor compare date text.
-                    dr("KAITOU_NOUKI") = Replace(.Cells(idx, enmCol.KaitoNouki).Text, "/", "")
+                    ' The reply date keeps the yyyy/MM/dd of the slip dates it becomes and is
+                    ' compared with.
+                    dr("KAITOU_NOUKI") = Trim(.Cells(idx, enmCol.KaitoNouki).Text)
                     dr("TANI_JUR") = CDec(.Cells(idx, enmCol.TaniJur).Value)
 
                     SpdHideFld.Initialize()

@@ -65,4 +65,10 @@ Public Module Com07
         COM07_CalcZeiOff(PI_Kin, PI_Zeirit, CType(PI_ZeiKbn, Com07_Zeikbn), CType(PI_HsuKbn, Com07_RoundKbn), PO_ZeiOff, PO_Zei)
     End Sub
 
+    ''' <summary>Com07_Zeikbn で税の扱いを、端数区分 (金額・消費税端数区分の値) を数で渡す形。</summary>
+    Public Sub COM07_CalcZeiOff(ByVal PI_Kin As Decimal, ByVal PI_Zeirit As Decimal, ByVal PI_ZeiKbn As Com07_Zeikbn,
+                                ByVal PI_HsuKbn As Integer, ByRef PO_ZeiOff As Decimal, ByRef PO_Zei As Decimal)
+        COM07_CalcZeiOff(PI_Kin, PI_Zeirit, PI_ZeiKbn, CType(PI_HsuKbn, Com07_RoundKbn), PO_ZeiOff, PO_Zei)
+    End Sub
+
 End Module
