@@ -1,5 +1,7 @@
 Imports System.Threading
 
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("F81.Tests")>
+
 ''' <summary>
 ''' 承認確認 (F81) のスタートアップ。メニューは 5 番目の引数に対象伝票 (mit/jyu/uri/htu/sir) を渡す。
 ''' </summary>
@@ -35,6 +37,9 @@ Module MDL_F81_Main
             If gstrAddParam.Length > 1 Then gstrTsutiDenpyo = gstrAddParam(1)
 
             FK01_WriteOpeLog("起動", "")
+
+            'メールの宛先・CC・BCC・返信先 (MailSending が読む) を空に
+            MDL_F81_001.m_Mail.Initialize()
 
             Dim frm As New FRM_F81_001()
             If frm.DialogResult <> DialogResult.Abort Then
