@@ -7,27 +7,6 @@ using System.Windows.Forms;
 using System.Text;
 using System.Data;
 
-using MDL_FK07;
-using FK01;
-using FK02;
-using FK06;
-using FK07;
-using FK08;
-using FK09;
-using FK13;
-using FK14;
-using FK16;
-using FK17;
-using FK19;
-using FK25;
-using Com01DB;
-using C12;
-using CLS_ShiCnvLst;
-using CLS_Shi150;
-using CLS_M42_Sirsk;
-using CLS_D21_Htu;
-using CLS_D20_Hatyu;
-using CLS_D06_Jyu;
 
 namespace MiteRio
 {

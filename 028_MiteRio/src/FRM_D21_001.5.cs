@@ -551,7 +551,7 @@ namespace MiteRio {
                 m_Sihsk.Initialize();
                 
                 //仕入先取得
-                intRetCD = m_clsSirsk.GetOneSirsk(PI_SirskCd, ref strMsg, ref PI_FindSiyoKbn);
+                intRetCD = m_clsSirsk.GetOneSirsk(PI_SirskCd, ref strMsg, PI_FindSiyoKbn);
                 if (intRetCD == (int)Constants.cReadOK) {
                     m_Sirsk = m_clsSirsk.myData;
                 }else if(intRetCD == (int)Constants.cNodat){
@@ -579,7 +579,7 @@ namespace MiteRio {
                     // The payee is read with the All filter so that a payee that is no longer in
                     // use can still be found for an existing order.
                     MstDef.defFindSiyoKbn findSiyoKbn = MstDef.defFindSiyoKbn.All;
-                    intRetCD = m_clsSirsk.GetOneSirsk(PI_SihskCd, ref strMsg, ref findSiyoKbn);
+                    intRetCD = m_clsSirsk.GetOneSirsk(PI_SihskCd, ref strMsg, findSiyoKbn);
                     if (intRetCD == (int)Constants.cReadOK) {
                         // myData is overwritten by this second lookup, which is why m_Sirsk was
                         // copied out beforehand.

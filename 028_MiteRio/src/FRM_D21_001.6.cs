@@ -7,7 +7,6 @@ using FarPoint.Win.Spread;
 using FarPoint.Win.Spread.CellType;
 using FarPoint.Win.Spread.Model;
 using System.Data.SqlClient;
-using www.elmetix.jp.LornefenFK;
 
 namespace MiteRio
 {

@@ -3,8 +3,6 @@ using System.Data.Odbc;
 using System.Diagnostics;
 using System.Runtime.CompilerServices;
 using System.Windows.Forms;
-using LornefenApp;
-using LornefenStructure;
 using FarPoint.Win;
 using FarPoint.Win.Spread;
 using FarPoint.Win.Spread.CellType;

@@ -537,6 +537,145 @@ Public Class CLS_D21_Htu
         End Try
     End Function
 
+    ''' <summary>
+    ''' 発注伝票を１件追加する: 受発注入力可能年月日を確かめ、データNoを受発注で共通の採番で取り (発注Noは採番方法が
+    ''' 入力でなければ採番の値)、ヘッダと明細 (追加指示の行、明細SEQ は 0 なら振る) を書く。
+    ''' </summary>
+    ''' <param name="PO_SaiWrnMsg">採番範囲の上限が近いときの警告</param>
+    ''' <returns>0:正常, -255:エラー</returns>
+    Public Function InsertOneDenpyo(ByRef PI_HdStruct As gtypHtuHd, ByVal PI_MntYmd As String, ByVal PI_CanCommit As Boolean,
+                                    ByRef PO_ErrMsg As String, ByRef PO_SaiWrnMsg As String) As Integer
+        InsertOneDenpyo = -255
+        Dim blnTran As Boolean = False
+        Dim ret As Integer
+        Dim hou As FKDef.genmSaibanHou
+        Dim dataNo As Integer, denNo As Integer, minNo As Integer, maxNo As Integer
+        Try
+            PO_ErrMsg = ""
+            PO_SaiWrnMsg = ""
+            If CheckInpYmd(PI_HdStruct.DEN_YMD, PO_ErrMsg) <> 0 Then Exit Try
+            If Trim(PI_HdStruct.KAISYA_CD) = "" Then PI_HdStruct.KAISYA_CD = gstrKaiCd
+
+            If PI_CanCommit Then
+                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
+                    Exit Try
+                End If
+                blnTran = True
+            End If
+
+            '採番（受発注共通、発注）
+            ret = FK01_GetSaiban_JyuHtu(True, "0", True, True, PI_HdStruct.DEN_YMD, hou, dataNo, denNo, PO_ErrMsg, minNo, maxNo)
+            If ret <> 0 Then Exit Try
+            PI_HdStruct.HDATA_NO = dataNo
+            If hou <> FKDef.genmSaibanHou.Nyuryoku Then PI_HdStruct.HTU_NO = CStr(denNo)
+
+            ret = RunWrite(InsertSql("D21_HTU_HD", C_HD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "HDATA_NO"}).ToArray),
+                           Vals(HdValues(PI_HdStruct, PI_MntYmd), PI_MntYmd, 0, PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO),
+                           "発注データヘッダ", PI_HdStruct.HDATA_NO, 0, PO_ErrMsg)
+            If ret <> 0 Then Exit Try
+
+            Dim seq As Integer = 0
+            For Each b As gtypHtuBd In PI_HdStruct.Bd
+                seq = Math.Max(seq, b.HMEI_SEQ)
+            Next
+            For i As Integer = 0 To PI_HdStruct.Bd.Count - 1
+                Dim b As gtypHtuBd = PI_HdStruct.Bd(i)
+                If b.KousinSiji <> enmKouSiji.Add Then Continue For
+                If b.HMEI_SEQ = 0 Then
+                    seq += 1
+                    b.HMEI_SEQ = seq
+                    PI_HdStruct.Bd(i) = b
+                End If
+                ret = RunWrite(InsertSql("D22_HTU_BD", C_BD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "HDATA_NO", "HMEI_SEQ"}).ToArray),
+                               Vals(BdValues(b, PI_MntYmd), PI_MntYmd, 0, PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, b.HMEI_SEQ),
+                               "発注データボディ", PI_HdStruct.HDATA_NO, b.HMEI_SEQ, PO_ErrMsg)
+                If ret <> 0 Then Exit Try
+            Next
+
+            If PI_CanCommit Then
+                m_Com01.Commit()
+                blnTran = False
+            End If
+
+            '採番数が５万を切る時に警告メッセージを表示する
+            If maxNo <> 0 AndAlso maxNo - dataNo < 50000 Then
+                PO_SaiWrnMsg = "*** 警告 ***" & vbCrLf & vbCrLf & "伝票分類＝受発注のデータNoが、" & vbCrLf &
+                               "あと " & Format(maxNo - dataNo, "#,##0") & " 件で採番範囲の上限に達します。" & vbCrLf &
+                               vbCrLf & "システム担当者に連絡して下さい。"
+            End If
+            InsertOneDenpyo = 0
+
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & C_CLASS_NAME & vbCrLf & "InsertOneDenpyo"
+        Finally
+            If blnTran Then m_Com01.RollBack()
+        End Try
+    End Function
+
+    ''' <summary>発注伝票を１件削除する (ヘッダをカウンタで排他し、明細とヘッダを消す)</summary>
+    ''' <returns>0:正常, -100:他で更新済み, -150:他で削除済み, -255:エラー</returns>
+    Public Function DeleteOneDenpyo(ByRef PI_HdStruct As gtypHtuHd, ByVal PI_MntYmd As String, ByVal PI_CanCommit As Boolean,
+                                    ByRef PO_ErrMsg As String) As Integer
+        DeleteOneDenpyo = -255
+        Dim blnTran As Boolean = False
+        Dim ret As Integer
+        Try
+            PO_ErrMsg = ""
+            If CheckInpYmd(PI_HdStruct.DEN_YMD, PO_ErrMsg) <> 0 Then Exit Try
+
+            If PI_CanCommit Then
+                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
+                    Exit Try
+                End If
+                blnTran = True
+            End If
+
+            Dim keys As Object() = {PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO}
+            ret = LockRow(m_Com01, "D21_HTU_HD", "KAISYA_CD = @P1 AND HDATA_NO = @P2", keys,
+                          PI_HdStruct.CNTER, "(発注データヘッダ　データNo[" & PI_HdStruct.HDATA_NO & "])", PO_ErrMsg)
+            If ret <> 0 Then
+                DeleteOneDenpyo = ret
+                Exit Try
+            End If
+            Dim cnt As Integer
+            If SqlRun(m_Com01, "DELETE FROM D22_HTU_BD WHERE KAISYA_CD = @P1 AND HDATA_NO = @P2", cnt, keys) <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "発注データボディの削除に失敗しました。" & vbCrLf & "(発注データボディ　データNo[" & PI_HdStruct.HDATA_NO & "])"
+                Exit Try
+            End If
+            ret = RunWrite("DELETE FROM D21_HTU_HD WHERE KAISYA_CD = @P1 AND HDATA_NO = @P2", keys, "発注データヘッダ", PI_HdStruct.HDATA_NO, 0, PO_ErrMsg)
+            If ret <> 0 Then
+                DeleteOneDenpyo = ret
+                Exit Try
+            End If
+
+            If PI_CanCommit Then
+                m_Com01.Commit()
+                blnTran = False
+            End If
+            DeleteOneDenpyo = 0
+
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & C_CLASS_NAME & vbCrLf & "DeleteOneDenpyo"
+        Finally
+            If blnTran Then m_Com01.RollBack()
+        End Try
+    End Function
+
+    ' 伝票日付が受発注入力可能年月日の範囲にあるか (0:ある)
+    Private Shared Function CheckInpYmd(ByVal PI_DenYmd As String, ByRef PO_ErrMsg As String) As Integer
+        If Trim(gunyINP_MIN_YMD_JYUHTU) <> "" AndAlso gunyINP_MIN_YMD_JYUHTU > PI_DenYmd Then
+            PO_ErrMsg = "伝票日付には、受発注入力可能年月日自(" & ToYMDFormat(gunyINP_MIN_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
+            Return -1
+        End If
+        If Trim(gunyINP_MAX_YMD_JYUHTU) <> "" AndAlso PI_DenYmd > gunyINP_MAX_YMD_JYUHTU Then
+            PO_ErrMsg = "伝票日付には、受発注入力可能年月日至(" & ToYMDFormat(gunyINP_MAX_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
+            Return -1
+        End If
+        Return 0
+    End Function
+
     Private Shared Function HdValues(ByRef h As gtypHtuHd, ByVal PI_MntYmd As String) As Object()
         Return {NoVal(h.HTU_NO), CInt(h.APPROVAL_FL), NzStr(h.APPROVER_CD), NzStr(h.APPROVAL_YMD), NzStr(h.DEN_YMD), NzStr(h.NOUKI_YMD),
                 CInt(h.HTU_STATE), h.JDATA_NO, NoVal(h.JYU_NO), h.PDATA_NO, h.PDEN_NO,

@@ -89,8 +89,8 @@ Public Class CLS_M42_Sirsk
         Public EIG_TNT_RM As String
         Public JIGYOU_CD As String
         Public JIGYOU_RM As String
-        Public TAX_PROC_FL As Integer
-        Public GENKAKE_FL As Integer
+        Public TAX_PROC_FL As FKDef.genmTaxProcFl
+        Public GENKAKE_FL As FKDef.genmGenKakeFl
         Public TAX_HSU_FL As Integer
         Public KNG_HSU_FL As Integer
         Public OYA_FL As Integer

@@ -22,7 +22,7 @@ Public Module FK07
     Public Structure gtypFK07Hinsyu
         Public HIN_SYU_CD As String
         Public HIN_SYU_RM As String
-        Public HIN_SYU_BNR As Integer
+        Public HIN_SYU_BNR As FKDef.genmHinSyuBnr
     End Structure
 
     ''' <summary>課税区分 (M01_KAZEI_HD と最初の施行日)</summary>

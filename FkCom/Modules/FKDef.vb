@@ -398,9 +398,11 @@ Public Module FKDef
         Sittyu = 2
     End Enum
 
+    ''' <summary>発注の状況 (HTU_STATE: 0:失注 1:見積 2:発注、注文書 DL21 と受注の発注状況が読む値)</summary>
     Public Enum genmHtuState As Integer
-        Hattyu = 0
+        Sicyu = 0
         Pooling = 1
+        Hattyu = 2
     End Enum
 
     Public Enum genmHtuSta As Integer

@@ -1,3 +1,6 @@
 -- A finished production slip of product 000002 into warehouse S01 (a candidate of D06's stock allocation).
 INSERT INTO D61_PRD_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, HIN_CD, SOUKO_CD, PRD_STATE, YOTEI_YMD, START_YMD, END_YMD, SUR, KIN, TAN_CD, MEMO, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
 ('0001', 90001, 90001, '2024/06/20', '000002', 'S01', 2, '2024/06/18', '2024/06/18', '2024/06/20', 30, 2400, '0001', '7月分', '2024-06-20 09:00:00', '2024-06-20 09:00:00', '0001', 0);
+-- A production slip not yet ordered: its materials are bought through a purchase order (D21 発注入力, 生産No 90002).
+INSERT INTO D61_PRD_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, PRD_STATE, NOUKI_YMD, KANSEIHIN_CD, SOUKO_CD, SUR, TAN_CD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', 90002, 90002, '2024/07/05', 0, '2024/07/31', '000001', 'S01', 10, '0001', '2024-07-05 09:00:00', '2024-07-05 09:00:00', '0001', 0);

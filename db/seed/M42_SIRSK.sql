@@ -11,3 +11,7 @@ INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIRSK_KM, SIHSK
 INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, TIKU_CD, SIRSK_BNR_CD1, GENKAKE_FL, TAX_PROC_FL, TAX_HSU_FL, SIME_TYPE, SIME_YMD1, KAISYU_CD1, SIYO_KBN, SHA_SIM_YMD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
 ('0001', '2001', '株式会社月末商会', '月末商会', '2001', '0001', '01', '01', 1, 0, 0, 0, 99, '01', 1, '20240499', '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
 ('0001', '2002', '西日本資材株式会社', '西日本資材', '2002', '0001', '02', '02', 1, 0, 0, 0, 99, '01', 1, '20240499', '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
+-- Two suppliers of the purchase orders (D21 発注入力): one buying in yen on credit with tax per slip, one abroad in US dollars.
+INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_NM2, SIRSK_RM, SIRSK_KM, SIHSK_CD, EIG_TNT_CD, TIKU_CD, GAIKOKU_FL, TUKA_CD, GENKAKE_FL, TAX_PROC_FL, TAX_HSU_FL, KNG_HSU_FL, GOTANTOU, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', '3001', '見本商事株式会社', '購買部', '見本商事', 'ﾐﾎﾝｼｮｳｼﾞ', '3001', '0001', '01', 0, 'JPY', 1, 1, 0, 0, '鈴木', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
+('0001', '3002', 'Sample Trading Inc.', '', 'Sample Trading', 'SAMPLE', '3002', '0001', '02', 1, 'USD', 1, 0, 0, 0, 'Mr. Smith', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
