@@ -249,10 +249,9 @@ Public Module FKDef
         Gyou = 1
     End Enum
 
-    ''' <summary>課税区分の分類 (0:税 1:非課税)</summary>
+    ''' <summary>課税区分の税分 (M01_KAZEI_HD.ZEIBUN 1:売上 2:仕入, as 024, 030 and 041 read it)</summary>
     Public Enum genmZeibun As Integer
-        Zei = 0
-        Hikazei = 1
+        Zei = 1
     End Enum
 
     ''' <summary>消費税端数区分 (0:切捨 1:切上 2:四捨五入)</summary>

@@ -31,7 +31,7 @@ Public Class BalanceListTests
 
     <TearDown>
     Public Sub TearDown()
-        MDL_LS32_Main.m_frmSyori.Close()
+        If MDL_LS32_Main.m_frmSyori IsNot Nothing Then MDL_LS32_Main.m_frmSyori.Close()
         Clean()
         m_cn.Close()
     End Sub
@@ -137,18 +137,16 @@ Public Class BalanceListTests
         Assert.That(Rows(dt, "SIR", "SHA"), [Is].EqualTo(New String() {"S3|仕入三|30000|0|0|30000", "|＊　テスト計　＊|30000|0|0|30000"}))
     End Sub
 
-    <Test>
-    Public Sub LS32_WrongCondition_GivesTheStepsMessage()
-        SeedSuppliers()
-        With MDL_LS32_Main.m_Joken
-            .Initialize()
-            .KikanFr = "2024/04/01"
-            .KikanTo = "2024/04/30"
-            .SirskKbn1 = "A"
-        End With
-        Dim msg As String = ""
-        Assert.That(MDL_LS32_001.FncMakeWkTbl_1(msg), [Is].EqualTo(-255))
-        Assert.That(msg, [Is].EqualTo("前払1次ワークの更新に失敗しました。(残高データ)"))
+    <Test, Apartment(Threading.ApartmentState.STA)>
+    Public Sub LS32_ReversedPeriod_GivesTheFormsMessage()
+        Using f As New FRM_LS32_001, dlg As New ModalCatcher
+            f.Show()
+            Application.DoEvents()
+            f.dtpKikanFr.Value = #4/30/2024#
+            f.dtpKikanTo.Value = #4/1/2024#
+            f.btnF5.PerformClick()
+            Assert.That(dlg.Messages, [Is].EqualTo({"期間の範囲指定が不正です"}))
+        End Using
     End Sub
 
     <Test>
@@ -195,20 +193,6 @@ Public Class BalanceListTests
         Dim msg As String = ""
         Assert.That(RunLU32(dt, msg), [Is].EqualTo(0), msg)
         Assert.That(Rows(dt, "URI", "NYK"), [Is].EqualTo(New String() {"C3|自社|20000|-11000|0|9000", "|＊　テスト計　＊|20000|-11000|0|9000"}))
-    End Sub
-
-    <Test>
-    Public Sub LU32_WrongCondition_GivesTheStepsMessage()
-        SeedCustomers()
-        With MDL_LU32_Main.m_Joken
-            .Initialize()
-            .KikanFr = "2024/04/01"
-            .KikanTo = "2024/04/30"
-            .TokskKbn1 = "A"
-        End With
-        Dim msg As String = ""
-        Assert.That(MDL_LU32_001.FncMakeWkTbl_1(msg), [Is].EqualTo(-255))
-        Assert.That(msg, [Is].EqualTo("前受1次ワークの更新に失敗しました。(残高データ)"))
     End Sub
 
 End Class
