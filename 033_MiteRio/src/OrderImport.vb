@@ -623,6 +623,10 @@ Module OrderImport
             '-- 税処理区分
             PO_HdStruct.TAX_PROC_FL = CInt(PI_ImpData("Tok_TAX_PROC_FL"))
 
+            '-- 金額・消費税端数処理区分
+            PO_HdStruct.KNG_HSU_FL = CInt(PI_ImpData("Tok_KNG_HSU_FL"))
+            PO_HdStruct.TAX_HSU_FL = CInt(PI_ImpData("Tok_TAX_HSU_FL"))
+
             '-- 入力担当区分が「マスタ」の時
             If gunyINP_TAN_KBN = FieldDefs.genmInpTanKbn.master Then
                 '-- 得意先マスタの営業担当者コード
@@ -787,9 +791,8 @@ Module OrderImport
 
             '-- 行別消費税の自動計算（金額があれば求める）
             iRet = AutoCalc_LineZei(PO_BdStruct.KIN, PO_HdStruct.TAX_PROC_FL, PO_HdStruct.TAX_HSU_FL, PO_BdStruct.ZEIRIT, PO_BdStruct.ZEIOFF, PO_BdStruct.ZEI, PO_ErrMsg)
-            ' TAX_HSU_FL and KNG_HSU_FL are not assigned in SetJyuStructForAdd, so line tax and
-            ' cost rounding use the values left by PO_HdStruct.Initialize. A tax error is logged
-            ' and the line goes on.
+            ' Line tax and cost are rounded by the customer's TAX_HSU_FL and KNG_HSU_FL. A tax
+            ' error is logged and the line goes on.
             If iRet <> 0 Then
                 AddToImpErrLst(m_ImpErrLst, PO_ImpData("ROW_NO"), PO_ErrMsg)
                 bln_ControlError = True
