@@ -15,4 +15,6 @@ export MONO_IOMAP=all FONTCONFIG_FILE="$PWD/fonts.conf"
 exe=bin/FkHb_${1:-Menu}.exe
 [ -f "$exe" ] || { echo "$exe is not built"; exit 1; }
 cd bin
+# The SMTP server the seeded settings name (localhost:2525): its stand-in, unless one already listens.
+(exec 3<>/dev/tcp/127.0.0.1/2525) 2>/dev/null || (mono SmtpStandIn.exe >/dev/null 2>&1 &)
 exec mono "FkHb_${1:-Menu}.exe" "$KAISYA_CD" "$INPMAN" "$TANMATU" "$TANMATU_NAME" "${@:2}"

@@ -9,6 +9,7 @@ command -v xvfb-run >/dev/null || need+=(xvfb)
 command -v xauth >/dev/null || need+=(xauth)
 command -v xdg-open >/dev/null || need+=(xdg-utils)
 fc-list 2>/dev/null | grep -qi ipa || need+=(fonts-ipafont)
+command -v openssl >/dev/null || need+=(openssl)
 if [ ${#need[@]} -gt 0 ]; then
   apt-get update
   DEBIAN_FRONTEND=noninteractive apt-get install -y "${need[@]}"
