@@ -50,8 +50,10 @@ Public Class FRM_F09_001
 
         If nRet = C_OK Then
             MessageBox.Show(nUpdCnt & "件の得意先の与信限度額を更新しました。", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        ElseIf nRet = 15 Then
+            MessageBox.Show("与信限度額を更新する得意先はありません。", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
-            MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, If(nRet = 15, MessageBoxIcon.Information, MessageBoxIcon.Exclamation))
+            MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End If
     End Sub
 

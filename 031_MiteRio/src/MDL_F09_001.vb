@@ -1,3 +1,5 @@
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("F09.Tests")>
+
 ''' <summary>
 ''' 与信額自動更新: 得意先マスタの与信限度額のうち、終了日が基準日より前の枠を終える (終了日を空、限度額を 0)。
 ''' 臨時の枠 (YSN_R_DAY/YSN_R_GAK) は臨時の与信管理終了日まで、常備の枠 (YSN_T_DAY/YSN_T_GAK) は通常の与信管理終了日まで。
@@ -17,7 +19,7 @@ Module MDL_F09_001
 
     ''' <summary>
     ''' m_Joken の基準日で得意先の与信限度額を更新する。一つのトランザクションで、一件でも失敗すれば全て戻す。
-    ''' 戻値 C_OK:更新した (PO_UpdCnt 件)  15:更新する得意先なし  負:エラー (PO_ErrMsg)
+    ''' 戻値 C_OK:更新した (PO_UpdCnt 件)  15:更新する得意先なし (PO_ErrMsg は空)  負:エラー (PO_ErrMsg)
     ''' </summary>
     Public Function JikkoYosinGendoUpdate(ByRef PO_ErrMsg As String, Optional ByRef PO_UpdCnt As Integer = 0) As Integer
         Dim clsToksk As CLS_M32_Toksk
@@ -64,7 +66,7 @@ Module MDL_F09_001
                 End If
             Next
             If lstUpd.Count = 0 Then
-                PO_ErrMsg = "与信限度額を更新する得意先はありません。"
+                ' 更新なしはエラーではない: バッチ起動では PO_ErrMsg が残ると終わりにメッセージを出して止まる
                 JikkoYosinGendoUpdate = 15
                 Exit Try
             End If

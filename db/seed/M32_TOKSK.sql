@@ -14,3 +14,6 @@ INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, TOKS
 -- A foreign customer billed in dollars (見積入力 lays out its header for foreign trade).
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, SEQSK_CD, GAIKOKU_FL, TUKA_CD, TAX_PROC_FL, EIG_TNT_CD, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
 ('0001', '2004', 'Sample Trading Inc.', 'Sample Trading', 'ｻﾝﾌﾟﾙﾄﾚｰﾃﾞｨﾝｸﾞ', '2004', 1, 'USD', 9, '0001', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
+-- A billing customer with credit limits (F09 与信額自動更新 ends the temporary one, past its end date; the standing one runs to 2099).
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, SEQSK_CD, EIG_TNT_CD, YSN_T_DAY, YSN_T_GAK, YSN_R_DAY, YSN_R_GAK, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', '2005', '株式会社よしん商会', 'よしん商会', 'ﾖｼﾝｼｮｳｶｲ', '2005', '0001', '20990331', 3000000, '20240630', 5000000, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
