@@ -380,7 +380,7 @@ Public Class CLS_D21_Htu
                                 "LEFT JOIN C06_DENKU AS DK ON DK.KAISYA_CD = HB.KAISYA_CD AND DK.DENKU_CD = HB.DENKU_CD " &
                                 "LEFT JOIN M50_SOUKO AS SK ON SK.KAISYA_CD = HB.KAISYA_CD AND SK.SOUKO_CD = HB.SOUKO_CD " &
                                 "LEFT JOIN M62_HIN_SYU AS HS ON HS.KAISYA_CD = HB.KAISYA_CD AND HS.HIN_SYU_CD = HB.HIN_SYU_CD " &
-                                "LEFT JOIN M01_KAZEI_HD AS KH ON KH.KAZEI = HB.KAZEI_CD " &
+                                "LEFT JOIN M01_KAZEI_HD AS KH ON KH.KAISYA_CD = HB.KAISYA_CD AND KH.KAZEI = HB.KAZEI_CD " &
                                 "LEFT JOIN M52_HIN AS HN ON HN.KAISYA_CD = HB.KAISYA_CD AND HN.HIN_CD = HB.HIN_CD " &
                                 "WHERE HB.KAISYA_CD = @P1 AND HB.HDATA_NO = @P2 ORDER BY HB.LINE_NO, HB.HMEI_SEQ", ds, PIO_Hd.KAISYA_CD, PIO_Hd.HDATA_NO)
                 Case Com01Def.Com01Err.Ok

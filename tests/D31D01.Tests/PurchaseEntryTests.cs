@@ -47,7 +47,7 @@ namespace MiteRio
         private void Htu(int PI_HDataNo, string PI_HtuNo, int PI_ApprovalFl, decimal PI_NyuukaSur, int PI_NyuukaFl)
         {
             Ins("D21_HTU_HD", "HDATA_NO", PI_HDataNo, "HTU_NO", PI_HtuNo.PadLeft(9), "DEN_YMD", "2024/06/01", "SIRSK_CD", "S1", "APPROVAL_FL", PI_ApprovalFl,
-                "HTU_STATE", 0, "GENKAKE_FL", 1, "TAX_PROC_FL", 0);
+                "HTU_STATE", 2, "GENKAKE_FL", 1, "TAX_PROC_FL", 0);
             Ins("D22_HTU_BD", "HDATA_NO", PI_HDataNo, "HMEI_SEQ", 1, "LINE_NO", 1, "DENKU_CD", "010", "SOUKO_CD", "W1", "HIN_CD", "H1", "HIN_NM1", "ノート",
                 "SUR", 10, "TANKA", 100, "KIN", 1000, "ZEIOFF", 1000, "ZEI", 100, "ZEIRIT", 10, "NYUUKA_SUR", PI_NyuukaSur, "NYUUKA_FL", PI_NyuukaFl);
         }
