@@ -593,20 +593,18 @@ namespace MiteRio
             ShowEditor(row, m_SpdInfo.Fld[(int)TBL_IDX.DENKU_CD].Retu, true, isEditorValueSelectAll: true);
         }
 
-        // 複数行の挿入: 選んだ行の数だけ挿入する
+        // 複数行の挿入: 入力した行数 (1～255) を入力位置に挿入する
         private void mnuMultiRowIns_Click(object sender, EventArgs e)
         {
             CellUpdateFromEditor(null);
             int row = Math.Max(0, m_curRow);
-            int cnt = 1;
-            foreach (var sel in spd1_Main.GetSelections())
+            string s = Microsoft.VisualBasic.Interaction.InputBox("挿入する行数を入力して下さい\r\n(1以上255以下の整数)", "挿入行数入力ダイアログ");
+            if (s.Trim() == "") return;
+            int cnt;
+            if (!int.TryParse(s, out cnt) || cnt < 1 || cnt > 255)
             {
-                if (sel.Row >= 0 && sel.RowCount > 1)
-                {
-                    row = sel.Row;
-                    cnt = sel.RowCount;
-                    break;
-                }
+                MessageBox.Show("1以上255以下の整数を入力して下さい", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                return;
             }
             for (int i = 0; i < cnt; i++)
             {
