@@ -25,7 +25,7 @@ namespace SmtpStandIn
                 string csr = Path.Combine(PI_Dir, "localhost.csr"), crt = Path.Combine(PI_Dir, "localhost.pem");
                 string ext = Path.Combine(PI_Dir, "localhost.ext");
                 File.WriteAllText(ext, "basicConstraints=CA:FALSE\nkeyUsage=digitalSignature,keyEncipherment\nextendedKeyUsage=serverAuth\nsubjectAltName=DNS:localhost,IP:127.0.0.1\n");
-                Run("openssl", "req -x509 -newkey rsa:2048 -nodes -days 36500 -subj \"/CN=MiteRio SMTP stand-in CA " + Environment.MachineName + "\" -keyout \"" + caKey + "\" -out \"" + ca + "\"");
+                Run("openssl", "req -x509 -newkey rsa:2048 -nodes -days 36500 -subj \"/CN=MiteRio SMTP stand-in CA " + Environment.MachineName + " " + Guid.NewGuid().ToString("N") + "\" -keyout \"" + caKey + "\" -out \"" + ca + "\"");
                 Run("openssl", "req -newkey rsa:2048 -nodes -subj /CN=localhost -keyout \"" + key + "\" -out \"" + csr + "\"");
                 Run("openssl", "x509 -req -days 36500 -in \"" + csr + "\" -CA \"" + ca + "\" -CAkey \"" + caKey + "\" -CAcreateserial -extfile \"" + ext + "\" -out \"" + crt + "\"");
                 // Mono reads PKCS#12 with the SHA1 / 3DES algorithms, not OpenSSL 3's default AES ones.
