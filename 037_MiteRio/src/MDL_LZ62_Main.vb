@@ -21,7 +21,7 @@ Module MDL_LZ62_Main
     Public Const C_DEFAULT_JOKEN_KAN_2 As String = "完成品別生産明細表(２行形式)"
     Public Const C_DEFAULT_JOKEN_BHN_2 As String = "部品別生産明細表　(２行形式)"
     Public Const C_DEFAULT_JOKEN_DEN_1 As String = "伝票別生産明細表　(１行形式)"
-    Public Const C_DEFAULT_JOKEN_KAN_1 As String = "完成品別生産明細表(１行形式)"
+    Public Const C_DEFAULT_JOKEN_KAN_1 As String = "完成品別生産明細表　(１行形式)"
     Public Const C_DEFAULT_JOKEN_BHN_1 As String = "部品別生産明細表　(１行形式)"
 
     Public Const C_DEFAULT_JOKEN_GOKEI_KAN As String = "完成品生産合計表"

@@ -2200,7 +2200,7 @@ exit_Renamed:
             strSQL.AppendLine("D61_PRD_HD AS H ")
             strSQL.AppendLine("INNER JOIN D62_PRD_BD AS B ON  B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine("INNER JOIN M52_HIN AS KanHN ON  KanHN.HIN_CD = H.KANSEIHIN_CD AND KanHN.KAISYA_CD = '" & gstrKaiCd & "' ")
-            strSQL.AppendLine("LEFT JOIN M50_SOUKO AS KanSO ON  KanSO.SOUKO_CD = B.SOUKO_CD AND KanSO.KAISYA_CD = '" & gstrKaiCd & "' ")
+            strSQL.AppendLine("LEFT JOIN M50_SOUKO AS KanSO ON  KanSO.SOUKO_CD = H.SOUKO_CD AND KanSO.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine("INNER JOIN C06_DENKU AS DN ON  DN.DENKU_CD = B.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine("LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine("LEFT JOIN M28_BUKA AS BK ON BK.BUKA_CD = H.BUKA_CD AND BK.KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -2244,6 +2244,102 @@ exit_Renamed:
 
             GetExportData = 0
 
+        Catch ex As Exception
+            With New System.Diagnostics.StackTrace().GetFrame(0)
+                PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & .GetMethod.ReflectedType.ToString & vbCrLf & .GetMethod.Name
+            End With
+        End Try
+exit_Renamed:
+    End Function
+
+    ''' <summary>
+    ''' 条件名からユーザー条件の番号を探す (C15_UNYO の "Joken{n}_JokenNm" の値が条件名の行)。
+    ''' </summary>
+    ''' <returns>0:あり, 15:保存されていない, 負数:エラー</returns>
+    Public Function GetJokenNo(ByVal PI_JokenNm As String, ByRef PO_JokenNo As Integer, ByRef PO_ErrMsg As String) As Integer
+        Dim ds As DataSet = Nothing
+        GetJokenNo = -255
+        Try
+            PO_ErrMsg = ""
+            PO_JokenNo = 0
+            Dim ecode As DbDefinitions.Com01Err = gcnnMain.ExecuteAdapter(
+                "SELECT UNYO_KEY FROM C15_UNYO WHERE KAISYA_CD = @P1 AND PG_ID = @P2 AND TAN_CD = '' AND UNYO_VAL = @P3 ORDER BY UNYO_KEY",
+                ds, "", gstrKaiCd, C_PG_ID, PI_JokenNm)
+            If ecode < 0 Then
+                PO_ErrMsg = "運用設定マスタの読み込みに失敗しました。"
+                GoTo exit_Renamed
+            End If
+            If ecode = DbDefinitions.Com01Err.Ok Then
+                For Each dr As DataRow In ds.Tables(0).Rows
+                    Dim m As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(CStr(dr("UNYO_KEY")), "^Joken([0-9]+)_JokenNm$")
+                    If m.Success Then
+                        PO_JokenNo = CInt(m.Groups(1).Value)
+                        GetJokenNo = 0
+                        GoTo exit_Renamed
+                    End If
+                Next
+            End If
+            GetJokenNo = 15
+        Catch ex As Exception
+            With New System.Diagnostics.StackTrace().GetFrame(0)
+                PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & .GetMethod.ReflectedType.ToString & vbCrLf & .GetMethod.Name
+            End With
+        End Try
+exit_Renamed:
+    End Function
+
+    ''' <summary>
+    ''' 新しいユーザー条件の番号 (1～C_USER_JOKEN_MAX のうち使われていない最小の番号)。
+    ''' </summary>
+    ''' <returns>0:採番した, 負数:エラー (空きなしを含む)</returns>
+    Public Function GetNewJokenNo(ByRef PO_JokenNo As Integer, ByRef PO_ErrMsg As String) As Integer
+        Dim ds As DataSet = Nothing
+        GetNewJokenNo = -255
+        Try
+            PO_ErrMsg = ""
+            PO_JokenNo = 0
+            Dim ecode As DbDefinitions.Com01Err = ReadUserJoken("Joken", ds, PO_ErrMsg)
+            If ecode < 0 Then GoTo exit_Renamed
+            Dim lstUsed As New List(Of Integer)
+            If ecode = DbDefinitions.Com01Err.Ok Then
+                For Each dr As DataRow In ds.Tables(0).Rows
+                    Dim m As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(CStr(dr("UNYO_KEY")), "^Joken([0-9]+)_JokenNm$")
+                    If m.Success Then lstUsed.Add(CInt(m.Groups(1).Value))
+                Next
+            End If
+            For ii As Integer = 1 To C_USER_JOKEN_MAX
+                If Not lstUsed.Contains(ii) Then
+                    PO_JokenNo = ii
+                    GetNewJokenNo = 0
+                    GoTo exit_Renamed
+                End If
+            Next
+            PO_ErrMsg = "保存できる条件は" & C_USER_JOKEN_MAX & "件までです。"
+        Catch ex As Exception
+            With New System.Diagnostics.StackTrace().GetFrame(0)
+                PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & .GetMethod.ReflectedType.ToString & vbCrLf & .GetMethod.Name
+            End With
+        End Try
+exit_Renamed:
+    End Function
+
+    ''' <summary>
+    ''' ユーザー条件の行 (UNYO_KEY が PI_KeyPre で始まる C15_UNYO の行) を読む。列は UNYO_KEY, KEY_NM, UNYO_VAL。
+    ''' </summary>
+    ''' <returns>0:あり, 15:対象なし, 負数:エラー</returns>
+    Public Function ReadUserJoken(ByVal PI_KeyPre As String, ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
+        ReadUserJoken = -255
+        Try
+            PO_ErrMsg = ""
+            ' LIKE では "_" が任意の 1 文字になり "Joken1_" が "Joken10_..." にも当たるので、先頭の文字で比べる。
+            Dim ecode As DbDefinitions.Com01Err = gcnnMain.ExecuteAdapter(
+                "SELECT UNYO_KEY, KEY_NM, UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @P1 AND PG_ID = @P2 AND TAN_CD = '' AND LEFT(UNYO_KEY, @P3) = @P4 ORDER BY UNYO_KEY",
+                PO_ds, "", gstrKaiCd, C_PG_ID, PI_KeyPre.Length, PI_KeyPre)
+            If ecode < 0 Then
+                PO_ErrMsg = "運用設定マスタの読み込みに失敗しました。"
+                GoTo exit_Renamed
+            End If
+            ReadUserJoken = ecode
         Catch ex As Exception
             With New System.Diagnostics.StackTrace().GetFrame(0)
                 PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & .GetMethod.ReflectedType.ToString & vbCrLf & .GetMethod.Name

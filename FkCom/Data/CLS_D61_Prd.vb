@@ -174,7 +174,7 @@ Public Class CLS_D61_Prd
             PO_DataList.Clear()
 
             Dim sql As String = "SELECT H.*, T.TAN_RM, J.JIGYOU_RM, S.SOUKO_RM, HN.HIN_NM AS KANSEIHIN_NM1, HN.KIKAKU AS KANSEIHIN_KIKAKU, HN.KNG_HSU_FL AS KANSEIHIN_KNG_HSU_FL, " &
-                                "JH.JYU_NO, JH.MIT_NO, JH.TOKSK_NM1, JH.KENMEI, JH.NOUNYU_NM1 AS CHOKUSO_NM1, ISNULL(JH.CNTER, -1) AS CNTER_Jyu, JB.LINE_NO AS JLINE_NO, " &
+                                "JH.JYU_NO AS JH_JYU_NO, JH.MIT_NO, JH.TOKSK_NM1, JH.KENMEI, JH.NOUNYU_NM1 AS CHOKUSO_NM1, ISNULL(JH.CNTER, -1) AS CNTER_Jyu, JB.LINE_NO AS JLINE_NO, " &
                                 "(SELECT MIN(HH.HDATA_NO) FROM D22_HTU_BD AS HB INNER JOIN D21_HTU_HD AS HH ON HH.KAISYA_CD = HB.KAISYA_CD AND HH.HDATA_NO = HB.HDATA_NO " &
                                 "  WHERE HB.KAISYA_CD = H.KAISYA_CD AND HB.PDATA_NO = H.DATA_NO) AS R_HDATA_NO " &
                                 "FROM D61_PRD_HD AS H " &
@@ -258,7 +258,7 @@ Public Class CLS_D61_Prd
         h.DENH_FL = DrInt(dr, "DENH_FL")
         h.JDATA_NO = DrInt(dr, "JDATA_NO")
         h.JMEI_SEQ = DrInt(dr, "JMEI_SEQ")
-        h.JYU_NO = DrStr(dr, "JYU_NO").Trim
+        h.JYU_NO = DrStr(dr, "JH_JYU_NO").Trim        '受注の受注No (H.* にも JYU_NO がある)
         h.JLINE_NO = DrInt(dr, "JLINE_NO")
         h.CNTER_Jyu = DrInt(dr, "CNTER_Jyu")
         h.MIT_NO = DrStr(dr, "MIT_NO").Trim

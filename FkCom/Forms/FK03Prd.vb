@@ -47,7 +47,8 @@ Public Module FK03Prd
         Dim d As New FK03Sansyo.SlipDef
         d.Title = "生産"
         d.FromSql = "D61_PRD_HD H LEFT JOIN M52_HIN HN ON HN.KAISYA_CD = H.KAISYA_CD AND HN.HIN_CD = H.HIN_CD"
-        d.SelectSql = "H.*, HN.HIN_NM AS HIN_NM, CASE WHEN H.SUR <> 0 THEN H.KIN / H.SUR ELSE 0 END AS TANKA"
+        ' 計算した単価を H.* (D61 の TANKA) より前に置き、TANKA の名はこちらに付く
+        d.SelectSql = "CASE WHEN H.SUR <> 0 THEN H.KIN / H.SUR ELSE 0 END AS TANKA, H.*, HN.HIN_NM AS HIN_NM"
         d.TableAlias = "H" : d.NoCol = "H.DEN_NO"
         d.NameCols = {"HN.HIN_NM", "H.MEMO"}
         d.Cols = {New FRM_FK02.gtypCol("DEN_NO", "伝票No", 80), New FRM_FK02.gtypCol("DEN_YMD", "生産日", 90),

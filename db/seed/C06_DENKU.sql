@@ -48,3 +48,8 @@ INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, SUR_FUGO, KNG_FUGO, TANKA_
 ('0001', '033', '前払諸経費', 1, 1, 1, 0, 0, 0, 0, 0, 3, 0, 0, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
 ('0001', '090', '記事', 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
 ('0001', '091', 'メモ', 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
+-- Production slip kinds (class A, the production input D61 and the production report LZ62): parts issued, note and memo lines.
+INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, SUR_FUGO, KNG_FUGO, TANKA_FUGO, ZAIK_FUGO, URIK_FUGO, MUKE_FUGO, MHAR_FUGO, TANKA_UPD_FL, GENKAKE_FL, SIWAKE_FL, ZEIDEN_FL, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', 'A11', '部品', 1, 1, 1, -1, 0, 0, 0, 0, 0, 0, 0, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
+('0001', 'A90', '記事', 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
+('0001', 'A91', 'メモ', 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
