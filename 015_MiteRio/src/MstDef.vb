@@ -190,6 +190,8 @@ Public Module MstDef
         ''' assignment.
         ''' </summary>
         Skip = 0
+        None = 0                'Skip と同じ（更新なし）
+        Non = 0                 'Skip と同じ（更新なし）
         Add = 1
         Upd = 2
     End Enum

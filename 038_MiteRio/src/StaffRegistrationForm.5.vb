@@ -205,7 +205,7 @@ Partial Public Class StaffRegistrationForm
         Dim PositionRow As Integer = -1
         Dim PositionCol As Integer = -1
 
-        Dim typ As New OfficeData.OfficeRecord
+        Dim typ As New OfficeData.gtypJigyou
         Dim RowIdx As Integer
         Dim Err As Boolean
         Dim Wrn As Boolean

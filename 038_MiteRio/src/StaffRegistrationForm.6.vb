@@ -4,7 +4,7 @@ Imports FarPoint.Win
 Imports GrapeCity.Win.Editors
 
 Partial Public Class StaffRegistrationForm
-    Inherits MiteRio.BaseEntryForm
+    Inherits BaseEntryForm
 
     '***  エラーチェック
     ''' <summary>
@@ -239,11 +239,11 @@ STP_END:
         Dim strErr As String = ""
         Dim i As Integer
 
-        Dim t_Jigyou As List(Of OfficeData.OfficeRecord)
-        Dim tJg As OfficeData.OfficeRecord
+        Dim t_Jigyou As List(Of OfficeData.gtypJigyou)
+        Dim tJg As OfficeData.gtypJigyou
 
-        t_Jigyou = New List(Of OfficeData.OfficeRecord)
-        tJg = New OfficeData.OfficeRecord
+        t_Jigyou = New List(Of OfficeData.gtypJigyou)
+        tJg = New OfficeData.gtypJigyou
 
         KousinJigyou = -255
 
@@ -323,9 +323,9 @@ STP_END:
     ''' <param name="PO_ErrMsg">  (OUTPUT) エラーメッセージ</param>
     ''' <returns>  0=OK, 0以外=NG</returns>
     ''' <remarks></remarks>
-    Private Function JigyouWriteList(ByRef PI_WriteData As List(Of OfficeData.OfficeRecord), ByRef PO_ErrMsg As String) As Integer
+    Private Function JigyouWriteList(ByRef PI_WriteData As List(Of OfficeData.gtypJigyou), ByRef PO_ErrMsg As String) As Integer
         Dim i As Integer
-        Dim tJg As OfficeData.OfficeRecord
+        Dim tJg As OfficeData.gtypJigyou
         Dim iRtn As Integer
         Dim bTrans As Boolean
         JigyouWriteList = -255

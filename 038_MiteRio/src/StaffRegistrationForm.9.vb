@@ -18,6 +18,13 @@ Partial Public Class StaffRegistrationForm
         End Sub
     End Structure
 
+    ''' <summary>表示中のシート（spdMaster のシート番号、m_bnrRad の添字）</summary>
+    Private Enum SheetKind
+        Division = 0                            '事業所
+        Buka = 1                                '部課
+        Tanto = 2                               '担当者
+    End Enum
+
     Private Enum MyMode
         Init                            'ÇªÇÃëº(Ç±ÇÃâÊñ É}ÉXÉ^èàóùÉ\Å[ÉX)
         ItiranChanged                             '≈‹➤“•∫⁄≤ΩÃﬂçXêV

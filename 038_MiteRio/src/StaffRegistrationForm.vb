@@ -18,7 +18,7 @@ Partial Public Class StaffRegistrationForm
     Private Const C_APPROVAL_COMBO_NOTSET As String = "承認設定しない"
     Private Const C_APPROVAL_COMBO_CHANGE As String = "変更、確認"
 
-    Private m_jgData As List(Of OfficeData.OfficeRecord)
+    Private m_jgData As List(Of OfficeData.gtypJigyou)
     Private m_bkData As List(Of CLS_M28_Buka.gtypBuka)
     Private m_tnData As List(Of CLS_M29_Tanto.gtypTanto)
     Private m_curSht As SheetKind
@@ -151,7 +151,7 @@ Partial Public Class StaffRegistrationForm
             m_clsTn = New CLS_M29_Tanto(gcnnMain)
 
             '一覧表示データオープン
-            m_jgData = New List(Of OfficeData.OfficeRecord)
+            m_jgData = New List(Of OfficeData.gtypJigyou)
             m_bkData = New List(Of CLS_M28_Buka.gtypBuka)
             m_tnData = New List(Of CLS_M29_Tanto.gtypTanto)
 

@@ -4,7 +4,7 @@ Imports FarPoint.Win
 Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors
 Partial Public Class StaffRegistrationForm
-    Inherits MiteRio.BaseEntryForm
+    Inherits BaseEntryForm
 
     ' スタイル名定数.
     '　※スタイルはデザイン時にSpreadに定義済

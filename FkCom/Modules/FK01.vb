@@ -97,7 +97,7 @@ Public Module FK01
     Public gstrEditMaskStrDec As String = "#,##0"
 
     '---------------- 色 ----------------
-    Public gcolorButtonBack As Color = SystemColors.Control
+    Public gcolorButtonBack As Color = Color.FromArgb(51, 153, 153)      '選択されていない切替ボタンの色 (デザイナの色)
     Public gcolorChangeRow As Color = Color.FromArgb(255, 255, 192)
     Public gcolorGokeiBack As Color = Color.FromArgb(204, 255, 204)
     Public gcolorGokeiFore As Color = Color.Black

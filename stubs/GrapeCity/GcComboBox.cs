@@ -46,6 +46,9 @@ namespace GrapeCity.Win.Editors
         /// <summary>A hidden item stays in Items (and keeps its index) but is not offered for choice.</summary>
         public bool Visible { get; set; } = true;
 
+        /// <summary>A disabled item is listed (in ListDisabledItemStyle) but cannot be chosen.</summary>
+        public bool Enabled { get; set; } = true;
+
         /// <summary>The text of the first sub item.</summary>
         public string Text => SubItems.Count > 0 ? SubItems[0].ToString() : "";
 
@@ -237,7 +240,7 @@ namespace GrapeCity.Win.Editors
             for (int n = 1; n <= Items.Count; n++)
             {
                 int k = (_selectedIndex + n) % Items.Count;
-                if (Items[k].Visible && Items[k].Text.StartsWith(c, StringComparison.OrdinalIgnoreCase)) { Select(k, true); break; }
+                if (Items[k].Visible && Items[k].Enabled && Items[k].Text.StartsWith(c, StringComparison.OrdinalIgnoreCase)) { Select(k, true); break; }
             }
         }
 
@@ -259,7 +262,7 @@ namespace GrapeCity.Win.Editors
                 i += direction;
                 if (i >= Items.Count) { if (!Spin.Wrap) return; i = 0; }
                 if (i < 0) { if (!Spin.Wrap) return; i = Items.Count - 1; }
-                if (Items[i].Visible) { Select(i, true); return; }
+                if (Items[i].Visible && Items[i].Enabled) { Select(i, true); return; }
             }
         }
 
@@ -278,7 +281,24 @@ namespace GrapeCity.Win.Editors
             list.Width = Math.Max(Width, 60);
             list.Height = Math.Min(Math.Max(shown.Count, 1), 12) * list.ItemHeight + 4;
             if (shown.Contains(_selectedIndex)) list.SelectedIndex = shown.IndexOf(_selectedIndex);
-            Action pick = () => { if (list.SelectedIndex >= 0) Select(shown[list.SelectedIndex], true); CloseDropDown(); Focus(); };
+            // Drawn by hand so that items disabled after opening (DropDownOpened) show greyed.
+            list.DrawMode = DrawMode.OwnerDrawFixed;
+            list.DrawItem += (s, e) =>
+            {
+                if (e.Index < 0) return;
+                bool enabled = Items[shown[e.Index]].Enabled;
+                bool selected = enabled && (e.State & DrawItemState.Selected) != 0;
+                Color back = selected ? SystemColors.Highlight : !enabled && !ListDisabledItemStyle.BackColor.IsEmpty ? ListDisabledItemStyle.BackColor : list.BackColor;
+                Color fore = selected ? SystemColors.HighlightText : enabled ? list.ForeColor : ListDisabledItemStyle.ForeColor.IsEmpty ? SystemColors.GrayText : ListDisabledItemStyle.ForeColor;
+                using (var b = new SolidBrush(back)) e.Graphics.FillRectangle(b, e.Bounds);
+                TextRenderer.DrawText(e.Graphics, list.Items[e.Index].ToString(), list.Font, e.Bounds, fore, TextFormatFlags.Left | TextFormatFlags.VerticalCenter);
+            };
+            Action pick = () =>
+            {
+                if (list.SelectedIndex >= 0 && !Items[shown[list.SelectedIndex]].Enabled) return;
+                if (list.SelectedIndex >= 0) Select(shown[list.SelectedIndex], true);
+                CloseDropDown(); Focus();
+            };
             list.MouseClick += (s, e) => pick();
             list.KeyDown += (s, e) =>
             {
