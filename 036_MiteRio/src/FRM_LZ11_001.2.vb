@@ -131,7 +131,7 @@ Partial Public Class FRM_LZ11_001
             txtKikanFr.Text = Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
             ' The To date reuses the From year and month with day 99, so both dates start in the
             ' same month.
-            txtKikanTo.Text = Com06.Com06_99toDD(txtKikanFr.Text.Substring(0, 6) & "99")
+            txtKikanTo.Text = Com06.Com06_99toDD(txtKikanFr.Text.Replace("/", "").Substring(0, 6) & "99")
             txtHinCdFr.Text = ""
             txtHinCdFr.CdCheck()
             txtHinCdTo.Text = ""

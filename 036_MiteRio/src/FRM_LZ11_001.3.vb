@@ -35,7 +35,7 @@ Partial Public Class FRM_LZ11_001
                 sp.ColumnHeader.Cells(0, 5).Text = "倉庫コード"
                 sp.ColumnHeader.Cells(0, 6).Text = "倉庫略名"
             Else
-                If MDL_LZ11_Main.m_Joken.HinJun = MDL_LZ11_001.HinNarabi.Code Then
+                If MDL_LZ11_Main.m_Joken.HinJun = MDL_LZ11_001.HinNarabi.Cd Then
                     sp.ColumnHeader.Cells(0, 5).Text = "商品コード"
                 Else
                     sp.ColumnHeader.Cells(0, 5).Text = "商品カナ"

@@ -60,7 +60,7 @@ Partial Class FRM_LZ11_001
                                 .Cell("**商品名タイトル", 0, 0).Value = "倉庫略名"        '縦ヘッダ情報出力
                             Else
                                 Select Case m_Joken.HinJun
-                                    Case HinJunSyu.HinCd : .Cell("**商品コードタイトル", 0, 0).Value = "商品コード"        '縦ヘッダ情報出力
+                                    Case HinNarabi.Cd : .Cell("**商品コードタイトル", 0, 0).Value = "商品コード"        '縦ヘッダ情報出力
                                     Case Else : .Cell("**商品コードタイトル", 0, 0).Value = "商品カナ"        '縦ヘッダ情報出力
                                 End Select
                                 .Cell("**商品名タイトル", 0, 0).Value = "商品名"        '縦ヘッダ情報出力

@@ -73,7 +73,6 @@ Partial Public Class FRM_LZ11_001
 
     '品名マスタメンテ
     Private Const C_HINDAI_PGID As String = "LZ12"
-    Private Const C_HINDAI_EXENAME As String = "SeldaFen_LZ12.exe"
 
     Private Const C_XLS_SHEET_NM As String = "商品在庫一覧表"
     Private Const C_XLS_SHEET_NM_USECASE As String = "商品在庫一覧表_ケース使用"
@@ -93,7 +92,6 @@ Partial Public Class FRM_LZ11_001
     '１ページあたり行数
     Private Const C_DSN_PAGEROW As Integer = 47
     'Excel出力用コードの場所
-    Public Const C_XLS_CONVERT_FILENM As String = "\SeldaFen_HenkanMacro.xlsm"
     ''' <summary>
     ''' Must name a macro present in the workbook given by C_XLS_CONVERT_FILENM.
     ''' </summary>
