@@ -85,6 +85,9 @@ Partial Class FRM_LZ12_001
         '
         Me.ClientSize = New System.Drawing.Size(1000, 600)
         Me.lblFrmTitle.Text = "商品台帳"
+        Me.btnF5.Text = ""
+        Me.btnF6.Text = ""
+        Me.btnF9.Text = ""
         Me.Name = "FRM_LZ12_001"
         Me.Text = "商品台帳"
         CType(Me.spdMain_Sheet1, System.ComponentModel.ISupportInitialize).EndInit()

@@ -29,6 +29,14 @@ Public Class FRM_LZ12_001
             ' 呼び出し元 (LZ11) は、この登録のウィンドウを見て起動を確かめる
             If FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg) < 0 Then Exit Try
             lblKikan.Text = Com06_DayFmt(m_Joken.KikanFr) & " ～ " & Com06_DayFmt(m_Joken.KikanTo)
+            ' 単価・数量は運用設定の表示桁
+            For c As Integer = enmCol.Tanka To enmCol.ZanSur
+                Dim ct As New FarPoint.Win.Spread.CellType.CurrencyCellType()
+                ct.DecimalPlaces = If(c = enmCol.Tanka, gKetaTANKA_SYOSU_DISP, gKetaSUR_SYOSU_DISP)
+                ct.ShowSeparator = True
+                ct.ShowCurrencySymbol = False
+                spdMain.Sheets(0).Columns(c).CellType = ct
+            Next
             ShowData(strErrMsg)
         Catch ex As Exception
             strErrMsg = ex.Message

@@ -32,13 +32,13 @@ Module MDL_LZ12_Main
 
                 '共通最初処理
                 If FK01_Initialize(True, strMsg) <> C_OK Then Exit Try
-                If SetJoken(gstrAddParam, strMsg) <> C_OK Then Exit Try
 
-                FK01_WriteOpeLog("起動", "商品: " & m_Joken.HinCdFr & ", 期間: " & m_Joken.KikanFr & " ～ " & m_Joken.KikanTo)
-
-                Using frm As New FRM_LZ12_001
-                    Application.Run(frm)
-                End Using
+                If SetJoken(gstrAddParam, strMsg) = C_OK Then
+                    FK01_WriteOpeLog("起動", "商品: " & m_Joken.HinCdFr & ", 期間: " & m_Joken.KikanFr & " ～ " & m_Joken.KikanTo)
+                    Using frm As New FRM_LZ12_001
+                        Application.Run(frm)
+                    End Using
+                End If
 
                 '共通最後処理 (起動登録を消す)
                 FK01_Finalize()

@@ -235,13 +235,12 @@ Partial Public Class FRM_LZ11_001
                         '出力するが，商品在庫元帳都は「倉庫移動平均」というように分けたいので，
                         '単価を各倉庫ののcaseにセットする，、としておく．
 
-                        If .Rows(Row).Item("KNG_HSU_FL").ToString = FKDef.genmKngHsuFl.Up.ToString Then
+                        If .Rows(Row).Item("KNG_HSU_FL").ToString = CInt(FKDef.genmKngHsuFl.Up).ToString Then
                             '切上げ
                             .Rows(Row).Item("TANKA") = COM07_RoundDecimal(CDec(.Rows(Row).Item("KON_ZAN_KIN")) / CDec(.Rows(Row).Item("KON_ZAN_SUR")), _
                                 gKetaTANKA_SYOSU_DISP, Com07_RoundKbn.Up, False)
-                        ' The flag is compared with the enum's name text, so the column must hold
-                        ' that text. Any other value falls through to rounding down.
-                        ElseIf .Rows(Row).Item("KNG_HSU_FL").ToString = FKDef.genmKngHsuFl.UpDown.ToString Then
+                        ' Any other value falls through to rounding down.
+                        ElseIf .Rows(Row).Item("KNG_HSU_FL").ToString = CInt(FKDef.genmKngHsuFl.UpDown).ToString Then
                             '四捨五入
                             .Rows(Row).Item("TANKA") = COM07_RoundDecimal(CDec(.Rows(Row).Item("KON_ZAN_KIN")) / CDec(.Rows(Row).Item("KON_ZAN_SUR")), _
                                 gKetaTANKA_SYOSU_DISP, Com07_RoundKbn.UpDown, False)

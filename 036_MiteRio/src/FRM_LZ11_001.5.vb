@@ -137,9 +137,9 @@ Partial Class FRM_LZ11_001
                             If CType(dt.Rows(dIdx)("SORT_KEY2"), Integer) <> 0 Then
                                 ' The range covers the record's whole block, using the same row
                                 ' formula as PrintKeisen. With StartRow 5, offset 4 and Rows 2 it
-                                ' spans rows 8 to 9, columns 1 to m_Design_Cols.
-                                With .Pos(1, m_Design_StartRow + m_xlsOutRowCount - 1, _
-                                           m_Design_Cols, m_Design_StartRow + m_xlsOutRowCount + (m_Design_Rows - 1) - 1).Attr
+                                ' spans rows 9 to 10, columns 1 to m_Design_Cols.
+                                With .Pos(1, m_Design_StartRow + m_xlsOutRowCount, _
+                                           m_Design_Cols, m_Design_StartRow + m_xlsOutRowCount + (m_Design_Rows - 1)).Attr
                                     .FontStyle = AdvanceSoftware.VBReport8.FontStyle.Bold
                                 End With
                             End If
@@ -287,9 +287,10 @@ PrintData_err:
 
                 Dim xs As Integer = 1
                 Dim xe As Integer = xs + m_Design_Cols - 1
-                ' ys turns the zero-based offset into the 1-based top row of the block, and ye is
-                ' its last row. With StartRow 5, offset 4 and Rows 2, ys is 8 and ye is 9.
-                Dim ys As Integer = m_Design_StartRow + m_xlsOutRowCount - 1
+                ' ys turns the zero-based offset into the 1-based top row of the block (the row the
+                ' record's cells were written to), and ye is its last row. With StartRow 5, offset 4
+                ' and Rows 2, ys is 9 and ye is 10.
+                Dim ys As Integer = m_Design_StartRow + m_xlsOutRowCount
                 Dim ye As Integer = ys + (m_Design_Rows - 1)
 
                 ' Setting the right border on every cell of the block draws the lines between

@@ -255,6 +255,8 @@ Public Module FK01
         Dim args() As String = Environment.GetCommandLineArgs()
         Dim words As New List(Of String)
         For i As Integer = 1 To args.Length - 1
+            ' 空の引数 ("") もその位置の語 (LZ11 が LZ12 に渡す倉庫コードなど)
+            If args(i) = "" Then words.Add("") : Continue For
             words.AddRange(args(i).Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries))
         Next
         Return FK01_InitializeWith(words.ToArray(), AppDomain.CurrentDomain.BaseDirectory, PI_DbOpen, PO_ErrMsg)

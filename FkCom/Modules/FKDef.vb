@@ -284,9 +284,10 @@ Public Module FKDef
         Sisyagonyu = 2
     End Enum
 
+    ''' <summary>M52_HIN.KNG_HSU_FL の端数処理 (genmKngHsuFl と同じ値: 1 切上げ、2 四捨五入、ほかは切捨て)</summary>
     Public Enum genmHsuKbn As Integer
-        Setto = 0
-        Roundup = 1
+        Setto = 1
+        Roundup = 2
     End Enum
 
     Public Enum genmGaikokuFl As Integer
@@ -498,10 +499,11 @@ Public Module FKDef
         SouIdou_Heikin = 2
     End Enum
 
+    ''' <summary>M52_HIN.TANA_HOU: 0 標準原価、1 最終仕入、12 倉庫移動平均</summary>
     Public Enum genmTanaHouKbn As Integer
         Hgen = 0
         GetTnk = 1
-        SokoMtank = 2
+        SokoMtank = 12
     End Enum
 
     Public Enum genmTanaSurKbn As Integer

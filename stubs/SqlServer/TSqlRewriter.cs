@@ -43,6 +43,7 @@ namespace SqlServer
             new StringPlusRule(),
             new MergeRule(),
             new CatalogViewRule(),
+            new UnionNullRule(),
         }.AsReadOnly();
 
         public static string Rewrite(string tsql)
