@@ -2,6 +2,8 @@ Option Explicit On
 
 Imports System.Threading
 
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("LZ11LZ12.Tests")>
+
 ''' <summary>
 ''' LZ12 商品台帳の起動。商品在庫一覧表 (LZ11) が行のダブルクリックで
 ''' "会社 担当者 端末 端末名 0 倉庫 商品 期間From 期間To 品名順 倉庫の事業所(なしは Blank)" で起動する。

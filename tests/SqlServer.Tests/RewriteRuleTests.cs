@@ -266,6 +266,17 @@ namespace SqlServer.Tests
         }
 
         [Test]
+        public void UnionNull_TakesTheTypeOfTheOtherQueries()
+        {
+            // Three queries: the first two leave KIN NULL, the third a number (LZ12's ledger); the first leaves SUR NULL.
+            var t = Query("SELECT Z.* FROM ( (SELECT CD, NULL AS SUR, Null AS KIN FROM TST_HD WHERE CD = 'A003') " +
+                          "UNION (SELECT H.CD, H.SUR, NULL AS KIN FROM TST_HD AS H WHERE H.CD = @P1) " +
+                          "UNION (SELECT B.CD, NULL, B.KIN AS KIN FROM TST_BD AS B WHERE B.SEQ = 2) ) AS Z ORDER BY Z.CD, Z.KIN", "A002");
+            Assert.That(t.Rows.Cast<DataRow>().Select(r => r["CD"] + " " + r["SUR"] + " " + r["KIN"]), Is.EqualTo(new[] { "A001  200.00", "A002 2 ", "A003  " }));
+            Assert.That(t.Columns["KIN"].DataType, Is.EqualTo(typeof(decimal)));
+        }
+
+        [Test]
         public void Parameters_AreReadAsTheColumnNeeds()
         {
             Assert.That(m_cn.Execute("INSERT INTO TST_HD (CD, NM, SUR, YMD) VALUES (@P1, @P2, @P3, @P4)", "C001", "名前", "12", "2024/06/07 08:09:10"), Is.EqualTo(1));
