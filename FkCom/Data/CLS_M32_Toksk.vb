@@ -323,6 +323,8 @@ Public Class CLS_M32_Toksk
                " , (SELECT TOKSK_BNR_NM FROM M31_TOKSK_BNR AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.TOKSK_BNR_CD = M.TOKSK_BNR_CD3 AND X.TOKSK_BNR_KBN = '3') AS TOKSK_BNR_NM3" & _
                " , (SELECT TOKSK_BNR_NM FROM M31_TOKSK_BNR AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.TOKSK_BNR_CD = M.TOKSK_BNR_CD4 AND X.TOKSK_BNR_KBN = '4') AS TOKSK_BNR_NM4" & _
                " , (SELECT TOKSK_BNR_NM FROM M31_TOKSK_BNR AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.TOKSK_BNR_CD = M.TOKSK_BNR_CD5 AND X.TOKSK_BNR_KBN = '5') AS TOKSK_BNR_NM5" & _
+               " , (SELECT UNSOU_NM FROM M35_UNSOU AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.UNSOU_CD = M.UNSOU_CD) AS UNSOU_NM" & _
+               " , (SELECT SOUFU_RM FROM M36_SOUFU AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.SOUFU_CD = M.SOUFU_CD) AS SOUFU_RM" & _
                " FROM M32_TOKSK AS M "
     End Function
 
@@ -499,6 +501,8 @@ Public Class CLS_M32_Toksk
         r.TOKSK_KBN5 = DrStr(PI_Row, "TOKSK_KBN5")
         r.UNSOU_CD = DrStr(PI_Row, "UNSOU_CD")
         r.SOUFU_CD = DrStr(PI_Row, "SOUFU_CD")
+        r.UNSOU_NM = DrStr(PI_Row, "UNSOU_NM")
+        r.SOUFU_RM = DrStr(PI_Row, "SOUFU_RM")
         r.SIYO_KBN = DrInt(PI_Row, "SIYO_KBN")
         r.SEIQ_FL = DrInt(PI_Row, "SEIQ_FL")
         r.SEIQ_SIM_YMD = DrStr(PI_Row, "SEIQ_SIM_YMD")
@@ -722,7 +726,8 @@ Public Class CLS_M32_Toksk
             Dim v As List(Of Object) = FncValues(PI_UpdStruct)
             Dim sets As New List(Of String)
             For i As Integer = 0 To C_COLS.Length - 1
-                sets.Add(C_COLS(i) & " = @P" & (i + 1))
+                '請求の締切・確定の状態 (SEIQ_*) は請求締切が書く: 更新では変えない
+                If Not C_COLS(i).StartsWith("SEIQ_") Then sets.Add(C_COLS(i) & " = @P" & (i + 1))
             Next
             v.Add(YmdVal(m_Com01, PI_UpdStruct.MNT_YMD))
             v.Add(NzStr(PI_UpdStruct.INPMAN))

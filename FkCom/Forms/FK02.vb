@@ -283,6 +283,28 @@ Public Module FK02
             KOZA_NM = ""
         End Sub
     End Structure
+
+    ''' <summary>回収方法(1行目の名称)。</summary>
+    Public Structure gtypKaisyu_Rec
+        Public KAISYU_CD As String
+        Public KAISYU_NM As String
+    End Structure
+
+    Public Structure gtypTuka_Rec
+        Public TUKA_CD As String
+        Public TUKA_NM As String
+    End Structure
+
+    Public Structure gtypUnsou_Rec
+        Public UNSOU_CD As String
+        Public UNSOU_NM As String
+    End Structure
+
+    Public Structure gtypSoufu_Rec
+        Public SOUFU_CD As String
+        Public SOUFU_NM As String
+        Public SOUFU_RM As String
+    End Structure
 #End Region
 
 #Region "検索結果"
@@ -302,6 +324,10 @@ Public Module FK02
     Public gusrFK02_Jigyou As gtypJigyou_Rec
     Public gusrFK02_Buka As gtypBuka_Rec
     Public gusrFK02_Koza As gtypKoza_Rec
+    Public gusrFK02_Kaisyu As gtypKaisyu_Rec
+    Public gusrFK02_Tuka As gtypTuka_Rec
+    Public gusrFK02_Unsou As gtypUnsou_Rec
+    Public gusrFK02_Soufu As gtypSoufu_Rec
 
     ''' <summary>検索画面で最初に選ぶコード。</summary>
     Public gusrFK02_HinCdTop As String = ""
@@ -462,6 +488,35 @@ Public Module FK02
         Dim d As New SearchDef("口座", "M24_KOZA KZ", "KZ.*", "KZ", "KOZA_CD", {"KZ.KOZA_NM"}, False,
                                New FRM_FK02.gtypCol("KOZA_CD", "コード", 100), New FRM_FK02.gtypCol("KOZA_NM", "口座名", 300))
         Return Search(d, PI_KozaCd, PI_Dialog, PI_Siyo, "", gusrFK02_Koza)
+    End Function
+
+    ''' <summary>回収方法(コードごとに金額範囲の行があり、一覧と名称は1行目)。</summary>
+    Public Function FK02_Search_Kaisyu(ByVal PI_KaisyuCd As String, ByVal PI_Dialog As Boolean) As Integer
+        Dim d As New SearchDef("回収方法", "M23_KAISYU KS", "KS.KAISYU_CD, KS.KAISYU_NM", "KS", "KAISYU_CD", {"KS.KAISYU_NM"}, False,
+                               New FRM_FK02.gtypCol("KAISYU_CD", "コード", 100), New FRM_FK02.gtypCol("KAISYU_NM", "回収方法名", 300))
+        d.Key("KS.LINE_NO", "1")
+        Return Search(d, PI_KaisyuCd, PI_Dialog, FK02Siyokbn.SiyoAll, "", gusrFK02_Kaisyu)
+    End Function
+
+    Public Function FK02_Search_Tuka(ByVal PI_TukaCd As String, ByVal PI_Dialog As Boolean) As Integer
+        Dim d As New SearchDef("通貨", "M65_TUKA TK", "TK.TUKA_CD, TK.TUKA_NM", "TK", "TUKA_CD", {"TK.TUKA_NM"}, False,
+                               New FRM_FK02.gtypCol("TUKA_CD", "コード", 100), New FRM_FK02.gtypCol("TUKA_NM", "通貨名", 240))
+        Return Search(d, PI_TukaCd, PI_Dialog, FK02Siyokbn.SiyoAll, "", gusrFK02_Tuka)
+    End Function
+
+    ''' <summary>運送会社 (運送会社マスタ M35)。</summary>
+    Public Function FK02_Search_Unsou(ByVal PI_UnsouCd As String, ByVal PI_Dialog As Boolean) As Integer
+        Dim d As New SearchDef("運送会社", "M35_UNSOU US", "US.UNSOU_CD, US.UNSOU_NM", "US", "UNSOU_CD", {"US.UNSOU_NM"}, False,
+                               New FRM_FK02.gtypCol("UNSOU_CD", "コード", 100), New FRM_FK02.gtypCol("UNSOU_NM", "運送会社名", 300))
+        Return Search(d, PI_UnsouCd, PI_Dialog, FK02Siyokbn.SiyoAll, "", gusrFK02_Unsou)
+    End Function
+
+    ''' <summary>送付元 (送付元マスタ M36)。</summary>
+    Public Function FK02_Search_Soufu(ByVal PI_SoufuCd As String, ByVal PI_Dialog As Boolean) As Integer
+        Dim d As New SearchDef("送付元", "M36_SOUFU SF", "SF.SOUFU_CD, SF.SOUFU_NM, SF.SOUFU_RM", "SF", "SOUFU_CD", {"SF.SOUFU_NM", "SF.SOUFU_RM"}, False,
+                               New FRM_FK02.gtypCol("SOUFU_CD", "コード", 100), New FRM_FK02.gtypCol("SOUFU_NM", "送付元名", 240),
+                               New FRM_FK02.gtypCol("SOUFU_RM", "略称", 120))
+        Return Search(d, PI_SoufuCd, PI_Dialog, FK02Siyokbn.SiyoAll, "", gusrFK02_Soufu)
     End Function
 #End Region
 

@@ -518,9 +518,10 @@ Public Module FKDef
         KanseiHin = 2
     End Enum
 
+    ''' <summary>請求先(支払先)として使用 (1:使用する=親 0:使用しない=子。得意先・仕入先の一覧の「請求先として使用」)</summary>
     Public Enum genmOyaFl As Integer
-        Oya = 0
-        Ko = 1
+        Oya = 1
+        Ko = 0
     End Enum
 
     Public Enum genmHinSyuBnr As Integer

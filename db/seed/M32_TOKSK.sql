@@ -17,3 +17,5 @@ INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, SEQSK
 -- A billing customer with credit limits (F09 与信額自動更新 ends the temporary one, past its end date; the standing one runs to 2099).
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, SEQSK_CD, EIG_TNT_CD, YSN_T_DAY, YSN_T_GAK, YSN_R_DAY, YSN_R_GAK, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
 ('0001', '2005', '株式会社よしん商会', 'よしん商会', 'ﾖｼﾝｼｮｳｶｲ', '2005', '0001', '20990331', 3000000, '20240630', 5000000, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
+-- Customers billed under their own code are billing parties (請求先として使用: OYA_FL 1).
+UPDATE M32_TOKSK SET OYA_FL = 1 WHERE TOKSK_CD = SEQSK_CD;
