@@ -1,5 +1,5 @@
 Partial Class CustomerMasterForm
-    Inherits MiteRio.EntryFormBase
+    Inherits EntryFormBase
 
     Friend WithEvents btnJokenSyosai As Button
     Friend WithEvents grpJokenSyosai As GroupBox

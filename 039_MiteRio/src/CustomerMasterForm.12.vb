@@ -304,7 +304,7 @@ Partial Public Class CustomerMasterForm
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub txtEigTntCd_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles _
-        txtEigTntCd.KeyDown, txtSeqskCd.KeyDown
+        txtEigTntCd.KeyDown, BillingCustomerCodeBox.KeyDown
 
         ' Only Enter is handled here, and e.Handled is left unchanged for all keys.
         If e.KeyCode <> Keys.Enter Then

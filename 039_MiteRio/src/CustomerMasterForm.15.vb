@@ -53,13 +53,13 @@ Partial Public Class CustomerMasterForm
                     txtKaisyuCd3.Text = .KAISYU_CD3
                     txtKaisyuCd3.m_Rm = .KAISYU_NM3
                     '中決
-                    FK04_GetComboSelectIndex(cboChuketM, Left(.CHUKET_MD, 2), True, 0, 1)
-                    FK04_GetComboSelectIndex(cboChuketD, Right(.CHUKET_MD, 2), True, 0, 1)
+                    FK04_GetComboSelectIndex(cboChuketM, Strings.Left(.CHUKET_MD, 2), True, 0, 1)
+                    FK04_GetComboSelectIndex(cboChuketD, Strings.Right(.CHUKET_MD, 2), True, 0, 1)
                     txtChuketKaisyuCd.Text = .CHUKET_KAISYU_CD
                     txtChuketKaisyuCd.m_Rm = .CHUKET_KAISYU_NM
                     '本決
-                    FK04_GetComboSelectIndex(cboHonketM, Left(.HONKET_MD, 2), True, 0, 1)
-                    FK04_GetComboSelectIndex(cboHonketD, Right(.HONKET_MD, 2), True, 0, 1)
+                    FK04_GetComboSelectIndex(cboHonketM, Strings.Left(.HONKET_MD, 2), True, 0, 1)
+                    FK04_GetComboSelectIndex(cboHonketD, Strings.Right(.HONKET_MD, 2), True, 0, 1)
                     txtHonketKaisyuCd.Text = .HONKET_KAISYU_CD
                     txtHonketKaisyuCd.m_Rm = .HONKET_KAISYU_NM
                     '得意先種別
@@ -474,13 +474,13 @@ Partial Public Class CustomerMasterForm
             Return "最終締切　未締処理"
         ElseIf PI_SeiqFl = 1 Then
             Return "最終締切　" _
-                & Left(PI_SeiqSimYmd, 4) & "/" _
+                & Strings.Left(PI_SeiqSimYmd, 4) & "/" _
                 & Mid(PI_SeiqSimYmd, 5, 2) & "/" _
                 & Mid(PI_SeiqSimYmd, 7, 2) _
                 & " 請求書発行済み"
         Else
             Return "最終締切　" _
-                & Left(PI_SeiqSimYmd, 4) & "/" _
+                & Strings.Left(PI_SeiqSimYmd, 4) & "/" _
                 & Mid(PI_SeiqSimYmd, 5, 2) & "/" _
                 & Mid(PI_SeiqSimYmd, 7, 2) _
                 & " 請求書未発行"
@@ -497,7 +497,7 @@ Partial Public Class CustomerMasterForm
             Return "最終請求確定　未確定"
         Else
             Return "最終請求確定　" _
-                & Left(PI_SeiqSimYmd, 4) & "/" _
+                & Strings.Left(PI_SeiqSimYmd, 4) & "/" _
                 & Mid(PI_SeiqSimYmd, 5, 2) & "/" _
                 & Mid(PI_SeiqSimYmd, 7, 2)
         End If

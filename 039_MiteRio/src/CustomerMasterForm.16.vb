@@ -177,7 +177,7 @@ Partial Public Class CustomerMasterForm
         End Select
     End Sub
 
-    Private Sub txtYayoiHjo_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtYayoiHjo.KeyDown
+    Private Sub txtYayoiHjo_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles YayoiAuxText.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter
                 e.Handled = True
@@ -185,7 +185,7 @@ Partial Public Class CustomerMasterForm
         End Select
     End Sub
 
-    Private Sub txtDaijinHjo_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtDaijinHjo.KeyDown
+    Private Sub txtDaijinHjo_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles MinistryAuxText.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter
                 e.Handled = True

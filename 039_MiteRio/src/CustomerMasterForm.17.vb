@@ -33,6 +33,7 @@ Partial Public Class CustomerMasterForm
         Dim OldNm1 As String
         Dim OldNm2 As String
         Dim BtoBUserTokskCd As String
+        Dim SiyoKbn As Boolean
         Public Sub Initialize()
             Me.TokskCd = ""
             Me.OldNm1 = ""

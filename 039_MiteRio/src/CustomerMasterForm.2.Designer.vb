@@ -317,7 +317,7 @@ Partial Class CustomerMasterForm
         Me.txtTikuCd.orgNeedKeyDownSansyo = True
         Me.txtTikuCd.orgNeedValidCheck = True
         Me.txtTikuCd.orgNeedZaikoYou = False
-        Me.txtTikuCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTikuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTikuCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tiku
         Me.txtTikuCd.Size = New System.Drawing.Size(60, 19)
         Me.txtTikuCd.TabIndex = 16
@@ -380,7 +380,7 @@ Partial Class CustomerMasterForm
         Me.txtTokskBnrCd1.orgNeedKeyDownSansyo = True
         Me.txtTokskBnrCd1.orgNeedValidCheck = True
         Me.txtTokskBnrCd1.orgNeedZaikoYou = False
-        Me.txtTokskBnrCd1.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTokskBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskBnrCd1.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.TokskBnr1
         Me.txtTokskBnrCd1.Size = New System.Drawing.Size(60, 19)
         Me.txtTokskBnrCd1.TabIndex = 11
@@ -453,7 +453,7 @@ Partial Class CustomerMasterForm
         Me.txtTokskBnrCd2.orgNeedKeyDownSansyo = True
         Me.txtTokskBnrCd2.orgNeedValidCheck = True
         Me.txtTokskBnrCd2.orgNeedZaikoYou = False
-        Me.txtTokskBnrCd2.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTokskBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskBnrCd2.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.TokskBnr2
         Me.txtTokskBnrCd2.Size = New System.Drawing.Size(60, 19)
         Me.txtTokskBnrCd2.TabIndex = 12
@@ -515,7 +515,7 @@ Partial Class CustomerMasterForm
         Me.txtTokskBnrCd3.orgNeedKeyDownSansyo = True
         Me.txtTokskBnrCd3.orgNeedValidCheck = True
         Me.txtTokskBnrCd3.orgNeedZaikoYou = False
-        Me.txtTokskBnrCd3.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTokskBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskBnrCd3.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.TokskBnr3
         Me.txtTokskBnrCd3.Size = New System.Drawing.Size(60, 19)
         Me.txtTokskBnrCd3.TabIndex = 13
@@ -554,7 +554,7 @@ Partial Class CustomerMasterForm
         Me.txtTokskBnrCd4.orgNeedKeyDownSansyo = True
         Me.txtTokskBnrCd4.orgNeedValidCheck = True
         Me.txtTokskBnrCd4.orgNeedZaikoYou = False
-        Me.txtTokskBnrCd4.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTokskBnrCd4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskBnrCd4.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.TokskBnr4
         Me.txtTokskBnrCd4.Size = New System.Drawing.Size(60, 19)
         Me.txtTokskBnrCd4.TabIndex = 14
@@ -593,7 +593,7 @@ Partial Class CustomerMasterForm
         Me.txtSoufuCd.orgNeedKeyDownSansyo = True
         Me.txtSoufuCd.orgNeedValidCheck = True
         Me.txtSoufuCd.orgNeedZaikoYou = False
-        Me.txtSoufuCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtSoufuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSoufuCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Soufu
         Me.txtSoufuCd.Size = New System.Drawing.Size(135, 19)
         Me.txtSoufuCd.TabIndex = 18
@@ -621,7 +621,7 @@ Partial Class CustomerMasterForm
         Me.txtTokskBnrCd5.orgNeedKeyDownSansyo = True
         Me.txtTokskBnrCd5.orgNeedValidCheck = True
         Me.txtTokskBnrCd5.orgNeedZaikoYou = False
-        Me.txtTokskBnrCd5.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTokskBnrCd5.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskBnrCd5.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.TokskBnr5
         Me.txtTokskBnrCd5.Size = New System.Drawing.Size(60, 19)
         Me.txtTokskBnrCd5.TabIndex = 15
@@ -649,7 +649,7 @@ Partial Class CustomerMasterForm
         Me.txtUnsouCd.orgNeedKeyDownSansyo = True
         Me.txtUnsouCd.orgNeedValidCheck = True
         Me.txtUnsouCd.orgNeedZaikoYou = False
-        Me.txtUnsouCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtUnsouCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtUnsouCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Unsou
         Me.txtUnsouCd.Size = New System.Drawing.Size(135, 19)
         Me.txtUnsouCd.TabIndex = 17

@@ -628,7 +628,7 @@ Partial Class CustomerMasterForm
         Me.txtSousaiSirskCd.orgNeedKeyDownSansyo = True
         Me.txtSousaiSirskCd.orgNeedValidCheck = True
         Me.txtSousaiSirskCd.orgNeedZaikoYou = False
-        Me.txtSousaiSirskCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtSousaiSirskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSousaiSirskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk
         Me.txtSousaiSirskCd.Size = New System.Drawing.Size(135, 19)
         Me.txtSousaiSirskCd.TabIndex = 9
@@ -704,7 +704,7 @@ Partial Class CustomerMasterForm
         Me.BankAccountCodeBox.orgNeedKeyDownSansyo = True
         Me.BankAccountCodeBox.orgNeedValidCheck = True
         Me.BankAccountCodeBox.orgNeedZaikoYou = False
-        Me.BankAccountCodeBox.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.BankAccountCodeBox.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.BankAccountCodeBox.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Koza
         Me.BankAccountCodeBox.Size = New System.Drawing.Size(80, 19)
         Me.BankAccountCodeBox.TabIndex = 8

@@ -250,7 +250,7 @@ Partial Class CustomerMasterForm
         txtChuketKaisyuCd.orgNeedKeyDownSansyo = True
         txtChuketKaisyuCd.orgNeedValidCheck = True
         txtChuketKaisyuCd.orgNeedZaikoYou = False
-        txtChuketKaisyuCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        txtChuketKaisyuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         txtChuketKaisyuCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Kaisyu
         txtChuketKaisyuCd.Size = New System.Drawing.Size(60, 19)
         txtChuketKaisyuCd.TabIndex = 46
@@ -318,7 +318,7 @@ Partial Class CustomerMasterForm
         BillingCustomerCodeBox.orgNeedKeyDownSansyo = True
         BillingCustomerCodeBox.orgNeedValidCheck = False
         BillingCustomerCodeBox.orgNeedZaikoYou = False
-        BillingCustomerCodeBox.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        BillingCustomerCodeBox.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         BillingCustomerCodeBox.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Seqsk
         BillingCustomerCodeBox.Size = New System.Drawing.Size(129, 19)
         BillingCustomerCodeBox.TabIndex = 34
@@ -394,7 +394,7 @@ Partial Class CustomerMasterForm
         PerInvoiceCollectionCodeBox.orgNeedKeyDownSansyo = True
         PerInvoiceCollectionCodeBox.orgNeedValidCheck = True
         PerInvoiceCollectionCodeBox.orgNeedZaikoYou = False
-        PerInvoiceCollectionCodeBox.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        PerInvoiceCollectionCodeBox.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         PerInvoiceCollectionCodeBox.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Kaisyu
         PerInvoiceCollectionCodeBox.Size = New System.Drawing.Size(60, 19)
         PerInvoiceCollectionCodeBox.TabIndex = 37

@@ -148,7 +148,7 @@ Partial Class CustomerMasterForm
         Me.txtHonketKaisyuCd.orgNeedKeyDownSansyo = True
         Me.txtHonketKaisyuCd.orgNeedValidCheck = True
         Me.txtHonketKaisyuCd.orgNeedZaikoYou = False
-        Me.txtHonketKaisyuCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtHonketKaisyuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHonketKaisyuCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Kaisyu
         Me.txtHonketKaisyuCd.Size = New System.Drawing.Size(60, 19)
         Me.txtHonketKaisyuCd.TabIndex = 49
@@ -293,7 +293,7 @@ Partial Class CustomerMasterForm
         Me.txtKaisyuCd1.orgNeedKeyDownSansyo = True
         Me.txtKaisyuCd1.orgNeedValidCheck = True
         Me.txtKaisyuCd1.orgNeedZaikoYou = False
-        Me.txtKaisyuCd1.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtKaisyuCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtKaisyuCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Kaisyu
         Me.txtKaisyuCd1.Size = New System.Drawing.Size(60, 19)
         Me.txtKaisyuCd1.TabIndex = 39
@@ -321,7 +321,7 @@ Partial Class CustomerMasterForm
         Me.txtKaisyuCd3.orgNeedKeyDownSansyo = True
         Me.txtKaisyuCd3.orgNeedValidCheck = True
         Me.txtKaisyuCd3.orgNeedZaikoYou = False
-        Me.txtKaisyuCd3.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtKaisyuCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtKaisyuCd3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Kaisyu
         Me.txtKaisyuCd3.Size = New System.Drawing.Size(60, 19)
         Me.txtKaisyuCd3.TabIndex = 43
@@ -349,7 +349,7 @@ Partial Class CustomerMasterForm
         Me.txtKaisyuCd2.orgNeedKeyDownSansyo = True
         Me.txtKaisyuCd2.orgNeedValidCheck = True
         Me.txtKaisyuCd2.orgNeedZaikoYou = False
-        Me.txtKaisyuCd2.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtKaisyuCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtKaisyuCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Kaisyu
         Me.txtKaisyuCd2.Size = New System.Drawing.Size(60, 19)
         Me.txtKaisyuCd2.TabIndex = 41
@@ -537,7 +537,7 @@ Partial Class CustomerMasterForm
         Me.txtEigTntCd.orgNeedKeyDownSansyo = True
         Me.txtEigTntCd.orgNeedValidCheck = True
         Me.txtEigTntCd.orgNeedZaikoYou = False
-        Me.txtEigTntCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtEigTntCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtEigTntCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtEigTntCd.Size = New System.Drawing.Size(76, 19)
         Me.txtEigTntCd.TabIndex = 5

@@ -37,7 +37,7 @@ Partial Public Class CustomerMasterForm
         Me.txtTukaCd.orgNeedKeyDownSansyo = True
         Me.txtTukaCd.orgNeedValidCheck = True
         Me.txtTukaCd.orgNeedZaikoYou = False
-        Me.txtTukaCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTukaCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTukaCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tuka
         Me.txtTukaCd.Size = New System.Drawing.Size(76, 19)
         Me.txtTukaCd.TabIndex = 8
@@ -308,7 +308,7 @@ Partial Public Class CustomerMasterForm
         Me.txtCd.orgNeedKeyDownSansyo = True
         Me.txtCd.orgNeedValidCheck = False
         Me.txtCd.orgNeedZaikoYou = False
-        Me.txtCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtCd.Size = New System.Drawing.Size(129, 19)
         Me.txtCd.TabIndex = 0
@@ -595,7 +595,7 @@ Partial Public Class CustomerMasterForm
         Me.txtFindTokskBnrCd5.orgNeedKeyDownSansyo = True
         Me.txtFindTokskBnrCd5.orgNeedValidCheck = False
         Me.txtFindTokskBnrCd5.orgNeedZaikoYou = False
-        Me.txtFindTokskBnrCd5.orgSiyoFlg = UsageFlags.UsageFlag.SiyoOn
+        Me.txtFindTokskBnrCd5.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtFindTokskBnrCd5.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr5
         Me.txtFindTokskBnrCd5.Size = New System.Drawing.Size(53, 19)
         Me.txtFindTokskBnrCd5.TabIndex = 10
@@ -631,7 +631,7 @@ Partial Public Class CustomerMasterForm
         Me.txtFindSeqskCd.orgNeedKeyDownSansyo = True
         Me.txtFindSeqskCd.orgNeedValidCheck = False
         Me.txtFindSeqskCd.orgNeedZaikoYou = False
-        Me.txtFindSeqskCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoOn
+        Me.txtFindSeqskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtFindSeqskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Seqsk
         Me.txtFindSeqskCd.Size = New System.Drawing.Size(134, 19)
         Me.txtFindSeqskCd.TabIndex = 3
@@ -658,7 +658,7 @@ Partial Public Class CustomerMasterForm
         Me.txtFindTikuCd.orgNeedKeyDownSansyo = True
         Me.txtFindTikuCd.orgNeedValidCheck = False
         Me.txtFindTikuCd.orgNeedZaikoYou = False
-        Me.txtFindTikuCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoOn
+        Me.txtFindTikuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtFindTikuCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tiku
         Me.txtFindTikuCd.Size = New System.Drawing.Size(53, 19)
         Me.txtFindTikuCd.TabIndex = 11
@@ -685,7 +685,7 @@ Partial Public Class CustomerMasterForm
         Me.txtFindTokskBnrCd4.orgNeedKeyDownSansyo = True
         Me.txtFindTokskBnrCd4.orgNeedValidCheck = False
         Me.txtFindTokskBnrCd4.orgNeedZaikoYou = False
-        Me.txtFindTokskBnrCd4.orgSiyoFlg = UsageFlags.UsageFlag.SiyoOn
+        Me.txtFindTokskBnrCd4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtFindTokskBnrCd4.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr4
         Me.txtFindTokskBnrCd4.Size = New System.Drawing.Size(53, 19)
         Me.txtFindTokskBnrCd4.TabIndex = 9
@@ -712,7 +712,7 @@ Partial Public Class CustomerMasterForm
         Me.txtFindTokskBnrCd3.orgNeedKeyDownSansyo = True
         Me.txtFindTokskBnrCd3.orgNeedValidCheck = False
         Me.txtFindTokskBnrCd3.orgNeedZaikoYou = False
-        Me.txtFindTokskBnrCd3.orgSiyoFlg = UsageFlags.UsageFlag.SiyoOn
+        Me.txtFindTokskBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtFindTokskBnrCd3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr3
         Me.txtFindTokskBnrCd3.Size = New System.Drawing.Size(53, 19)
         Me.txtFindTokskBnrCd3.TabIndex = 8
@@ -739,7 +739,7 @@ Partial Public Class CustomerMasterForm
         Me.txtFindTokskBnrCd2.orgNeedKeyDownSansyo = True
         Me.txtFindTokskBnrCd2.orgNeedValidCheck = False
         Me.txtFindTokskBnrCd2.orgNeedZaikoYou = False
-        Me.txtFindTokskBnrCd2.orgSiyoFlg = UsageFlags.UsageFlag.SiyoOn
+        Me.txtFindTokskBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtFindTokskBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr2
         Me.txtFindTokskBnrCd2.Size = New System.Drawing.Size(53, 19)
         Me.txtFindTokskBnrCd2.TabIndex = 7
@@ -766,7 +766,7 @@ Partial Public Class CustomerMasterForm
         Me.txtFindTokskBnrCd1.orgNeedKeyDownSansyo = True
         Me.txtFindTokskBnrCd1.orgNeedValidCheck = False
         Me.txtFindTokskBnrCd1.orgNeedZaikoYou = False
-        Me.txtFindTokskBnrCd1.orgSiyoFlg = UsageFlags.UsageFlag.SiyoOn
+        Me.txtFindTokskBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtFindTokskBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr1
         Me.txtFindTokskBnrCd1.Size = New System.Drawing.Size(53, 19)
         Me.txtFindTokskBnrCd1.TabIndex = 6

@@ -743,7 +743,7 @@ Partial Class CustomerMasterForm
         Me.txtItiranMstCd.orgNeedKeyDownSansyo = True
         Me.txtItiranMstCd.orgNeedValidCheck = False
         Me.txtItiranMstCd.orgNeedZaikoYou = False
-        Me.txtItiranMstCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtItiranMstCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtItiranMstCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Nounyu
         Me.txtItiranMstCd.Size = New System.Drawing.Size(80, 20)
         Me.txtItiranMstCd.TabIndex = 1
