@@ -1,9 +1,5 @@
 #region Declarations
 
-using AppFrame;
-using MiteRio.Common;
-using MiteRio.FSync;
-using MiteRio.Properties;
 
 using GrapeCity.Win.Editors;
 using GrapeCity.Win.Editors.Fields;
@@ -14,8 +10,6 @@ using System.Collections.Generic;
 using System.Windows.Forms;
 using FarPoint.Win.Spread;
 using FarPoint.Win.Spread.CellType;
-using static MiteRio.GetHBMstData.KsProject;
-using FkCom0704;
 
 #endregion Declarations
 

@@ -440,9 +440,9 @@ namespace MiteRio
                 // 採番
                 {
                     ref var withVar = ref m_Saiban;
-                    // Numbering for a copy uses category "7", while a normal add uses "A". Under
+                    // A copy is a new production slip, numbered like a normal add ("A"). Under
                     // manual entry DenNo stays empty and the user must type it.
-                    if (FK01.FK01_GetSaiban(false, "7", m_KjnDate.DefaultDenYmd, ref withVar.SAIBANHOU, ref withVar.DATA_NO, 
+                    if (FK01.FK01_GetSaiban(false, "A", m_KjnDate.DefaultDenYmd, ref withVar.SAIBANHOU, ref withVar.DATA_NO, 
                         ref withVar.DEN_NO, ref msg, ref withVar.MIN_NO, ref withVar.MAX_NO) != 0)
                     {
                         return;

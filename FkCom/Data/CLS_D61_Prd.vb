@@ -1,8 +1,11 @@
 ''' <summary>
-''' 生産データ D61_PRD_HD (ヘッダ) / D62_PRD_BD (明細) の読込クラス。
-''' 戻値 0:正常  15:該当なし  -255:エラー。
+''' 生産データ D61_PRD_HD (ヘッダ) / D62_PRD_BD (明細) の読込と更新。
+''' 戻値 0:正常  15:該当なし  -100:他で更新済み  -150:他で削除済み  -255:エラー (処理中を含む)。
 ''' </summary>
 Public Class CLS_D61_Prd
+    Private Const C_CLASS_NAME As String = "CLS_D61_Prd"
+    ''' <summary>採番の伝票分類 (A = 生産)</summary>
+    Private Const C_DEN_BNR As String = "A"
 
     Private m_Com01 As Com01
 
@@ -51,6 +54,7 @@ Public Class CLS_D61_Prd
         Public HIN_SYU_CD As String
         Public HIN_SYU_RM As String
         Public HIN_SYU_BNR As FKDef.genmHinSyuBnr
+        Public KOUSEI_SUR As Decimal        '完成品１つあたりの数量
         Public SUR As Decimal
         Public TANI_NM As String
         Public TANKA As Decimal
@@ -59,11 +63,17 @@ Public Class CLS_D61_Prd
         Public CHECK_MK As Integer
         Public JDATA_NO As Integer
         Public JMEI_SEQ As Integer
+        Public SIRSK_CD As String
+        Public SIRSK_RM As String
         Public Hin_TUKA_CD As String        '商品マスタの値
         Public Hin_KAZEI_SIRCD As String
         Public Hin_TANI_JUR As Decimal
         Public Hin_HIRI_SUR As Decimal
         Public Hin_ZAIKO_YOUHI As FKDef.genmZaikoYouhi
+        Public Hin_GENKA_HOU As FKDef.genmGenkaHou
+        Public GenTnk_Standard As Decimal     '原価 (標準・前回仕入・倉庫別移動平均)
+        Public GenTnk_LastSir As Decimal
+        Public GenTnk_SoukoAvg As Decimal
         Public RelayHtuMeiCnt As Integer    'この明細から発注した発注明細の数
         Public TRK_YMD As String
         Public MNT_YMD As String
@@ -73,8 +83,10 @@ Public Class CLS_D61_Prd
         Public Sub Initialize()
             MEI_SEQ = 0 : LINE_NO = 0 : DENKU_CD = "" : DENKU_RM = "" : SOUKO_CD = "" : SOUKO_RM = ""
             HIN_CD = "" : HIN_NM1 = "" : KIKAKU = "" : HIN_SYU_CD = "" : HIN_SYU_RM = "" : HIN_SYU_BNR = 0
-            SUR = 0 : TANI_NM = "" : TANKA = 0 : KIN = 0 : BIKOU = "" : CHECK_MK = 0 : JDATA_NO = 0 : JMEI_SEQ = 0
+            KOUSEI_SUR = 0 : SUR = 0 : TANI_NM = "" : TANKA = 0 : KIN = 0 : BIKOU = "" : CHECK_MK = 0 : JDATA_NO = 0 : JMEI_SEQ = 0
+            SIRSK_CD = "" : SIRSK_RM = ""
             Hin_TUKA_CD = "" : Hin_KAZEI_SIRCD = "" : Hin_TANI_JUR = 0 : Hin_HIRI_SUR = 0 : Hin_ZAIKO_YOUHI = 0
+            Hin_GENKA_HOU = 0 : GenTnk_Standard = 0 : GenTnk_LastSir = 0 : GenTnk_SoukoAvg = 0
             RelayHtuMeiCnt = 0 : TRK_YMD = "" : MNT_YMD = "" : INPMAN = "" : CNTER = -1 : KousinSiji = enmKouSiji.Skip
         End Sub
     End Structure
@@ -92,11 +104,12 @@ Public Class CLS_D61_Prd
         Public KANSEIHIN_CD As String
         Public KANSEIHIN_NM1 As String
         Public KANSEIHIN_KIKAKU As String
-        Public KANSEIHIN_KNG_HSU_FL As Integer
+        Public KANSEIHIN_KNG_HSU_FL As FKDef.genmKngHsuFl
         Public SOUKO_CD As String
         Public SOUKO_RM As String
         Public SUR As Decimal
         Public KIN As Decimal
+        Public TANKA As Decimal             '完成品単価 (金額÷数量)
         Public TAN_CD As String
         Public TAN_RM As String
         Public BUKA_CD As String
@@ -127,7 +140,7 @@ Public Class CLS_D61_Prd
         Public Sub Initialize()
             KAISYA_CD = "" : DATA_NO = 0 : DEN_NO = 0 : DEN_YMD = "" : PRD_STATE = FKDef.genmPrdState.Mi : YOTEI_YMD = "" : START_YMD = "" : END_YMD = ""
             NOUKI_YMD = "" : KANSEIHIN_CD = "" : KANSEIHIN_NM1 = "" : KANSEIHIN_KIKAKU = "" : KANSEIHIN_KNG_HSU_FL = 0
-            SOUKO_CD = "" : SOUKO_RM = "" : SUR = 0 : KIN = 0 : TAN_CD = "" : TAN_RM = "" : BUKA_CD = "" : JIGYOU_CD = "" : JIGYOU_RM = ""
+            SOUKO_CD = "" : SOUKO_RM = "" : SUR = 0 : KIN = 0 : TANKA = 0 : TAN_CD = "" : TAN_RM = "" : BUKA_CD = "" : JIGYOU_CD = "" : JIGYOU_RM = ""
             MEMO = "" : CHECK_FL = 0 : DENH_FL = 0 : JDATA_NO = 0 : JMEI_SEQ = 0 : JYU_NO = "" : JLINE_NO = 0 : CNTER_Jyu = -1 : MIT_NO = "" : TOKSK_NM1 = "" : KENMEI = "" : CHOKUSO_NM1 = ""
             HDATA_NO = 0 : HTU_NO = "" : SIRSK_NM1 = "" : TRK_YMD = "" : MNT_YMD = "" : CHG_YMD = "" : INPMAN = "" : CNTER = -1
             KousinSiji = enmKouSiji.Skip
@@ -173,7 +186,7 @@ Public Class CLS_D61_Prd
             End If
             PO_DataList.Clear()
 
-            Dim sql As String = "SELECT H.*, T.TAN_RM, J.JIGYOU_RM, S.SOUKO_RM, HN.HIN_NM AS KANSEIHIN_NM1, HN.KIKAKU AS KANSEIHIN_KIKAKU, HN.KNG_HSU_FL AS KANSEIHIN_KNG_HSU_FL, " &
+            Dim sql As String = "SELECT H.*, T.TAN_RM, J.JIGYOU_RM, S.SOUKO_RM, HN.HIN_NM AS KANSEIHIN_NM1, HN.HIN_NM2 AS KANSEIHIN_KIKAKU, HN.KNG_HSU_FL AS KANSEIHIN_KNG_HSU_FL, " &
                                 "JH.JYU_NO AS JH_JYU_NO, JH.MIT_NO, JH.TOKSK_NM1, JH.KENMEI, JH.NOUNYU_NM1 AS CHOKUSO_NM1, ISNULL(JH.CNTER, -1) AS CNTER_Jyu, JB.LINE_NO AS JLINE_NO, " &
                                 "(SELECT MIN(HH.HDATA_NO) FROM D22_HTU_BD AS HB INNER JOIN D21_HTU_HD AS HH ON HH.KAISYA_CD = HB.KAISYA_CD AND HH.HDATA_NO = HB.HDATA_NO " &
                                 "  WHERE HB.KAISYA_CD = H.KAISYA_CD AND HB.PDATA_NO = H.DATA_NO) AS R_HDATA_NO " &
@@ -248,6 +261,7 @@ Public Class CLS_D61_Prd
         h.SOUKO_RM = DrStr(dr, "SOUKO_RM")
         h.SUR = DrDec(dr, "SUR")
         h.KIN = DrDec(dr, "KIN")
+        h.TANKA = DrDec(dr, "TANKA")
         h.TAN_CD = DrStr(dr, "TAN_CD")
         h.TAN_RM = DrStr(dr, "TAN_RM")
         h.BUKA_CD = DrStr(dr, "BUKA_CD")
@@ -289,14 +303,16 @@ Public Class CLS_D61_Prd
     Private Function ReadBd(ByRef PIO_Hd As gtypPrdHd, ByRef PO_ErrMsg As String) As Integer
         Dim ds As DataSet = Nothing
         Try
-            Select Case SqlRead(m_Com01, "SELECT B.*, C.DENKU_RM, S.SOUKO_RM, HS.HIN_SYU_RM, HS.HIN_SYU_BNR, " &
+            Select Case SqlRead(m_Com01, "SELECT B.*, C.DENKU_RM, S.SOUKO_RM, HS.HIN_SYU_RM, HS.HIN_SYU_BNR, SK.SIRSK_RM, " &
                                 "HN.TUKA_CD AS HIN_TUKA_CD, HN.KAZEI_SIRCD AS HIN_KAZEI_SIRCD, HN.TANI_JUR AS HIN_TANI_JUR, HN.HIRI_SUR AS HIN_HIRI_SUR, HN.ZAIKO_YOUHI AS HIN_ZAIKO_YOUHI, " &
+                                "HN.GENKA_HOU AS HIN_GENKA_HOU, HN.HGEN_TNK_NUKI AS HIN_HGEN_TNK_NUKI, " &
                                 "(SELECT COUNT(*) FROM D22_HTU_BD AS HB WHERE HB.KAISYA_CD = B.KAISYA_CD AND HB.PDATA_NO = B.DATA_NO AND HB.PMEI_SEQ = B.MEI_SEQ) AS RELAY_CNT " &
                                 "FROM D62_PRD_BD AS B " &
                                 "LEFT JOIN C06_DENKU AS C ON C.KAISYA_CD = B.KAISYA_CD AND C.DENKU_CD = B.DENKU_CD " &
                                 "LEFT JOIN M50_SOUKO AS S ON S.KAISYA_CD = B.KAISYA_CD AND S.SOUKO_CD = B.SOUKO_CD " &
                                 "LEFT JOIN M62_HIN_SYU AS HS ON HS.KAISYA_CD = B.KAISYA_CD AND HS.HIN_SYU_CD = B.HIN_SYU_CD " &
                                 "LEFT JOIN M52_HIN AS HN ON HN.KAISYA_CD = B.KAISYA_CD AND HN.HIN_CD = B.HIN_CD " &
+                                "LEFT JOIN M42_SIRSK AS SK ON SK.KAISYA_CD = B.KAISYA_CD AND SK.SIRSK_CD = B.SIRSK_CD " &
                                 "WHERE B.KAISYA_CD = @P1 AND B.DATA_NO = @P2 ORDER BY B.LINE_NO, B.MEI_SEQ", ds, PIO_Hd.KAISYA_CD, PIO_Hd.DATA_NO)
                 Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                 Case Else
@@ -319,6 +335,7 @@ Public Class CLS_D61_Prd
                 b.HIN_SYU_CD = DrStr(dr, "HIN_SYU_CD")
                 b.HIN_SYU_RM = DrStr(dr, "HIN_SYU_RM")
                 b.HIN_SYU_BNR = CType(DrInt(dr, "HIN_SYU_BNR"), FKDef.genmHinSyuBnr)
+                b.KOUSEI_SUR = DrDec(dr, "KOUSEI_SUR")
                 b.SUR = DrDec(dr, "SUR")
                 b.TANI_NM = DrStr(dr, "TANI_NM")
                 b.TANKA = DrDec(dr, "TANKA")
@@ -327,11 +344,15 @@ Public Class CLS_D61_Prd
                 b.CHECK_MK = DrInt(dr, "CHECK_MK")
                 b.JDATA_NO = DrInt(dr, "JDATA_NO")
                 b.JMEI_SEQ = DrInt(dr, "JMEI_SEQ")
+                b.SIRSK_CD = DrStr(dr, "SIRSK_CD")
+                b.SIRSK_RM = DrStr(dr, "SIRSK_RM")
                 b.Hin_TUKA_CD = DrStr(dr, "HIN_TUKA_CD")
                 b.Hin_KAZEI_SIRCD = DrStr(dr, "HIN_KAZEI_SIRCD")
                 b.Hin_TANI_JUR = DrDec(dr, "HIN_TANI_JUR")
                 b.Hin_HIRI_SUR = DrDec(dr, "HIN_HIRI_SUR")
                 b.Hin_ZAIKO_YOUHI = CType(DrInt(dr, "HIN_ZAIKO_YOUHI"), FKDef.genmZaikoYouhi)
+                b.Hin_GENKA_HOU = CType(DrInt(dr, "HIN_GENKA_HOU"), FKDef.genmGenkaHou)
+                b.GenTnk_Standard = DrDec(dr, "HIN_HGEN_TNK_NUKI")
                 b.RelayHtuMeiCnt = DrInt(dr, "RELAY_CNT")
                 b.TRK_YMD = DrYmd(dr, "TRK_YMD")
                 b.MNT_YMD = DrYmd(dr, "MNT_YMD")
@@ -344,5 +365,178 @@ Public Class CLS_D61_Prd
             If ds IsNot Nothing Then ds.Dispose()
         End Try
     End Function
+
+#Region "更新"
+    Private Shared ReadOnly C_HD_COLS As String() = {"DEN_NO", "DEN_YMD", "PRD_STATE", "YOTEI_YMD", "START_YMD", "END_YMD", "NOUKI_YMD",
+        "KANSEIHIN_CD", "HIN_CD", "SOUKO_CD", "SUR", "KIN", "TANKA", "TAN_CD", "BUKA_CD", "JIGYOU_CD", "MEMO", "CHECK_FL", "DENH_FL",
+        "JDATA_NO", "JMEI_SEQ", "JYU_NO", "MNT_YMD", "CHG_YMD", "INPMAN"}
+    Private Shared ReadOnly C_BD_COLS As String() = {"LINE_NO", "DENKU_CD", "SOUKO_CD", "HIN_CD", "HIN_NM1", "KIKAKU", "HIN_SYU_CD", "KOUSEI_SUR",
+        "SUR", "TANI_NM", "TANKA", "KIN", "BIKOU", "CHECK_MK", "JDATA_NO", "JMEI_SEQ", "SIRSK_CD", "MNT_YMD", "CHG_YMD", "INPMAN"}
+
+    ''' <summary>
+    ''' 生産伝票を１件追加する。データNoは採番 (伝票分類 A = 生産) し、伝票番号は採番方法が入力でなければ採番の値。
+    ''' </summary>
+    ''' <param name="PO_SaiWrnMsg">採番範囲の上限が近いときの警告</param>
+    ''' <returns>0:正常, -100:他で更新済み, -150:他で削除済み, -255:エラー</returns>
+    Public Function InsertOneDenpyo(ByRef PI_HdStruct As gtypPrdHd, ByVal PI_MntYmd As String, ByVal PI_CanCommit As Boolean,
+                                    ByRef PO_ErrMsg As String, ByRef PO_SaiWrnMsg As String) As Integer
+        PO_SaiWrnMsg = ""
+        Return WriteOne(enmKouSiji.Add, PI_HdStruct, PI_MntYmd, PI_CanCommit, PO_ErrMsg, PO_SaiWrnMsg)
+    End Function
+
+    ''' <summary>生産伝票を１件更新する (ヘッダと、明細は KousinSiji の指示どおり)</summary>
+    ''' <returns>0:正常, -100:他で更新済み, -150:他で削除済み, -255:エラー</returns>
+    Public Function UpdateOneDenpyo(ByRef PI_HdStruct As gtypPrdHd, ByVal PI_MntYmd As String, ByVal PI_CanCommit As Boolean,
+                                    ByRef PO_ErrMsg As String) As Integer
+        Return WriteOne(enmKouSiji.Upd, PI_HdStruct, PI_MntYmd, PI_CanCommit, PO_ErrMsg)
+    End Function
+
+    ''' <summary>生産伝票を１件 (明細とも) 削除する</summary>
+    ''' <returns>0:正常, -100:他で更新済み, -150:他で削除済み, -255:エラー</returns>
+    Public Function DeleteOneDenpyo(ByRef PI_HdStruct As gtypPrdHd, ByVal PI_MntYmd As String, ByVal PI_CanCommit As Boolean,
+                                    ByRef PO_ErrMsg As String) As Integer
+        Return WriteOne(enmKouSiji.Del, PI_HdStruct, PI_MntYmd, PI_CanCommit, PO_ErrMsg)
+    End Function
+
+    ' １伝票の追加・更新・削除。更新・削除はヘッダをカウンタで排他する
+    Private Function WriteOne(ByVal PI_Syori As enmKouSiji, ByRef PI_HdStruct As gtypPrdHd, ByVal PI_MntYmd As String, ByVal PI_CanCommit As Boolean,
+                              ByRef PO_ErrMsg As String, Optional ByRef PO_SaiWrnMsg As String = "") As Integer
+        Dim rtn As Integer = -255
+        Dim ret As Integer
+        Dim blnTran As Boolean = False
+        Dim saibanHou As FKDef.genmSaibanHou
+        Dim dataNo As Integer, denNo As Integer, minNo As Integer, maxNo As Integer
+        Try
+            PO_ErrMsg = ""
+            If PI_HdStruct.Bd Is Nothing Then PI_HdStruct.Bd = New List(Of gtypPrdBd)
+            If PI_CanCommit Then
+                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
+                    Exit Try
+                End If
+                blnTran = True
+            End If
+
+            If PI_Syori = enmKouSiji.Add Then
+                '採番（生産）: データNoを取る。伝票番号は入力採番ではそのまま
+                ret = FK01_GetSaiban(True, C_DEN_BNR, PI_HdStruct.DEN_YMD, saibanHou, dataNo, denNo, PO_ErrMsg, minNo, maxNo)
+                If ret <> 0 Then Exit Try
+                PI_HdStruct.DATA_NO = dataNo
+                If saibanHou <> FKDef.genmSaibanHou.Nyuryoku Then PI_HdStruct.DEN_NO = denNo
+            Else
+                ret = LockRow(m_Com01, "D61_PRD_HD", "KAISYA_CD = @P1 AND DATA_NO = @P2", {PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO},
+                              PI_HdStruct.CNTER, "(生産データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])", PO_ErrMsg)
+                If ret <> 0 Then
+                    rtn = ret
+                    Exit Try
+                End If
+            End If
+
+            Dim hdKeys As Object() = {PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO}
+            Select Case PI_Syori
+                Case enmKouSiji.Add
+                    ret = RunWrite(InsertSql("D61_PRD_HD", C_HD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "DATA_NO"}).ToArray),
+                                   Vals(HdValues(PI_HdStruct, PI_MntYmd), PI_MntYmd, 0, PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO), "生産データヘッダ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg)
+                Case enmKouSiji.Upd
+                    ret = RunWrite(UpdateSql("D61_PRD_HD", C_HD_COLS, "CNTER = CNTER + 1", {"KAISYA_CD", "DATA_NO"}),
+                                   Vals(HdValues(PI_HdStruct, PI_MntYmd), hdKeys), "生産データヘッダ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg)
+                Case Else
+                    ret = RunWrite("DELETE FROM D61_PRD_HD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", hdKeys, "生産データヘッダ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg)
+                    If ret = 0 Then ret = RunWrite("DELETE FROM D62_PRD_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", hdKeys, "生産データボディ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg, False)
+            End Select
+            If ret <> 0 Then
+                rtn = ret
+                Exit Try
+            End If
+
+            If PI_Syori <> enmKouSiji.Del Then
+                For Each b As gtypPrdBd In PI_HdStruct.Bd
+                    Dim keys As Object() = {PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, b.MEI_SEQ}
+                    '追加する伝票では削除指示以外の明細はすべて追加する
+                    Dim siji As enmKouSiji = b.KousinSiji
+                    If PI_Syori = enmKouSiji.Add Then siji = If(siji = enmKouSiji.Del, enmKouSiji.Skip, enmKouSiji.Add)
+                    Select Case siji
+                        Case enmKouSiji.Add
+                            ret = RunWrite(InsertSql("D62_PRD_BD", C_BD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "DATA_NO", "MEI_SEQ"}).ToArray),
+                                           Vals(BdValues(b, PI_MntYmd), PI_MntYmd, 0, PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, b.MEI_SEQ), "生産データボディ", PI_HdStruct.DATA_NO, b.MEI_SEQ, PO_ErrMsg)
+                        Case enmKouSiji.Upd
+                            ret = RunWrite(UpdateSql("D62_PRD_BD", C_BD_COLS, "CNTER = CNTER + 1", {"KAISYA_CD", "DATA_NO", "MEI_SEQ"}),
+                                           Vals(BdValues(b, PI_MntYmd), keys), "生産データボディ", PI_HdStruct.DATA_NO, b.MEI_SEQ, PO_ErrMsg)
+                        Case enmKouSiji.Del
+                            ret = RunWrite("DELETE FROM D62_PRD_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2 AND MEI_SEQ = @P3", keys,
+                                           "生産データボディ", PI_HdStruct.DATA_NO, b.MEI_SEQ, PO_ErrMsg)
+                        Case Else
+                            ret = 0
+                    End Select
+                    If ret <> 0 Then
+                        rtn = ret
+                        Exit Try
+                    End If
+                Next
+            End If
+
+            If PI_CanCommit Then
+                m_Com01.Commit()
+                blnTran = False
+            End If
+
+            '採番数が５万を切る時に警告メッセージを表示する
+            If PI_Syori = enmKouSiji.Add AndAlso maxNo <> 0 AndAlso maxNo - dataNo < 50000 Then
+                PO_SaiWrnMsg = "*** 警告 ***" & vbCrLf & vbCrLf & "伝票分類＝生産のデータNoが、" & vbCrLf &
+                               "あと " & Format(maxNo - dataNo, "#,##0") & " 件で採番範囲の上限に達します。" & vbCrLf &
+                               vbCrLf & "システム担当者に連絡して下さい。"
+            End If
+            rtn = 0
+
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & C_CLASS_NAME & vbCrLf & "WriteOne"
+        Finally
+            If blnTran Then m_Com01.RollBack()
+        End Try
+        Return rtn
+    End Function
+
+    Private Shared Function HdValues(ByRef h As gtypPrdHd, ByVal PI_MntYmd As String) As Object()
+        '払出金額は削除指示の行を除く明細の合計、完成品単価は金額÷数量
+        Dim kin As Decimal = 0
+        For Each b As gtypPrdBd In h.Bd
+            If b.KousinSiji <> enmKouSiji.Del Then kin += b.KIN
+        Next
+        h.KIN = kin
+        h.TANKA = If(h.SUR = 0, 0D, COM07_RoundDecimal(kin / h.SUR, gKetaTANKA_SYOSU_CALC, Com07_RoundKbn.UpDown, False))
+        Return {h.DEN_NO, NzStr(h.DEN_YMD), CInt(h.PRD_STATE), NzStr(h.YOTEI_YMD), NzStr(h.START_YMD), NzStr(h.END_YMD), NzStr(h.NOUKI_YMD),
+                NzStr(h.KANSEIHIN_CD), NzStr(h.KANSEIHIN_CD), NzStr(h.SOUKO_CD), h.SUR, h.KIN, h.TANKA, NzStr(h.TAN_CD), NzStr(h.BUKA_CD),
+                NzStr(h.JIGYOU_CD), NzStr(h.MEMO), h.CHECK_FL, h.DENH_FL, h.JDATA_NO, h.JMEI_SEQ, If(h.JDATA_NO = 0, "", NzStr(h.JYU_NO).Trim.PadLeft(9)),
+                PI_MntYmd, PI_MntYmd, gstrInpMan}
+    End Function
+
+    Private Shared Function BdValues(ByRef b As gtypPrdBd, ByVal PI_MntYmd As String) As Object()
+        Return {b.LINE_NO, NzStr(b.DENKU_CD), NzStr(b.SOUKO_CD), NzStr(b.HIN_CD), NzStr(b.HIN_NM1), NzStr(b.KIKAKU), NzStr(b.HIN_SYU_CD),
+                b.KOUSEI_SUR, b.SUR, NzStr(b.TANI_NM), b.TANKA, b.KIN, NzStr(b.BIKOU), b.CHECK_MK, b.JDATA_NO, b.JMEI_SEQ, NzStr(b.SIRSK_CD),
+                PI_MntYmd, PI_MntYmd, gstrInpMan}
+    End Function
+
+    ' 書込みを実行する。更新・削除で 0 件なら他で削除済み (-150、PI_NeedRow のとき)。戻値 0 / -150 / -255
+    Private Function RunWrite(ByVal PI_Sql As String, ByVal PI_Vals As Object(), ByVal PI_Name As String, ByVal PI_DataNo As Integer,
+                              ByVal PI_Seq As Integer, ByRef PO_ErrMsg As String, Optional ByVal PI_NeedRow As Boolean = True) As Integer
+        Dim cnt As Integer
+        Dim where As String = "(" & PI_Name & "　データNo[" & PI_DataNo & "]" & If(PI_Seq <> 0, "　明細SEQ[" & PI_Seq & "]", "") & ")"
+        Select Case SqlRun(m_Com01, PI_Sql, cnt, PI_Vals)
+            Case Com01Def.Com01Err.Ok
+                If PI_NeedRow AndAlso cnt = 0 AndAlso Not PI_Sql.StartsWith("INSERT") Then
+                    PO_ErrMsg = "対象のデータは他端末もしくは自端末により削除されています。" & vbCrLf & where
+                    Return -150
+                End If
+                Return 0
+            Case Com01Def.Com01Err.LockErr
+                PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & where
+            Case Com01Def.Com01Err.PrKeyErr
+                PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & where
+            Case Else
+                PO_ErrMsg = PI_Name & "の更新に失敗しました。" & vbCrLf & where
+        End Select
+        Return -255
+    End Function
+#End Region
 
 End Class

@@ -59,6 +59,9 @@ Public Module FK02
         Public SOUKO_CD As String
         Public M50_SOUKO_RM As String
         Public M50_JIGYOU_CD As String
+        Public HIN_SYU_CD_PRD As String
+        Public KOUSEI_FL As FKDef.genmKouseiFl
+        Public KNG_HSU_FL As FKDef.genmKngHsuFl
         Public Sub Initialize()
             HIN_CD = ""
             HIN_NM = ""
@@ -105,6 +108,9 @@ Public Module FK02
             SOUKO_CD = ""
             M50_SOUKO_RM = ""
             M50_JIGYOU_CD = ""
+            HIN_SYU_CD_PRD = ""
+            KOUSEI_FL = FKDef.genmKouseiFl.Nasi
+            KNG_HSU_FL = FKDef.genmKngHsuFl.Down
         End Sub
     End Structure
 
@@ -571,7 +577,13 @@ Public Module FK02
             Else
                 Dim dt As DataTable = ReadList(PI_Def, PI_Siyo, False, Nothing, If(PI_Cd, "").Trim)
                 If dt Is Nothing Then Return -255
-                If dt.Rows.Count = 0 Then Return 15
+                If dt.Rows.Count = 0 Then
+                    ' 該当なしは結果を空にする (前の検索の結果を残さない)
+                    Dim rec As ValueType = New T()
+                    ClearStrings(rec)
+                    PO_Rec = DirectCast(rec, T)
+                    Return 15
+                End If
                 dr = dt.Rows(0)
             End If
             PO_Rec = FillRec(Of T)(dr)

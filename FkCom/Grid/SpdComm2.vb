@@ -65,29 +65,29 @@ Public Module SpdComm2
         Meisai_Top = 1
     End Enum
 
-    ''' <summary>伝票明細スプレッドの項目（Fld の添字）</summary>
+    ''' <summary>伝票明細スプレッドの項目（Fld の添字）。生産入力 (D61) の並び: 表示項目 0～17、18 から非表示項目</summary>
     Public Enum SpdFldDenpyouTable
-        RowSakujo
-        Denku
-        DenkuCd
-        HinCd
-        Hinmei
-        Kikaku
-        HinsyuCd
-        HinsyuRm
-        Bnr
-        SoukoCd
-        SoukoRm
-        KouseiSuryou
-        Suryou
-        Tani
-        Tanka
-        Kingaku
-        SirCd
-        SirRm
-        Hachu
-        Photo
-        Biko
+        RowSakujo = 0
+        Denku = 1
+        HinCd = 2
+        Hinmei = 3
+        Kikaku = 4
+        SoukoCd = 5
+        SoukoRm = 6
+        KouseiSuryou = 7
+        Suryou = 8
+        HinsyuRm = 9
+        Tani = 10
+        Tanka = 11
+        Kingaku = 12
+        SirCd = 13
+        SirRm = 14
+        Biko = 15
+        Photo = 16
+        Hachu = 17
+        DenkuCd = 19
+        HinsyuCd = 20
+        Bnr = 21
     End Enum
 
     ''' <summary>売上明細スプレッドの項目（Fld の添字）。表示項目の後ろ、MEI_SEQ から非表示項目</summary>

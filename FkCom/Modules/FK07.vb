@@ -50,14 +50,14 @@ Public Module FK07
 
     ''' <summary>
     ''' 伝票分類 PI_DenBnr の伝区 (伝区コードの先頭が伝票分類) を読み PO_List とコンボに入れる。
-    ''' PI_Mode 1: コンボに「コード 名称」、それ以外: 名称だけ。PI_Where は追加の条件 (C06_DENKU の列)。
+    ''' PI_Mode 1: コンボに「コード 名称」、それ以外: 名称だけ。PI_Where は追加の条件 (C06_DENKU の列、別名 C06)。
     ''' </summary>
     Public Function FK07_SetDenkuLst(ByVal PI_DenBnr As String, ByRef PO_List() As gtypFK07Denku, ByVal PI_Combo As Object,
                                      ByRef PO_ErrMsg As String, ByVal PI_Mode As Integer, ByVal PI_Where As String, ByVal PI_Blank As Boolean) As Integer
         PO_ErrMsg = ""
         Try
             Dim sql As String = "SELECT DENKU_CD, DENKU_RM, SUR_FUGO, KNG_FUGO, TANKA_FUGO, ZAIK_FUGO, URIK_FUGO, MUKE_FUGO, MHAR_FUGO, " &
-                                "TANKA_UPD_FL, GENKAKE_FL, SIWAKE_FL, ZEIDEN_FL FROM C06_DENKU WHERE KAISYA_CD = @P1 AND DENKU_CD LIKE @P2"
+                                "TANKA_UPD_FL, GENKAKE_FL, SIWAKE_FL, ZEIDEN_FL FROM C06_DENKU AS C06 WHERE KAISYA_CD = @P1 AND DENKU_CD LIKE @P2"
             If Trim(If(PI_Where, "")) <> "" Then sql &= " AND (" & PI_Where & ")"
             sql &= " ORDER BY DENKU_CD"
             Dim ds As New DataSet
@@ -95,6 +95,12 @@ Public Module FK07
             PO_ErrMsg = "伝区マスタの読み込みに失敗しました。" & vbCrLf & ex.Message
             Return -1
         End Try
+    End Function
+
+    ''' <summary>コンボを参照渡しにする呼び出し (C# の ref) の形。中身は上と同じ。</summary>
+    Public Function FK07_SetDenkuLst(ByVal PI_DenBnr As String, ByRef PO_List() As gtypFK07Denku, ByRef PI_Combo As Ctl_GcColorCombo,
+                                     ByRef PO_ErrMsg As String, ByVal PI_Mode As Integer, ByVal PI_Where As String, ByVal PI_Blank As Boolean) As Integer
+        Return FK07_SetDenkuLst(PI_DenBnr, PO_List, CObj(PI_Combo), PO_ErrMsg, PI_Mode, PI_Where, PI_Blank)
     End Function
 
     ''' <summary>伝票分類 PI_DenBnr で使う品種を読み PO_List とコンボに入れる。PI_Blank なら両方の先頭に空白の行。</summary>

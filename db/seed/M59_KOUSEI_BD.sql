@@ -1,0 +1,4 @@
+-- Two of material A and one of material B make one 000021.
+INSERT INTO M59_KOUSEI_BD (KAISYA_CD, KANSEIHIN_CD, LINE_NO, HIN_CD, KOUSEI_SUR) VALUES
+('0001', '000021', 1, '000011', 2),
+('0001', '000021', 2, '000012', 1);
