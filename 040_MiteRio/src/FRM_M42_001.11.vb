@@ -3,8 +3,8 @@ Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
-Imports FK01 = MSG.FK01_Main
-Imports FK04 = MSG.FK04_Tool
+Imports FK01 = MiteRio.FK01
+Imports FK04 = MiteRio.FK04
 
 Partial Public Class FRM_M42_001
     Inherits FRM_COM01_001
@@ -30,7 +30,7 @@ Partial Public Class FRM_M42_001
             If CType(e.Result, Integer) = -255 Then
                 FK01.FK01_FncToTopGamenEx(Me.Handle, LW_ErrMsg)
             Else
-                If m_curTaisyo = CurType.Itiran Then
+                If m_curTaisyo = enmTaisyo.Itiran Then
                     ShowItiranPanel()
                 Else
                     ShowKobetuPanel("")

@@ -66,9 +66,9 @@ Partial Public Class FRM_M42_001
             CreateSeiqSimString = "最終締切　" & "未締処理"
         Else
             If PI_ShaFl = 1 Then
-                CreateSeiqSimString = "最終締切　" & Left(PI_ShaSimYmd, 4) & "/" & Mid(PI_ShaSimYmd, 5, 2) & "/" & Mid(PI_ShaSimYmd, 7, 2)
+                CreateSeiqSimString = "最終締切　" & Strings.Left(PI_ShaSimYmd, 4) & "/" & Mid(PI_ShaSimYmd, 5, 2) & "/" & Mid(PI_ShaSimYmd, 7, 2)
             Else
-                CreateSeiqSimString = "最終締切　" & Left(PI_ShaSimYmd, 4) & "/" & Mid(PI_ShaSimYmd, 5, 2) & "/" & Mid(PI_ShaSimYmd, 7, 2)
+                CreateSeiqSimString = "最終締切　" & Strings.Left(PI_ShaSimYmd, 4) & "/" & Mid(PI_ShaSimYmd, 5, 2) & "/" & Mid(PI_ShaSimYmd, 7, 2)
             End If
         End If
 

@@ -38,6 +38,7 @@ Partial Public Class FRM_M42_001
                 txtSirskKbn3.Enter, _
                 txtSirskKbn4.Enter, _
                 txtSirskKbn5.Enter, _
+                cboJigyou.Enter, _
                 txtSirskBnrCd1.Enter, _
                 txtSirskBnrCd2.Enter, _
                 txtSirskBnrCd3.Enter, _
@@ -84,88 +85,88 @@ Partial Public Class FRM_M42_001
         ' Branches are chosen by control identity. A control added to the Handles list without a
         ' branch here reaches the Else and clears the help line.
         If sender Is txtCd Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtCd)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Cd)
         ElseIf sender Is txtNm1 Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtNm1)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Nm1)
             ' The reading captured by the IME while typing the name is sent to the kana field
             ' txtKm. It is set on every Enter, so the target follows whichever name field has
             ' focus.
             ImeComp.SetReadingStringOutput(txtNm1, New GrapeCity.Win.Editors.ReadingStringOutput(txtKm, GrapeCity.Win.Editors.ReadingStringOutputMode.Delete))
         ElseIf sender Is txtNm2 Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtNm2)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Nm2)
             '#1148 №5 2020/12/18 ---start-------------------------
             ImeComp.SetReadingStringOutput(txtNm2, New GrapeCity.Win.Editors.ReadingStringOutput(txtKm, GrapeCity.Win.Editors.ReadingStringOutputMode.Delete))
             '#1148 №5 2020/12/18 ---end---------------------------
         ElseIf sender Is cboKeisyoNm Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtKeisyoNm)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.KeisyoNm)
         ElseIf sender Is txtRm Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtRm)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Rm)
         ElseIf sender Is txtKm Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtKm)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Km)
         ElseIf (sender Is radGaikoku_Yes) _
             Or (sender Is radGaikoku_No) Then
             ' Both radio buttons share one help item.
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.radGaikoku)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.GaikokuFlNm)
         ElseIf sender Is txtTukaCd Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtTukaCd)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.TukaCd)
         ElseIf sender Is txtPostNo Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtPostNo)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.PostNo)
         ElseIf sender Is txtAdr1 Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtAdr1)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Adr1)
         ElseIf sender Is txtAdr2 Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtAdr2)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Adr2)
         ElseIf sender Is txtAdr3 Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtAdr3)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Adr3)
         ElseIf sender Is txtAdr4 Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtAdr4)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Adr4)
         ElseIf sender Is txtTelno Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtTelno)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Telno)
         ElseIf sender Is txtFaxno Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtFaxno)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Faxno)
         ElseIf sender Is txtMail Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtMail)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Mail)
         ElseIf sender Is txtUrl Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtUrl)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Url)
         ElseIf sender Is txtBikou Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtBikou)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Bikou)
         ElseIf sender Is txtBikou2 Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtBikou2)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Bikou2)
         ElseIf sender Is txtBikou3 Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtBikou3)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Bikou3)
         ElseIf sender Is cboSiyoKbn Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.cboSiyoKbn)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.SiyoKbnNm)
         ElseIf (sender Is txtSirskKbn1) _
             Or (sender Is txtSirskKbn2) _
             Or (sender Is txtSirskKbn3) _
             Or (sender Is txtSirskKbn4) _
             Or (sender Is txtSirskKbn5) Then
             ' All five category boxes share one help item.
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtSirskKbn)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.SirskKbn1)
         ElseIf sender Is cboJigyou Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.CboJigyou)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.JigyouRm)
         ElseIf sender Is txtSirskBnrCd1 Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtSirskBnrCd1)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.SirskBnrCd1)
         ElseIf sender Is txtSirskBnrCd2 Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtSirskBnrCd2)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.SirskBnrCd2)
         ElseIf sender Is txtSirskBnrCd3 Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtSirskBnrCd3)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.SirskBnrCd3)
         ElseIf sender Is txtSirskBnrCd4 Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtSirskBnrCd4)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.SirskBnrCd4)
         ElseIf sender Is txtSirskBnrCd5 Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtSirskBnrCd5)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.SirskBnrCd5)
         ElseIf sender Is txtEigTntCd Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtEigTntCd)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.EigTntCd)
         ElseIf sender Is cboSirskSyubetu Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.cboSirskSyubetu)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.SirskSyubetuNm)
         ElseIf sender Is txtTikuCd Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtTikuCd)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.TikuCd)
         ElseIf sender Is chkOyaFl Then
             ' This text is set directly instead of through ShowSetumei.
             lblSetumei.Text = "【支払先として使用】" & _
                             "この仕入先を支払先としても使用する場合はチェックをONにしてください。" & _
                             "別の仕入先を支払先にする場合はその仕入先コードを右に指定して下さい。"
         ElseIf sender Is txtSihskCd Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtSihskCd)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.SihskCd)
         ElseIf (sender Is radSimeTuki) _
             Or (sender Is radSimeSyu) _
             Or (sender Is radSimeTudo) Then
@@ -189,64 +190,64 @@ Partial Public Class FRM_M42_001
             Or (sender Is txtKaisyuCd3) Then
             lblSetumei.Text = "【支払方法】締めに対応する支払方法を選択してください。支払先依存の項目です。支払先として使用する仕入先のみ設定できます。[現在の設定]" & CType(sender, Ctl_GcCdBox).m_Rm
         ElseIf sender Is cboTaxProcFl Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.cboTaxProcFl)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.TaxProcFlNm)
         ElseIf sender Is cboGenkakeFl Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.cboGenkakeFl)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.GenkakeFlNm)
         ElseIf sender Is cboTaxHsuFl Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.cboTaxHsuFl)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.TaxHsuFlNm)
         ElseIf sender Is cboKngHsuFl Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.cboKngHsuFl)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.KngHsuFlNm)
         ElseIf sender Is cboTkaSyurui Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.cboTkaSyurui)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.TkaSyuruiNm)
         ElseIf sender Is txtTkaKakeRate Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtTkaKakeRate)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.TkaKakeRate)
         ElseIf sender Is txtGotantou Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtGotantou)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.Gotantou)
         ElseIf sender Is cboChuPrnFl Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.cboChuPrnFl)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.ChuPrnFlNm)
         ElseIf sender Is cboTesuuryoFl Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.cboTesuuryoFl)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.TesuuryoFlNm)
         ElseIf sender Is txtTegataSite Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtTegataSite)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.TegataSite)
         ElseIf sender Is txtKozaCd Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtKozaCd)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.KozaCd)
         ElseIf sender Is txtSousaiTokskCd Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtSousaiTokskCd)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.SousaiTokskCd)
         ElseIf sender Is txtYayoiHjo Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtYayoiHjo)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.YayoiHjo)
         ElseIf sender Is txtBugyoTorisk Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtBugyoTorisk)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.BugyoTorisk)
         ElseIf sender Is txtDaijinHjo Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtDaijinHjo)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.DaijinHjo)
         ElseIf sender Is chkFbFl Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.chkFbFl)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.FbFlNm)
         ElseIf sender Is txtFbBankCd Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtFbBankCd)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.FbBankCd)
         ElseIf sender Is txtFbBankNm Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtFbBankNm)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.FbBankNm)
         ElseIf sender Is txtFbBankkn Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtFbBankkn)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.FbBankKn)
         ElseIf sender Is txtFbSitenCd Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtFbSitenCd)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.FbSitenCd)
         ElseIf sender Is txtFbSitenNm Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtFbSitenNm)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.FbSitenNm)
         ElseIf sender Is txtFbSitenKn Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtFbSitenKn)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.FbSitenKn)
         ElseIf sender Is txtFbKozaNo Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtFbKozaNo)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.FbKozaNo)
         ElseIf sender Is cboFbKozaSyu Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.cboFbKozaSyu)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.FbKozaSyuNm)
         ElseIf sender Is txtFbKozaKn Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtFbKozaKn)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.FbKozaKn)
         ElseIf sender Is cboFbTakoFl Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.cboFbTakoFl)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.FbTakoFlNm)
         ElseIf sender Is cboFbTesuryoFl Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.cboFbTesuryoFl)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.FbTesuryoFlNm)
         ElseIf sender Is txtFbTesuryo Then
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.txtFbTesuryo)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.FbTesuryo)
         ElseIf sender Is cboFbFuriHouFl Then
             '2.20.0 20171114 start
-            ShowSetumei(FRM_M42_001.MyMode.Insert, FRM_M42_001.ItemNo.cboFbFuriHouFl)
+            ShowSetumei(FRM_M42_001.MyMode.KobetuAdd, FRM_M42_001.enmCol.FbFuriHouFlNm)
             '2.20.0 2017/11/14 End
         Else
             lblSetumei.Text = ""
@@ -343,10 +344,10 @@ Partial Public Class FRM_M42_001
 
             Select Case m_curCol
 
-                Case COL_M21_GROUP.ctCOL_010_GaikokuFlg
+                Case enmCol.GaikokuFlNm
                     objList = MDL_M42_Main.m_listGaikokuFl
 
-                Case COL_M21_GROUP.ctCOL_030_Jigyou
+                Case enmCol.JigyouRm
                     ' Combo型の時の事業所リストデータ取得
                     For wkIdx = 0 To Me.cboJigyou.Items.Count - 1
                         ' Text and Tag are copied from cboJigyou, so the grid list matches the
@@ -354,56 +355,56 @@ Partial Public Class FRM_M42_001
                         Me.cboItiranCombo.AddList(Me.cboJigyou.Items(wkIdx).Text, Me.cboJigyou.Items(wkIdx).Tag)
                     Next wkIdx
 
-                Case COL_M21_GROUP.ctCOL_060_GenKakeFlg
+                Case enmCol.GenkakeFlNm
                     objList = MDL_M42_Main.m_listGenkakeFl
 
-                Case COL_M21_GROUP.ctCOL_080_TesuuryoFl
+                Case enmCol.TesuuryoFlNm
                     objList = MDL_M42_Main.m_listTesuuryoFl
 
-                Case COL_M21_GROUP.ctCOL_090_ChuPrnFl
+                Case enmCol.ChuPrnFlNm
                     objList = MDL_M42_Main.m_listChuPrnFl
 
-                Case COL_M21_GROUP.ctCOL_120_SirskSyubetuFl
+                Case enmCol.SirskSyubetuNm
                     objList = MDL_M42_Main.m_listSirskSyubetu
 
-                Case COL_M21_GROUP.ctCOL_FRI_030_JigyouPatternColName
+                Case enmCol.SimeTypeNm
                     ' The first item is the cell's current text with value "0", and the second is
                     ' "変更、確認" with value "1". This reads ActiveCell rather than PI_Row/PI_Col, so
                     ' the active cell must be the one being edited.
                     Me.cboItiranCombo.AddList(spdMaster.ActiveSheet.ActiveCell.Text, "0")
                     Me.cboItiranCombo.AddList("変更、確認", "1")
 
-                Case COL_M21_GROUP.ctCOL_040_TaxProcFlDef
+                Case enmCol.TaxProcFlNm
                     objList = MDL_M42_Main.m_listTaxProcFl
 
-                Case COL_M21_GROUP.ctCOL_050_TaxHsuFlDef
+                Case enmCol.TaxHsuFlNm
                     objList = MDL_M42_Main.m_listTaxHsuFl
 
-                Case COL_M21_GROUP.ctCOL_070_KngHsuFlDef
+                Case enmCol.KngHsuFlNm
                     objList = MDL_M42_Main.m_listKngHsuFL
 
-                Case COL_M21_GROUP.ctCOL_170_TkaSyuruiDef
+                Case enmCol.TkaSyuruiNm
                     objList = MDL_M42_Main.m_listTkaSyurui
 
-                Case COL_M21_GROUP.ctCOL_160_SiyoKbn
+                Case enmCol.OyaFlNm
                     objList = MDL_M42_Main.m_listSihSiyoKbn
 
-                Case COL_M21_GROUP.ctCOL_230_SiyoKbn
+                Case enmCol.SiyoKbnNm
                     objList = MDL_M42_Main.m_listSiyoKbn
 
-                Case COL_M21_GROUP.ctCOL_250_FbFlDef
+                Case enmCol.FbFlNm
                     objList = MDL_M42_Main.m_listFbFl
 
-                Case COL_M21_GROUP.ctCOL_290_FbKozaSyuDef
+                Case enmCol.FbKozaSyuNm
                     objList = MDL_M42_Main.m_listFbKozaSyu
 
-                Case COL_M21_GROUP.ctCOL_300_FbTakoFlDef
+                Case enmCol.FbTakoFlNm
                     objList = MDL_M42_Main.m_listFbTakoFl
 
-                Case COL_M21_GROUP.ctCOL_320_FbTesuryoFlDef
+                Case enmCol.FbTesuryoFlNm
                     objList = MDL_M42_Main.m_listFbTesuryoFl
 
-                Case COL_M21_GROUP.ctCOL_FBF_040_FuriHouFlDef
+                Case enmCol.FbFuriHouFlNm
                     objList = MDL_M42_Main.m_listFbFuriHouFl
 
             End Select
@@ -714,9 +715,9 @@ Partial Public Class FRM_M42_001
                             HideEditor(True)
 
                             wkTgRow = Me.m_curRow
-                            ' End jumps to the ctCOL_110_RmInp column, not to the last column of
+                            ' End jumps to the enmCol.Rm column, not to the last column of
                             ' the sheet. The guard above still compares against ColumnCount - 1.
-                            wkTgCol = COL_M21_GROUP.ctCOL_110_RmInp
+                            wkTgCol = enmCol.Rm
 
                             '目的セルを再表示
                             ShowEditor(wkTgRow, wkTgCol)
@@ -748,26 +749,26 @@ Partial Public Class FRM_M42_001
             ' The lookup's result is written into the name column that goes with the code column
             ' being edited. Code columns not listed here get no name.
             Select Case m_curCol
-                Case COL_M21_GROUP.ctCOL_180_eigtntCd
-                    .Cells(m_curRow, COL_M21_GROUP.ctCOL_180_eigtntNm).Text = Me.txtItiranMstCd.m_Rm
-                Case COL_M21_GROUP.ctCOL_270_SirskBnrCd1
-                    .Cells(m_curRow, COL_M21_GROUP.ctCOL_280_SirskBnrNm1).Text = Me.txtItiranMstCd.m_Rm
-                Case COL_M21_GROUP.ctCOL_280_SirskBnrCd2
-                    .Cells(m_curRow, COL_M21_GROUP.ctCOL_290_SirSkBnrNm2).Text = Me.txtItiranMstCd.m_Rm
-                Case COL_M21_GROUP.ctCOL_290_SirskBnrCd3
-                    .Cells(m_curRow, COL_M21_GROUP.ctCOL_300_SirSkBnrNm3).Text = Me.txtItiranMstCd.m_Rm
-                Case COL_M21_GROUP.ctCOL_300_SirskBnrCd4
-                    .Cells(m_curRow, COL_M21_GROUP.ctCOL_310_SirSkBnrNm4).Text = Me.txtItiranMstCd.m_Rm
-                Case COL_M21_GROUP.ctCOL_310_SirskBnrCd5
-                    .Cells(m_curRow, COL_M21_GROUP.ctCOL_320_SirSkBnrNm5).Text = Me.txtItiranMstCd.m_Rm
-                Case COL_M21_GROUP.ctCOL_330_Area
-                    .Cells(m_curRow, COL_M21_GROUP.ctCOL_340_AreaNm).Text = Me.txtItiranMstCd.m_Rm
-                Case COL_M21_GROUP.ctCOL_080_KaisyuCd
+                Case enmCol.EigTntCd
+                    .Cells(m_curRow, enmCol.EigTntRm).Text = Me.txtItiranMstCd.m_Rm
+                Case enmCol.SirskBnrCd1
+                    .Cells(m_curRow, enmCol.SirskBnrNm1).Text = Me.txtItiranMstCd.m_Rm
+                Case enmCol.SirskBnrCd2
+                    .Cells(m_curRow, enmCol.SirskBnrNm2).Text = Me.txtItiranMstCd.m_Rm
+                Case enmCol.SirskBnrCd3
+                    .Cells(m_curRow, enmCol.SirskBnrNm3).Text = Me.txtItiranMstCd.m_Rm
+                Case enmCol.SirskBnrCd4
+                    .Cells(m_curRow, enmCol.SirskBnrNm4).Text = Me.txtItiranMstCd.m_Rm
+                Case enmCol.SirskBnrCd5
+                    .Cells(m_curRow, enmCol.SirskBnrNm5).Text = Me.txtItiranMstCd.m_Rm
+                Case enmCol.TikuCd
+                    .Cells(m_curRow, enmCol.TikuNm).Text = Me.txtItiranMstCd.m_Rm
+                Case enmCol.KozaCd
                     ' This column takes m_Nm1, while every other case takes m_Rm.
-                    .Cells(m_curRow, COL_M21_GROUP.ctCOL_070_KaisyuNm).Text = Me.txtItiranMstCd.m_Nm1
-                Case COL_M21_GROUP.ctCOL_090_Kyoten
+                    .Cells(m_curRow, enmCol.KozaNm).Text = Me.txtItiranMstCd.m_Nm1
+                Case enmCol.JigyouRm
                     ' This case writes into the same column it was selected from.
-                    .Cells(m_curRow, COL_M21_GROUP.ctCOL_090_Kyoten).Text = Me.txtItiranMstCd.m_Rm
+                    .Cells(m_curRow, enmCol.JigyouRm).Text = Me.txtItiranMstCd.m_Rm
             End Select
         End With
 

@@ -157,168 +157,168 @@ Partial Public Class FRM_M42_001
                 ' -1.
                 .RowCount = m_sirskData.Count
                 If .RowCount <> 0 Then
-                    .Cells(0, C_DEL_CHK, .RowCount - 1, C_DEL_CHK).StyleName = C_STYLENAME_DELCHK
+                    .Cells(0, enmCol.DelBtn, .RowCount - 1, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK
                     ' The broad text style is applied before the integer and right-aligned styles,
                     ' so those later assignments win for their columns inside this range.
                     ' Reversing the order would turn them back to text.
-                    .Cells(0, C_CD, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
-                    .Cells(0, C_SEIQ_SITE, .RowCount - 1, C_SEIQ_SITE).StyleName = C_STYLENAME_INTEGER
-                    .Cells(0, C_FB_TESURYO, .RowCount - 1, C_FB_TESURYO).StyleName = C_STYLENAME_INTEGER
-                    .Cells(0, C_TKA_KAKE_RATE, .RowCount - 1, C_TKA_KAKE_RATE).StyleName = C_STYLENAME_INTEGER
-                    .Cells(0, C_CNTER, .RowCount - 1, C_CNTER).StyleName = C_STYLENAME_INTEGER
-                    .Cells(0, C_BUGYOU_TORISK, .RowCount - 1, C_BUGYOU_TORISK).StyleName = C_STYLENAME_TEXT_RIGHT
-                    .Cells(0, C_DAIJIN_HJO, .RowCount - 1, C_DAIJIN_HJO).StyleName = C_STYLENAME_TEXT_RIGHT
+                    .Cells(0, enmCol.Cd, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
+                    .Cells(0, enmCol.TegataSite, .RowCount - 1, enmCol.TegataSite).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.FbTesuryo, .RowCount - 1, enmCol.FbTesuryo).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.TkaKakeRate, .RowCount - 1, enmCol.TkaKakeRate).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.Cnter, .RowCount - 1, enmCol.Cnter).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.BugyoTorisk, .RowCount - 1, enmCol.BugyoTorisk).StyleName = C_STYLENAME_TEXT_RIGHT
+                    .Cells(0, enmCol.DaijinHjo, .RowCount - 1, enmCol.DaijinHjo).StyleName = C_STYLENAME_TEXT_RIGHT
                     For intRow As Integer = 0 To m_sirskData.Count - 1
-                        .Cells(intRow, C_CD).Text = Trim(m_sirskData.Item(intRow).CD)
-                        .Cells(intRow, C_NM1).Text = Trim(m_sirskData.Item(intRow).NM1)
-                        .Cells(intRow, C_NM2).Text = Trim(m_sirskData.Item(intRow).NM2)
-                        .Cells(intRow, C_KEISYO).Text = Trim(m_sirskData.Item(intRow).KEISYO_NM)
-                        .Cells(intRow, C_RM).Text = Trim(m_sirskData.Item(intRow).RM)
-                        .Cells(intRow, C_KM).Text = Trim(m_sirskData.Item(intRow).KM)
+                        .Cells(intRow, enmCol.Cd).Text = Trim(m_sirskData.Item(intRow).CD)
+                        .Cells(intRow, enmCol.Nm1).Text = Trim(m_sirskData.Item(intRow).NM1)
+                        .Cells(intRow, enmCol.Nm2).Text = Trim(m_sirskData.Item(intRow).NM2)
+                        .Cells(intRow, enmCol.KeisyoNm).Text = Trim(m_sirskData.Item(intRow).KEISYO_NM)
+                        .Cells(intRow, enmCol.Rm).Text = Trim(m_sirskData.Item(intRow).RM)
+                        .Cells(intRow, enmCol.Km).Text = Trim(m_sirskData.Item(intRow).KM)
 
 
-                        .Cells(intRow, C_GAIKOKU_FL).Text = CStr(m_sirskData.Item(intRow).GAIKOKU_FL)
-                        .Cells(intRow, C_GAIKOKU_FL_NM).Text = MstDef.GetValListNm(MDL_M42_Main.m_listGaikokuFl, m_sirskData.Item(intRow).GAIKOKU_FL)
-                        .Cells(intRow, C_TUKA_CD).Text = Trim(m_sirskData.Item(intRow).TUKA_CD)
+                        .Cells(intRow, enmCol.GaikokuFl).Text = CStr(m_sirskData.Item(intRow).GAIKOKU_FL)
+                        .Cells(intRow, enmCol.GaikokuFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listGaikokuFl, m_sirskData.Item(intRow).GAIKOKU_FL)
+                        .Cells(intRow, enmCol.TukaCd).Text = Trim(m_sirskData.Item(intRow).TUKA_CD)
 
-                        .Cells(intRow, C_POST_NO).Text = Trim(m_sirskData.Item(intRow).POST_NO)
-                        .Cells(intRow, C_ADR1).Text = Trim(m_sirskData.Item(intRow).ADR1)
-                        .Cells(intRow, C_ADR2).Text = Trim(m_sirskData.Item(intRow).ADR2)
-                        .Cells(intRow, C_ADR3).Text = Trim(m_sirskData.Item(intRow).ADR3)
-                        .Cells(intRow, C_ADR4).Text = Trim(m_sirskData.Item(intRow).ADR4)
+                        .Cells(intRow, enmCol.PostNo).Text = Trim(m_sirskData.Item(intRow).POST_NO)
+                        .Cells(intRow, enmCol.Adr1).Text = Trim(m_sirskData.Item(intRow).ADR1)
+                        .Cells(intRow, enmCol.Adr2).Text = Trim(m_sirskData.Item(intRow).ADR2)
+                        .Cells(intRow, enmCol.Adr3).Text = Trim(m_sirskData.Item(intRow).ADR3)
+                        .Cells(intRow, enmCol.Adr4).Text = Trim(m_sirskData.Item(intRow).ADR4)
 
-                        .Cells(intRow, C_TELNO).Text = Trim(m_sirskData.Item(intRow).TELNO)
-                        .Cells(intRow, C_FAXNO).Text = Trim(m_sirskData.Item(intRow).FAXNO)
-                        .Cells(intRow, C_MAIL).Text = Trim(m_sirskData.Item(intRow).MAIL)
-                        .Cells(intRow, C_URL).Text = Trim(m_sirskData.Item(intRow).URL)
+                        .Cells(intRow, enmCol.Telno).Text = Trim(m_sirskData.Item(intRow).TELNO)
+                        .Cells(intRow, enmCol.Faxno).Text = Trim(m_sirskData.Item(intRow).FAXNO)
+                        .Cells(intRow, enmCol.Mail).Text = Trim(m_sirskData.Item(intRow).MAIL)
+                        .Cells(intRow, enmCol.Url).Text = Trim(m_sirskData.Item(intRow).URL)
 
-                        .Cells(intRow, C_BIKOU).Text = Trim(m_sirskData.Item(intRow).BIKOU)
-                        .Cells(intRow, C_BIKOU2).Text = Trim(m_sirskData.Item(intRow).BIKOU2)
-                        .Cells(intRow, C_BIKOU3).Text = Trim(m_sirskData.Item(intRow).BIKOU3)
+                        .Cells(intRow, enmCol.Bikou).Text = Trim(m_sirskData.Item(intRow).BIKOU)
+                        .Cells(intRow, enmCol.Bikou2).Text = Trim(m_sirskData.Item(intRow).BIKOU2)
+                        .Cells(intRow, enmCol.Bikou3).Text = Trim(m_sirskData.Item(intRow).BIKOU3)
 
-                        .Cells(intRow, C_SIRSK_KBN1).Text = Trim(m_sirskData.Item(intRow).SIRSK_KBN1)
-                        .Cells(intRow, C_SIRSK_KBN2).Text = Trim(m_sirskData.Item(intRow).SIRSK_KBN2)
-                        .Cells(intRow, C_SIRSK_KBN3).Text = Trim(m_sirskData.Item(intRow).SIRSK_KBN3)
-                        .Cells(intRow, C_SIRSK_KBN4).Text = Trim(m_sirskData.Item(intRow).SIRSK_KBN4)
-                        .Cells(intRow, C_SIRSK_KBN5).Text = Trim(m_sirskData.Item(intRow).SIRSK_KBN5)
+                        .Cells(intRow, enmCol.SirskKbn1).Text = Trim(m_sirskData.Item(intRow).SIRSK_KBN1)
+                        .Cells(intRow, enmCol.SirskKbn2).Text = Trim(m_sirskData.Item(intRow).SIRSK_KBN2)
+                        .Cells(intRow, enmCol.SirskKbn3).Text = Trim(m_sirskData.Item(intRow).SIRSK_KBN3)
+                        .Cells(intRow, enmCol.SirskKbn4).Text = Trim(m_sirskData.Item(intRow).SIRSK_KBN4)
+                        .Cells(intRow, enmCol.SirskKbn5).Text = Trim(m_sirskData.Item(intRow).SIRSK_KBN5)
 
-                        .Cells(intRow, C_JIGYOU_CD).Text = Trim(m_sirskData.Item(intRow).JIGYOU_CD)
-                        .Cells(intRow, C_JIGYOU_NM).Text = Trim(m_sirskData.Item(intRow).JIGYOU_RM)
+                        .Cells(intRow, enmCol.JigyouCd).Text = Trim(m_sirskData.Item(intRow).JIGYOU_CD)
+                        .Cells(intRow, enmCol.JigyouRm).Text = Trim(m_sirskData.Item(intRow).JIGYOU_RM)
 
-                        .Cells(intRow, C_SIRSKBNR_CD1).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_CD1)
-                        .Cells(intRow, C_SIRSKBNR_NM1).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_NM1)
-                        .Cells(intRow, C_SIRSKBNR_CD2).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_CD2)
-                        .Cells(intRow, C_SIRSKBNR_NM2).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_NM2)
+                        .Cells(intRow, enmCol.SirskBnrCd1).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_CD1)
+                        .Cells(intRow, enmCol.SirskBnrNm1).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_NM1)
+                        .Cells(intRow, enmCol.SirskBnrCd2).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_CD2)
+                        .Cells(intRow, enmCol.SirskBnrNm2).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_NM2)
 
-                        .Cells(intRow, C_SIRSKBNR_CD3).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_CD3)
-                        .Cells(intRow, C_SIRSKBNR_NM3).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_NM3)
-                        .Cells(intRow, C_SIRSKBNR_CD4).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_CD4)
-                        .Cells(intRow, C_SIRSKBNR_NM4).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_NM4)
-                        .Cells(intRow, C_SIRSKBNR_CD5).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_CD5)
-                        .Cells(intRow, C_SIRSKBNR_NM5).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_NM5)
+                        .Cells(intRow, enmCol.SirskBnrCd3).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_CD3)
+                        .Cells(intRow, enmCol.SirskBnrNm3).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_NM3)
+                        .Cells(intRow, enmCol.SirskBnrCd4).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_CD4)
+                        .Cells(intRow, enmCol.SirskBnrNm4).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_NM4)
+                        .Cells(intRow, enmCol.SirskBnrCd5).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_CD5)
+                        .Cells(intRow, enmCol.SirskBnrNm5).Text = Trim(m_sirskData.Item(intRow).SIRSK_BNR_NM5)
 
-                        .Cells(intRow, C_EIG_TNT_CD).Text = Trim(m_sirskData.Item(intRow).EIG_TNT_CD)
-                        .Cells(intRow, C_EIG_TNT_NM).Text = Trim(m_sirskData.Item(intRow).EIG_TNT_RM)
+                        .Cells(intRow, enmCol.EigTntCd).Text = Trim(m_sirskData.Item(intRow).EIG_TNT_CD)
+                        .Cells(intRow, enmCol.EigTntRm).Text = Trim(m_sirskData.Item(intRow).EIG_TNT_RM)
 
-                        .Cells(intRow, C_SIRSK_SYUBETU).Text = CStr(m_sirskData.Item(intRow).SIRSK_SYUBETU)
-                        .Cells(intRow, C_SIRSK_SYUBETU_RM).Text = MstDef.GetValListNm(MDL_M42_Main.m_listSirskSyubetu, m_sirskData.Item(intRow).SIRSK_SYUBETU)
+                        .Cells(intRow, enmCol.SirskSyubetu).Text = CStr(m_sirskData.Item(intRow).SIRSK_SYUBETU)
+                        .Cells(intRow, enmCol.SirskSyubetuNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listSirskSyubetu, m_sirskData.Item(intRow).SIRSK_SYUBETU)
 
-                        .Cells(intRow, C_TIKU_CD).Text = Trim(CStr(m_sirskData.Item(intRow).TIKU_CD))
-                        .Cells(intRow, C_TIKU_NM).Text = Trim(CStr(m_sirskData.Item(intRow).TIKU_NM))
+                        .Cells(intRow, enmCol.TikuCd).Text = Trim(CStr(m_sirskData.Item(intRow).TIKU_CD))
+                        .Cells(intRow, enmCol.TikuNm).Text = Trim(CStr(m_sirskData.Item(intRow).TIKU_NM))
 
-                        .Cells(intRow, C_OYA_FL).Text = CStr(m_sirskData.Item(intRow).OYA_FL)
-                        .Cells(intRow, C_OYA_FL_NM).Text = MstDef.GetValListNm(MDL_M42_Main.m_listSihSiyoKbn, m_sirskData.Item(intRow).OYA_FL)
+                        .Cells(intRow, enmCol.OyaFl).Text = CStr(m_sirskData.Item(intRow).OYA_FL)
+                        .Cells(intRow, enmCol.OyaFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listSihSiyoKbn, m_sirskData.Item(intRow).OYA_FL)
 
 
-                        .Cells(intRow, C_SIHSK_CD).Text = Trim(m_sirskData.Item(intRow).SIHSK_CD)
+                        .Cells(intRow, enmCol.SihskCd).Text = Trim(m_sirskData.Item(intRow).SIHSK_CD)
 
-                        .Cells(intRow, C_SIME_TYPE).Value = m_sirskData.Item(intRow).SIME_TYPE
+                        .Cells(intRow, enmCol.SimeType).Value = m_sirskData.Item(intRow).SIME_TYPE
 
                         ' Unlike the Trim function used above, which returns an empty string for
                         ' Nothing, the .Trim method throws on Nothing. These closing fields must
                         ' never be Nothing, or the whole load ends in the catch.
-                        .Cells(intRow, C_SIME_KAI_CD_TUDO).Text = m_sirskData.Item(intRow).KAISYU_CD_TUDO.Trim
-                        .Cells(intRow, C_SIME_KAI_NM_TUDO).Text = m_sirskData.Item(intRow).KAISYU_NM_TUDO.Trim
+                        .Cells(intRow, enmCol.KaisyuCdTudo).Text = m_sirskData.Item(intRow).KAISYU_CD_TUDO.Trim
+                        .Cells(intRow, enmCol.KaisyuNmTudo).Text = m_sirskData.Item(intRow).KAISYU_NM_TUDO.Trim
 
-                        .Cells(intRow, C_SIME_SIME1).Value = m_sirskData.Item(intRow).SIME_YMD1
-                        .Cells(intRow, C_SIME_KAI_CD1).Text = m_sirskData.Item(intRow).KAISYU_CD1.Trim
-                        .Cells(intRow, C_SIME_KAI_NM1).Text = m_sirskData.Item(intRow).KAISYU_NM1.Trim
+                        .Cells(intRow, enmCol.SimeYmd1).Value = m_sirskData.Item(intRow).SIME_YMD1
+                        .Cells(intRow, enmCol.KaisyuCd1).Text = m_sirskData.Item(intRow).KAISYU_CD1.Trim
+                        .Cells(intRow, enmCol.KaisyuNm1).Text = m_sirskData.Item(intRow).KAISYU_NM1.Trim
 
-                        .Cells(intRow, C_SIME_SIME2).Value = m_sirskData.Item(intRow).SIME_YMD2
-                        .Cells(intRow, C_SIME_KAI_CD2).Text = m_sirskData.Item(intRow).KAISYU_CD2.Trim
-                        .Cells(intRow, C_SIME_KAI_NM2).Text = m_sirskData.Item(intRow).KAISYU_NM2.Trim
+                        .Cells(intRow, enmCol.SimeYmd2).Value = m_sirskData.Item(intRow).SIME_YMD2
+                        .Cells(intRow, enmCol.KaisyuCd2).Text = m_sirskData.Item(intRow).KAISYU_CD2.Trim
+                        .Cells(intRow, enmCol.KaisyuNm2).Text = m_sirskData.Item(intRow).KAISYU_NM2.Trim
 
-                        .Cells(intRow, C_SIME_SIME3).Value = m_sirskData.Item(intRow).SIME_YMD3
-                        .Cells(intRow, C_SIME_KAI_CD3).Text = m_sirskData.Item(intRow).KAISYU_CD3.Trim
-                        .Cells(intRow, C_SIME_KAI_NM3).Text = m_sirskData.Item(intRow).KAISYU_NM3.Trim
+                        .Cells(intRow, enmCol.SimeYmd3).Value = m_sirskData.Item(intRow).SIME_YMD3
+                        .Cells(intRow, enmCol.KaisyuCd3).Text = m_sirskData.Item(intRow).KAISYU_CD3.Trim
+                        .Cells(intRow, enmCol.KaisyuNm3).Text = m_sirskData.Item(intRow).KAISYU_NM3.Trim
 
-                        .Cells(intRow, C_SIME_TYPE_NM).Text = CreateSimeTypeString(intRow)
+                        .Cells(intRow, enmCol.SimeTypeNm).Text = CreateSimeTypeString(intRow)
 
-                        .Cells(intRow, C_TAX_PROC_FL).Text = CStr(m_sirskData.Item(intRow).TAX_PROC_FL)
-                        .Cells(intRow, C_TAX_PROC_FL_NM).Text = MstDef.GetValListNm(MDL_M42_Main.m_listTaxProcFl, m_sirskData.Item(intRow).TAX_PROC_FL)
+                        .Cells(intRow, enmCol.TaxProcFl).Text = CStr(m_sirskData.Item(intRow).TAX_PROC_FL)
+                        .Cells(intRow, enmCol.TaxProcFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listTaxProcFl, m_sirskData.Item(intRow).TAX_PROC_FL)
 
-                        .Cells(intRow, C_GENKAKE_FL).Text = CStr(m_sirskData.Item(intRow).GENKAKE_FL)
-                        .Cells(intRow, C_GENKAKE_FL_NM).Text = MstDef.GetValListNm(MDL_M42_Main.m_listGenkakeFl, m_sirskData.Item(intRow).GENKAKE_FL)
+                        .Cells(intRow, enmCol.GenkakeFl).Text = CStr(m_sirskData.Item(intRow).GENKAKE_FL)
+                        .Cells(intRow, enmCol.GenkakeFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listGenkakeFl, m_sirskData.Item(intRow).GENKAKE_FL)
 
-                        .Cells(intRow, C_TAX_HSU_FL).Text = CStr(m_sirskData.Item(intRow).TAX_HSU_FL)
-                        .Cells(intRow, C_TAX_HSU_FL_NM).Text = MstDef.GetValListNm(MDL_M42_Main.m_listTaxHsuFl, m_sirskData.Item(intRow).TAX_HSU_FL)
+                        .Cells(intRow, enmCol.TaxHsuFl).Text = CStr(m_sirskData.Item(intRow).TAX_HSU_FL)
+                        .Cells(intRow, enmCol.TaxHsuFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listTaxHsuFl, m_sirskData.Item(intRow).TAX_HSU_FL)
 
-                        .Cells(intRow, C_KNG_HSU_FL).Text = CStr(m_sirskData.Item(intRow).KNG_HSU_FL)
-                        .Cells(intRow, C_KNG_HSU_FL_NM).Text = MstDef.GetValListNm(MDL_M42_Main.m_listKngHsuFL, m_sirskData.Item(intRow).KNG_HSU_FL)
+                        .Cells(intRow, enmCol.KngHsuFl).Text = CStr(m_sirskData.Item(intRow).KNG_HSU_FL)
+                        .Cells(intRow, enmCol.KngHsuFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listKngHsuFL, m_sirskData.Item(intRow).KNG_HSU_FL)
 
-                        .Cells(intRow, C_TKA_SYURUI).Text = CStr(m_sirskData.Item(intRow).TKA_SYURUI)
-                        .Cells(intRow, C_TKA_SYURUI_NM).Text = MstDef.GetValListNm(MDL_M42_Main.m_listTkaSyurui, m_sirskData.Item(intRow).TKA_SYURUI)
+                        .Cells(intRow, enmCol.TkaSyurui).Text = CStr(m_sirskData.Item(intRow).TKA_SYURUI)
+                        .Cells(intRow, enmCol.TkaSyuruiNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listTkaSyurui, m_sirskData.Item(intRow).TKA_SYURUI)
 
-                        .Cells(intRow, C_TKA_KAKE_RATE).Value = m_sirskData.Item(intRow).TKA_KAKE_RATE
+                        .Cells(intRow, enmCol.TkaKakeRate).Value = m_sirskData.Item(intRow).TKA_KAKE_RATE
 
-                        .Cells(intRow, C_GOTANTOU).Text = Trim(m_sirskData.Item(intRow).GOTANTOU)
+                        .Cells(intRow, enmCol.Gotantou).Text = Trim(m_sirskData.Item(intRow).GOTANTOU)
 
-                        .Cells(intRow, C_CHU_PRN_FL).Text = CStr(m_sirskData.Item(intRow).CHU_PRN_FL)
-                        .Cells(intRow, C_CHU_PRN_FL_NM).Text = MstDef.GetValListNm(MDL_M42_Main.m_listChuPrnFl, m_sirskData.Item(intRow).CHU_PRN_FL)
+                        .Cells(intRow, enmCol.ChuPrnFl).Text = CStr(m_sirskData.Item(intRow).CHU_PRN_FL)
+                        .Cells(intRow, enmCol.ChuPrnFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listChuPrnFl, m_sirskData.Item(intRow).CHU_PRN_FL)
 
-                        .Cells(intRow, C_TESUURYO_FL).Text = CStr(m_sirskData.Item(intRow).TESUURYO_FL)
-                        .Cells(intRow, C_TESUURYO_FL_NM).Text = MstDef.GetValListNm(MDL_M42_Main.m_listTesuuryoFl, m_sirskData.Item(intRow).TESUURYO_FL)
+                        .Cells(intRow, enmCol.TesuuryoFl).Text = CStr(m_sirskData.Item(intRow).TESUURYO_FL)
+                        .Cells(intRow, enmCol.TesuuryoFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listTesuuryoFl, m_sirskData.Item(intRow).TESUURYO_FL)
 
-                        .Cells(intRow, C_SEIQ_SITE).Value = m_sirskData.Item(intRow).TEGATA_SITE
+                        .Cells(intRow, enmCol.TegataSite).Value = m_sirskData.Item(intRow).TEGATA_SITE
 
-                        .Cells(intRow, C_KOZA_CD).Text = Trim(m_sirskData.Item(intRow).KOZA_CD)
-                        .Cells(intRow, C_KOZA_NM).Text = Trim(m_sirskData.Item(intRow).KOZA_NM)
+                        .Cells(intRow, enmCol.KozaCd).Text = Trim(m_sirskData.Item(intRow).KOZA_CD)
+                        .Cells(intRow, enmCol.KozaNm).Text = Trim(m_sirskData.Item(intRow).KOZA_NM)
 
-                        .Cells(intRow, C_SOUSAI_CD).Text = Trim(m_sirskData.Item(intRow).SOUSAI_TOKSK_CD)
-                        .Cells(intRow, C_SOUSAI_NM).Text = Trim(m_sirskData.Item(intRow).SOUSAI_TOKSK_RM)
+                        .Cells(intRow, enmCol.SousaiTokskCd).Text = Trim(m_sirskData.Item(intRow).SOUSAI_TOKSK_CD)
+                        .Cells(intRow, enmCol.SousaiTokskRm).Text = Trim(m_sirskData.Item(intRow).SOUSAI_TOKSK_RM)
 
-                        .Cells(intRow, C_YAYOI_HJO).Text = CStr(m_sirskData.Item(intRow).YAYOI_HJO)
-                        .Cells(intRow, C_BUGYOU_TORISK).Text = Trim(CStr(m_sirskData.Item(intRow).BUGYO_TORISK))
-                        .Cells(intRow, C_DAIJIN_HJO).Text = CStr(m_sirskData.Item(intRow).DAIJIN_HJO)
+                        .Cells(intRow, enmCol.YayoiHjo).Text = CStr(m_sirskData.Item(intRow).YAYOI_HJO)
+                        .Cells(intRow, enmCol.BugyoTorisk).Text = Trim(CStr(m_sirskData.Item(intRow).BUGYO_TORISK))
+                        .Cells(intRow, enmCol.DaijinHjo).Text = CStr(m_sirskData.Item(intRow).DAIJIN_HJO)
 
-                        .Cells(intRow, C_SIYO_KBN).Text = CStr(m_sirskData.Item(intRow).SIYO_KBN)
-                        .Cells(intRow, C_SIYO_KBN_NM).Text = MstDef.GetValListNm(MDL_M42_Main.m_listSiyoKbn, m_sirskData.Item(intRow).SIYO_KBN)
+                        .Cells(intRow, enmCol.SiyoKbn).Text = CStr(m_sirskData.Item(intRow).SIYO_KBN)
+                        .Cells(intRow, enmCol.SiyoKbnNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listSiyoKbn, m_sirskData.Item(intRow).SIYO_KBN)
 
-                        .Cells(intRow, C_FB_FL).Text = CStr(m_sirskData.Item(intRow).FB_FL)
-                        .Cells(intRow, C_FB_FL_RM).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbFl, m_sirskData.Item(intRow).FB_FL)
-                        .Cells(intRow, C_FB_BANK_CD).Text = Trim(m_sirskData.Item(intRow).FB_BANK_CD)
-                        .Cells(intRow, C_FB_BANK_NM).Text = Trim(m_sirskData.Item(intRow).FB_BANK_NM)
-                        .Cells(intRow, C_FB_BANK_KN).Text = Trim(m_sirskData.Item(intRow).FB_BANK_KN)
-                        .Cells(intRow, C_FB_SITEN_CD).Text = Trim(m_sirskData.Item(intRow).FB_SITEN_CD)
-                        .Cells(intRow, C_FB_SITEN_NM).Text = Trim(m_sirskData.Item(intRow).FB_SITEN_NM)
-                        .Cells(intRow, C_FB_SITEN_KN).Text = Trim(m_sirskData.Item(intRow).FB_SITEN_KN)
-                        .Cells(intRow, C_FB_KOZA_NO).Text = Trim(m_sirskData.Item(intRow).FB_KOZA_NO)
-                        .Cells(intRow, C_FB_KOZA_SYU).Text = CStr(m_sirskData.Item(intRow).FB_KOZA_SYU)
-                        .Cells(intRow, C_FB_KOZA_SYU_NM).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbKozaSyu, m_sirskData.Item(intRow).FB_KOZA_SYU)
-                        .Cells(intRow, C_FB_KOZA_KN).Text = Trim(m_sirskData.Item(intRow).FB_KOZA_KN)
-                        .Cells(intRow, C_FB_TAKO_FL).Text = CStr(m_sirskData.Item(intRow).FB_TAKO_FL)
-                        .Cells(intRow, C_FB_TAKO_FL_RM).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbTakoFl, m_sirskData.Item(intRow).FB_TAKO_FL)
-                        .Cells(intRow, C_FB_TESURYO_FL).Text = CStr(m_sirskData.Item(intRow).FB_TESURYO_FL)
-                        .Cells(intRow, C_FB_TESURYO_FL_RM).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbTesuryoFl, m_sirskData.Item(intRow).FB_TESURYO_FL)
-                        .Cells(intRow, C_FB_TESURYO).Value = CStr(m_sirskData.Item(intRow).FB_TESURYO)
-                        .Cells(intRow, C_FB_FURI_HOU_FL).Text = CStr(m_sirskData.Item(intRow).FB_FURI_HOU_FL)
-                        .Cells(intRow, C_FB_FURI_HOU_FL_RM).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbFuriHouFl, m_sirskData.Item(intRow).FB_FURI_HOU_FL)
+                        .Cells(intRow, enmCol.FbFl).Text = CStr(m_sirskData.Item(intRow).FB_FL)
+                        .Cells(intRow, enmCol.FbFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbFl, m_sirskData.Item(intRow).FB_FL)
+                        .Cells(intRow, enmCol.FbBankCd).Text = Trim(m_sirskData.Item(intRow).FB_BANK_CD)
+                        .Cells(intRow, enmCol.FbBankNm).Text = Trim(m_sirskData.Item(intRow).FB_BANK_NM)
+                        .Cells(intRow, enmCol.FbBankKn).Text = Trim(m_sirskData.Item(intRow).FB_BANK_KN)
+                        .Cells(intRow, enmCol.FbSitenCd).Text = Trim(m_sirskData.Item(intRow).FB_SITEN_CD)
+                        .Cells(intRow, enmCol.FbSitenNm).Text = Trim(m_sirskData.Item(intRow).FB_SITEN_NM)
+                        .Cells(intRow, enmCol.FbSitenKn).Text = Trim(m_sirskData.Item(intRow).FB_SITEN_KN)
+                        .Cells(intRow, enmCol.FbKozaNo).Text = Trim(m_sirskData.Item(intRow).FB_KOZA_NO)
+                        .Cells(intRow, enmCol.FbKozaSyu).Text = CStr(m_sirskData.Item(intRow).FB_KOZA_SYU)
+                        .Cells(intRow, enmCol.FbKozaSyuNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbKozaSyu, m_sirskData.Item(intRow).FB_KOZA_SYU)
+                        .Cells(intRow, enmCol.FbKozaKn).Text = Trim(m_sirskData.Item(intRow).FB_KOZA_KN)
+                        .Cells(intRow, enmCol.FbTakoFl).Text = CStr(m_sirskData.Item(intRow).FB_TAKO_FL)
+                        .Cells(intRow, enmCol.FbTakoFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbTakoFl, m_sirskData.Item(intRow).FB_TAKO_FL)
+                        .Cells(intRow, enmCol.FbTesuryoFl).Text = CStr(m_sirskData.Item(intRow).FB_TESURYO_FL)
+                        .Cells(intRow, enmCol.FbTesuryoFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbTesuryoFl, m_sirskData.Item(intRow).FB_TESURYO_FL)
+                        .Cells(intRow, enmCol.FbTesuryo).Value = CStr(m_sirskData.Item(intRow).FB_TESURYO)
+                        .Cells(intRow, enmCol.FbFuriHouFl).Text = CStr(m_sirskData.Item(intRow).FB_FURI_HOU_FL)
+                        .Cells(intRow, enmCol.FbFuriHouFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbFuriHouFl, m_sirskData.Item(intRow).FB_FURI_HOU_FL)
 
-                        .Cells(intRow, C_SEIQ_SIM_YMD).Text = CreateSeiqSimString(m_sirskData.Item(intRow).SHA_SIM_YMD, m_sirskData.Item(intRow).SHA_FL)
-                        .Cells(intRow, C_TRK_YMD).Text = m_sirskData.Item(intRow).TRK_YMD
-                        .Cells(intRow, C_MNT_YMD).Text = m_sirskData.Item(intRow).MNT_YMD
-                        .Cells(intRow, C_INPMAN).Text = m_sirskData.Item(intRow).INPMAN
-                        .Cells(intRow, C_CNTER).Value = m_sirskData.Item(intRow).CNTER
+                        .Cells(intRow, enmCol.ShaSimYmd).Text = CreateSeiqSimString(m_sirskData.Item(intRow).SHA_SIM_YMD, m_sirskData.Item(intRow).SHA_FL)
+                        .Cells(intRow, enmCol.TrkYmd).Text = m_sirskData.Item(intRow).TRK_YMD
+                        .Cells(intRow, enmCol.MntYmd).Text = m_sirskData.Item(intRow).MNT_YMD
+                        .Cells(intRow, enmCol.Inpman).Text = m_sirskData.Item(intRow).INPMAN
+                        .Cells(intRow, enmCol.Cnter).Value = m_sirskData.Item(intRow).CNTER
                     Next
 
                     '初期表示時のその他に対するロック
@@ -337,17 +337,17 @@ Partial Public Class FRM_M42_001
 
             SetCurrentName(spdMaster.ActiveSheet.ActiveRowIndex)
 
-            ' The first move scrolls row 0 to the top left, starting two columns right of C_CD.
+            ' The first move scrolls row 0 to the top left, starting two columns right of enmCol.Cd.
             ' The second then selects the delete checkbox with the least scrolling, so the view
             ' stays put when that cell is already visible.
-            spdMaster.ActiveSheet.SetActiveCell(0, C_CD + 2)
+            spdMaster.ActiveSheet.SetActiveCell(0, enmCol.Cd + 2)
             spdMaster.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
 
-            spdMaster.ActiveSheet.SetActiveCell(0, C_DEL_CHK)
+            spdMaster.ActiveSheet.SetActiveCell(0, enmCol.DelBtn)
             spdMaster.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
 
-            ShowEditor(0, C_DEL_CHK)
-            ShowSetumei(0, C_DEL_CHK)
+            ShowEditor(0, enmCol.DelBtn)
+            ShowSetumei(0, enmCol.DelBtn)
             SubChangeMode(MyMode.ItiranInit)
 
 
@@ -456,7 +456,7 @@ Partial Public Class FRM_M42_001
                             ' Declining puts the editor back where it was, or on row 0 in the code
                             ' column when no row is current.
                             If m_curRow < 0 Then
-                                ShowEditor(0, C_CD)
+                                ShowEditor(0, enmCol.Cd)
                             Else
                                 ShowEditor(m_curRow, m_curCol)
                             End If
@@ -475,10 +475,10 @@ Partial Public Class FRM_M42_001
                         ' frozen ones into view, then select the delete checkbox.
                         spdMaster.ActiveSheet.SetActiveCell(0, spdMaster.ActiveSheet.FrozenColumnCount + 1)
                         spdMaster.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
-                        spdMaster.ActiveSheet.SetActiveCell(0, C_DEL_CHK)
+                        spdMaster.ActiveSheet.SetActiveCell(0, enmCol.DelBtn)
                         spdMaster.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
 
-                        ShowEditor(0, C_DEL_CHK)
+                        ShowEditor(0, enmCol.DelBtn)
 
                         lblSetumei.Text = ""
                         lblCurrentName.Text = ""
@@ -576,8 +576,8 @@ Partial Public Class FRM_M42_001
                     If spdMaster.ActiveSheet.RowCount > m_curRow And m_curRow >= 0 Then
                         ' Reached only when m_curRow indexes an existing row; the code is logged
                         ' and passed to the detail view.
-                        FK01.FK01_WriteOpeLog("個別表示", "仕入先コード: " & SpdComm.GetCellValue_String(spdMaster.ActiveSheet, m_curRow, C_CD))
-                        ShowKobetuPanel(SpdComm.GetCellValue_String(spdMaster.ActiveSheet, m_curRow, C_CD))
+                        FK01.FK01_WriteOpeLog("個別表示", "仕入先コード: " & SpdComm.GetCellValue_String(spdMaster.ActiveSheet, m_curRow, enmCol.Cd))
+                        ShowKobetuPanel(SpdComm.GetCellValue_String(spdMaster.ActiveSheet, m_curRow, enmCol.Cd))
                     Else
                         ' An empty code covers both m_curRow below zero and m_curRow past the last
                         ' row.

@@ -76,7 +76,7 @@ Partial Public Class FRM_M42_001
                             '===============================================================
                             'コード
                             '===============================================================
-                            typWriteData.CD = .Cells(introwCnt, c1_CD).Text
+                            typWriteData.CD = .Cells(introwCnt, enmCol.Cd).Text
 
                             '===============================================================
                             '追加モード、更新モードの場合、更新データ写し込み
@@ -86,112 +86,112 @@ Partial Public Class FRM_M42_001
 
                                 ' Only add and update rows copy the fields below; a delete row
                                 ' carries just the code, which is all FncDelete takes.
-                                typWriteData.NM1 = .Cells(introwCnt, c1_NM1).Text
-                                typWriteData.NM2 = .Cells(introwCnt, c1_NM2).Text
+                                typWriteData.NM1 = .Cells(introwCnt, enmCol.Nm1).Text
+                                typWriteData.NM2 = .Cells(introwCnt, enmCol.Nm2).Text
 
-                                typWriteData.KEISYO_NM = .Cells(introwCnt, c1_KEISYO_NM).Text
-                                typWriteData.RM = .Cells(introwCnt, c1_RM).Text
-                                typWriteData.KM = .Cells(introwCnt, c1_KM).Text
+                                typWriteData.KEISYO_NM = .Cells(introwCnt, enmCol.KeisyoNm).Text
+                                typWriteData.RM = .Cells(introwCnt, enmCol.Rm).Text
+                                typWriteData.KM = .Cells(introwCnt, enmCol.Km).Text
                                 ' CInt of Nothing is 0, so an empty cell becomes value 0; a
                                 ' non-numeric value throws and lands in the Catch with the result
                                 ' left at -255.
-                                typWriteData.GAIKOKU_FL = CType(CInt(.Cells(introwCnt, c1_GAIKOKU_FL).Value), FKDef.genmGaikokuFl)
+                                typWriteData.GAIKOKU_FL = CType(CInt(.Cells(introwCnt, enmCol.GaikokuFl).Value), FKDef.genmGaikokuFl)
 
-                                typWriteData.TUKA_CD = .Cells(introwCnt, c1_TUKA_CD).Text
+                                typWriteData.TUKA_CD = .Cells(introwCnt, enmCol.TukaCd).Text
 
-                                typWriteData.POST_NO = .Cells(introwCnt, c1_POST_NO).Text
-                                typWriteData.ADR1 = .Cells(introwCnt, c1_ADR1).Text
-                                typWriteData.ADR2 = .Cells(introwCnt, c1_ADR2).Text
-                                typWriteData.ADR3 = .Cells(introwCnt, c1_ADR3).Text
-                                typWriteData.ADR4 = .Cells(introwCnt, c1_ADR4).Text
-                                typWriteData.TELNO = .Cells(introwCnt, c1_TELNO).Text
-                                typWriteData.FAXNO = .Cells(introwCnt, c1_FAXNO).Text
-                                typWriteData.MAIL = .Cells(introwCnt, c1_MAIL).Text
-                                typWriteData.URL = .Cells(introwCnt, c1_URL).Text
+                                typWriteData.POST_NO = .Cells(introwCnt, enmCol.PostNo).Text
+                                typWriteData.ADR1 = .Cells(introwCnt, enmCol.Adr1).Text
+                                typWriteData.ADR2 = .Cells(introwCnt, enmCol.Adr2).Text
+                                typWriteData.ADR3 = .Cells(introwCnt, enmCol.Adr3).Text
+                                typWriteData.ADR4 = .Cells(introwCnt, enmCol.Adr4).Text
+                                typWriteData.TELNO = .Cells(introwCnt, enmCol.Telno).Text
+                                typWriteData.FAXNO = .Cells(introwCnt, enmCol.Faxno).Text
+                                typWriteData.MAIL = .Cells(introwCnt, enmCol.Mail).Text
+                                typWriteData.URL = .Cells(introwCnt, enmCol.Url).Text
 
-                                typWriteData.BIKOU = .Cells(introwCnt, c1_BIKOU).Text
-                                typWriteData.BIKOU2 = .Cells(introwCnt, c1_BIKOU2).Text
-                                typWriteData.BIKOU3 = .Cells(introwCnt, c1_BIKOU3).Text
+                                typWriteData.BIKOU = .Cells(introwCnt, enmCol.Bikou).Text
+                                typWriteData.BIKOU2 = .Cells(introwCnt, enmCol.Bikou2).Text
+                                typWriteData.BIKOU3 = .Cells(introwCnt, enmCol.Bikou3).Text
 
-                                typWriteData.SIYO_KBN = CType(CInt(.Cells(introwCnt, c1_SIYO_KBN).Value), FKDef.genmSiyoKbn)
+                                typWriteData.SIYO_KBN = CType(CInt(.Cells(introwCnt, enmCol.SiyoKbn).Value), FKDef.genmSiyoKbn)
 
-                                typWriteData.SIRSK_KBN1 = .Cells(introwCnt, c1_SIRSK_KBN1).Text
-                                typWriteData.SIRSK_KBN2 = .Cells(introwCnt, c1_SIRSK_KBN2).Text
-                                typWriteData.SIRSK_KBN3 = .Cells(introwCnt, c1_SIRSK_KBN3).Text
-                                typWriteData.SIRSK_KBN4 = .Cells(introwCnt, c1_SIRSK_KBN4).Text
-                                typWriteData.SIRSK_KBN5 = .Cells(introwCnt, c1_SIRSK_KBN5).Text
+                                typWriteData.SIRSK_KBN1 = .Cells(introwCnt, enmCol.SirskKbn1).Text
+                                typWriteData.SIRSK_KBN2 = .Cells(introwCnt, enmCol.SirskKbn2).Text
+                                typWriteData.SIRSK_KBN3 = .Cells(introwCnt, enmCol.SirskKbn3).Text
+                                typWriteData.SIRSK_KBN4 = .Cells(introwCnt, enmCol.SirskKbn4).Text
+                                typWriteData.SIRSK_KBN5 = .Cells(introwCnt, enmCol.SirskKbn5).Text
 
-                                typWriteData.JIGYOU_CD = .Cells(introwCnt, c1_JIGYOU_CD).Text
-                                typWriteData.SIRSK_BNR_CD1 = .Cells(introwCnt, c1_SIRSK_BNR_CD1).Text
-                                typWriteData.SIRSK_BNR_CD2 = .Cells(introwCnt, c1_SIRSK_BNR_CD2).Text
-                                typWriteData.SIRSK_BNR_CD3 = .Cells(introwCnt, c1_SIRSK_BNR_CD3).Text
-                                typWriteData.SIRSK_BNR_CD4 = .Cells(introwCnt, c1_SIRSK_BNR_CD4).Text
-                                typWriteData.SIRSK_BNR_CD5 = .Cells(introwCnt, c1_SIRSK_BNR_CD5).Text
-                                typWriteData.EIG_TNT_CD = .Cells(introwCnt, c1_EIG_TNT_CD).Text
+                                typWriteData.JIGYOU_CD = .Cells(introwCnt, enmCol.JigyouCd).Text
+                                typWriteData.SIRSK_BNR_CD1 = .Cells(introwCnt, enmCol.SirskBnrCd1).Text
+                                typWriteData.SIRSK_BNR_CD2 = .Cells(introwCnt, enmCol.SirskBnrCd2).Text
+                                typWriteData.SIRSK_BNR_CD3 = .Cells(introwCnt, enmCol.SirskBnrCd3).Text
+                                typWriteData.SIRSK_BNR_CD4 = .Cells(introwCnt, enmCol.SirskBnrCd4).Text
+                                typWriteData.SIRSK_BNR_CD5 = .Cells(introwCnt, enmCol.SirskBnrCd5).Text
+                                typWriteData.EIG_TNT_CD = .Cells(introwCnt, enmCol.EigTntCd).Text
 
-                                typWriteData.SIRSK_SYUBETU = CType(CInt(.Cells(introwCnt, c1_SIRSK_SYUBETU).Value), FKDef.genmSirskSyubetu)
+                                typWriteData.SIRSK_SYUBETU = CType(CInt(.Cells(introwCnt, enmCol.SirskSyubetu).Value), FKDef.genmSirskSyubetu)
 
-                                typWriteData.TIKU_CD = .Cells(introwCnt, c1_TIKU_CD).Text
-                                typWriteData.OYA_FL = CType(CInt(.Cells(introwCnt, c1_OYA_FL).Value), FKDef.genmOyaFl)
+                                typWriteData.TIKU_CD = .Cells(introwCnt, enmCol.TikuCd).Text
+                                typWriteData.OYA_FL = CType(CInt(.Cells(introwCnt, enmCol.OyaFl).Value), FKDef.genmOyaFl)
 
-                                typWriteData.SIHSK_CD = .Cells(introwCnt, c1_SIHSK_CD).Text
-                                typWriteData.SIME_TYPE = CType(CInt(.Cells(introwCnt, c1_SIME_TYPE).Value), FKDef.genmSimeType)
+                                typWriteData.SIHSK_CD = .Cells(introwCnt, enmCol.SihskCd).Text
+                                typWriteData.SIME_TYPE = CType(CInt(.Cells(introwCnt, enmCol.SimeType).Value), FKDef.genmSimeType)
 
-                                typWriteData.KAISYU_CD_TUDO = .Cells(introwCnt, c1_KAISYU_CD_TUDO).Text
+                                typWriteData.KAISYU_CD_TUDO = .Cells(introwCnt, enmCol.KaisyuCdTudo).Text
 
-                                typWriteData.SIME_YMD1 = CInt(.Cells(introwCnt, c1_SIME_YMD1).Value)
-                                typWriteData.KAISYU_CD1 = .Cells(introwCnt, c1_KAISYU_CD1).Text
+                                typWriteData.SIME_YMD1 = CInt(.Cells(introwCnt, enmCol.SimeYmd1).Value)
+                                typWriteData.KAISYU_CD1 = .Cells(introwCnt, enmCol.KaisyuCd1).Text
 
-                                typWriteData.SIME_YMD2 = CInt(.Cells(introwCnt, c1_SIME_YMD2).Value)
-                                typWriteData.KAISYU_CD2 = .Cells(introwCnt, c1_KAISYU_CD2).Text
+                                typWriteData.SIME_YMD2 = CInt(.Cells(introwCnt, enmCol.SimeYmd2).Value)
+                                typWriteData.KAISYU_CD2 = .Cells(introwCnt, enmCol.KaisyuCd2).Text
 
-                                typWriteData.SIME_YMD3 = CInt(.Cells(introwCnt, c1_SIME_YMD3).Value)
-                                typWriteData.KAISYU_CD3 = .Cells(introwCnt, c1_KAISYU_CD3).Text
+                                typWriteData.SIME_YMD3 = CInt(.Cells(introwCnt, enmCol.SimeYmd3).Value)
+                                typWriteData.KAISYU_CD3 = .Cells(introwCnt, enmCol.KaisyuCd3).Text
 
-                                typWriteData.TAX_PROC_FL = CType(CInt(.Cells(introwCnt, c1_TAX_PROC_FL).Value), FKDef.genmTaxProcFl)
-                                typWriteData.GENKAKE_FL = CType(CInt(.Cells(introwCnt, c1_GENKAKE_FL).Value), FKDef.genmGenKakeFl)
-                                typWriteData.TAX_HSU_FL = CType(CInt(.Cells(introwCnt, c1_TAX_HSU_FL).Value), FKDef.genmTaxHsuFl)
-                                typWriteData.KNG_HSU_FL = CType(CInt(.Cells(introwCnt, c1_KNG_HSU_FL).Value), FKDef.genmKngHsuFl)
+                                typWriteData.TAX_PROC_FL = CType(CInt(.Cells(introwCnt, enmCol.TaxProcFl).Value), FKDef.genmTaxProcFl)
+                                typWriteData.GENKAKE_FL = CType(CInt(.Cells(introwCnt, enmCol.GenkakeFl).Value), FKDef.genmGenKakeFl)
+                                typWriteData.TAX_HSU_FL = CType(CInt(.Cells(introwCnt, enmCol.TaxHsuFl).Value), FKDef.genmTaxHsuFl)
+                                typWriteData.KNG_HSU_FL = CType(CInt(.Cells(introwCnt, enmCol.KngHsuFl).Value), FKDef.genmKngHsuFl)
 
-                                typWriteData.TKA_SYURUI = CType(CInt(.Cells(introwCnt, c1_TKA_SYURUI).Value), FKDef.genmSirskTkaSyurui)
+                                typWriteData.TKA_SYURUI = CType(CInt(.Cells(introwCnt, enmCol.TkaSyurui).Value), FKDef.genmSirskTkaSyurui)
 
-                                typWriteData.TKA_KAKE_RATE = CInt(.Cells(introwCnt, c1_TKA_KAKE_RATE).Value)
+                                typWriteData.TKA_KAKE_RATE = CInt(.Cells(introwCnt, enmCol.TkaKakeRate).Value)
 
-                                typWriteData.GOTANTOU = .Cells(introwCnt, c1_GOTANTOU).Text
+                                typWriteData.GOTANTOU = .Cells(introwCnt, enmCol.Gotantou).Text
 
-                                typWriteData.CHU_PRN_FL = CType(CInt(.Cells(introwCnt, c1_CHU_PRN_FL).Value), FKDef.genmChuPrnFL)
-                                typWriteData.TESUURYO_FL = CType(CInt(.Cells(introwCnt, c1_TESUURYO_FL).Value), FKDef.genmTesuuryoFl)
-                                typWriteData.TEGATA_SITE = CInt(.Cells(introwCnt, c1_TEGATA_SITE).Value)
+                                typWriteData.CHU_PRN_FL = CType(CInt(.Cells(introwCnt, enmCol.ChuPrnFl).Value), FKDef.genmChuPrnFL)
+                                typWriteData.TESUURYO_FL = CType(CInt(.Cells(introwCnt, enmCol.TesuuryoFl).Value), FKDef.genmTesuuryoFl)
+                                typWriteData.TEGATA_SITE = CInt(.Cells(introwCnt, enmCol.TegataSite).Value)
 
-                                typWriteData.KOZA_CD = .Cells(introwCnt, c1_KOZA_CD).Text
+                                typWriteData.KOZA_CD = .Cells(introwCnt, enmCol.KozaCd).Text
 
-                                typWriteData.SOUSAI_TOKSK_CD = .Cells(introwCnt, c1_SOUSAI_TOKSK_CD).Text
+                                typWriteData.SOUSAI_TOKSK_CD = .Cells(introwCnt, enmCol.SousaiTokskCd).Text
 
-                                typWriteData.YAYOI_HJO = .Cells(introwCnt, c1_YAYOI_HJO).Text
-                                typWriteData.BUGYO_TORISK = .Cells(introwCnt, c1_BUGYO_TORISK).Text
-                                typWriteData.DAIJIN_HJO = .Cells(introwCnt, c1_DAIJIN_HJO).Text
+                                typWriteData.YAYOI_HJO = .Cells(introwCnt, enmCol.YayoiHjo).Text
+                                typWriteData.BUGYO_TORISK = .Cells(introwCnt, enmCol.BugyoTorisk).Text
+                                typWriteData.DAIJIN_HJO = .Cells(introwCnt, enmCol.DaijinHjo).Text
 
-                                typWriteData.FB_FL = CType(CInt(.Cells(introwCnt, c1_FB_FL).Value), FKDef.genmFbFl)
-                                typWriteData.FB_BANK_CD = .Cells(introwCnt, c1_FB_BANK_CD).Text
-                                typWriteData.FB_BANK_NM = .Cells(introwCnt, c1_FB_BANK_NM).Text
-                                typWriteData.FB_BANK_KN = .Cells(introwCnt, c1_FB_BANK_KN).Text
-                                typWriteData.FB_SITEN_CD = .Cells(introwCnt, c1_FB_SITEN_CD).Text
-                                typWriteData.FB_SITEN_NM = .Cells(introwCnt, c1_FB_SITEN_NM).Text
-                                typWriteData.FB_SITEN_KN = .Cells(introwCnt, c1_FB_SITEN_KN).Text
-                                typWriteData.FB_KOZA_NO = .Cells(introwCnt, c1_FB_KOZA_NO).Text
-                                typWriteData.FB_KOZA_SYU = CType(CInt(.Cells(introwCnt, c1_FB_KOZA_SYU).Value), FKDef.genmKozaSyu)
-                                typWriteData.FB_KOZA_KN = .Cells(introwCnt, c1_FB_KOZA_KN).Text
-                                typWriteData.FB_TAKO_FL = CType(CInt(.Cells(introwCnt, c1_FB_TAKO_FL).Value), FKDef.genmFbTakoFl)
-                                typWriteData.FB_TESURYO_FL = CType(CInt(.Cells(introwCnt, c1_FB_TESURYO_FL).Value), FKDef.genmFbTesuryoFl)
+                                typWriteData.FB_FL = CType(CInt(.Cells(introwCnt, enmCol.FbFl).Value), FKDef.genmFbFl)
+                                typWriteData.FB_BANK_CD = .Cells(introwCnt, enmCol.FbBankCd).Text
+                                typWriteData.FB_BANK_NM = .Cells(introwCnt, enmCol.FbBankNm).Text
+                                typWriteData.FB_BANK_KN = .Cells(introwCnt, enmCol.FbBankKn).Text
+                                typWriteData.FB_SITEN_CD = .Cells(introwCnt, enmCol.FbSitenCd).Text
+                                typWriteData.FB_SITEN_NM = .Cells(introwCnt, enmCol.FbSitenNm).Text
+                                typWriteData.FB_SITEN_KN = .Cells(introwCnt, enmCol.FbSitenKn).Text
+                                typWriteData.FB_KOZA_NO = .Cells(introwCnt, enmCol.FbKozaNo).Text
+                                typWriteData.FB_KOZA_SYU = CType(CInt(.Cells(introwCnt, enmCol.FbKozaSyu).Value), FKDef.genmKozaSyu)
+                                typWriteData.FB_KOZA_KN = .Cells(introwCnt, enmCol.FbKozaKn).Text
+                                typWriteData.FB_TAKO_FL = CType(CInt(.Cells(introwCnt, enmCol.FbTakoFl).Value), FKDef.genmFbTakoFl)
+                                typWriteData.FB_TESURYO_FL = CType(CInt(.Cells(introwCnt, enmCol.FbTesuryoFl).Value), FKDef.genmFbTesuryoFl)
                                 ' CDec keeps the fraction of the fee, unlike the CInt fields
                                 ' around it.
-                                typWriteData.FB_TESURYO = CDec(.Cells(introwCnt, c1_FB_TESURYO).Value)
-                                typWriteData.FB_FURI_HOU_FL = CType(CInt(.Cells(introwCnt, c1_FB_FURI_HOU_FL).Value), FKDef.genmFbFuriHouFl)
+                                typWriteData.FB_TESURYO = CDec(.Cells(introwCnt, enmCol.FbTesuryo).Value)
+                                typWriteData.FB_FURI_HOU_FL = CType(CInt(.Cells(introwCnt, enmCol.FbFuriHouFl).Value), FKDef.genmFbFuriHouFl)
 
                                 ' The input user always comes from the logged-in session, never
                                 ' from the grid.
                                 typWriteData.INPMAN = FK01.gstrInpMan
-                                typWriteData.CNTER = CInt(.Cells(introwCnt, c1_CNTER).Value)
+                                typWriteData.CNTER = CInt(.Cells(introwCnt, enmCol.Cnter).Value)
 
                             End If
 
@@ -478,7 +478,7 @@ Partial Public Class FRM_M42_001
             End If
 
             '排他制御開始
-            If Not DBConnect.FP_DTS01_01.defOK = m_clsSirsk.m_Com01.BeginTrans Then
+            If Not Com01Def.Com01Err.Ok = m_clsSirsk.m_Com01.BeginTrans Then
                 'トランザクションの開始に失敗
                 PO_ErrMsg = MSG_ERR_TRANS_NG
                 ' Leaving here before blnTransFlg is set means the Finally does not call RollBack

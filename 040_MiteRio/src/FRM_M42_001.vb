@@ -407,7 +407,7 @@ Partial Public Class FRM_M42_001
                 ' to row 0 in the master-code column.
                 Case enmTaisyo.Itiran
                     If Me.m_curRow < 0 Then
-                        Me.ShowEditor(0, enmItiranCol.MstCd)
+                        Me.ShowEditor(0, enmCol.Cd)
                     Else
                         Me.ShowEditor(Me.m_curRow, Me.m_curCol)
                     End If
