@@ -1,55 +1,80 @@
 ''' <summary>
-''' [FRM_M42_004]     複写 (F11): 表示中の仕入先を複写する新しい仕入先コードの入力。
-''' 呼び出し元が txtNewSirskCd に元のコードを入れて開き、OK なら txtNewSirskCd を新規のコードとする。
+''' 複写先の仕入先コード: 個別表示の F11 複写で、表示中の仕入先を写す新しいコードを聞く。
+''' OK は空のコード、システムで使うコード、登録済み(大文字・小文字違いを含む)のコードを断る。
 ''' </summary>
 Public Class FRM_M42_004
     Inherits System.Windows.Forms.Form
 
-    Public WithEvents txtNewSirskCd As New Ctl_GcColorText()
-    Public WithEvents btnOK As New Button()
-    Public WithEvents btnCancel As New Button()
-    Private ReadOnly lblNewSirskCd As New Label()
+    Private Const C_GAMEN_NAME As String = "仕入先複写"
+
+    Friend WithEvents txtNewSirskCd As New Ctl_GcColorText With {.Name = "txtNewSirskCd"}
+    Private WithEvents btnOK As New Button With {.Name = "btnOK"}
+    Private WithEvents btnCancel As New Button With {.Name = "btnCancel"}
 
     Public Sub New()
         MyBase.New()
-        Me.Text = "仕入先の複写"
-        Me.ClientSize = New Size(360, 100)
+        Me.Text = C_GAMEN_NAME
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
-        Me.StartPosition = FormStartPosition.CenterParent
-        Me.ShowInTaskbar = False
-        Me.MinimizeBox = False
         Me.MaximizeBox = False
-        lblNewSirskCd.SetBounds(12, 20, 130, 20) : lblNewSirskCd.Text = "複写先の仕入先コード"
-        txtNewSirskCd.SetBounds(150, 17, 129, 19)
-        txtNewSirskCd.Name = "txtNewSirskCd"
-        '個別画面のコードと同じ入力 (半角英数字記号 14 バイト)
-        txtNewSirskCd.Format = "Aa9#"
+        Me.MinimizeBox = False
+        Me.ShowInTaskbar = False
+        Me.StartPosition = FormStartPosition.CenterParent
+        Me.ClientSize = New Size(360, 110)
+        Me.KeyPreview = True
+
+        Dim cap As New Label With {.Text = "複写先の仕入先コード", .TextAlign = ContentAlignment.MiddleLeft}
+        cap.SetBounds(14, 16, 140, 22)
+        txtNewSirskCd.SetBounds(160, 16, 180, 22)
         txtNewSirskCd.MaxLength = 14
-        txtNewSirskCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
         txtNewSirskCd.ImeMode = ImeMode.Disable
-        btnOK.SetBounds(180, 60, 80, 28) : btnOK.Text = "OK" : btnOK.Name = "btnOK"
-        btnCancel.SetBounds(268, 60, 80, 28) : btnCancel.Text = "キャンセル" : btnCancel.Name = "btnCancel"
-        btnCancel.DialogResult = DialogResult.Cancel
-        Me.AcceptButton = btnOK
+        txtNewSirskCd.Format = "Aa9#"
+        btnOK.Text = "OK(F5)"
+        btnOK.SetBounds(160, 66, 86, 28)
+        btnCancel.Text = "ｷｬﾝｾﾙ"
+        btnCancel.SetBounds(254, 66, 86, 28)
+        Me.Controls.AddRange(New Control() {cap, txtNewSirskCd, btnOK, btnCancel})
         Me.CancelButton = btnCancel
-        Me.Controls.AddRange(New Control() {lblNewSirskCd, txtNewSirskCd, btnOK, btnCancel})
     End Sub
 
-    Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
-        txtNewSirskCd.Text = Trim(txtNewSirskCd.Text)
-        If txtNewSirskCd.Text = "" Then
-            MessageBox.Show("仕入先ｺｰﾄﾞを入力して下さい。", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    Private Sub FRM_M42_004_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
+        If e.KeyCode = Keys.F5 OrElse (e.KeyCode = Keys.Enter AndAlso Me.ActiveControl Is txtNewSirskCd) Then
+            e.Handled = True
+            btnOK.PerformClick()
+        End If
+    End Sub
+
+    Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
+        Dim strMsg As String = ""
+        Dim cls As New CLS_M42_Sirsk(gcnnMain)
+        Dim cd As String = txtNewSirskCd.Text.Trim
+
+        Select Case True
+            Case cd = ""
+                strMsg = "仕入先ｺｰﾄﾞを入力して下さい。"
+            Case cd = "99999999999999"
+                strMsg = "99999999999999 はシステムで使用するため登録できません"
+            Case Else
+                Select Case cls.GetOneSirsk(cd, strMsg, MstDef.defFindSiyoKbn.All)
+                    Case 0
+                        strMsg = "指定されたｺｰﾄﾞは既に登録されています。" & vbCrLf & "同じｺｰﾄﾞで登録する事は出来ません。"
+                    Case 15
+                        If cls.CheckCd_Lower(cd, strMsg) = -100 Then
+                            strMsg = "大文字・小文字違いの同じコードが登録済みのため、このコードは登録できません"
+                        End If
+                End Select
+        End Select
+
+        If strMsg <> "" Then
+            MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Me.ActiveControl = txtNewSirskCd
             Exit Sub
         End If
-        'ダミーコードは入力不可 (個別画面のコード入力と同じ)
-        If txtNewSirskCd.Text = "99999999999999" Then
-            MessageBox.Show("99999999999999 はシステムで使用するため登録できません", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            Me.ActiveControl = txtNewSirskCd
-            Exit Sub
-        End If
+        txtNewSirskCd.Text = cd
         Me.DialogResult = DialogResult.OK
-        Me.Close()
+    End Sub
+
+    Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
 End Class
