@@ -212,7 +212,17 @@ namespace MiteRio
             SetCellDec(PI_Row, fldId.GenTnk_Standard, b.GenTnk_Standard);
             SetCellDec(PI_Row, fldId.GenTnk_LastSir, b.GenTnk_LastSir);
             SetCellDec(PI_Row, fldId.GenTnk_SoukoAvg, b.GenTnk_SoukoAvg);
+            if (b.DENKU_CD != C_DENKU_BUZAI) ClearNumCells(PI_Row);
             SpdSetCellState_OneLine(PI_Row);
+        }
+
+        // 記事・メモの行は数量・単価・金額を空欄にする
+        private void ClearNumCells(int PI_Row)
+        {
+            foreach (var f in new[] { fldId.KOUSEI_SUR, fldId.SUR, fldId.TANKA, fldId.KIN, fldId.JUR })
+            {
+                spd1_Main.Cells[PI_Row + m_SpdInfo.Fld[(int)f].Dan, m_SpdInfo.Fld[(int)f].Retu].Value = null;
+            }
         }
 
         /// <summary>
@@ -643,10 +653,7 @@ namespace MiteRio
                 {
                     SetCellStr(PI_Row, f, "");
                 }
-                foreach (var f in new[] { fldId.KOUSEI_SUR, fldId.SUR, fldId.TANKA, fldId.KIN, fldId.JUR })
-                {
-                    SetCellDec(PI_Row, f, 0m);
-                }
+                ClearNumCells(PI_Row);
                 m_MeisaiInput_Hin.Initialize();
             }
             SpdSetCellState_OneLine(PI_Row);
