@@ -1,5 +1,3 @@
-using LornefenCommon;
-using LornefenControls;
 using System.Data.SqlClient;
 using System.Windows.Forms;
 
