@@ -7,11 +7,11 @@ Public Class TargetSelectionForm
     ''' <summary>対象（0:事業所 1:部課 2:担当者）。呼出元が現在のシートを入れ、OK で選択値が入る</summary>
     Public m_Taisyo As Integer
 
-    Private WithEvents radJigyou As New RadioButton With {.Text = "事業所", .Location = New Point(24, 20), .AutoSize = True}
-    Private WithEvents radBuka As New RadioButton With {.Text = "部課", .Location = New Point(24, 48), .AutoSize = True}
-    Private WithEvents radTanto As New RadioButton With {.Text = "担当者", .Location = New Point(24, 76), .AutoSize = True}
-    Private WithEvents btnOK As New Button With {.Text = "OK(F5)", .Location = New Point(24, 112), .Size = New Size(100, 26)}
-    Private WithEvents btnCancel As New Button With {.Text = "ｷｬﾝｾﾙ(Esc)", .Location = New Point(130, 112), .Size = New Size(100, 26), .DialogResult = DialogResult.Cancel}
+    Private WithEvents radJigyou As New RadioButton With {.Name = "radJigyou", .Text = "事業所", .Location = New Point(24, 20), .AutoSize = True}
+    Private WithEvents radBuka As New RadioButton With {.Name = "radBuka", .Text = "部課", .Location = New Point(24, 48), .AutoSize = True}
+    Private WithEvents radTanto As New RadioButton With {.Name = "radTanto", .Text = "担当者", .Location = New Point(24, 76), .AutoSize = True}
+    Private WithEvents btnOK As New Button With {.Name = "btnOK", .Text = "OK(F5)", .Location = New Point(24, 112), .Size = New Size(100, 26)}
+    Private WithEvents btnCancel As New Button With {.Name = "btnCancel", .Text = "ｷｬﾝｾﾙ(Esc)", .Location = New Point(130, 112), .Size = New Size(100, 26), .DialogResult = DialogResult.Cancel}
 
     Public Sub New()
         Me.Text = "対象変更"
