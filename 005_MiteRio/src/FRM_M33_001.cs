@@ -627,7 +627,7 @@ namespace MiteRio
             SubChangeMode(MyMode.ItiranChanged);
         }
 
-        private void spdMaster_ColumnWidthChanged(object sender, ColumnWidthChangedEventArgs e)
+        private void spdMaster_ColumnWidthChanged(object sender, FarPoint.Win.Spread.ColumnWidthChangedEventArgs e)
         {
             ResizeEditor();
         }

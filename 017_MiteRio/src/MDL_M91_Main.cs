@@ -49,7 +49,11 @@ namespace MiteRio
                 var frm = new FRM_M91_001();
                 if (frm.DialogResult != DialogResult.Abort)
                 {
-                    Application.Run(frm);
+                    // メニューが起動中の画面を前面に出せるように、この画面のウィンドウを起動登録に記録する
+                    if (FK01.FK01_UpdateActivePG(C_PG_ID, frm.Handle, ref strErr) == 0)
+                    {
+                        Application.Run(frm);
+                    }
                 }
                 else
                 {

@@ -36,7 +36,12 @@ Module MDL_LU01_Main
 
             FK01_WriteOpeLog("起動", "")
 
-            Application.Run(New FRM_LU01_002)
+            Using frm As New FRM_LU01_002
+                'メニューが起動中の画面を前面に出せるように、この画面のウィンドウを起動登録に記録する
+                If FK01_UpdateActivePG(C_PG_ID, frm.Handle, strErr) = 0 Then
+                    Application.Run(frm)
+                End If
+            End Using
 
             '終了処理
             FK01_Finalize()
