@@ -15,6 +15,23 @@ namespace MiteRio
         /// <summary>自プログラムのプログラムID</summary>
         public const string C_PG_ID = "LU10";
 
+        /// <summary>請求額参考画面 (FRM_LU10_002) に渡す請求先</summary>
+        public struct gtypSansyoInfo
+        {
+            /// <summary>請求先コード</summary>
+            public string SEQSK_CD;
+            /// <summary>請求先略称</summary>
+            public string SEQSK_RM;
+            /// <summary>今回締切日 (yyyy/MM/dd)</summary>
+            public string KON_SIME_YMD;
+            /// <summary>請求締切・開始残高日</summary>
+            public string ST_SEZN_YMD;
+            /// <summary>請求締切・開始残高</summary>
+            public decimal ST_SEZN_KIN;
+        }
+
+        public static gtypSansyoInfo g_SansyoInfo;
+
         // アプリケーションの2重起動を防ぐ
         private static Mutex m_mutex;
 
