@@ -15,6 +15,9 @@ namespace MiteRio
         /// <summary>自プログラムのプログラムID</summary>
         public const string C_PG_ID = "LS31";
 
+        /// <summary>抽出条件</summary>
+        public static MDL_LS31_001.Joken m_Joken;
+
         // アプリケーションの2重起動を防ぐ
         private static Mutex m_mutex;
 
@@ -40,6 +43,7 @@ namespace MiteRio
                 Application.SetCompatibleTextRenderingDefault(false);
 
                 FK01.gstrPgID = C_PG_ID;
+                m_Joken.Initialize();
                 if (FK01.FK01_Initialize(true, ref strErr) != 0)
                 {
                     return;
