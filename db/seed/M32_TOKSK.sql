@@ -17,5 +17,14 @@ INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, SEQSK
 -- A billing customer with credit limits (F09 与信額自動更新 ends the temporary one, past its end date; the standing one runs to 2099).
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, SEQSK_CD, EIG_TNT_CD, YSN_T_DAY, YSN_T_GAK, YSN_R_DAY, YSN_R_GAK, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
 ('0001', '2005', '株式会社よしん商会', 'よしん商会', 'ﾖｼﾝｼｮｳｶｲ', '2005', '0001', '20990331', 3000000, '20240630', 5000000, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
+-- Customer master (M32): 4001 a complete billing party (closes on the 20th, collected by 01, carrier 01, sender 01),
+-- 4002 a branch billed to 4001 (its closing and collection settings are 4001's).
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, TOKSK_KM, KEISYO_NM, TUKA_CD, POST_NO, ADR1, TELNO, MAIL, URL,
+    EIG_TNT_CD, JIGYOU_CD, TAX_PROC_FL, GENKAKE_FL, OYA_FL, SEQSK_CD, SIME_TYPE, SIME_YMD1, KAISYU_CD1, CHUKET_MD, HONKET_MD,
+    MIT_PRN_FL, NHN_PRN_FL, SEK_PRN_FL, TKA_KAKE_RATE, JIDO_HIKI_KOZA_FL, JIDO_KOZA_SYU, UNSOU_CD, SOUFU_CD, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', '4001', '株式会社あおば商事', '本社', 'あおば商事', 'ｱｵﾊﾞｼｮｳｼﾞ', '御中', 'JPY', '100-0001', '東京都千代田区丸の内1-1', '03-1111-4001', 'info@aoba.example.jp', 'http://aoba.example.jp',
+    '0001', '01', 1, 1, 1, '4001', 0, 20, '01', '', '', 1, 1, 1, 100, 1, 1, '01', '01', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
+('0001', '4002', '株式会社あおば商事', '横浜支店', 'あおば横浜', 'ｱｵﾊﾞﾖｺﾊﾏ', '御中', 'JPY', '220-0001', '神奈川県横浜市西区1-1', '045-111-4002', '', '',
+    '0001', '01', 1, 1, 0, '4001', 0, 20, '01', '', '', 1, 1, 1, 100, 1, 1, '', '', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
 -- Customers billed under their own code are billing parties (請求先として使用: OYA_FL 1).
 UPDATE M32_TOKSK SET OYA_FL = 1 WHERE TOKSK_CD = SEQSK_CD;

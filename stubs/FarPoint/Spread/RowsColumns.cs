@@ -77,6 +77,22 @@ namespace FarPoint.Win.Spread
         internal override Axis Axis => Area.ColAxis;
         internal override StyleData StyleOf(int i) => Area.ColStyle(i);
         public float Width { get => Axis.SizeOf(First); set => SetItem(x => x.Size = value); }
+        /// <summary>The text of the column's cell in the header's bottom row: setting it replaces what that cell held.</summary>
+        public new string Label
+        {
+            get => base.Label;
+            set
+            {
+                base.Label = value;
+                var head = Sheet.Model.ColHeader;
+                if (First >= 0 && head.RowAxis.Count > 0)
+                    for (int c = First; c <= Last; c++)
+                    {
+                        var cd = head.Find(head.RowAxis.Count - 1, c);
+                        if (cd != null) cd.Value = null;
+                    }
+            }
+        }
         /// <summary>Name of the data field the column would show when the sheet is bound.</summary>
         public string DataField { get => Item.DataField ?? ""; set => SetItem(x => x.DataField = value); }
     }
