@@ -95,7 +95,7 @@ Friend Module DataSql
             Select Case SqlRead(PI_Com01, "SELECT " & PI_CdCol & " FROM " & PI_Table & " WHERE KAISYA_CD = @P1 AND LOWER(" & PI_CdCol &
                                 ") = LOWER(@P2) AND " & PI_CdCol & " <> @P2", ds, gstrKaiCd, PI_Cd)
                 Case Com01Def.Com01Err.Ok
-                    PO_ErrMsg = PI_What & "[" & CStr(ds.Tables(0).Rows(0)(0)) & "]が既に登録されています。大文字・小文字だけが違うコードは登録できません。"
+                    '文言は呼び出し側が出す (PO_ErrMsg は空のまま)
                     Return -100
                 Case Com01Def.Com01Err.Inv
                     Return 0

@@ -56,7 +56,7 @@ Public Module FK04
         End Try
     End Function
 
-    ''' <summary>一覧をコンボに詰め、先頭の項目を選ぶ (PI_AddBlank なら先頭に空行)。</summary>
+    ''' <summary>一覧をコンボに詰める (PI_AddBlank なら先頭に空行)。</summary>
     Private Sub FillCombos(ByVal PI_AddBlank As Boolean, ByVal PI_Rows As List(Of KeyValuePair(Of String, String)), ByVal PI_Combos() As Object)
         If PI_Combos Is Nothing Then Exit Sub
         For Each cbo As Object In PI_Combos
@@ -66,8 +66,8 @@ Public Module FK04
             For Each kv As KeyValuePair(Of String, String) In PI_Rows
                 cbo.AddList(kv.Value, kv.Key)
             Next
-            '得意先・仕入先登録は詰めた直後に選択中の項目 (「全て」の空行) を読む
-            If CInt(cbo.Items.Count) > 0 Then cbo.SelectedIndex = 0
+            ' 作った一覧は先頭 (空行があれば空行) を選んでおく (画面は選択を読む)
+            If cbo.Items.Count > 0 Then cbo.SelectedIndex = 0
         Next
     End Sub
 
