@@ -27,7 +27,7 @@ Partial Class FRM_M52_001
 
             ' Redisplays whichever panel, list or detail, was current when the background update
             ' started.
-            If m_curTaisyo = enumTaisyo.Itiran Then
+            If m_curTaisyo = enmTaisyo.Itiran Then
                 Call ShowItiranPanel()                  '共通マスタ一覧表示
             Else
                 Call ShowKobetuPanel("")
@@ -73,79 +73,79 @@ Partial Class FRM_M52_001
         ' Every list is cleared before it is filled, so calling this method again replaces the
         ' entries instead of appending duplicates.
         curList.Clear()
-        typVal.value = CStr(enumKngHsuFl.KIRISUTE)
+        typVal.value = CStr(genmKngHsuFl.Kiritui)
         typVal.nm = "切り捨て"
         curList.Add(typVal)
-        typVal.value = CStr(enumKngHsuFl.KIRIAGE)
+        typVal.value = CStr(genmKngHsuFl.Kiriage)
         typVal.nm = "切り上げ"
         curList.Add(typVal)
-        typVal.value = CStr(enumKngHsuFl.SISYAGONYU)
+        typVal.value = CStr(genmKngHsuFl.Sisyagonyu)
         typVal.nm = "四捨五入"
         curList.Add(typVal)
 
         '-- 掛率色付け --'
         curList = m_listKakerituYouhi
         curList.Clear()
-        typVal.value = CStr(enumYouhi.HUYOU)
+        typVal.value = CStr(genmKakerituYouhi.NotNeed)
         typVal.nm = "不要"
         curList.Add(typVal)
-        typVal.value = CStr(enumYouhi.HITSUYOU)
+        typVal.value = CStr(genmKakerituYouhi.Need)
         typVal.nm = "必要"
         curList.Add(typVal)
 
         '-- 在庫管理要否 --'
         curList = m_listZaikoYouhi
         curList.Clear()
-        typVal.value = CStr(enumYouhi.HUYOU)
+        typVal.value = CStr(genmZaikoYouhi.NotNeed)
         typVal.nm = "不要"
         curList.Add(typVal)
-        typVal.value = CStr(enumYouhi.HITSUYOU)
+        typVal.value = CStr(genmZaikoYouhi.Need)
         typVal.nm = "必要"
         curList.Add(typVal)
 
         '--  棚卸単価の計算方法
         curList = m_listTanaHou
         curList.Clear()
-        typVal.value = CStr(enumTanakaHouhou.HYOJUN)
+        typVal.value = CStr(genmTanaHou.Hyoujun_Genka)
         typVal.nm = "標準原価"
         curList.Add(typVal)
-        typVal.value = CStr(enumTanakaHouhou.SISYA)
+        typVal.value = CStr(genmTanaHou.Saisyuu_Sire)
         typVal.nm = "最終仕入"
         curList.Add(typVal)
-        typVal.value = CStr(enumGenkaHouhou.SOKO0)
+        typVal.value = CStr(genmTanaHou.SouIdou_Heikin)
         typVal.nm = "倉庫別移動平均"
         curList.Add(typVal)
 
         '--  原単価の計算方法
         curList = m_listGenkaHou
         curList.Clear()
-        typVal.value = CStr(enumGenkaHouhou.HYOJUN)
+        typVal.value = CStr(genmGenkaHou.Hyoujun_Genka)
         typVal.nm = "標準原価"
         curList.Add(typVal)
-        typVal.value = CStr(enumGenkaHouhou.SISYA)
+        typVal.value = CStr(genmGenkaHou.Saisyuu_Sire)
         typVal.nm = "最終仕入"
         curList.Add(typVal)
-        typVal.value = CStr(enumGenkaHouhou.SOKO0)
+        typVal.value = CStr(genmGenkaHou.SoukoMovingAvg)
         typVal.nm = "倉庫別移動平均"
         curList.Add(typVal)
 
         '-- 予定数量の要否 --'
         curList = m_listYoteiSurYouhi
         curList.Clear()
-        typVal.value = CStr(enumYouhi.HUYOU)
+        typVal.value = CStr(genmYoteiSurYouhi.NotNeed)
         typVal.nm = "不要"
         curList.Add(typVal)
-        typVal.value = CStr(enumYouhi.HITSUYOU)
+        typVal.value = CStr(genmYoteiSurYouhi.Need)
         typVal.nm = "必要"
         curList.Add(typVal)
 
         '-- 列No.1単価 --'
         curList = m_listTankaFl
         curList.Clear()
-        typVal.value = CStr(enumTankaFl.SURYO)
+        typVal.value = CStr(genmTankaFl.parSur)
         typVal.nm = "数量"
         curList.Add(typVal)
-        typVal.value = CStr(enumTankaFl.CASE)
+        typVal.value = CStr(genmTankaFl.parCase)
         typVal.nm = "ケース"
         curList.Add(typVal)
 
@@ -262,10 +262,10 @@ Partial Class FRM_M52_001
         curList = m_listSiyoKbn
         curList.Clear()
 
-        typVal.value = CStr(enumSiyoKubun.SiyouSuru)
+        typVal.value = CStr(genmSiyoKbn.SiyoOn)
         typVal.nm = "使用する"
         curList.Add(typVal)
-        typVal.value = CStr(enumSiyoKubun.SiyouSinai)
+        typVal.value = CStr(genmSiyoKbn.SiyoOff)
         typVal.nm = "使用しない"
         curList.Add(typVal)
 
@@ -508,7 +508,7 @@ Partial Class FRM_M52_001
         ' Key code 13 is Enter.
         If e.KeyCode = 13 Then
             ' A selected item must exist here; its Tag is read without a check.
-            If CInt(cboZaikoYouhi.SelectedItem.Tag) = enumYouhi.HITSUYOU Then
+            If CInt(cboZaikoYouhi.SelectedItem.Tag) = genmZaikoYouhi.Need Then
                 If txtSoukoCd.Text <> "" Then
                     Me.SelectNextControl(txtSoukoCd, True, True, True, True)
                 Else
@@ -565,7 +565,7 @@ Partial Class FRM_M52_001
             chkKariHjoFl.BackColor = System.Drawing.Color.Transparent                 '費用科目表示の場合一括消し込みフラグは有効
 
             '-- 在庫管理要否初期値 --'
-            cboZaikoYouhi.SelectedIndex = GetValListIdx(m_listZaikoYouhi, CStr(enumYouhi.HUYOU))
+            cboZaikoYouhi.SelectedIndex = GetValListIdx(m_listZaikoYouhi, CStr(genmZaikoYouhi.NotNeed))
 
             '-- 倉庫在庫管理を強制使用不要  --'
             cboZaikoYouhi.ReadOnly = True
