@@ -483,20 +483,21 @@ Public Module FKDef
         Need = 1
     End Enum
 
-    ''' <summary>原価法 (0:標準原価 1:最終仕入 2:総移動平均 3:倉庫別移動平均)</summary>
+    ''' <summary>原価法 (0:標準原価 1:最終仕入 12:倉庫別移動平均; 030 の取込チェックと D51 が読む値)</summary>
     Public Enum genmGenkaHou As Integer
         Hyoujun_Genka = 0
         StandardCost = 0
         Saisyuu_Sire = 1
         LastSir = 1
-        SouIdou_Heikin = 2
-        SoukoMovingAvg = 3
+        SouIdou_Heikin = 12
+        SoukoMovingAvg = 12
     End Enum
 
+    ''' <summary>棚卸評価法 (0:標準原価 1:最終仕入 12:倉庫別移動平均)</summary>
     Public Enum genmTanaHou As Integer
         Hyoujun_Genka = 0
         Saisyuu_Sire = 1
-        SouIdou_Heikin = 2
+        SouIdou_Heikin = 12
     End Enum
 
     ''' <summary>M52_HIN.TANA_HOU: 0 標準原価、1 最終仕入、12 倉庫移動平均</summary>
