@@ -327,7 +327,9 @@ Public Class CLS_M52_Hin
                     Exit Try
             End Select
             For Each dr As DataRow In ds.Tables(0).Rows
-                PO_DataList.Add(SetToStruct(dr))
+                Dim rec As gtypHin = SetToStruct(dr)
+                rec.denCount = FncDenCount(rec.CD)      '伝票で使われていれば諸経費区分は変えられない (商品登録)
+                PO_DataList.Add(rec)
             Next
             GetHin = 0
         Catch ex As Exception
