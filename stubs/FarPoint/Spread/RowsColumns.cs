@@ -46,7 +46,22 @@ namespace FarPoint.Win.Spread
         public int Index => First;
         public bool Visible { get => Item.Visible; set => SetItem(x => x.Visible = value); }
         public bool Resizable { get => Item.Resizable ?? Axis.Default.Resizable ?? true; set => SetItem(x => x.Resizable = value); }
-        public string Label { get => Item.Label ?? ""; set => SetItem(x => x.Label = value); }
+        /// <summary>The text of the header's last row (last column for rows): it replaces a value put in that header cell before.</summary>
+        public string Label
+        {
+            get => Item.Label ?? "";
+            set
+            {
+                SetItem(x => x.Label = value);
+                if (First < 0) return;
+                for (int i = First; i <= Last; i++)
+                {
+                    var cd = this is Column ? Sheet.Model.ColHeader.Find(Sheet.Model.ColHeader.RowAxis.Count - 1, i)
+                                            : Sheet.Model.RowHeader.Find(i, Sheet.Model.RowHeader.ColAxis.Count - 1);
+                    if (cd != null) cd.Value = null;
+                }
+            }
+        }
         public object Tag { get => Item.Tag; set => SetItem(x => x.Tag = value); }
 
         public Color BackColor { get => Own.BackColor ?? Base.BackColor ?? Color.Empty; set => SetStyle(s => s.BackColor = value); }
