@@ -18,7 +18,7 @@ Public Class FRM_FK19
     Public Sub New()
         lblMsg = New Label With {.AutoSize = True, .Location = New Point(14, 16), .Text = "在庫管理する商品を、指定した倉庫に登録します"}
         lblSouko = New Label With {.AutoSize = True, .Location = New Point(22, 52), .Text = "倉庫"}
-        lblSoukoRm = New Label With {.AutoSize = True, .Location = New Point(150, 52), .Text = ""}
+        lblSoukoRm = New Label With {.AutoSize = False, .Location = New Point(150, 52), .Size = New Size(250, 16), .Text = ""}
         txtSoukoCd = New Ctl_GcCdBox With {.Name = "txtSoukoCd", .Location = New Point(80, 49), .Size = New Size(60, 19),
                                            .Format = "Aa9#", .MaxLength = 4, .MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte,
                                            .ImeMode = ImeMode.Disable, .TabIndex = 1,
@@ -87,8 +87,8 @@ Public Class FRM_FK19
             " ST_KAZN_KIN_NUKI, SYR_YMD, SYR_SUR, SYR_JUR, SYR_KIN_NUKI, TRK_YMD, MNT_YMD, INPMAN, CNTER)" &
             " SELECT HN.KAISYA_CD, @P2, HN.HIN_CD, 0, 0, 0, '', 0, 0, 0, '', 0, 0, 0, @P3, @P3, @P4, 0 FROM M52_HIN AS HN" &
             " WHERE HN.KAISYA_CD = @P1 AND HN.ZAIKO_YOUHI = @P5" &
-            " AND NOT EXISTS (SELECT * FROM M53_SOUKO_HIN AS SH WHERE SH.KAISYA_CD = HN.KAISYA_CD AND SH.SOUKO_CD = @P2 AND SH.HIN_CD = HN.HIN_CD)"
-        Select Case gcnnMain.RunSql(sql, PO_Count, gstrKaiCd, PI_SoukoCd, Date.Parse(gcnnMain.GetSvrTime(False), Globalization.DateTimeFormatInfo.InvariantInfo), gstrInpMan, CInt(genmZaikoYouhi.Need))
+            " AND NOT EXISTS (SELECT * FROM M53_SOUKO_HIN AS SH WHERE SH.KAISYA_CD = HN.KAISYA_CD AND SH.SOUKO_CD = @P6 AND SH.HIN_CD = HN.HIN_CD)"
+        Select Case gcnnMain.RunSql(sql, PO_Count, gstrKaiCd, PI_SoukoCd, Date.Parse(gcnnMain.GetSvrTime(False), Globalization.DateTimeFormatInfo.InvariantInfo), gstrInpMan, CInt(genmZaikoYouhi.Need), PI_SoukoCd)
             Case Com01Def.Com01Err.Ok
                 Return 0
             Case Com01Def.Com01Err.LockErr
