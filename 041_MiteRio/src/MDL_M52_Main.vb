@@ -1,4 +1,5 @@
 Imports System.Threading
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("M52.Tests")>
 ''' <summary>
 ''' 商品マスタメンテ用スタートアップ
 ''' </summary>
