@@ -1,229 +1,198 @@
-Imports ClosedXML.Excel
+Imports AdvanceSoftware.VBReport8
 
 ''' <summary>
-''' [FRM_M52_002] 商品の出力 (F10 印刷､出力)。チェックした項目の商品マスタ一覧を、商品コード順に
-''' Excel ブック (.xlsx) かテキスト (CSV, Shift_JIS) に出力する。区分の項目は選択リストの名称で出す。
+''' 商品 印刷、出力 (F10): コードの範囲の商品を、商品一覧 (Xls/FkHb_ListFmtM52_商品一覧.xlsx) で
+''' 印刷 (プレビューから) またはエクセル出力し、またはテキスト (CSV、Shift_JIS) に出力する。
 ''' </summary>
 Public Class FRM_M52_002
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents lblKoumoku As Label
-    Friend WithEvents chkLstKoumoku As CheckedListBox
-    Friend WithEvents grpOutType As GroupBox
-    Friend WithEvents radExcel As RadioButton
-    Friend WithEvents radText As RadioButton
-    Friend WithEvents btnOK As Button
-    Friend WithEvents btnCancel As Button
+    Private Const C_GAMEN_NAME As String = "商品 印刷、出力"
+    Private Const C_XLS_SHEET_NM As String = "商品一覧"
+    Private Const C_XLS_FILE_NM As String = "FkHb_ListFmtM52_商品一覧.xlsx"
+    Private Const C_PAGE_ROW As Integer = 40        '1ページの行数
+    Private Const C_START_ROW As Integer = 4        '明細の始まる行
 
-    ''' <summary>出力項目 (チェック状態は chkLstKoumoku)</summary>
-    Public m_Koumoku As New List(Of MstDef.gtypMstListKoumoku)
-    ''' <summary>名称で出す区分の項目とその選択リスト</summary>
-    Private m_ValList As New Dictionary(Of String, List(Of MstDef.gtypValList))
+    Friend ReadOnly txtCdFr As Ctl_GcCdBox = New Ctl_GcCdBox With {.Name = "txtCdFr", .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin, .ImeMode = ImeMode.Disable}
+    Friend ReadOnly txtCdTo As Ctl_GcCdBox = New Ctl_GcCdBox With {.Name = "txtCdTo", .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin, .ImeMode = ImeMode.Disable}
+    Private WithEvents btnPrint As New Button With {.Name = "btnPrint"}
+    Private WithEvents btnExcel As New Button With {.Name = "btnExcel"}
+    Private WithEvents btnText As New Button With {.Name = "btnText"}
+    Private WithEvents btnClose As New Button With {.Name = "btnClose"}
+    Private ReadOnly XlsxReport1 As New CellReport()
 
     Public Sub New()
-        lblKoumoku = New Label With {.AutoSize = True, .Location = New Point(14, 12), .Text = "出力する項目"}
-        chkLstKoumoku = New CheckedListBox With {.Name = "chkLstKoumoku", .Location = New Point(14, 32), .Size = New Size(300, 330),
-                                                 .CheckOnClick = True, .TabIndex = 1}
-        grpOutType = New GroupBox With {.Text = "出力形式", .Location = New Point(330, 26), .Size = New Size(170, 80)}
-        radExcel = New RadioButton With {.Name = "radExcel", .Text = "Excel", .Location = New Point(14, 22), .AutoSize = True, .Checked = True, .TabIndex = 2}
-        radText = New RadioButton With {.Name = "radText", .Text = "テキスト (CSV)", .Location = New Point(14, 48), .AutoSize = True, .TabIndex = 3}
-        grpOutType.Controls.AddRange(New Control() {radExcel, radText})
-        btnOK = New Button With {.Name = "btnOK", .Text = "出力(F5)", .Location = New Point(330, 300), .Size = New Size(170, 26), .TabIndex = 4}
-        btnCancel = New Button With {.Name = "btnCancel", .Text = "閉じる(Esc)", .Location = New Point(330, 334), .Size = New Size(170, 26), .TabIndex = 5,
-                                     .DialogResult = DialogResult.Cancel}
-        For Each btn As Button In {btnOK, btnCancel}
-            btn.BackColor = Color.FromArgb(51, 153, 153)
-            btn.ForeColor = Color.White
-        Next
-        Controls.AddRange(New Control() {lblKoumoku, chkLstKoumoku, grpOutType, btnOK, btnCancel})
-        Me.Name = "FRM_M52_002"
-        Me.Text = "商品登録－印刷、出力"
-        Me.Font = New Font("ＭＳ ゴシック", 9.75!)
-        Me.BackColor = Color.FromArgb(240, 245, 240)
-        Me.ClientSize = New Size(516, 376)
-        Me.FormBorderStyle = FormBorderStyle.FixedSingle
+        MyBase.New()
+        Me.Text = C_GAMEN_NAME
+        Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.KeyPreview = True
-        Me.CancelButton = btnCancel
+        Me.ShowInTaskbar = False
         Me.StartPosition = FormStartPosition.CenterParent
+        Me.ClientSize = New Size(470, 150)
+        Me.KeyPreview = True
 
-        MakeKoumoku()
-        For Each k As MstDef.gtypMstListKoumoku In m_Koumoku
-            chkLstKoumoku.Items.Add(k.JpnColNm, k.checked)
+        Dim top As Integer = 16
+        For Each p In New Tuple(Of String, Ctl_GcCdBox)() {Tuple.Create("商品コード(から)", txtCdFr), Tuple.Create("商品コード(まで)", txtCdTo)}
+            Dim cap As New Label With {.Text = p.Item1, .TextAlign = ContentAlignment.MiddleLeft}
+            cap.SetBounds(14, top, 130, 22)
+            p.Item2.SetBounds(150, top, 120, 22)
+            p.Item2.MaxLength = 14
+            Dim lbl As New Label With {.TextAlign = ContentAlignment.MiddleLeft}
+            lbl.SetBounds(276, top, 180, 22)
+            p.Item2.orgLabelRm = lbl
+            Me.Controls.AddRange(New Control() {cap, p.Item2, lbl})
+            top += 30
         Next
+        btnPrint.Text = "印刷(F5)"
+        btnExcel.Text = "ｴｸｾﾙ出力(F6)"
+        btnText.Text = "ﾃｷｽﾄ出力(F7)"
+        btnClose.Text = "閉じる"
+        Dim x As Integer = 14
+        For Each b As Button In New Button() {btnPrint, btnExcel, btnText, btnClose}
+            b.SetBounds(x, 106, 104, 30)
+            x += 112
+        Next
+        Me.Controls.AddRange(New Control() {btnPrint, btnExcel, btnText, btnClose})
+        Me.CancelButton = btnClose
+        AddHandler XlsxReport1.Error, Sub(s, e) Com02_JudgeVBReportError(CType(s, CellReport), e)
     End Sub
 
-    '出力項目の一覧 (一覧表示の列見出しと同じ名称)
-    Private Sub MakeKoumoku()
-        Dim txt As MstDef.defMstListExcelFormat = MstDef.defMstListExcelFormat.xlText
-        Dim num As MstDef.defMstListExcelFormat = MstDef.defMstListExcelFormat.xlGeneral
-        AddKoumoku("HIN_CD", "商品コード", txt)
-        AddKoumoku("HIN_NM", "品名", txt)
-        AddKoumoku("HIN_NM2", gstrKIKAKU_TITLE, txt)
-        AddKoumoku("HIN_KM", "カナ", txt)
-        AddKoumoku("HIN_RM", "略名", txt)
-        AddKoumoku("TANI_NM", "単位", txt)
-        AddKoumoku("JIGYOU_CD", "事業所", txt)
-        AddKoumoku("JAN_CD", "JANコード", txt)
-        AddKoumoku("ZAIKO_YOUHI", "在庫管理要否", txt, MDL_M52_Main.m_listZaikoYouhi)
-        AddKoumoku("SOUKO_CD", "倉庫", txt)
-        AddKoumoku("HIN_BNR_CD1", gstrHIN_BNR1, txt)
-        AddKoumoku("HIN_BNR_CD2", gstrHIN_BNR2, txt)
-        AddKoumoku("HIN_BNR_CD3", gstrHIN_BNR3, txt)
-        AddKoumoku("HIN_BNR_CD4", gstrHIN_BNR4, txt)
-        AddKoumoku("HIN_BNR_CD5", gstrHIN_BNR5, txt)
-        AddKoumoku("HIN_BNR_CD6", gstrHIN_BNR6, txt)
-        AddKoumoku("TUKA_CD", "通貨", txt)
-        AddKoumoku("KAZEI_URICD", "課税区分(売上)", txt, MDL_M52_Main.m_listKazeiUri)
-        AddKoumoku("KAZEI_SIRCD", "課税区分(仕入)", txt, MDL_M52_Main.m_listKazeiSir)
-        AddKoumoku("KNG_HSU_FL", "金額端数区分", txt, MDL_M52_Main.m_listKngHsuFl)
-        AddKoumoku("KAKERITU_YOUHI", "掛率使用要否", txt, MDL_M52_Main.m_listKakerituYouhi)
-        AddKoumoku("TANA_HOU", "棚卸評価法", txt, MDL_M52_Main.m_listTanaHou)
-        AddKoumoku("GENKA_HOU", "売上原価計算法", txt, MDL_M52_Main.m_listGenkaHou)
-        AddKoumoku("TANKA_FL", "単価区分", txt, MDL_M52_Main.m_listTankaFl)
-        AddKoumoku("TOKSK_CD", "得意先", txt)
-        AddKoumoku("SIRSK_CD", "仕入先", txt)
-        AddKoumoku("TANI_JUR", "単位重量", num, Nothing, gKetaJUR_SYOSU_DISP)
-        AddKoumoku("HIRI_SUR", "標準入数", num)
-        AddKoumoku("HATU_LOTTO", "発注ﾛｯﾄ", num)
-        AddKoumoku("LEAD_TIME", "ﾘｰﾄﾞﾀｲﾑ", num)
-        AddKoumoku("HGEN_TNK_NUKI", "標準原価単価(税抜)", num, Nothing, gKetaTANKA_SYOSU_DISP)
-        AddKoumoku("HURI_TNK_NUKI", "標準売上単価(抜)", num, Nothing, gKetaTANKA_SYOSU_DISP)
-        AddKoumoku("HURI_TNK_KOMI", "標準売上単価(込)", num, Nothing, gKetaTANKA_SYOSU_DISP)
-        AddKoumoku("URI_TNK1_NUKI", "売上単価１(抜)", num, Nothing, gKetaTANKA_SYOSU_DISP)
-        AddKoumoku("URI_TNK2_NUKI", "売上単価２(抜)", num, Nothing, gKetaTANKA_SYOSU_DISP)
-        AddKoumoku("URI_TNK3_NUKI", "売上単価３(抜)", num, Nothing, gKetaTANKA_SYOSU_DISP)
-        AddKoumoku("URI_TNK4_NUKI", "売上単価４(抜)", num, Nothing, gKetaTANKA_SYOSU_DISP)
-        AddKoumoku("HSIR_TNK_NUKI", "標準仕入単価(抜)", num, Nothing, gKetaTANKA_SYOSU_DISP)
-        AddKoumoku("HSIR_TNK_KOMI", "標準仕入単価(込)", num, Nothing, gKetaTANKA_SYOSU_DISP)
-        AddKoumoku("BIKOU", "備考", txt)
-        AddKoumoku("BIKOU2", "備考2", txt)
-        AddKoumoku("BIKOU3", "備考3", txt)
-        AddKoumoku("GAZO_PATH", "画像", txt)
-        AddKoumoku("SIYO_KBN", "使用区分", txt, MDL_M52_Main.m_listSiyoKbn)
+    Private Sub FRM_M52_002_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
+        Select Case e.KeyCode
+            Case Keys.F5 : e.Handled = True : btnPrint.PerformClick()
+            Case Keys.F6 : e.Handled = True : btnExcel.PerformClick()
+            Case Keys.F7 : e.Handled = True : btnText.PerformClick()
+        End Select
     End Sub
 
-    Private Sub AddKoumoku(ByVal PI_Col As String, ByVal PI_Nm As String, ByVal PI_Type As MstDef.defMstListExcelFormat,
-                           Optional ByVal PI_List As List(Of MstDef.gtypValList) = Nothing, Optional ByVal PI_Keta As Integer = 0)
-        Dim k As New MstDef.gtypMstListKoumoku
-        k.Initialize()
-        k.SqlColNm = PI_Col
-        k.JpnColNm = If(Trim(PI_Nm) = "", PI_Col, PI_Nm)
-        k.XlsDataType = PI_Type
-        k.SyosuKeta = PI_Keta
-        k.FormatStr = If(PI_Type = MstDef.defMstListExcelFormat.xlText, "@", "#,##0" & If(PI_Keta > 0, "." & New String("0"c, PI_Keta), ""))
-        k.checked = True
-        m_Koumoku.Add(k)
-        If PI_List IsNot Nothing Then m_ValList(PI_Col) = PI_List
-    End Sub
+    ' 範囲の商品 (コード順)。0:正常 15:該当なし -255:エラー
+    Friend Function ReadHin(ByRef PO_List As List(Of CLS_M52_Hin.gtypHin), ByRef PO_ErrMsg As String) As Integer
+        Dim cls As New CLS_M52_Hin(gcnnMain)
+        cls.m_Joken.Cd1 = txtCdFr.Text.Trim
+        cls.m_Joken.Cd2 = txtCdTo.Text.Trim
+        PO_List = New List(Of CLS_M52_Hin.gtypHin)
+        Dim rtn As Integer = cls.GetHin(PO_List, PO_ErrMsg)
+        If rtn = 15 Then PO_ErrMsg = "出力する商品がありません"
+        Return rtn
+    End Function
 
-    Private Sub FRM_M52_002_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
-        If e.KeyCode = Keys.F5 Then
-            e.Handled = True
-            btnOK_Click(Nothing, Nothing)
-        End If
-    End Sub
+    ' 一覧の列: 見出しと値
+    Private Shared ReadOnly C_COLS As String() = {"コード", "品名", "規格", "略名", "カナ", "単位", "在庫管理", "倉庫", "課税区分(売上)", "課税区分(仕入)",
+                                                  "標準原価単価", "標準売上単価", "標準仕入単価", "使用区分"}
 
-    Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
-        Dim strMsg As String = ""
-        Dim strPath As String = ""
-        Dim outType As MstDef.defMstOutListType = If(radExcel.Checked, MstDef.defMstOutListType.Excel, MstDef.defMstOutListType.Text)
+    Private Shared Function RowValues(ByVal PI_Rec As CLS_M52_Hin.gtypHin) As String()
+        Dim fmt As String = "#,##0" & If(gKetaTANKA_SYOSU_DISP > 0, "." & New String("0"c, gKetaTANKA_SYOSU_DISP), "")
+        With PI_Rec
+            Return New String() {.CD, .NM1, .NM2, .RM, .KM, .TANI_NM, MstDef.GetValListNm(m_listZaikoYouhi, .ZAIKO_YOUHI), .SOUKO_RM,
+                                 .KAZEI_URIRM, .KAZEI_SIRRM, .HGEN_TNK_NUKI.ToString(fmt), .HURI_TNK_NUKI.ToString(fmt), .HSIR_TNK_NUKI.ToString(fmt),
+                                 MstDef.GetValListNm(m_listSiyoKbn, .SIYO_KBN)}.Select(Function(v) If(v, "").Trim).ToArray
+        End With
+    End Function
 
-        If chkLstKoumoku.CheckedIndices.Count = 0 Then
-            MessageBox.Show("出力する項目を選択して下さい。", MDL_M52_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            Exit Sub
-        End If
-        Dim rtn As Integer
-        If outType = MstDef.defMstOutListType.Excel Then
-            rtn = Com08.COM08_ShowOpenFileDialog("商品一覧の出力先", "商品一覧.xlsx", gstrExeDirNm, strPath, strMsg)
-        Else
-            rtn = Com08.COM08_ShowOpenFileDialog_CSV("商品一覧の出力先", "商品一覧.csv", gstrExeDirNm, strPath, strMsg)
-        End If
-        If rtn = -1 Then Exit Sub
-
-        Me.Cursor = Cursors.WaitCursor
-        Try
-            If rtn = 0 Then
-                FK01_WriteOpeLog("出力", strPath)
-                rtn = FncOutput(outType, strPath, strMsg)
-            End If
-        Finally
-            Me.Cursor = Cursors.Default
-        End Try
-        If rtn <> 0 Then
-            MessageBox.Show(strMsg, MDL_M52_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-        Else
-            MessageBox.Show("商品一覧を出力しました。" & vbCrLf & strPath, MDL_M52_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Information)
-        End If
-    End Sub
-
-    ''' <summary>チェックした項目の商品一覧をファイルに書く。戻値 0:正常 15:該当なし -255:エラー</summary>
-    Public Function FncOutput(ByVal PI_Type As MstDef.defMstOutListType, ByVal PI_Path As String, ByRef PO_ErrMsg As String) As Integer
-        Dim cols As New List(Of MstDef.gtypMstListKoumoku)
-        Dim ds As New DataSet
-        PO_ErrMsg = ""
-        Try
-            For i As Integer = 0 To m_Koumoku.Count - 1
-                If chkLstKoumoku.GetItemChecked(i) Then cols.Add(m_Koumoku(i))
+    ' 商品一覧の帳票を XlsxReport1 に作る
+    Friend Function MakeReport(ByVal PI_List As List(Of CLS_M52_Hin.gtypHin)) As Integer
+        With XlsxReport1
+            .FileName = IO.Path.Combine(gstrXlsDirNm, C_XLS_FILE_NM)
+            .Report.Start(C_XLS_SHEET_NM)
+            .Report.File()
+            .Page.Start(C_XLS_SHEET_NM, "1")
+            .Page.Repeat(1, C_PAGE_ROW)
+            Dim count As Integer = 0
+            For i As Integer = 0 To PI_List.Count - 1
+                If count = 0 Then
+                    .Cell("**会社略名", 0, 0).Value = gstrKaiRyk
+                    .Cell("**作成日", 0, 0).Value = Now.ToString("yyyy/MM/dd") & "作成"
+                    .Cell("**条件", 0, 0).Value = "商品コード: " & txtCdFr.Text & " ～ " & txtCdTo.Text
+                End If
+                Dim vals() As String = RowValues(PI_List(i))
+                For c As Integer = 0 To C_COLS.Length - 1
+                    .Cell("**" & C_COLS(c), 0, count).Value = vals(c)
+                Next
+                count += 1
+                If count + C_START_ROW > C_PAGE_ROW AndAlso i < PI_List.Count - 1 Then
+                    .Page.Next(True)
+                    .Page.Repeat(1, C_PAGE_ROW)
+                    count = 0
+                End If
             Next
-            Dim sql As String = "SELECT " & String.Join(", ", cols.ConvertAll(Function(k) k.SqlColNm)) &
-                                " FROM M52_HIN WHERE KAISYA_CD = @P1 ORDER BY HIN_CD"
-            Select Case gcnnMain.ExecuteAdapter(sql, ds, "M52_HIN", gstrKaiCd)
-                Case Com01Def.Com01Err.Ok
-                Case Com01Def.Com01Err.Inv
-                    PO_ErrMsg = "出力する商品がありません。"
-                    Return 15
-                Case Else
-                    PO_ErrMsg = "商品マスタの読み込みに失敗しました。"
-                    Return -255
-            End Select
-            Dim dt As DataTable = ds.Tables("M52_HIN")
+            .Page.End()
+            .Report.End()
+        End With
+        Return 0
+    End Function
 
-            If PI_Type = MstDef.defMstOutListType.Excel Then
-                Using wb As New XLWorkbook()
-                    Dim ws As IXLWorksheet = wb.Worksheets.Add("商品一覧")
-                    For c As Integer = 0 To cols.Count - 1
-                        ws.Cell(1, c + 1).Value = cols(c).JpnColNm
-                        ws.Column(c + 1).Style.NumberFormat.Format = cols(c).FormatStr
-                        For r As Integer = 0 To dt.Rows.Count - 1
-                            Dim v As Object = CellValue(cols(c), dt.Rows(r)(c))
-                            If TypeOf v Is String Then ws.Cell(r + 2, c + 1).Value = CStr(v) Else ws.Cell(r + 2, c + 1).Value = CDec(v)
-                        Next
-                    Next
-                    ws.Row(1).Style.Font.Bold = True
-                    wb.SaveAs(PI_Path)
-                End Using
-            Else
-                Using sw As New System.IO.StreamWriter(PI_Path, False, System.Text.Encoding.GetEncoding(932))
-                    sw.WriteLine(String.Join(",", cols.ConvertAll(Function(k) Quote(k.JpnColNm))))
-                    For Each dr As DataRow In dt.Rows
-                        Dim vals As New List(Of String)
-                        For c As Integer = 0 To cols.Count - 1
-                            Dim v As Object = CellValue(cols(c), dr(c))
-                            vals.Add(If(TypeOf v Is String, Quote(CStr(v)), CDec(v).ToString(Globalization.CultureInfo.InvariantCulture)))
-                        Next
-                        sw.WriteLine(String.Join(",", vals))
-                    Next
-                End Using
+    Private Sub btnPrint_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnPrint.Click
+        OutReport(False)
+    End Sub
+
+    Private Sub btnExcel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnExcel.Click
+        OutReport(True)
+    End Sub
+
+    ' 印刷 (プレビュー) またはエクセル出力
+    Private Sub OutReport(ByVal PI_Excel As Boolean)
+        Dim strMsg As String = ""
+        Dim lst As List(Of CLS_M52_Hin.gtypHin) = Nothing
+        Try
+            Dim path As String = ""
+            If PI_Excel Then
+                If COM08_ShowOpenFileDialog("保存先のファイルを指定してください", C_XLS_SHEET_NM & ".xlsx",
+                                            Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), path, strMsg) <> 0 Then Exit Try
             End If
-            Return 0
+            If ReadHin(lst, strMsg) <> 0 Then Exit Try
+            FK01_WriteOpeLog(If(PI_Excel, "エクセル出力", "印刷"), "商品コード: " & txtCdFr.Text & " ～ " & txtCdTo.Text)
+            MakeReport(lst)
+            Using fmPrev As New FRM_COM01_Preview(C_XLS_SHEET_NM, If(PI_Excel, path, IO.Path.Combine(gstrMyTmpDirNm, C_XLS_SHEET_NM)), "")
+                fmPrev.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+                If PI_Excel Then
+                    fmPrev.ExcelOutDirect()
+                    strMsg = "出力しました" & vbCrLf & path
+                Else
+                    fmPrev.ShowDialog(Me)
+                End If
+            End Using
         Catch ex As Exception
-            PO_ErrMsg = "商品一覧を出力できませんでした。" & vbCrLf & ex.Message
-            Return -255
+            strMsg = ex.Message
+        Finally
+            If strMsg <> "" Then MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
+    End Sub
+
+    ' テキスト出力: 見出し行と商品の行の CSV (Shift_JIS)
+    Private Sub btnText_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnText.Click
+        Dim strMsg As String = ""
+        Dim lst As List(Of CLS_M52_Hin.gtypHin) = Nothing
+        Try
+            Dim path As String = ""
+            If COM08_ShowOpenFileDialog_CSV("保存先のファイルを指定してください", C_XLS_SHEET_NM & ".csv",
+                                            Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), path, strMsg) <> 0 Then Exit Try
+            If ReadHin(lst, strMsg) <> 0 Then Exit Try
+            FK01_WriteOpeLog("テキスト出力", "商品コード: " & txtCdFr.Text & " ～ " & txtCdTo.Text)
+            Dim lines As New List(Of String) From {CsvLine(C_COLS)}
+            For Each rec As CLS_M52_Hin.gtypHin In lst
+                lines.Add(CsvLine(RowValues(rec)))
+            Next
+            IO.File.WriteAllLines(path, lines, System.Text.Encoding.GetEncoding("shift_jis"))
+            strMsg = "出力しました" & vbCrLf & path
+        Catch ex As Exception
+            strMsg = ex.Message
+        Finally
+            If strMsg <> "" Then MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Try
+    End Sub
+
+    Private Shared Function CsvLine(ByVal PI_Vals() As String) As String
+        Return String.Join(",", PI_Vals.Select(Function(v) """" & v.Replace("""", """""") & """"))
     End Function
 
-    '出力する値: 区分は選択リストの名称、数値の項目は数値、ほかは文字列
-    Private Function CellValue(ByVal PI_Col As MstDef.gtypMstListKoumoku, ByVal PI_Val As Object) As Object
-        If IsDBNull(PI_Val) Then PI_Val = If(PI_Col.XlsDataType = MstDef.defMstListExcelFormat.xlText, "", CObj(0))
-        If m_ValList.ContainsKey(PI_Col.SqlColNm) Then Return MstDef.GetValListNm(m_ValList(PI_Col.SqlColNm), CStr(PI_Val).Trim)
-        If PI_Col.XlsDataType = MstDef.defMstListExcelFormat.xlText Then Return CStr(PI_Val).Trim
-        Return Math.Round(CDec(PI_Val), PI_Col.SyosuKeta)
-    End Function
+    Private Sub btnClose_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnClose.Click
+        Me.Close()
+    End Sub
 
-    Private Shared Function Quote(ByVal PI_Str As String) As String
-        Return """" & PI_Str.Replace("""", """""") & """"
-    End Function
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then XlsxReport1.Dispose()
+        MyBase.Dispose(disposing)
+    End Sub
 
 End Class

@@ -280,6 +280,7 @@ Public Class CLS_M52_Hin
     ' 名称は参照先マスタから読む
     Private Function FncSelect() As String
         Return "SELECT M.*" & _
+               " , " & FncDenCountSql() & " AS DEN_COUNT" & _
                " , (SELECT JIGYOU_RM FROM M20_JIGYOUSYO AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.JIGYOU_CD = M.JIGYOU_CD) AS JIGYOU_RM" & _
                " , (SELECT SOUKO_RM FROM M50_SOUKO AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.SOUKO_CD = M.SOUKO_CD) AS SOUKO_RM" & _
                " , (SELECT KAZEI_RM FROM M01_KAZEI_HD AS X WHERE X.KAISYA_CD = M.KAISYA_CD AND X.KAZEI = M.KAZEI_URICD) AS KAZEI_URIRM" & _
@@ -327,9 +328,7 @@ Public Class CLS_M52_Hin
                     Exit Try
             End Select
             For Each dr As DataRow In ds.Tables(0).Rows
-                Dim rec As gtypHin = SetToStruct(dr)
-                rec.denCount = FncDenCount(rec.CD)      '伝票で使われていれば諸経費区分は変えられない (商品登録)
-                PO_DataList.Add(rec)
+                PO_DataList.Add(SetToStruct(dr))
             Next
             GetHin = 0
         Catch ex As Exception
@@ -476,6 +475,7 @@ Public Class CLS_M52_Hin
         r.MNT_YMD = DrYmd(PI_Row, "MNT_YMD")
         r.INPMAN = DrStr(PI_Row, "INPMAN")
         r.CNTER = DrInt(PI_Row, "CNTER")
+        r.denCount = DrInt(PI_Row, "DEN_COUNT")     '伝票で使われていれば諸経費区分は変えられない (商品登録)
         Return r
     End Function
 
@@ -490,7 +490,6 @@ Public Class CLS_M52_Hin
             Select Case SqlRead(m_Com01, sql, ds, gstrKaiCd, NzStr(PI_Cd), CInt(PI_FindSiyoKbn))
                 Case Com01Def.Com01Err.Ok
                     PO_Data = SetToStruct(ds.Tables(0).Rows(0))
-                    PO_Data.denCount = FncDenCount(PO_Data.CD)
                     GetOneHin = 0
                 Case Com01Def.Com01Err.Inv
                     GetOneHin = 15
@@ -775,22 +774,13 @@ Public Class CLS_M52_Hin
         {"D32_SIR_BD", "HIN_CD", "仕入データ"},
         {"D62_PRD_BD", "HIN_CD", "生産データ"}}
 
-    ' この商品を使う伝票明細の数
-    Private Function FncDenCount(ByVal PI_Cd As String) As Integer
-        Dim ds As DataSet = Nothing
-        Dim n As Integer = 0
-        Try
-            For i As Integer = 0 To C_USED_BY.GetUpperBound(0)
-                If SqlRead(m_Com01, "SELECT COUNT(*) AS CNT FROM " & C_USED_BY(i, 0) & " WHERE KAISYA_CD = @P1 AND HIN_CD = @P2", ds, gstrKaiCd, PI_Cd) = Com01Def.Com01Err.Ok Then
-                    n += DrInt(ds.Tables(0).Rows(0), "CNT")
-                End If
-                ds.Dispose()
-                ds = Nothing
-            Next
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
-        Return n
+    ' この商品を使う伝票明細の数 (一覧の列 M.HIN_CD に対して)
+    Private Shared Function FncDenCountSql() As String
+        Dim parts As New List(Of String)
+        For i As Integer = 0 To C_USED_BY.GetUpperBound(0)
+            parts.Add("(SELECT COUNT(*) FROM " & C_USED_BY(i, 0) & " AS D WHERE D.KAISYA_CD = M.KAISYA_CD AND D.HIN_CD = M.HIN_CD)")
+        Next
+        Return "(" & String.Join(" + ", parts) & ")"
     End Function
 
 End Class

@@ -27,11 +27,13 @@ Public Class ProductMasterTests
         gstrPgID = "M52"
         gstrAddParam = New String() {""}
         gintKyokaKbn = KENGEN_ALL
+        Dim msg As String = ""
+        Assert.That(FK01_SetDirectories(TestContext.CurrentContext.TestDirectory, msg), [Is].EqualTo(0), msg)
         m_tmp = Path.Combine(Path.GetTempPath(), "M52Tests")
         Directory.CreateDirectory(m_tmp)
+        gstrMyTmpDirNm = m_tmp
         gstrMyPgIniFullPath = Path.Combine(m_tmp, "M52Test.ini")
         File.Delete(gstrMyPgIniFullPath)
-        Dim msg As String = ""
         Assert.That(FK01_GetUnyoInfoComm(msg), [Is].EqualTo(0), msg)
         CleanUp()
         m_msg = New ModalCatcher
@@ -190,6 +192,36 @@ Public Class ProductMasterTests
         Return p
     End Function
 
+    ''' <summary>Saves Mono's save dialog (a form with an accept button) under PI_Path when it opens.</summary>
+    Private Class SaveDialogDriver
+        Implements IDisposable
+        Private ReadOnly m_path As String
+        Private WithEvents m_timer As New Timer With {.Interval = 100}
+
+        Public Sub New(ByVal PI_Path As String)
+            m_path = PI_Path
+            m_timer.Start()
+        End Sub
+
+        Private Sub m_timer_Tick(sender As Object, e As EventArgs) Handles m_timer.Tick
+            Dim dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.AcceptButton IsNot Nothing AndAlso Not TypeOf f Is FRM_M52_001)
+            If dlg Is Nothing Then Exit Sub
+            Dim box As ComboBox = Boxes(dlg).FirstOrDefault(Function(c) c.Text.EndsWith(Path.GetExtension(m_path)))
+            If box Is Nothing Then Exit Sub
+            m_timer.Stop()
+            box.Text = m_path
+            dlg.AcceptButton.PerformClick()
+        End Sub
+
+        Private Shared Function Boxes(ByVal PI_Ctl As Control) As IEnumerable(Of ComboBox)
+            Return PI_Ctl.Controls.OfType(Of ComboBox).Concat(PI_Ctl.Controls.Cast(Of Control).SelectMany(Function(c) Boxes(c)))
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            m_timer.Dispose()
+        End Sub
+    End Class
+
     ''' <summary>Does PI_Action once to the modal dialog of type T when it opens (ShowDialog blocks the test).</summary>
     Private Class DialogDriver(Of T As Form)
         Implements IDisposable
@@ -333,30 +365,35 @@ Public Class ProductMasterTests
     <Test>
     Public Sub F10_WritesTheProductListAsTextAndExcel()
         Start()
+        Dim csv As String = Path.Combine(m_tmp, "商品一覧.csv")
+        Dim xlsx As String = Path.Combine(m_tmp, "商品一覧.xlsx")
+        File.Delete(csv)
+        File.Delete(xlsx)
         Using dlg As New FRM_M52_002
-            Dim csv As String = Path.Combine(m_tmp, "hin.csv")
-            Dim msg As String = ""
-            Assert.That(dlg.FncOutput(MstDef.defMstOutListType.Text, csv, msg), [Is].EqualTo(0), msg)
+            dlg.txtCdFr.Text = "000001"
+            dlg.txtCdTo.Text = "000012"
+            Using New SaveDialogDriver(csv)
+                dlg.GetType().GetMethod("btnText_Click", BF).Invoke(dlg, New Object() {Nothing, EventArgs.Empty})
+            End Using
             Dim lines() As String = File.ReadAllLines(csv, System.Text.Encoding.GetEncoding(932))
-            Assert.That(lines(0), Does.StartWith("""商品コード"",""品名"""))
-            Dim l3 As String = lines.First(Function(s) s.StartsWith("""000003"""))
-            Assert.That(l3, Does.Contain("""倉庫別移動平均"""))
-            Assert.That(l3, Does.Contain("," & 40D.ToString("F" & gKetaTANKA_SYOSU_DISP) & ","), "the standard cost as a number")
+            Assert.That(lines(0), Does.StartWith("""コード"",""品名"",""規格"""))
+            Assert.That(lines.Skip(1).Select(Function(l) l.Split(","c)(0)), [Is].EqualTo({"""000001""", """000002""", """000003""", """000011""", """000012"""}))
+            Dim l3 As String = lines(3)
+            Assert.That(l3, Does.Contain("""必要"",""本社"""), "stock management by name and the warehouse's name")
+            Assert.That(l3, Does.Contain("""" & 40D.ToString("#,##0" & If(gKetaTANKA_SYOSU_DISP > 0, "." & New String("0"c, gKetaTANKA_SYOSU_DISP), "")) & """"))
 
-            ' Only the checked items, in the Excel book.
-            For i As Integer = 2 To dlg.chkLstKoumoku.Items.Count - 1
-                dlg.chkLstKoumoku.SetItemChecked(i, False)
-            Next
-            Dim xlsx As String = Path.Combine(m_tmp, "hin.xlsx")
-            Assert.That(dlg.FncOutput(MstDef.defMstOutListType.Excel, xlsx, msg), [Is].EqualTo(0), msg)
+            Using New SaveDialogDriver(xlsx)
+                dlg.GetType().GetMethod("btnExcel_Click", BF).Invoke(dlg, New Object() {Nothing, EventArgs.Empty})
+            End Using
+            Assert.That(File.Exists(xlsx), [Is].True, Messages)
             Using wb As New XLWorkbook(xlsx)
-                Dim ws As IXLWorksheet = wb.Worksheet(1)
-                Assert.That(ws.Cell(1, 1).GetString, [Is].EqualTo("商品コード"))
-                Assert.That(ws.Cell(2, 1).GetString, [Is].EqualTo("000001"))
-                Assert.That(ws.Cell(2, 2).GetString, [Is].EqualTo("見本ボールペン 黒"))
-                Assert.That(ws.LastColumnUsed.ColumnNumber, [Is].EqualTo(2))
+                Dim ws As IXLWorksheet = wb.Worksheet("商品一覧")
+                Assert.That(ws.Cell("A3").GetString, [Is].EqualTo("コード"))
+                Assert.That({ws.Cell("A4").GetString, ws.Cell("B4").GetString, ws.Cell("A8").GetString}, [Is].EqualTo({"000001", "見本ボールペン 黒", "000012"}))
+                Assert.That(ws.Cell("A2").GetString, Does.Contain("000001 ～ 000012"))
             End Using
         End Using
+        Assert.That(Messages, Does.Contain("出力しました" & vbCrLf & csv))
     End Sub
 
     <Test>
