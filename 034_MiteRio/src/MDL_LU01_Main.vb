@@ -1,4 +1,5 @@
 Imports System.Threading
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("Fragments.Tests")>
 
 ''' <summary>
 ''' 売上明細表 スタートアップ。この部にあるのは詳細設定の画面 (FRM_LU01_002) だけなので、それを開く。
