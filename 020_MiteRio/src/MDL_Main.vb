@@ -95,6 +95,41 @@ Module MDL_Main
     Private m_mutex As System.Threading.Mutex
 #End Region
 
+    ''' <summary>
+    ''' 出荷経由・船名のダイアログ: 入力欄 (PI_Value の値)、これまでの売上伝票のその項目 (PI_Col) の一覧、OK・キャンセル。
+    ''' </summary>
+    Friend Sub LayoutUsedValueForm(ByVal PI_Form As Form, ByVal PI_Text As TextBox, ByVal PI_List As ListBox, ByVal PI_Ok As Button,
+                                   ByVal PI_Cancel As Button, ByVal PI_Col As String, ByVal PI_Value As String)
+        With PI_Form
+            .FormBorderStyle = FormBorderStyle.FixedDialog
+            .StartPosition = FormStartPosition.CenterParent
+            .MaximizeBox = False
+            .MinimizeBox = False
+            .AutoSize = True
+            .AutoSizeMode = AutoSizeMode.GrowAndShrink
+            .CancelButton = PI_Cancel
+        End With
+        PI_Text.Text = If(PI_Value, "")
+
+        Dim ds As New DataSet
+        If gcnnMain.ExecuteAdapter("SELECT DISTINCT " & PI_Col & " FROM D11_URI_HD WHERE KAISYA_CD = @P1 AND " & PI_Col & " <> '' ORDER BY " & PI_Col,
+                                   ds, "", gstrKaiCd) = Com01Def.Com01Err.Ok Then
+            For Each r As DataRow In ds.Tables(0).Rows
+                PI_List.Items.Add(CStr(r(0)).Replace(vbCrLf, " / "))
+            Next
+        End If
+
+        Dim pnl As New FlowLayoutPanel With {.FlowDirection = FlowDirection.TopDown, .AutoSize = True, .Padding = New Padding(10)}
+        pnl.Controls.Add(New Label With {.Text = PI_Form.Text, .AutoSize = True})
+        pnl.Controls.Add(PI_Text)
+        pnl.Controls.Add(New Label With {.Text = "これまでの" & PI_Form.Text & " (ダブルクリックで選択)", .AutoSize = True})
+        pnl.Controls.Add(PI_List)
+        Dim btns As New FlowLayoutPanel With {.AutoSize = True}
+        btns.Controls.AddRange({PI_Ok, PI_Cancel})
+        pnl.Controls.Add(btns)
+        PI_Form.Controls.Add(pnl)
+    End Sub
+
     ''' <summary>メインプロシージャー</summary>
     Public Sub Main()
         Dim strErrMsg As String = ""

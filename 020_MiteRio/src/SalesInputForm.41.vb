@@ -390,7 +390,7 @@ Partial Public Class SalesInputForm
             '# 請求確定処理を行っている日付以前の締日では登録できない
             If Trim(m_Seqsk.SEIQ_KAKUTEI_YMD) <> "" Then
                 Dim sKakuteiYmd As String = DateUtil.Com06_99toDD(m_Seqsk.SEIQ_KAKUTEI_YMD)
-                Dim sSimeYmd As String = txtSimeYmd.Text
+                Dim sSimeYmd As String = DateUtil.Com06_99toDD(txtSimeYmd.Text)
                 Dim sSimeYmdFmt As String = DateUtil.ToYMDFormat(txtSimeYmd.Text, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD)
 
                 ' These are ordinary string comparisons, valid only while both dates share the
@@ -407,7 +407,7 @@ Partial Public Class SalesInputForm
             If Trim(m_Seqsk.SEIQ_SIM_YMD) <> "" Then
 
                 Dim sSeiqSimYmd As String = DateUtil.Com06_99toDD(m_Seqsk.SEIQ_SIM_YMD)
-                Dim sSimeYmd As String = txtSimeYmd.Text
+                Dim sSimeYmd As String = DateUtil.Com06_99toDD(txtSimeYmd.Text)
                 Dim sSimeYmdDisp As String = ((CType(Me.txtSimeYmd, GrapeCity.Win.Editors.FieldsEditorControl)).DisplayText)
 
                 ' A billing close on or after this slip's closing date only warns; the user may

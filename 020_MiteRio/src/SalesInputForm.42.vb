@@ -135,7 +135,7 @@ Partial Public Class SalesInputForm
             '   if [現在の締日　<= 請求処理年月（SEIQ_KAKUTEI_YMD)] then　登録中止
             If (Trim(m_Seqsk.SEIQ_KAKUTEI_YMD) <> "") Then
                 Dim wKAKUTEI_YMD As String = DateUtil.Com06_99toDD(m_Seqsk.SEIQ_KAKUTEI_YMD)
-                Dim wSHIME_YMD2 As String = Me.txtSimeYmd.Text
+                Dim wSHIME_YMD2 As String = DateUtil.Com06_99toDD(Me.txtSimeYmd.Text)
                 Dim wShime_YMD2_view As String = DateUtil.ToYMDFormat(Me.txtSimeYmd.Text, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD)
                 ' Plain string comparison. It is correct only while both values share one
                 ' fixed-width digit format, so that text order equals date order. An equal date
@@ -153,7 +153,7 @@ Partial Public Class SalesInputForm
                 ' billing customer's record m_Seqsk, not with m_Toksk.
                 Dim wSHIME_YMD As String = DateUtil.Com06_99toDD(m_UriOld.SIME_YMD)
                 Dim wSHIME_YMD_view As String = DateUtil.ToYMDFormat(wSHIME_YMD, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD)
-                Dim wCHG_YMD As String = Me.txtSimeYmd.Text
+                Dim wCHG_YMD As String = DateUtil.Com06_99toDD(Me.txtSimeYmd.Text)
                 Dim wCHG_YMD_view As String = Me.txtSimeYmd.DisplayText
                 '***msg「前締」write
                 Select Case wShime_YMD2
@@ -560,7 +560,7 @@ Partial Public Class SalesInputForm
             '   if [現在の締日　<= 請求処理年月（SEIQ_KAKUTEI_YMD)] then　登録中止
             If (Trim(m_Seqsk.SEIQ_KAKUTEI_YMD) <> "") Then
                 Dim wKAKUTEI_YMD As String = DateUtil.Com06_99toDD(m_Seqsk.SEIQ_KAKUTEI_YMD)
-                Dim wSHIME_YMD2 As String = Me.txtSimeYmd.Text
+                Dim wSHIME_YMD2 As String = DateUtil.Com06_99toDD(Me.txtSimeYmd.Text)
                 Dim wShime_YMD2_view As String = DateUtil.ToYMDFormat(Me.txtSimeYmd.Text, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD)
                 ' Same fixed-width string comparison as in SubDataUpdate. An equal date also
                 ' blocks the save.

@@ -55,7 +55,7 @@ Partial Public Class SalesInputForm
                 ' Compares text, not dates. The order only holds while both values share the same
                 ' fixed-width date layout.
                 Dim sSeiq_Kakutei_YmdA As String = DateUtil.Com06_99toDD(m_Seqsk.SEIQ_KAKUTEI_YMD)
-                Dim sSeiq_Kakutei_YmdB As String = Me.txtSimeYmd.Text
+                Dim sSeiq_Kakutei_YmdB As String = DateUtil.Com06_99toDD(Me.txtSimeYmd.Text)
                 Dim sMsgSeiq_Kakutei_Ymd As String = DateUtil.ToYMDFormat(Me.txtSimeYmd.Text, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD)
 
                 ' If the billing confirmation date is on or after this slip's closing date, the
@@ -244,7 +244,7 @@ Partial Public Class SalesInputForm
             '請求確定処理の確認
             If Trim(m_Seqsk.SEIQ_KAKUTEI_YMD) <> "" Then
                 Dim sSeiq_Kakutei_YmdA As String = DateUtil.Com06_99toDD(m_Seqsk.SEIQ_KAKUTEI_YMD)
-                Dim sSeiq_Kakutei_YmdB As String = Me.txtSimeYmd.Text
+                Dim sSeiq_Kakutei_YmdB As String = DateUtil.Com06_99toDD(Me.txtSimeYmd.Text)
                 Dim sMsgSeiq_Kakutei_Ymd As String = DateUtil.ToYMDFormat(Me.txtSimeYmd.Text, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD)
 
                 ' Compared as text, as in SubDataDelete. A confirmed billing date on or after the

@@ -446,7 +446,7 @@ Partial Public Class SalesInputForm
                         End If
 
                         '　画面の売上日が税区分コードの施行日以降でない時
-                        If (txtDenYmd.Text < strSekou) Then
+                        If (DateUtil.Com06_99toDD(txtDenYmd.Text) < strSekou) Then
                             PO_ErrRow = iTopRow + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan
                             PO_ErrCol = m_SpdInfo.Fld(fldId.KAZEI_RM).Retu
                             PO_ErrMsg = "指定した税区分の施工日(" & Com06_DayFmt(strSekou) & ")より売上日が古い日付になっているため、登録できません。"
