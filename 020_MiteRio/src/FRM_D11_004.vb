@@ -86,7 +86,7 @@ Public Class FRM_D11_004
         With m_clsToksk.myData
             lblTokskNm.Text = .NM1.Trim
             If PI_SetKbn Then
-                cboTaxProcFl.SelectedIndex = Math.Max(0, Array.IndexOf(TaxProcFls, .TAX_PROC_FL))
+                cboTaxProcFl.SelectedIndex = Math.Max(0, Array.IndexOf(TaxProcFls, CType(.TAX_PROC_FL, FKDef.genmTaxProcFl)))
                 cboGenkakeFl.SelectedIndex = Math.Max(0, Array.IndexOf(GenkakeFls, .GENKAKE_FL))
             End If
         End With

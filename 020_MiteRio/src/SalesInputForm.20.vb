@@ -404,14 +404,14 @@ Partial Public Class SalesInputForm
 
                     '採番管理マスタからの制御
                     blnT = False
-                    ' On delete the range check uses JDATA_NO, whereas the edit branch uses
-                    ' DATA_NO. A MAX_NO of 0 again means there is no upper bound.
+                    ' As in the edit branch, the slip's DATA_NO is checked. A MAX_NO of 0 again
+                    ' means there is no upper bound.
                     If m_Saiban.MAX_NO <> 0 Then
-                        If m_Saiban.MIN_NO > m_UriNew.JDATA_NO OrElse m_UriNew.JDATA_NO > m_Saiban.MAX_NO Then
+                        If m_Saiban.MIN_NO > m_UriNew.DATA_NO OrElse m_UriNew.DATA_NO > m_Saiban.MAX_NO Then
                             blnT = True
                         End If
                     Else
-                        If m_Saiban.MIN_NO > m_UriNew.JDATA_NO Then
+                        If m_Saiban.MIN_NO > m_UriNew.DATA_NO Then
                             blnT = True
                         End If
                     End If

@@ -30,6 +30,6 @@ INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, TOKS
 UPDATE M32_TOKSK SET OYA_FL = 1 WHERE TOKSK_CD = SEQSK_CD;
 -- Sales input (D11) customers on credit: 4101 closes at each month end (billed by transfer 01), 4102 at each sale
 -- with its collection schedule by method 01 and the tax per slip.
-INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, SEQSK_CD, EIG_TNT_CD, GENKAKE_FL, TAX_PROC_FL, SIME_TYPE, SIME_YMD1, KAISYU_CD1, KAISYU_CD_TUDO, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
-('0001', '4101', '株式会社みどり商会', 'みどり商会', 'ﾐﾄﾞﾘｼｮｳｶｲ', '4101', '0001', 1, 0, 0, 99, '01', '', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
-('0001', '4102', 'わかば工房', 'わかば工房', 'ﾜｶﾊﾞｺｳﾎﾞｳ', '4102', '0001', 1, 1, 2, 0, '', '01', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, SEQSK_CD, OYA_FL, EIG_TNT_CD, TUKA_CD, GENKAKE_FL, TAX_PROC_FL, SIME_TYPE, SIME_YMD1, KAISYU_CD1, KAISYU_CD_TUDO, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', '4101', '株式会社みどり商会', 'みどり商会', 'ﾐﾄﾞﾘｼｮｳｶｲ', '4101', 1, '0001', 'JPY', 1, 0, 0, 99, '01', '', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
+('0001', '4102', 'わかば工房', 'わかば工房', 'ﾜｶﾊﾞｺｳﾎﾞｳ', '4102', 1, '0001', 'JPY', 1, 1, 2, 0, '', '01', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);

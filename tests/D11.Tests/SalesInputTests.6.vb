@@ -1,0 +1,99 @@
+Imports NUnit.Framework
+
+Partial Public Class SalesInputTests
+
+    Private Sub ClickTitleMenu(ByVal PI_Text As String)
+        Dim other As ToolStripMenuItem = m_frm.titleMenu.Items.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "その他(&O)")
+        other.DropDownItems.OfType(Of ToolStripItem).First(Function(i) i.Text = PI_Text).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Function TargetTaxProcFl() As FKDef.genmTaxProcFl
+        Return CType(Fld("m_Target").GetType().GetField("TAX_PROC_FL").GetValue(Fld("m_Target")), FKDef.genmTaxProcFl)
+    End Function
+
+    <Test>
+    Public Sub TaxHandlingDialog_ChangesTheSlipsTaxHandling_ButNotToBillingTaxForACustomerBilledAtEachSale()
+        Dim denNo As String = ""
+        SaveNewSlip("4102", denNo)
+        m_frm.Dispose()
+        Start()
+        Ctl(Of Button)("btnF8").PerformClick()
+        Application.DoEvents()
+        TypeEnter("txtDenNo", denNo)
+        Assert.That(TargetTaxProcFl, [Is].EqualTo(FKDef.genmTaxProcFl.DenSoto))
+        Dim refused As Boolean = False
+        WithDialog(Of FRM_D11_009)(Function(dlg)
+                                       Dim rad As RadioButton() = CType(Priv(dlg, "radTaxProcFl"), RadioButton())
+                                       If Not refused Then
+                                           refused = True
+                                           rad(0).Checked = True      '請求時外税
+                                           CType(Priv(dlg, "btnOk"), Button).PerformClick()
+                                           Return False
+                                       End If
+                                       If Not dlg.Visible Then Return False
+                                       rad(3).Checked = True          '伝票毎内税
+                                       CType(Priv(dlg, "btnOk"), Button).PerformClick()
+                                       Return True
+                                   End Function, Sub() ClickTitleMenu("税処理区分変更(&Z)"))
+        Assert.That(m_msg.Messages, Has.Member("指定された得意先は締切形式が都度請求のため、税処理区分を請求時外税にすることはできません。"))
+        Assert.That(TargetTaxProcFl, [Is].EqualTo(FKDef.genmTaxProcFl.DenUti))
+    End Sub
+
+    <Test>
+    Public Sub SlipSettingsDialog_HidesTheItemAndKeepsTheSetting()
+        Try
+            Start()
+            WithDialog(Of FRM_D11_011)(Function(dlg)
+                                           CType(Priv(dlg, "chkHyoji"), List(Of CheckBox)).First(Function(c) c.Text = "件名").Checked = False
+                                           CType(Priv(dlg, "btnOk"), Button).PerformClick()
+                                           Return True
+                                       End Function, Sub() ClickTitleMenu("伝票設定(&D)"))
+            Assert.That(Ctl(Of Control)("txtKenmei").Visible, [Is].False)
+            Assert.That(Scalar("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @P1 AND PG_ID = 'D11' AND UNYO_KEY = '件名'", gstrKaiCd), [Is].EqualTo("0"))
+        Finally
+            m_cn.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = @P1 AND PG_ID = 'D11' AND UNYO_KEY <> 'FormFontSize'", 0, gstrKaiCd)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub LookupDialogs_ReturnTheShipViaAndTheSlipTax()
+        Start()
+        TypeEnter("txtTokskCd", "4102")
+        TypeCell(0, 5, "100001")
+        TypeCell(0, 12, "1")
+        WithDialog(Of ShipViaSearchForm)(Function(dlg)
+                                             CType(Priv(dlg, "txtValue"), TextBox).Text = "AIR" & vbCrLf & "NRT"
+                                             CType(Priv(dlg, "btnOk"), Button).PerformClick()
+                                             Return True
+                                         End Function, Sub() CallForm("btnShipVia_Click", Nothing, EventArgs.Empty))
+        Assert.That(Fld("m_Target").GetType().GetField("SHIP_VIA").GetValue(Fld("m_Target")), [Is].EqualTo("AIR" & vbCrLf & "NRT"))
+        Assert.That(Ctl(Of Label)("lblShipVia").Text, [Is].EqualTo("AIR NRT"))
+
+        ' 伝票の消費税 (2500 の 10%) を 1 円上げる
+        Dim listed As String = ""
+        WithDialog(Of TaxProcSelectForm)(Function(dlg)
+                                             Dim dgv As DataGridView = CType(Priv(dlg, "dgvZei"), DataGridView)
+                                             listed = CStr(dgv.Rows(0).Cells("IKKATUZEI").Value)
+                                             dgv.Rows(0).Cells("IKKATUZEI").Value = "251"
+                                             CType(Priv(dlg, "btnOk"), Button).PerformClick()
+                                             Return True
+                                         End Function, Sub() CallForm("txtZeiSum_KeyDown", Nothing, New KeyEventArgs(Keys.F4)))
+        Assert.That(listed, [Is].EqualTo("250"))
+        Assert.That(CDec(Ctl(Of GrapeCity.Win.Editors.GcNumber)("txtZeiSum").Value), [Is].EqualTo(251D))
+    End Sub
+
+    <Test>
+    Public Sub ReceivablesDialog_ShowsTheBillingPartysBalance()
+        Start()
+        TypeEnter("txtTokskCd", "3001")
+        Dim shown As String = Nothing
+        WithDialog(Of FRM_FK20_URI)(Function(dlg)
+                                        shown = CType(Priv(dlg, "lblValue"), Dictionary(Of String, Label))("請求先").Text
+                                        dlg.Close()
+                                        Return True
+                                    End Function, Sub() ClickTitleMenu("得意先債権情報を表示(&U)"))
+        Assert.That(shown, [Is].EqualTo("3001 みらい工業"))
+    End Sub
+
+End Class
