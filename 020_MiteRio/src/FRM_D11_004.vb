@@ -73,6 +73,7 @@ Public Class FRM_D11_004
             PI_Ctls(i).Anchor = AnchorStyles.Left
             PI_Tbl.Controls.Add(PI_Ctls(i), i + 1, row)
         Next
+        If PI_Ctls.Length = 1 AndAlso TypeOf PI_Ctls(0) Is Label Then PI_Tbl.SetColumnSpan(PI_Ctls(0), 2)
         PI_Tbl.RowCount = row + 1
     End Sub
 

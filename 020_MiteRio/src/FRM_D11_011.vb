@@ -13,7 +13,7 @@ Public Class FRM_D11_011
         MyBase.New()
         Me.Text = "伝票設定"
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
-        Me.StartPosition = FormStartPosition.CenterParent
+        Me.StartPosition = FormStartPosition.CenterScreen
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.AutoSize = True
@@ -33,7 +33,7 @@ Public Class FRM_D11_011
     Private Shared Function Group(ByVal PI_Title As String, ByVal PI_Names As List(Of String), ByVal PI_Values As List(Of Boolean),
                                   ByVal PO_Checks As List(Of CheckBox)) As GroupBox
         Dim grp As New GroupBox With {.Text = PI_Title, .AutoSize = True}
-        Dim flow As New FlowLayoutPanel With {.FlowDirection = FlowDirection.TopDown, .AutoSize = True, .Dock = DockStyle.Fill,
+        Dim flow As New FlowLayoutPanel With {.FlowDirection = FlowDirection.TopDown, .AutoSize = True, .Location = New Point(6, 18),
                                               .MaximumSize = New Size(0, 220), .WrapContents = True}
         For i As Integer = 0 To PI_Names.Count - 1
             Dim chk As New CheckBox With {.Text = PI_Names(i), .AutoSize = True, .Checked = PI_Values(i)}
