@@ -157,7 +157,8 @@ namespace MiteRio
         {
             PO_SirData.Initialize();
             PO_SirData.KAISYA_CD = FK01.gstrKaiCd;
-            PO_SirData.DEN_YMD = m_KjnDate.DefaultDenYmd;
+            // 伝票日付は ResetKjnDate で決めた日付 (同時仕入は売上の日付、ほかは既定の伝票日付)
+            PO_SirData.DEN_YMD = m_KjnDate.TaxKjnYmd;
             PO_SirData.SIRSK_CD = m_Sirsk.CD.Trim();
             PO_SirData.SIRSK_NM1 = m_Sirsk.NM1;
             PO_SirData.SIRSK_NM2 = m_Sirsk.NM2;

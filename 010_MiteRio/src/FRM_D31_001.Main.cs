@@ -217,6 +217,13 @@ namespace MiteRio
                 return;
             }
 
+            // 売上入力から「売上同時仕入 売上データNo 仕入先 売上明細SEQ,…」「発注同時仕入 伝票日付 発注データNo 発注明細SEQ,…」で起動されたときは、その明細の仕入伝票を新規で作る
+            if (m_Kengen.Add && FK01.gstrAddParam.Length >= 6 && (FK01.gstrAddParam[2] == "売上同時仕入" || FK01.gstrAddParam[2] == "発注同時仕入"))
+            {
+                SubModeDoujiSir_2(FK01.gstrAddParam[2] == "発注同時仕入", FK01.gstrAddParam[3], FK01.gstrAddParam[4], FK01.gstrAddParam[5]);
+                return;
+            }
+
             // 権限が許すモードで始める
             if (m_Kengen.Add)
             {
@@ -523,6 +530,25 @@ namespace MiteRio
             {
                 SubModeEdit_1(MyMode.Edit_1);
             }
+        }
+
+        /// <summary>同時仕入: 売上明細 (発注明細) から仕入伝票を作り、確定後の新規モードで開く。チェックで断られたら新規のキー入力</summary>
+        private void SubModeDoujiSir_2(bool PI_IsHtu, string PI_Arg1, string PI_Arg2, string PI_SeqLst)
+        {
+            string msg = "";
+            SubModeAdd_1();
+            var seqLst = new List<int>(Array.ConvertAll(PI_SeqLst.Split(','), int.Parse));
+            int r = PI_IsHtu ? ErrCheck_DoujiHtuSir_1(PI_Arg1, Convert.ToInt32(PI_Arg2), ref seqLst, ref msg)
+                             : ErrCheck_DoujiSir_1(PI_Arg2, Convert.ToInt32(PI_Arg1), ref seqLst, ref msg);
+            if (r != 0)
+            {
+                SubModeAdd_1();
+                if (msg != "") MessageBox.Show(msg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                return;
+            }
+            ShowHd(ref m_SirNew);
+            ShowBd(m_SirNew.Bd);
+            SubChangeMode(MyMode.Add_2);
         }
 
         #endregion

@@ -12,7 +12,7 @@ namespace MiteRio
     {
         protected override string Kai => "T31";
         protected override string[] Tables => new[] { "C05_SAIBAN", "C06_DENKU", "M42_SIRSK", "M52_HIN", "D21_HTU_HD", "D22_HTU_BD", "D31_SIR_HD",
-                                                      "D32_SIR_BD", "R31_SOUKO_HIN", "R23_KESAI_YOTEI" };
+                                                      "D32_SIR_BD", "R31_SOUKO_HIN", "R23_KESAI_YOTEI", "D11_URI_HD", "D12_URI_BD" };
         private FRM_D31_001 m_frm;
 
         [SetUp]
@@ -89,6 +89,66 @@ namespace MiteRio
             Assert.That(Convert.ToDecimal(Val("SELECT ZEI FROM D32_SIR_BD WHERE KAISYA_CD = @P1 AND DATA_NO = 101")), Is.EqualTo(60m));
             Assert.That(Convert.ToDecimal(Val("SELECT NYUUKA_SUR FROM D22_HTU_BD WHERE KAISYA_CD = @P1 AND HDATA_NO = 31")), Is.EqualTo(10m));
             Assert.That(Convert.ToInt32(Val("SELECT NYUUKA_FL FROM D22_HTU_BD WHERE KAISYA_CD = @P1 AND HDATA_NO = 31")), Is.EqualTo(2));
+        }
+
+        /// <summary>Started by D11 after a sale (売上 71, 2024/06/10) or with its purchase order, as SalesInputForm.50.vb passes them.</summary>
+        private FRM_D31_001 NewDoujiForm(params string[] PI_Args)
+        {
+            var d = new DateTime(2024, 6, 10);
+            Ins("D11_URI_HD", "DATA_NO", 71, "DEN_NO", 71, "DEN_YMD", "2024/06/10", "TOKSK_CD", "C1", "SEQSK_CD", "C1", "GENKAKE_FL", 1, "TAX_PROC_FL", 0,
+                "TRK_YMD", d, "MNT_YMD", d, "CHG_YMD", d, "CNTER", 0);
+            for (int i = 1; i <= 2; i++)
+            {
+                Ins("D12_URI_BD", "DATA_NO", 71, "MEI_SEQ", i, "LINE_NO", i, "DENKU_CD", "010", "HIN_CD", "H1", "HIN_NM1", "ノート", "ZEIRIT", 10, "SUR", 4 - i,
+                    "TANKA", 150, "GENTANKA", 80, "GENKA", 80 * (4 - i), "TRK_YMD", d, "MNT_YMD", d, "CHG_YMD", d, "CNTER", 0);
+            }
+            FK01.gstrAddParam = new[] { "", "0" }.Concat(PI_Args).ToArray();
+            return NewForm();
+        }
+
+        [Test]
+        public void SimultaneousPurchaseOfASale_TheChosenSaleLinesAreBoughtOnTheSalesDate()
+        {
+            var f = NewDoujiForm("売上同時仕入", "71", "S1", "1");
+            Assert.That(Messages, Is.Empty);
+            Assert.That(Mode(f), Is.EqualTo("Add_2"));
+            Assert.That(Get<Control>(f, "txtSirskNm1").Text, Is.EqualTo("一商事"));
+            Assert.That(Get<Label>(f, "lblDenYmdVal").Text, Is.EqualTo("2024/06/10"));
+            var sheet = Get<FarPoint.Win.Spread.SheetView>(f, "spd1_Sheet1");
+            Assert.That(sheet.RowCount, Is.EqualTo(1));
+            Assert.That(sheet.Cells[0, 4].Text, Is.EqualTo("3"));
+            Assert.That(sheet.Cells[0, 7].Text, Is.EqualTo("240"));
+
+            Press(f, "btnF5");
+            Assert.That(Messages, Is.Empty);
+            Assert.That(Convert.ToString(Val("SELECT DEN_YMD FROM D31_SIR_HD WHERE KAISYA_CD = @P1 AND DATA_NO = 101")), Is.EqualTo("2024/06/10"));
+            Assert.That(Convert.ToInt32(Val("SELECT UDATA_NO FROM D32_SIR_BD WHERE KAISYA_CD = @P1 AND DATA_NO = 101")), Is.EqualTo(71));
+            Assert.That(Convert.ToInt32(Val("SELECT UMEI_SEQ FROM D32_SIR_BD WHERE KAISYA_CD = @P1 AND DATA_NO = 101")), Is.EqualTo(1));
+        }
+
+        [Test]
+        public void SimultaneousPurchaseOfAPurchaseOrder_TheRestOfItsLineIsShownOnTheGivenDate()
+        {
+            var f = NewDoujiForm("発注同時仕入", "2024/06/12", "31", "1");
+            Assert.That(Messages, Is.Empty);
+            Assert.That(Mode(f), Is.EqualTo("Add_2"));
+            Assert.That(Get<Control>(f, "txtHtuNo").Text.Trim(), Is.EqualTo("41"));
+            Assert.That(Get<Label>(f, "lblDenYmdVal").Text, Is.EqualTo("2024/06/12"));
+            var sheet = Get<FarPoint.Win.Spread.SheetView>(f, "spd1_Sheet1");
+            Assert.That(sheet.RowCount, Is.EqualTo(1));
+            Assert.That(sheet.Cells[0, 4].Text, Is.EqualTo("6"));
+        }
+
+        [TestCase(new[] { "売上同時仕入", "79", "S1", "1" }, "当該の売上データが削除されました。")]
+        [TestCase(new[] { "発注同時仕入", "2024/06/12", "33", "1" }, "当該発注Noに関するリレー仕入入力を行う必要がなくなりました。")]
+        public void SimultaneousPurchaseWithNothingLeftToBuy_IsRefusedAndTheScreenWaitsForANewSlip(string[] PI_Args, string PI_Msg)
+        {
+            var f = NewDoujiForm(PI_Args);
+            Assert.That(Messages.Count, Is.EqualTo(1));
+            Assert.That(Messages[0], Does.Contain(PI_Msg));
+            Assert.That(Mode(f), Is.EqualTo("Add_1"));
+            Assert.That(Get<Control>(f, "txtSirskCd").Text, Is.Empty);
+            Assert.That(Get<FarPoint.Win.Spread.SheetView>(f, "spd1_Sheet1").RowCount, Is.EqualTo(0));
         }
 
         [TestCase(FK01.KENGEN_USE | FK01.KENGEN_EDIT, "Edit_1", "修正")]
