@@ -17,3 +17,5 @@ INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_NM2, SIRSK_RM, SIRS
 ('0001', '3002', 'Sample Trading Inc.', '', 'Sample Trading', 'SAMPLE', '3002', '0001', '02', 1, 'USD', 1, 0, 0, 0, 'Mr. Smith', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
 -- Suppliers paying under their own code are payees (支払先として使用: OYA_FL 1).
 UPDATE M42_SIRSK SET OYA_FL = 1 WHERE SIRSK_CD = SIHSK_CD;
+-- A supplier is bought from on credit unless its row says otherwise (GENKAKE_FL 0 is no type, and D31 finds no slip kind for it).
+UPDATE M42_SIRSK SET GENKAKE_FL = 1 WHERE GENKAKE_FL = 0;
