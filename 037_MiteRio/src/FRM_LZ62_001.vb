@@ -324,7 +324,8 @@ Public Class FRM_LZ62_001
     End Function
 
     Private Sub SetJokenField(ByVal PI_Field As String, ByVal PI_Val As String)
-        Dim o As Object = m_Joken
+        ' ValueType で持つ (Object の変数は VB が渡すたびに箱を写すので、写しに入ってしまう)
+        Dim o As ValueType = m_Joken
         GetType(ProductionReport.Joken).GetField(PI_Field).SetValue(o, PI_Val)
         m_Joken = DirectCast(o, ProductionReport.Joken)
     End Sub
