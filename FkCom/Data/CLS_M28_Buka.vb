@@ -117,11 +117,6 @@ Public Class CLS_M28_Buka
     End Function
 
     ' 条件を1つ足す: @P は vals の次の番号
-    Private Shared Sub AddCond(ByRef s As String, ByVal vals As List(Of Object), ByVal PI_Cond As String, ByVal PI_Val As Object)
-        vals.Add(PI_Val)
-        s &= " AND " & PI_Cond.Replace("@P", "@P" & (vals.Count + 1)) & " "
-    End Sub
-
     Private Function SetToStruct(ByVal PI_Row As DataRow) As gtypBuka
         Dim r As New gtypBuka
         r.Initialize()
@@ -142,8 +137,7 @@ Public Class CLS_M28_Buka
 
     '行ロックと更新カウンタの確認 (戻値 0:OK -100:他で更新済み -150:他で削除済み -255:ロック中・エラー)
     Public Function FncLockMyRec(ByVal PI_Cd As String, ByRef PO_ErrMsg As String, Optional ByVal PI_OldCnter As Integer = -1) As Integer
-        Return LockRow(m_Com01, C_TABLE, "KAISYA_CD = @P1 AND BUKA_CD = @P2", New Object() {gstrKaiCd, NzStr(PI_Cd)}, PI_OldCnter,
-                       "(" & C_WHAT & "　コード[" & PI_Cd & "])", PO_ErrMsg)
+        Return C_TBL.Lock(m_Com01, PI_Cd, PO_ErrMsg, PI_OldCnter)
     End Function
 
     ' 保存する列と値
@@ -162,164 +156,28 @@ Public Class CLS_M28_Buka
         Return v
     End Function
 
-    '-----------------------------------------------------------
     '追加 (PI_CanCommit True:この関数でコミット False:呼出元のトランザクション)
-    '(戻値) 0:正常  -100:主キー重複  -115:ロック中  -255:エラー
-    '-----------------------------------------------------------
     Public Function FncInsert(ByRef PI_AddStruct As gtypBuka, ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Dim bTr As Boolean = False
-        Dim cnt As Integer
-        FncInsert = -255
-        Try
-            PO_ErrMsg = ""
-            If PI_CanCommit Then
-                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
-                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
-                    Exit Try
-                End If
-                bTr = True
-            End If
-            Dim v As List(Of Object) = FncValues(PI_AddStruct)
-            v.Insert(0, gstrKaiCd)
-            v.Add(YmdVal(m_Com01, PI_AddStruct.TRK_YMD))
-            v.Add(YmdVal(m_Com01, PI_AddStruct.MNT_YMD))
-            v.Add(NzStr(PI_AddStruct.INPMAN))
-            Dim cols As String = "KAISYA_CD, " & String.Join(", ", C_COLS) & ", TRK_YMD, MNT_YMD, INPMAN, CNTER"
-            Dim prm As New List(Of String)
-            For i As Integer = 1 To v.Count
-                prm.Add("@P" & i)
-            Next
-            Select Case SqlRun(m_Com01, "INSERT INTO " & C_TABLE & " (" & cols & ") VALUES (" & String.Join(", ", prm) & ", 0)", cnt, v.ToArray)
-                Case Com01Def.Com01Err.Ok
-                Case Com01Def.Com01Err.PrKeyErr
-                    PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。(" & C_WHAT & "　コード[" & PI_AddStruct.CD & "])"
-                    FncInsert = -100
-                    Exit Try
-                Case Com01Def.Com01Err.LockErr
-                    PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。(" & C_WHAT & "　コード[" & PI_AddStruct.CD & "])"
-                    FncInsert = -115
-                    Exit Try
-                Case Else
-                    PO_ErrMsg = C_WHAT & "の追加に失敗しました。(コード[" & PI_AddStruct.CD & "])"
-                    Exit Try
-            End Select
-            If PI_CanCommit Then
-                m_Com01.Commit()
-                bTr = False
-            End If
-            FncInsert = 0
-        Catch ex As Exception
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & "CLS_M28_Buka" & vbCrLf & "FncInsert"
-        Finally
-            If bTr Then m_Com01.RollBack()
-        End Try
+        With PI_AddStruct
+            Return C_TBL.Insert(m_Com01, FncValues(PI_AddStruct), .CD, .TRK_YMD, .MNT_YMD, .INPMAN, PI_CanCommit, PO_ErrMsg)
+        End With
     End Function
 
-    '-----------------------------------------------------------
     '更新 (読んだ時の CNTER と違えば -100、削除済みなら -150)
-    '-----------------------------------------------------------
     Public Function FncUpdate(ByRef PI_UpdStruct As gtypBuka, ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Dim bTr As Boolean = False
-        Dim cnt As Integer
-        Dim ret As Integer
-        FncUpdate = -255
-        Try
-            PO_ErrMsg = ""
-            If PI_CanCommit Then
-                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
-                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
-                    Exit Try
-                End If
-                bTr = True
-            End If
-            ret = FncLockMyRec(PI_UpdStruct.CD, PO_ErrMsg, PI_UpdStruct.CNTER)
-            If ret <> 0 Then
-                FncUpdate = ret
-                Exit Try
-            End If
-            Dim v As List(Of Object) = FncValues(PI_UpdStruct)
-            Dim sets As New List(Of String)
-            For i As Integer = 0 To C_COLS.Length - 1
-                sets.Add(C_COLS(i) & " = @P" & (i + 1))
-            Next
-            v.Add(YmdVal(m_Com01, PI_UpdStruct.MNT_YMD))
-            v.Add(NzStr(PI_UpdStruct.INPMAN))
-            v.Add(gstrKaiCd)
-            v.Add(NzStr(PI_UpdStruct.CD))
-            Dim n As Integer = C_COLS.Length
-            Select Case SqlRun(m_Com01, "UPDATE " & C_TABLE & " SET " & String.Join(", ", sets) & ", MNT_YMD = @P" & (n + 1) & ", INPMAN = @P" & (n + 2) &
-                               ", CNTER = CNTER + 1 WHERE KAISYA_CD = @P" & (n + 3) & " AND BUKA_CD = @P" & (n + 4), cnt, v.ToArray)
-                Case Com01Def.Com01Err.Ok
-                Case Com01Def.Com01Err.LockErr
-                    PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。(" & C_WHAT & "　コード[" & PI_UpdStruct.CD & "])"
-                    FncUpdate = -115
-                    Exit Try
-                Case Else
-                    PO_ErrMsg = C_WHAT & "の更新に失敗しました。(コード[" & PI_UpdStruct.CD & "])"
-                    Exit Try
-            End Select
-            If cnt <> 1 Then
-                PO_ErrMsg = "更新データがありませんでした。(" & C_WHAT & "　コード[" & PI_UpdStruct.CD & "])"
-                Exit Try
-            End If
-            If PI_CanCommit Then
-                m_Com01.Commit()
-                bTr = False
-            End If
-            FncUpdate = 0
-        Catch ex As Exception
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & "CLS_M28_Buka" & vbCrLf & "FncUpdate"
-        Finally
-            If bTr Then m_Com01.RollBack()
-        End Try
+        With PI_UpdStruct
+            Return C_TBL.Update(m_Com01, FncValues(PI_UpdStruct), .CD, .CNTER, .MNT_YMD, .INPMAN, PI_CanCommit, PO_ErrMsg)
+        End With
     End Function
 
-    '-----------------------------------------------------------
     '削除 (他で使われていれば -105、ロックできなければロックの戻値)
-    '-----------------------------------------------------------
     Public Function FncDelete(ByVal PI_Cd As String, ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Dim bTr As Boolean = False
-        Dim cnt As Integer
-        Dim ret As Integer
-        FncDelete = -255
-        Try
-            PO_ErrMsg = ""
-            ret = FncDeleteCheck(PI_Cd, PO_ErrMsg)
-            If ret <> 0 Then
-                FncDelete = ret
-                Exit Try
-            End If
-            If PI_CanCommit Then
-                If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
-                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
-                    Exit Try
-                End If
-                bTr = True
-            End If
-            ret = FncLockMyRec(PI_Cd, PO_ErrMsg)
-            If ret <> 0 Then
-                FncDelete = ret
-                Exit Try
-            End If
-            If SqlRun(m_Com01, "DELETE FROM " & C_TABLE & " WHERE KAISYA_CD = @P1 AND BUKA_CD = @P2", cnt, gstrKaiCd, NzStr(PI_Cd)) <> Com01Def.Com01Err.Ok Then
-                PO_ErrMsg = C_WHAT & "の削除に失敗しました。(コード[" & PI_Cd & "])"
-                Exit Try
-            End If
-            If PI_CanCommit Then
-                m_Com01.Commit()
-                bTr = False
-            End If
-            FncDelete = 0
-        Catch ex As Exception
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & "CLS_M28_Buka" & vbCrLf & "FncDelete"
-        Finally
-            If bTr Then m_Com01.RollBack()
-        End Try
+        Return C_TBL.Delete(m_Com01, PI_Cd, PI_CanCommit, PO_ErrMsg)
     End Function
 
     '削除できるか: 他の表で使われていれば -105
     Public Function FncDeleteCheck(ByVal PI_Cd As String, ByRef PO_ErrMsg As String) As Integer
-        Return CheckInUse(m_Com01, C_USED_BY, NzStr(PI_Cd), C_WHAT, PO_ErrMsg)
+        Return C_TBL.DeleteCheck(m_Com01, PI_Cd, PO_ErrMsg)
     End Function
 
     ' このコードを使う表 (表名, 列名, 和名)
@@ -330,6 +188,9 @@ Public Class CLS_M28_Buka
         {"D11_URI_HD", "BUKA_CD", "売上データ"},
         {"D21_HTU_HD", "BUKA_CD", "発注データ"},
         {"D31_SIR_HD", "BUKA_CD", "仕入データ"}}
+
+    ' 追加・更新・削除 (C_COLS・C_USED_BY の後に置く)
+    Private Shared ReadOnly C_TBL As New MstTable(C_TABLE, Nothing, "BUKA_CD", C_COLS, C_USED_BY, C_WHAT, "CLS_M28_Buka")
 
     '会計ソフト連動の部門コードを他の部課が使っているか (戻値 0:なし -100:あり(PO_UseNm) -255:エラー)
     Public Function FncCheckYayoiBmn(ByVal PI_Cd As String, ByVal PI_Bmn As String, ByRef PO_UseNm As String, ByRef PO_ErrMsg As String) As Integer

@@ -105,11 +105,6 @@ Public Class CLS_M50_Souko
     End Function
 
     ' 条件を1つ足す: @P は vals の次の番号
-    Private Shared Sub AddCond(ByRef s As String, ByVal vals As List(Of Object), ByVal PI_Cond As String, ByVal PI_Val As Object)
-        vals.Add(PI_Val)
-        s &= " AND " & PI_Cond.Replace("@P", "@P" & (vals.Count + 1)) & " "
-    End Sub
-
     Private Function SetToStruct(ByVal PI_Row As DataRow) As gtypSouko
         Dim r As New gtypSouko
         r.Initialize()

@@ -111,6 +111,51 @@ Friend Module DataSql
         End Try
     End Function
 
+    ''' <summary>条件 PI_Cond の @P に次の番号を当てて AND でつなぎ、値を vals に足す (@P1 は会社コード)。</summary>
+    Friend Sub AddCond(ByRef s As String, ByVal vals As List(Of Object), ByVal PI_Cond As String, ByVal PI_Val As Object)
+        vals.Add(PI_Val)
+        s &= " AND " & PI_Cond.Replace("@P", "@P" & (vals.Count + 1)) & " "
+    End Sub
+
+    ''' <summary>ビット条件 (1, 2, 4, 8 ...) を値の一覧にする: ビット i が立てば PI_Vals(i) の値。</summary>
+    Friend Function FncBitList(ByVal PI_Bits As Integer, ByVal ParamArray PI_Vals()() As Integer) As String
+        Dim lst As New List(Of String)
+        For i As Integer = 0 To PI_Vals.Length - 1
+            If (PI_Bits And (1 << i)) <> 0 Then
+                For Each v As Integer In PI_Vals(i)
+                    lst.Add(v.ToString)
+                Next
+            End If
+        Next
+        If lst.Count = 0 Then lst.Add("NULL")
+        Return String.Join(",", lst)
+    End Function
+
+    ''' <summary>マスタの入力チェックのエラーを足す。</summary>
+    Friend Sub FncAddErr(ByVal lst As List(Of MstDef.gtypMstErrCheck), ByVal PI_Koumoku As String, ByVal PI_Msg As String)
+        Dim e As New MstDef.gtypMstErrCheck
+        e.SetValue(PI_Koumoku, PI_Msg)
+        lst.Add(e)
+    End Sub
+
+    ''' <summary>コードが空でなく、参照先マスタになければエラーに足す。</summary>
+    Friend Sub FncCheckMst(ByVal PI_Com01 As Com01, ByVal lst As List(Of MstDef.gtypMstErrCheck), ByVal PI_Table As String, ByVal PI_Col As String,
+                           ByVal PI_Cd As String, ByVal PI_Koumoku As String)
+        Dim ds As DataSet = Nothing
+        If NzStr(PI_Cd).Trim = "" Then Exit Sub
+        Try
+            Select Case SqlRead(PI_Com01, "SELECT " & PI_Col & " FROM " & PI_Table & " WHERE KAISYA_CD = @P1 AND " & PI_Col & " = @P2", ds, gstrKaiCd, PI_Cd)
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.Inv
+                    FncAddErr(lst, PI_Koumoku, PI_Koumoku & "[" & PI_Cd & "]が登録されていません")
+                Case Else
+                    FncAddErr(lst, PI_Koumoku, PI_Koumoku & "のチェックに失敗しました")
+            End Select
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Sub
+
     ''' <summary>INSERT 文: PI_Cols の列に @P1, @P2 ... を順に当てる。</summary>
     Friend Function InsertSql(ByVal PI_Table As String, ByVal PI_Cols() As String) As String
         Dim prms As New List(Of String)
