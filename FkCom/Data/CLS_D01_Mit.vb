@@ -245,12 +245,6 @@ Public Class CLS_D01_Mit
         End Try
     End Function
 
-    ' 条件を足す: 値を vals に加え、その番号のパラメータを付けた条件を返す
-    Private Shared Function Prm(ByVal vals As List(Of Object), ByVal PI_Cond As String, ByVal PI_Val As Object) As String
-        vals.Add(PI_Val)
-        Return PI_Cond & "@P" & vals.Count
-    End Function
-
     Private Shared Function SetToStructHd(ByVal dr As DataRow) As gtypMitHd
         Dim h As New gtypMitHd
         h.Initialize()

@@ -299,12 +299,6 @@ Public Class CLS_D21_Htu
         End Try
     End Function
 
-    ' 条件を足す: 値を vals に加え、その番号のパラメータを付けた条件を返す
-    Private Shared Function Prm(ByVal vals As List(Of Object), ByVal PI_Cond As String, ByVal PI_Val As Object) As String
-        vals.Add(PI_Val)
-        Return PI_Cond & "@P" & vals.Count
-    End Function
-
     Private Shared Function SetToStructHd(ByVal dr As DataRow) As gtypHtuHd
         Dim h As New gtypHtuHd
         h.Initialize()
@@ -470,14 +464,7 @@ Public Class CLS_D21_Htu
         Dim ret As Integer
         Try
             PO_ErrMsg = ""
-            If Trim(gunyINP_MIN_YMD_JYUHTU) <> "" AndAlso gunyINP_MIN_YMD_JYUHTU > PI_HdStruct.DEN_YMD Then
-                PO_ErrMsg = "伝票日付には、受発注入力可能年月日自(" & ToYMDFormat(gunyINP_MIN_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
-                Exit Try
-            End If
-            If Trim(gunyINP_MAX_YMD_JYUHTU) <> "" AndAlso PI_HdStruct.DEN_YMD > gunyINP_MAX_YMD_JYUHTU Then
-                PO_ErrMsg = "伝票日付には、受発注入力可能年月日至(" & ToYMDFormat(gunyINP_MAX_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
-                Exit Try
-            End If
+            If CheckInpYmd(PI_HdStruct.DEN_YMD, PO_ErrMsg) <> 0 Then Exit Try
 
             If PI_CanCommit Then
                 If m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
@@ -494,7 +481,7 @@ Public Class CLS_D21_Htu
                 Exit Try
             End If
 
-            ret = RunWrite(UpdateSql("D21_HTU_HD", C_HD_COLS, "CNTER = CNTER + 1", {"KAISYA_CD", "HDATA_NO"}),
+            ret = RunWrite(m_Com01, UpdateSql("D21_HTU_HD", C_HD_COLS, "CNTER = CNTER + 1", {"KAISYA_CD", "HDATA_NO"}),
                            Vals(HdValues(PI_HdStruct, PI_MntYmd), PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO),
                            "発注データヘッダ", PI_HdStruct.HDATA_NO, 0, PO_ErrMsg)
             If ret <> 0 Then
@@ -506,14 +493,14 @@ Public Class CLS_D21_Htu
                 Dim keys As Object() = {PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, b.HMEI_SEQ}
                 Select Case b.KousinSiji
                     Case enmKouSiji.Add
-                        ret = RunWrite(InsertSql("D22_HTU_BD", C_BD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "HDATA_NO", "HMEI_SEQ"}).ToArray),
+                        ret = RunWrite(m_Com01, InsertSql("D22_HTU_BD", C_BD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "HDATA_NO", "HMEI_SEQ"}).ToArray),
                                        Vals(BdValues(b, PI_MntYmd), PI_MntYmd, 0, PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, b.HMEI_SEQ),
                                        "発注データボディ", PI_HdStruct.HDATA_NO, b.HMEI_SEQ, PO_ErrMsg)
                     Case enmKouSiji.Upd
-                        ret = RunWrite(UpdateSql("D22_HTU_BD", C_BD_COLS, "CNTER = CNTER + 1", {"KAISYA_CD", "HDATA_NO", "HMEI_SEQ"}),
+                        ret = RunWrite(m_Com01, UpdateSql("D22_HTU_BD", C_BD_COLS, "CNTER = CNTER + 1", {"KAISYA_CD", "HDATA_NO", "HMEI_SEQ"}),
                                        Vals(BdValues(b, PI_MntYmd), keys), "発注データボディ", PI_HdStruct.HDATA_NO, b.HMEI_SEQ, PO_ErrMsg)
                     Case enmKouSiji.Del
-                        ret = RunWrite("DELETE FROM D22_HTU_BD WHERE KAISYA_CD = @P1 AND HDATA_NO = @P2 AND HMEI_SEQ = @P3", keys,
+                        ret = RunWrite(m_Com01, "DELETE FROM D22_HTU_BD WHERE KAISYA_CD = @P1 AND HDATA_NO = @P2 AND HMEI_SEQ = @P3", keys,
                                        "発注データボディ", PI_HdStruct.HDATA_NO, b.HMEI_SEQ, PO_ErrMsg)
                     Case Else
                         ret = 0
@@ -570,7 +557,7 @@ Public Class CLS_D21_Htu
             PI_HdStruct.HDATA_NO = dataNo
             If hou <> FKDef.genmSaibanHou.Nyuryoku Then PI_HdStruct.HTU_NO = CStr(denNo)
 
-            ret = RunWrite(InsertSql("D21_HTU_HD", C_HD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "HDATA_NO"}).ToArray),
+            ret = RunWrite(m_Com01, InsertSql("D21_HTU_HD", C_HD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "HDATA_NO"}).ToArray),
                            Vals(HdValues(PI_HdStruct, PI_MntYmd), PI_MntYmd, 0, PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO),
                            "発注データヘッダ", PI_HdStruct.HDATA_NO, 0, PO_ErrMsg)
             If ret <> 0 Then Exit Try
@@ -587,7 +574,7 @@ Public Class CLS_D21_Htu
                     b.HMEI_SEQ = seq
                     PI_HdStruct.Bd(i) = b
                 End If
-                ret = RunWrite(InsertSql("D22_HTU_BD", C_BD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "HDATA_NO", "HMEI_SEQ"}).ToArray),
+                ret = RunWrite(m_Com01, InsertSql("D22_HTU_BD", C_BD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "HDATA_NO", "HMEI_SEQ"}).ToArray),
                                Vals(BdValues(b, PI_MntYmd), PI_MntYmd, 0, PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, b.HMEI_SEQ),
                                "発注データボディ", PI_HdStruct.HDATA_NO, b.HMEI_SEQ, PO_ErrMsg)
                 If ret <> 0 Then Exit Try
@@ -644,7 +631,7 @@ Public Class CLS_D21_Htu
                 PO_ErrMsg = "発注データボディの削除に失敗しました。" & vbCrLf & "(発注データボディ　データNo[" & PI_HdStruct.HDATA_NO & "])"
                 Exit Try
             End If
-            ret = RunWrite("DELETE FROM D21_HTU_HD WHERE KAISYA_CD = @P1 AND HDATA_NO = @P2", keys, "発注データヘッダ", PI_HdStruct.HDATA_NO, 0, PO_ErrMsg)
+            ret = RunWrite(m_Com01, "DELETE FROM D21_HTU_HD WHERE KAISYA_CD = @P1 AND HDATA_NO = @P2", keys, "発注データヘッダ", PI_HdStruct.HDATA_NO, 0, PO_ErrMsg)
             If ret <> 0 Then
                 DeleteOneDenpyo = ret
                 Exit Try
@@ -694,32 +681,6 @@ Public Class CLS_D21_Htu
                 b.NYUUKA_SUR, b.NYUUKA_JUR, b.CHECK_MK, PI_MntYmd, PI_MntYmd, gstrInpMan}
     End Function
 
-    ' 発注No・受注No は右寄せ９桁で書く (受注データと同じ)
-    Private Shared Function NoVal(ByVal PI_No As String) As String
-        Return NzStr(PI_No).Trim.PadLeft(9)
-    End Function
-
-    ' 書込みを実行する。更新・削除で 0 件なら他で削除済み (-150)。戻値 0 / -150 / -255
-    Private Function RunWrite(ByVal PI_Sql As String, ByVal PI_Vals As Object(), ByVal PI_Name As String,
-                              ByVal PI_DataNo As Integer, ByVal PI_Seq As Integer, ByRef PO_ErrMsg As String) As Integer
-        Dim cnt As Integer
-        Dim where As String = "(" & PI_Name & "　データNo[" & PI_DataNo & "]" & If(PI_Seq <> 0, "　明細SEQ[" & PI_Seq & "]", "") & ")"
-        Select Case SqlRun(m_Com01, PI_Sql, cnt, PI_Vals)
-            Case Com01Def.Com01Err.Ok
-                If cnt = 0 AndAlso Not PI_Sql.StartsWith("INSERT") Then
-                    PO_ErrMsg = "対象のデータは他端末もしくは自端末により削除されています。" & vbCrLf & where
-                    Return -150
-                End If
-                Return 0
-            Case Com01Def.Com01Err.LockErr
-                PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & where
-            Case Com01Def.Com01Err.PrKeyErr
-                PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & where
-            Case Else
-                PO_ErrMsg = PI_Name & "の更新に失敗しました。" & vbCrLf & where
-        End Select
-        Return -255
-    End Function
 #End Region
 
 End Class

@@ -319,12 +319,6 @@ Public Class CLS_D31_Sir
         Return ReadList(where.ToString, vals, PO_DataList, PO_ErrMsg, False)
     End Function
 
-    ' 条件を足す: 値を vals に加え、その番号のパラメータを付けた条件を返す
-    Private Shared Function Prm(ByVal vals As List(Of Object), ByVal PI_Cond As String, ByVal PI_Val As Object) As String
-        vals.Add(PI_Val)
-        Return PI_Cond & "@P" & vals.Count
-    End Function
-
     ' ヘッダを条件 (AND ... ORDER BY ...) で読み、明細を付ける
     Private Function ReadList(ByVal PI_Where As String, ByVal PI_Vals As List(Of Object), ByRef PO_DataList As List(Of gtypSirHd),
                               ByRef PO_ErrMsg As String, ByVal PI_GetHdOnly As Boolean) As Integer
@@ -681,14 +675,14 @@ Public Class CLS_D31_Sir
             Dim hdKeys As Object() = {PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO}
             Select Case PI_Syori
                 Case enmKouSiji.Add
-                    ret = RunWrite(InsertSql("D31_SIR_HD", C_HD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "DATA_NO"}).ToArray),
+                    ret = RunWrite(m_Com01, InsertSql("D31_SIR_HD", C_HD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "DATA_NO"}).ToArray),
                                    Vals(HdValues(PI_HdStruct, PI_MntYmd), PI_MntYmd, 0, PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO), "仕入データヘッダ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg)
                 Case enmKouSiji.Upd
-                    ret = RunWrite(UpdateSql("D31_SIR_HD", C_HD_COLS, "CNTER = CNTER + 1", {"KAISYA_CD", "DATA_NO"}),
+                    ret = RunWrite(m_Com01, UpdateSql("D31_SIR_HD", C_HD_COLS, "CNTER = CNTER + 1", {"KAISYA_CD", "DATA_NO"}),
                                    Vals(HdValues(PI_HdStruct, PI_MntYmd), hdKeys), "仕入データヘッダ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg)
                 Case Else
-                    ret = RunWrite("DELETE FROM D31_SIR_HD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", hdKeys, "仕入データヘッダ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg)
-                    If ret = 0 Then ret = RunWrite("DELETE FROM D32_SIR_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", hdKeys, "仕入データボディ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg, False)
+                    ret = RunWrite(m_Com01, "DELETE FROM D31_SIR_HD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", hdKeys, "仕入データヘッダ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg)
+                    If ret = 0 Then ret = RunWrite(m_Com01, "DELETE FROM D32_SIR_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", hdKeys, "仕入データボディ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg, False)
             End Select
             If ret <> 0 Then
                 rtn = ret
@@ -701,13 +695,13 @@ Public Class CLS_D31_Sir
                     '追加する伝票では明細はすべて追加する
                     Select Case If(PI_Syori = enmKouSiji.Add, enmKouSiji.Add, b.KousinSiji)
                         Case enmKouSiji.Add
-                            ret = RunWrite(InsertSql("D32_SIR_BD", C_BD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "DATA_NO", "MEI_SEQ"}).ToArray),
+                            ret = RunWrite(m_Com01, InsertSql("D32_SIR_BD", C_BD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "DATA_NO", "MEI_SEQ"}).ToArray),
                                            Vals(BdValues(b, PI_MntYmd), PI_MntYmd, 0, PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, b.MEI_SEQ), "仕入データボディ", PI_HdStruct.DATA_NO, b.MEI_SEQ, PO_ErrMsg)
                         Case enmKouSiji.Upd
-                            ret = RunWrite(UpdateSql("D32_SIR_BD", C_BD_COLS, "CNTER = CNTER + 1", {"KAISYA_CD", "DATA_NO", "MEI_SEQ"}),
+                            ret = RunWrite(m_Com01, UpdateSql("D32_SIR_BD", C_BD_COLS, "CNTER = CNTER + 1", {"KAISYA_CD", "DATA_NO", "MEI_SEQ"}),
                                            Vals(BdValues(b, PI_MntYmd), keys), "仕入データボディ", PI_HdStruct.DATA_NO, b.MEI_SEQ, PO_ErrMsg)
                         Case enmKouSiji.Del
-                            ret = RunWrite("DELETE FROM D32_SIR_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2 AND MEI_SEQ = @P3", keys,
+                            ret = RunWrite(m_Com01, "DELETE FROM D32_SIR_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2 AND MEI_SEQ = @P3", keys,
                                            "仕入データボディ", PI_HdStruct.DATA_NO, b.MEI_SEQ, PO_ErrMsg)
                         Case Else
                             ret = 0
@@ -793,33 +787,6 @@ Public Class CLS_D31_Sir
                 b.CHECK_MK, PI_MntYmd, PI_MntYmd, gstrInpMan}
     End Function
 
-    ' 発注No・受注No は右寄せ９桁で書く (受注データと同じ)
-    Private Shared Function NoVal(ByVal PI_No As String) As String
-        Return NzStr(PI_No).Trim.PadLeft(9)
-    End Function
-
-    ' 書込みを実行する。更新・削除で 0 件なら他で削除済み (-150、PI_NeedRow のとき)。戻値 0 / -150 / -255
-    Private Function RunWrite(ByVal PI_Sql As String, ByVal PI_Vals As Object(), ByVal PI_Name As String, ByVal PI_DataNo As Integer,
-                              ByVal PI_Seq As Integer, ByRef PO_ErrMsg As String, Optional ByVal PI_NeedRow As Boolean = True) As Integer
-        Dim cnt As Integer
-        Dim where As String = "(" & PI_Name & "　データNo[" & PI_DataNo & "]" & If(PI_Seq <> 0, "　明細SEQ[" & PI_Seq & "]", "") & ")"
-        Select Case SqlRun(m_Com01, PI_Sql, cnt, PI_Vals)
-            Case Com01Def.Com01Err.Ok
-                If PI_NeedRow AndAlso cnt = 0 AndAlso Not PI_Sql.StartsWith("INSERT") Then
-                    PO_ErrMsg = "対象のデータは他端末もしくは自端末により削除されています。" & vbCrLf & where
-                    Return -150
-                End If
-                Return 0
-            Case Com01Def.Com01Err.LockErr
-                PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & where
-            Case Com01Def.Com01Err.PrKeyErr
-                PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & where
-            Case Else
-                PO_ErrMsg = PI_Name & "の更新に失敗しました。" & vbCrLf & where
-        End Select
-        Return -255
-    End Function
-
     ' この伝票の明細が指す発注明細 (発注データNo, 発注明細SEQ) を PIO_Lines に加える
     Private Function ReadHtuLines(ByRef PI_HdStruct As gtypSirHd, ByVal PIO_Lines As List(Of Integer()), ByRef PO_ErrMsg As String) As Integer
         Dim ds As DataSet = Nothing
@@ -849,9 +816,9 @@ Public Class CLS_D31_Sir
             "NYUUKA_SUR = (SELECT ISNULL(SUM(SB.SUR), 0) FROM D32_SIR_BD AS SB WHERE SB.KAISYA_CD = @P1 AND SB.HDATA_NO = @P2 AND SB.HMEI_SEQ = @P3), " &
             "NYUUKA_JUR = (SELECT ISNULL(SUM(SB.JUR), 0) FROM D32_SIR_BD AS SB WHERE SB.KAISYA_CD = @P1 AND SB.HDATA_NO = @P2 AND SB.HMEI_SEQ = @P3), " &
             "MNT_YMD = @P4, INPMAN = @P5, CNTER = CNTER + 1 WHERE KAISYA_CD = @P1 AND HDATA_NO = @P2 AND HMEI_SEQ = @P3"
-        If RunWrite(sql, {PI_KaisyaCd, PI_HDataNo, PI_HMeiSeq, PI_MntYmd, gstrInpMan}, "発注データボディ", PI_HDataNo, PI_HMeiSeq, PO_ErrMsg, False) <> 0 Then Return -255
+        If RunWrite(m_Com01, sql, {PI_KaisyaCd, PI_HDataNo, PI_HMeiSeq, PI_MntYmd, gstrInpMan}, "発注データボディ", PI_HDataNo, PI_HMeiSeq, PO_ErrMsg, False) <> 0 Then Return -255
         If Not PI_UpdFl Then Return 0
-        Return RunWrite("UPDATE D22_HTU_BD SET NYUUKA_FL = CASE WHEN NYUUKA_SUR = 0 THEN @P4 WHEN NYUUKA_SUR < SUR THEN @P5 ELSE @P6 END " &
+        Return RunWrite(m_Com01, "UPDATE D22_HTU_BD SET NYUUKA_FL = CASE WHEN NYUUKA_SUR = 0 THEN @P4 WHEN NYUUKA_SUR < SUR THEN @P5 ELSE @P6 END " &
                         "WHERE KAISYA_CD = @P1 AND HDATA_NO = @P2 AND HMEI_SEQ = @P3",
                         {PI_KaisyaCd, PI_HDataNo, PI_HMeiSeq, CInt(FKDef.genmNyuukaFl.Mi), CInt(FKDef.genmNyuukaFl.Itibu), CInt(FKDef.genmNyuukaFl.All)},
                         "発注データボディ", PI_HDataNo, PI_HMeiSeq, PO_ErrMsg, False)
@@ -859,9 +826,9 @@ Public Class CLS_D31_Sir
 
     ' この伝票の倉庫品目入出庫累計を作り直す (計上済の伝票の在庫品だけ、数量に伝区の数量符号・在庫符号を掛ける)
     Private Function Rebuild_R31_SOUKO_HIN(ByRef PI_HdStruct As gtypSirHd, ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
-        If RunWrite("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @P1 AND DEN_BNR_CD = @P2 AND DATA_NO = @P3",
+        If RunWrite(m_Com01, "DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @P1 AND DEN_BNR_CD = @P2 AND DATA_NO = @P3",
                     {PI_HdStruct.KAISYA_CD, C_DEN_BNR, PI_HdStruct.DATA_NO}, "倉庫商品累計", PI_HdStruct.DATA_NO, 0, PO_ErrMsg, False) <> 0 Then Return -255
-        Return RunWrite("INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, DENKU_CD, SUR, JUR, ZEIOFF, TRK_YMD, MNT_YMD, INPMAN) " &
+        Return RunWrite(m_Com01, "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, DEN_BNR_CD, DATA_NO, DENKU_CD, SUR, JUR, ZEIOFF, TRK_YMD, MNT_YMD, INPMAN) " &
                         "SELECT SH.KAISYA_CD, SB.SOUKO_CD, SB.HIN_CD, SH.DEN_YMD, SH.DEN_YMD, @P3, SH.DATA_NO, SB.DENKU_CD, " &
                         "SUM(SB.SUR) * DK.SUR_FUGO * DK.ZAIK_FUGO, SUM(SB.JUR) * DK.SUR_FUGO * DK.ZAIK_FUGO, SUM(SB.ZEIOFF) * DK.SUR_FUGO * DK.ZAIK_FUGO, @P4, @P4, @P5 " &
                         "FROM D31_SIR_HD AS SH " &
@@ -890,14 +857,14 @@ Public Class CLS_D31_Sir
     Public Function Delete_R23_KESAI_YOTEI(ByVal PI_KaisyaCd As String, ByVal PI_SihskCd As String, ByVal PI_SimeYmd As String,
                                            ByRef PO_ErrMsg As String) As Integer
         PO_ErrMsg = ""
-        Return RunWrite("DELETE FROM R23_KESAI_YOTEI WHERE KAISYA_CD = @P1 AND SIHSK_CD = @P2 AND SIME_YMD = @P3",
+        Return RunWrite(m_Com01, "DELETE FROM R23_KESAI_YOTEI WHERE KAISYA_CD = @P1 AND SIHSK_CD = @P2 AND SIME_YMD = @P3",
                         {PI_KaisyaCd, PI_SihskCd, Com06_DDto99(PI_SimeYmd)}, "支払予定データ　支払先コード[" & PI_SihskCd & "]　締日[" & PI_SimeYmd & "]",
                         0, 0, PO_ErrMsg, False)
     End Function
 
     ' 仕入データNoの支払予定データを削除する
     Private Function Delete_R23_KESAI_YOTEI(ByVal PI_KaisyaCd As String, ByVal PI_DataNo As Integer, ByRef PO_ErrMsg As String) As Integer
-        Return RunWrite("DELETE FROM R23_KESAI_YOTEI WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", {PI_KaisyaCd, PI_DataNo}, "支払予定データ",
+        Return RunWrite(m_Com01, "DELETE FROM R23_KESAI_YOTEI WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", {PI_KaisyaCd, PI_DataNo}, "支払予定データ",
                         PI_DataNo, 0, PO_ErrMsg, False)
     End Function
 
@@ -958,7 +925,7 @@ Public Class CLS_D31_Sir
                 If Delete_R23_KESAI_YOTEI(PI_KaisyaCd, PI_DataNo, PO_ErrMsg) <> 0 Then Exit Try
             End If
             For Each y As typKesaiYotei In lst
-                If RunWrite(InsertSql("R23_KESAI_YOTEI", {"KAISYA_CD", "SIHSK_CD", "DATA_NO", "SIME_YMD", "KESAI_YMD", "KESAI_SYU_FL", "KESAI_KIN",
+                If RunWrite(m_Com01, InsertSql("R23_KESAI_YOTEI", {"KAISYA_CD", "SIHSK_CD", "DATA_NO", "SIME_YMD", "KESAI_YMD", "KESAI_SYU_FL", "KESAI_KIN",
                                                           "UTI_KAIK_KIN", "UTI_MIHA_KIN", "TRK_YMD", "MNT_YMD", "INPMAN"}),
                             {PI_KaisyaCd, PI_SihskCd, PI_DataNo, Com06_DDto99(PI_SimeYmd), y.KESAI_YMD, y.KESAI_SYU_FL, y.KESAI_KIN,
                              y.UTI_KAIK_KIN, y.UTI_MIHA_KIN, PI_MntYmd, PI_MntYmd, gstrInpMan},

@@ -435,14 +435,14 @@ Public Class CLS_D61_Prd
             Dim hdKeys As Object() = {PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO}
             Select Case PI_Syori
                 Case enmKouSiji.Add
-                    ret = RunWrite(InsertSql("D61_PRD_HD", C_HD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "DATA_NO"}).ToArray),
+                    ret = RunWrite(m_Com01, InsertSql("D61_PRD_HD", C_HD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "DATA_NO"}).ToArray),
                                    Vals(HdValues(PI_HdStruct, PI_MntYmd), PI_MntYmd, 0, PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO), "生産データヘッダ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg)
                 Case enmKouSiji.Upd
-                    ret = RunWrite(UpdateSql("D61_PRD_HD", C_HD_COLS, "CNTER = CNTER + 1", {"KAISYA_CD", "DATA_NO"}),
+                    ret = RunWrite(m_Com01, UpdateSql("D61_PRD_HD", C_HD_COLS, "CNTER = CNTER + 1", {"KAISYA_CD", "DATA_NO"}),
                                    Vals(HdValues(PI_HdStruct, PI_MntYmd), hdKeys), "生産データヘッダ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg)
                 Case Else
-                    ret = RunWrite("DELETE FROM D61_PRD_HD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", hdKeys, "生産データヘッダ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg)
-                    If ret = 0 Then ret = RunWrite("DELETE FROM D62_PRD_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", hdKeys, "生産データボディ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg, False)
+                    ret = RunWrite(m_Com01, "DELETE FROM D61_PRD_HD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", hdKeys, "生産データヘッダ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg)
+                    If ret = 0 Then ret = RunWrite(m_Com01, "DELETE FROM D62_PRD_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", hdKeys, "生産データボディ", PI_HdStruct.DATA_NO, 0, PO_ErrMsg, False)
             End Select
             If ret <> 0 Then
                 rtn = ret
@@ -457,13 +457,13 @@ Public Class CLS_D61_Prd
                     If PI_Syori = enmKouSiji.Add Then siji = If(siji = enmKouSiji.Del, enmKouSiji.Skip, enmKouSiji.Add)
                     Select Case siji
                         Case enmKouSiji.Add
-                            ret = RunWrite(InsertSql("D62_PRD_BD", C_BD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "DATA_NO", "MEI_SEQ"}).ToArray),
+                            ret = RunWrite(m_Com01, InsertSql("D62_PRD_BD", C_BD_COLS.Concat({"TRK_YMD", "CNTER", "KAISYA_CD", "DATA_NO", "MEI_SEQ"}).ToArray),
                                            Vals(BdValues(b, PI_MntYmd), PI_MntYmd, 0, PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, b.MEI_SEQ), "生産データボディ", PI_HdStruct.DATA_NO, b.MEI_SEQ, PO_ErrMsg)
                         Case enmKouSiji.Upd
-                            ret = RunWrite(UpdateSql("D62_PRD_BD", C_BD_COLS, "CNTER = CNTER + 1", {"KAISYA_CD", "DATA_NO", "MEI_SEQ"}),
+                            ret = RunWrite(m_Com01, UpdateSql("D62_PRD_BD", C_BD_COLS, "CNTER = CNTER + 1", {"KAISYA_CD", "DATA_NO", "MEI_SEQ"}),
                                            Vals(BdValues(b, PI_MntYmd), keys), "生産データボディ", PI_HdStruct.DATA_NO, b.MEI_SEQ, PO_ErrMsg)
                         Case enmKouSiji.Del
-                            ret = RunWrite("DELETE FROM D62_PRD_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2 AND MEI_SEQ = @P3", keys,
+                            ret = RunWrite(m_Com01, "DELETE FROM D62_PRD_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2 AND MEI_SEQ = @P3", keys,
                                            "生産データボディ", PI_HdStruct.DATA_NO, b.MEI_SEQ, PO_ErrMsg)
                         Case Else
                             ret = 0
@@ -516,27 +516,6 @@ Public Class CLS_D61_Prd
                 PI_MntYmd, PI_MntYmd, gstrInpMan}
     End Function
 
-    ' 書込みを実行する。更新・削除で 0 件なら他で削除済み (-150、PI_NeedRow のとき)。戻値 0 / -150 / -255
-    Private Function RunWrite(ByVal PI_Sql As String, ByVal PI_Vals As Object(), ByVal PI_Name As String, ByVal PI_DataNo As Integer,
-                              ByVal PI_Seq As Integer, ByRef PO_ErrMsg As String, Optional ByVal PI_NeedRow As Boolean = True) As Integer
-        Dim cnt As Integer
-        Dim where As String = "(" & PI_Name & "　データNo[" & PI_DataNo & "]" & If(PI_Seq <> 0, "　明細SEQ[" & PI_Seq & "]", "") & ")"
-        Select Case SqlRun(m_Com01, PI_Sql, cnt, PI_Vals)
-            Case Com01Def.Com01Err.Ok
-                If PI_NeedRow AndAlso cnt = 0 AndAlso Not PI_Sql.StartsWith("INSERT") Then
-                    PO_ErrMsg = "対象のデータは他端末もしくは自端末により削除されています。" & vbCrLf & where
-                    Return -150
-                End If
-                Return 0
-            Case Com01Def.Com01Err.LockErr
-                PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & where
-            Case Com01Def.Com01Err.PrKeyErr
-                PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & where
-            Case Else
-                PO_ErrMsg = PI_Name & "の更新に失敗しました。" & vbCrLf & where
-        End Select
-        Return -255
-    End Function
 #End Region
 
 End Class

@@ -156,6 +156,42 @@ Friend Module DataSql
         End Try
     End Sub
 
+    ''' <summary>条件を足す: 値を vals に加え、その番号のパラメータを付けた条件を返す。</summary>
+    Friend Function Prm(ByVal vals As List(Of Object), ByVal PI_Cond As String, ByVal PI_Val As Object) As String
+        vals.Add(PI_Val)
+        Return PI_Cond & "@P" & vals.Count
+    End Function
+
+    ''' <summary>発注No・受注No は右寄せ９桁で書く (受注データと同じ)。</summary>
+    Friend Function NoVal(ByVal PI_No As String) As String
+        Return NzStr(PI_No).Trim.PadLeft(9)
+    End Function
+
+    ''' <summary>
+    ''' 伝票の書込み (CLS_D21_Htu / CLS_D31_Sir / CLS_D61_Prd)。更新・削除で 0 件なら他で削除済み (-150、PI_NeedRow のとき)。
+    ''' 戻値 0 / -150 / -255
+    ''' </summary>
+    Friend Function RunWrite(ByVal PI_Com01 As Com01, ByVal PI_Sql As String, ByVal PI_Vals As Object(), ByVal PI_Name As String, ByVal PI_DataNo As Integer,
+                             ByVal PI_Seq As Integer, ByRef PO_ErrMsg As String, Optional ByVal PI_NeedRow As Boolean = True) As Integer
+        Dim cnt As Integer
+        Dim where As String = "(" & PI_Name & "　データNo[" & PI_DataNo & "]" & If(PI_Seq <> 0, "　明細SEQ[" & PI_Seq & "]", "") & ")"
+        Select Case SqlRun(PI_Com01, PI_Sql, cnt, PI_Vals)
+            Case Com01Def.Com01Err.Ok
+                If PI_NeedRow AndAlso cnt = 0 AndAlso Not PI_Sql.StartsWith("INSERT") Then
+                    PO_ErrMsg = "対象のデータは他端末もしくは自端末により削除されています。" & vbCrLf & where
+                    Return -150
+                End If
+                Return 0
+            Case Com01Def.Com01Err.LockErr
+                PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & where
+            Case Com01Def.Com01Err.PrKeyErr
+                PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & where
+            Case Else
+                PO_ErrMsg = PI_Name & "の更新に失敗しました。" & vbCrLf & where
+        End Select
+        Return -255
+    End Function
+
     ''' <summary>INSERT 文: PI_Cols の列に @P1, @P2 ... を順に当てる。</summary>
     Friend Function InsertSql(ByVal PI_Table As String, ByVal PI_Cols() As String) As String
         Dim prms As New List(Of String)
