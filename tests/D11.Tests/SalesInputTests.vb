@@ -12,7 +12,7 @@ Public Class SalesInputTests
     Private Const BF As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
     Private m_cn As Com01
     Private m_frm As SalesInputForm
-    Private m_msg As MessageCatcher
+    Private m_msg As ModalCatcher
 
     <SetUp>
     Public Sub SetUp()
@@ -28,7 +28,7 @@ Public Class SalesInputTests
         gstrMyPgIniFullPath = Path.Combine(TestContext.CurrentContext.WorkDirectory, "D11Test.ini")
         Dim msg As String = ""
         Assert.That(FK01_GetUnyoInfoComm(msg), [Is].EqualTo(0), msg)
-        m_msg = New MessageCatcher
+        m_msg = New ModalCatcher
     End Sub
 
     <TearDown>
@@ -108,33 +108,6 @@ Public Class SalesInputTests
     Private Function Lines() As Integer
         Return Ctl(Of FarPoint.Win.Spread.SheetView)("spd1_Main").RowCount \ 2
     End Function
-
-    ''' <summary>Closes the message boxes that the form shows (Mono's MessageBox is a modal form), keeping their text.</summary>
-    Private Class MessageCatcher
-        Implements IDisposable
-        Public ReadOnly Messages As New List(Of String)
-        Public Answer As DialogResult = DialogResult.Yes
-        Private WithEvents m_timer As New Timer With {.Interval = 50}
-
-        Public Sub New()
-            m_timer.Start()
-        End Sub
-
-        Private Sub m_timer_Tick(sender As Object, e As EventArgs) Handles m_timer.Tick
-            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                If f.GetType().Name = "MessageBoxForm" Then
-                    Dim fld = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                    Messages.Add(If(fld Is Nothing, f.Text, CStr(fld.GetValue(f))))
-                    f.DialogResult = Answer
-                    f.Close()
-                End If
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            m_timer.Dispose()
-        End Sub
-    End Class
 #End Region
 
     ' 0 削除, 1 受注No, 3 伝区, 5 商品コード, 6 品名, 12 数量, 14 単位, 15 原単価, 16 原価, 17 単価, 18 金額, 26 税区分, 27 MEI_SEQ

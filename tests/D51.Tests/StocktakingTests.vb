@@ -111,7 +111,7 @@ Public Class StocktakingTests
     Private Function Hyoji(ByVal PI_Souko As String, ByVal PI_Ymd As String) As List(Of String)
         m_frm.txtSoukoCd.Text = PI_Souko
         m_frm.txtDenYmd.Text = PI_Ymd
-        Using c As New MessageCatcher
+        Using c As New ModalCatcher
             m_frm.btnHyoji.PerformClick()
             Return c.Messages
         End Using
@@ -126,7 +126,7 @@ Public Class StocktakingTests
                 Next
             Next
         End With
-        Using c As New MessageCatcher
+        Using c As New ModalCatcher
             m_frm.btnF5.PerformClick()
             Return c.Messages
         End Using
@@ -196,30 +196,5 @@ Public Class StocktakingTests
         Hyoji("S1", "2024/06/30")
         Assert.That(Grid(FRM_D51_001.enmCol.HinCd), [Is].EqualTo({"H1"}))
     End Sub
-
-    ''' <summary>Closes the message boxes shown while it lives (Mono's MessageBox is a modal form) and keeps their text.</summary>
-    Private Class MessageCatcher
-        Implements IDisposable
-        Public ReadOnly Messages As New List(Of String)
-        Private WithEvents m_timer As New Timer With {.Interval = 50}
-
-        Public Sub New()
-            m_timer.Start()
-        End Sub
-
-        Private Sub m_timer_Tick(sender As Object, e As EventArgs) Handles m_timer.Tick
-            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                If f.GetType().Name = "MessageBoxForm" Then
-                    Dim fld = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                    Messages.Add(If(fld Is Nothing, f.Text, CStr(fld.GetValue(f))))
-                    f.Close()
-                End If
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            m_timer.Dispose()
-        End Sub
-    End Class
 
 End Class

@@ -118,7 +118,7 @@ Public Class SlipPrintTests
     Public Sub DL02_ChosenOrderPrinted_MarkedIssued_AndLeavesTheList()
         gstrPgID = "DL02"
         gstrPgNm = "出荷指示書"
-        Using frm As New FRM_DL02_001, dlg As New MessageCatcher
+        Using frm As New FRM_DL02_001, dlg As New ModalCatcher
             frm.Show()
             Application.DoEvents()
             frm.btnF5.PerformClick()
@@ -149,7 +149,7 @@ Public Class SlipPrintTests
     Public Sub DL02_NothingChecked_SaysSo_AndMarksNothing()
         gstrPgID = "DL02"
         gstrPgNm = "出荷指示書"
-        Using frm As New FRM_DL02_001, dlg As New MessageCatcher
+        Using frm As New FRM_DL02_001, dlg As New ModalCatcher
             frm.Show()
             Application.DoEvents()
             frm.btnF5.PerformClick()
@@ -196,7 +196,7 @@ Public Class SlipPrintTests
     Public Sub DL21_OrderAndRequest_PrintedOnTheirSheets_MarkedByTheirFlags_SharedSettingsKept()
         gstrPgID = "DL21"
         gstrPgNm = "注文書"
-        Using frm As New FRM_DL21_001, dlg As New MessageCatcher
+        Using frm As New FRM_DL21_001, dlg As New ModalCatcher
             frm.Show()
             Application.DoEvents()
             frm.chkPreview.Checked = False
@@ -252,33 +252,6 @@ Public Class SlipPrintTests
         MDL_DL01_Main.m_Joken.Initialize()
         Assert.That(MDL_DL01_Main.m_Joken.Annai, [Is].EqualTo("毎度ありがとうございます"))
         Assert.That(MDL_DL01_Main.m_Joken.TankaInjiDecZero, [Is].EqualTo(MDL_DL01_001.enmInjiDecimalZero.Nasi))
-    End Sub
-
-End Class
-
-''' <summary>Closes Mono's message boxes from a timer and keeps their text (a message box blocks the test).</summary>
-Public Class MessageCatcher
-    Implements IDisposable
-
-    Public ReadOnly Messages As New List(Of String)
-    Private WithEvents m_timer As New Timer With {.Interval = 100}
-
-    Public Sub New()
-        m_timer.Start()
-    End Sub
-
-    Private Sub m_timer_Tick(sender As Object, e As EventArgs) Handles m_timer.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If f.GetType().Name = "MessageBoxForm" Then
-                Dim fld = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                Messages.Add(If(fld Is Nothing, f.Text, CStr(fld.GetValue(f))))
-                f.Close()
-            End If
-        Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        m_timer.Dispose()
     End Sub
 
 End Class

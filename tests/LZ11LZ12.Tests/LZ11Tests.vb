@@ -73,9 +73,9 @@ Public Class LZ11Tests
     <Test>
     Public Sub F1_ListsEachStockedProduct_WithItsPeriodAndTheCompanyTotal()
         OpenForm()
-        Using mb As New MessageCatcher()
+        Using mb As New ModalCatcher()
             Search("2024/07/01", "2024/07/31")
-            Assert.That(mb.Texts, [Is].Empty)
+            Assert.That(mb.Messages, [Is].Empty)
         End Using
         Dim rows As List(Of String()) = Sheet(1)
         ' TP003 は在庫も動きもない休止品なので出ない
@@ -137,7 +137,7 @@ Public Class LZ11Tests
     <Test>
     Public Sub WrongPeriodOrRange_OrNothingFound_GivesTheMessage()
         OpenForm()
-        Using mb As New MessageCatcher()
+        Using mb As New ModalCatcher()
             Search("2024/07/31", "2024/07/01")
             Ctl(Of Ctl_GcCdBox)(m_Form, "txtHinCdFr").Text = "TP002"
             Ctl(Of Ctl_GcCdBox)(m_Form, "txtHinCdTo").Text = "TP001"
@@ -145,7 +145,7 @@ Public Class LZ11Tests
             Ctl(Of Ctl_GcCdBox)(m_Form, "txtHinCdFr").Text = "ZZ001"
             Ctl(Of Ctl_GcCdBox)(m_Form, "txtHinCdTo").Text = "ZZ999"
             Search("2024/07/01", "2024/07/31")
-            Assert.That(mb.Texts, [Is].EqualTo({"期間の範囲指定が不正です", "商品の範囲指定が不正です", "集計結果は０件でした。"}))
+            Assert.That(mb.Messages, [Is].EqualTo({"期間の範囲指定が不正です", "商品の範囲指定が不正です", "集計結果は０件でした。"}))
         End Using
         Assert.That(Grid.Visible OrElse m_Form.btnF10.Enabled, [Is].False)
     End Sub
@@ -186,9 +186,9 @@ Public Class LZ11Tests
                            End Sub
         t.Start()
         ' 保存とマクロの後、ブックはシステムに渡す (Mono 6.8 の Process.Start は文書を開けない)
-        Using mb As New MessageCatcher()
+        Using mb As New ModalCatcher()
             PressKey(m_Form, Keys.F11)
-            Assert.That(mb.Texts, Has.None.Contains("マクロ").And.None.Contains("デザインファイル"))
+            Assert.That(mb.Messages, Has.None.Contains("マクロ").And.None.Contains("デザインファイル"))
         End Using
         t.Dispose()
         Dim saved As String = Path.Combine(m_Dir, "商品在庫一覧表.xlsx")

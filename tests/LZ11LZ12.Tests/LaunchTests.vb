@@ -87,20 +87,10 @@ Public Class LaunchTests
                     [Is].EqualTo("商品: 000002, 期間: 2024/04/01 ～ 2024/07/31"))
 
         ' 表示中の台帳は二つ目を起動しない
-        Dim texts As New List(Of String)
-        Dim t As New System.Windows.Forms.Timer() With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                   If f.GetType().Name <> "MessageBoxForm" OrElse Not f.Visible Then Continue For
-                                   Dim fld As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                                   texts.Add(If(fld Is Nothing, f.Text, CStr(fld.GetValue(f))))
-                                   f.Close()
-                               Next
-                           End Sub
-        t.Start()
-        DoubleClickRow(spd, row)
-        t.Dispose()
-        Assert.That(texts, [Is].EqualTo({"商品台帳は表示中です。先に閉じてください"}))
+        Using mb As New ModalCatcher()
+            DoubleClickRow(spd, row)
+            Assert.That(mb.Messages, [Is].EqualTo({"商品台帳は表示中です。先に閉じてください"}))
+        End Using
     End Sub
 
 End Class

@@ -136,31 +136,4 @@ Public MustInherit Class LZ21TestBase
 
     '---------------------------------------------------------------- メッセージボックス
 
-    ''' <summary>プログラムが出すメッセージボックスをその場で閉じ、本文を控える。</summary>
-    Protected NotInheritable Class MessageCatcher
-        Implements IDisposable
-
-        Public ReadOnly Texts As New List(Of String)
-        Private ReadOnly m_Timer As New System.Windows.Forms.Timer() With {.Interval = 50}
-
-        Public Sub New()
-            AddHandler m_Timer.Tick, AddressOf OnTick
-            m_Timer.Start()
-        End Sub
-
-        Private Sub OnTick(sender As Object, e As EventArgs)
-            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                If f.GetType().Name <> "MessageBoxForm" OrElse Not f.Visible Then Continue For
-                Dim fld As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                Texts.Add(If(fld Is Nothing, f.Text, CStr(fld.GetValue(f))))
-                f.Close()
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            m_Timer.Stop()
-            m_Timer.Dispose()
-        End Sub
-    End Class
-
 End Class

@@ -60,9 +60,9 @@ Public Class OutputTests
                            End Sub
         t.Start()
         ' 保存とマクロの後、ブックはシステムに渡す (Mono 6.8 の Process.Start は文書を開けず "Access denied" を出す)
-        Using mb As New MessageCatcher()
+        Using mb As New ModalCatcher()
             PressKey(Keys.F11)
-            Assert.That(mb.Texts, Has.None.Contains("マクロ").And.None.Contains("デザインファイル"))
+            Assert.That(mb.Messages, Has.None.Contains("マクロ").And.None.Contains("デザインファイル"))
         End Using
         t.Dispose()
         Dim saved As String = Path.Combine(m_Dir, "商品損益一覧表.xlsx")
@@ -83,9 +83,9 @@ Public Class OutputTests
         OpenForm()
         Ctl(Of Ctl_ColorCheck)(m_Form, "chkPreview").Checked = False
         Search("2024/07/01", "2024/07/31")
-        Using mb As New MessageCatcher()
+        Using mb As New ModalCatcher()
             PressKey(Keys.F10)
-            Assert.That(mb.Texts.Single(), Does.StartWith("使えるプリンタがありませんでした"))
+            Assert.That(mb.Messages.Single(), Does.StartWith("使えるプリンタがありませんでした"))
         End Using
     End Sub
 

@@ -98,7 +98,7 @@ Public Class SearchTests
     <Test>
     Public Sub WrongPeriodOrRange_GivesTheMessage_AndShowsNoList()
         OpenForm()
-        Using mb As New MessageCatcher()
+        Using mb As New ModalCatcher()
             Search("2024/07/31", "2024/07/01")
             Ctl(Of Ctl_GcCdBox)(m_Form, "txtHinCdFr").Text = "TP003"
             Ctl(Of Ctl_GcCdBox)(m_Form, "txtHinCdTo").Text = "TP001"
@@ -106,7 +106,7 @@ Public Class SearchTests
             Ctl(Of Ctl_GcCdBox)(m_Form, "txtHinCdFr").Text = "ZZ001"
             Ctl(Of Ctl_GcCdBox)(m_Form, "txtHinCdTo").Text = "ZZ999"
             Search("2024/07/01", "2024/07/31")
-            Assert.That(mb.Texts, [Is].EqualTo({"期間の範囲指定が不正です", "商品の範囲指定が不正です", "該当するデータはありませんでした"}))
+            Assert.That(mb.Messages, [Is].EqualTo({"期間の範囲指定が不正です", "商品の範囲指定が不正です", "該当するデータはありませんでした"}))
         End Using
         Assert.That(Grid.Visible, [Is].False)
         Assert.That(m_Form.btnF10.Enabled, [Is].False)

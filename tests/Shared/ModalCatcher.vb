@@ -6,6 +6,8 @@ Public Class ModalCatcher
     Implements IDisposable
 
     Public ReadOnly Messages As New List(Of String)
+    ''' <summary>The button the message boxes are closed with.</summary>
+    Public Answer As DialogResult = DialogResult.Yes
     Private WithEvents m_timer As New Timer With {.Interval = 100}
 
     Public Sub New()
@@ -17,7 +19,7 @@ Public Class ModalCatcher
             If f.GetType().Name = "MessageBoxForm" Then
                 Dim fld = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Messages.Add(If(fld Is Nothing, f.Text, CStr(fld.GetValue(f))))
-                f.DialogResult = DialogResult.Yes
+                f.DialogResult = Answer
                 f.Close()
             End If
         Next
