@@ -222,30 +222,6 @@ Public Class ProductMasterTests
         End Sub
     End Class
 
-    ''' <summary>Does PI_Action once to the modal dialog of type T when it opens (ShowDialog blocks the test).</summary>
-    Private Class DialogDriver(Of T As Form)
-        Implements IDisposable
-        Private ReadOnly m_action As Action(Of T)
-        Private m_done As Boolean
-        Private WithEvents m_timer As New Timer With {.Interval = 100}
-
-        Public Sub New(ByVal PI_Action As Action(Of T))
-            m_action = PI_Action
-            m_timer.Start()
-        End Sub
-
-        Private Sub m_timer_Tick(sender As Object, e As EventArgs) Handles m_timer.Tick
-            If m_done Then Exit Sub
-            Dim dlg As T = Application.OpenForms.OfType(Of T).FirstOrDefault
-            If dlg Is Nothing OrElse Not dlg.Visible Then Exit Sub
-            m_done = True
-            m_action(dlg)
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            m_timer.Dispose()
-        End Sub
-    End Class
 #End Region
 
 #Region "jobs"
