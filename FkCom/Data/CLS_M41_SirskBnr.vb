@@ -13,45 +13,7 @@ Public Class CLS_M41_SirskBnr
     End Sub
 
     Public Function GetSirskBnr(ByVal PI_Kbn As String, ByRef PO_DataList As List(Of MstDef.gtypBnr), ByRef PO_ErrMsg As String) As Integer
-        Dim ds As DataSet = Nothing
-        GetSirskBnr = -255
-        Try
-            PO_ErrMsg = ""
-            If PO_DataList Is Nothing Then
-                PO_ErrMsg = "仕入先分類マスタのデータを設定するリストがNothingです"
-                Exit Try
-            End If
-            PO_DataList.Clear()
-            Select Case SqlRead(m_Com01, "SELECT B.SIRSK_BNR_KBN, B.SIRSK_BNR_CD, B.SIRSK_BNR_NM, B.TRK_YMD, B.MNT_YMD, B.INPMAN, B.CNTER, T.TAN_RM AS INPMAN_RM FROM M41_SIRSK_BNR AS B " &
-                                "LEFT JOIN M29_TANTO AS T ON T.KAISYA_CD = B.KAISYA_CD AND T.TAN_CD = B.INPMAN " &
-                                "WHERE B.KAISYA_CD = @P1 AND B.SIRSK_BNR_KBN = @P2 ORDER BY B.SIRSK_BNR_CD", ds, gstrKaiCd, NzStr(PI_Kbn))
-                Case Com01Def.Com01Err.Ok
-                Case Com01Def.Com01Err.Inv
-                    GetSirskBnr = 15
-                    Exit Try
-                Case Else
-                    PO_ErrMsg = "仕入先分類マスタの読み込みに失敗しました。"
-                    Exit Try
-            End Select
-            For Each dr As DataRow In ds.Tables(0).Rows
-                Dim r As New MstDef.gtypBnr
-                r.Initialize()
-                r.KBN = DrStr(dr, "SIRSK_BNR_KBN")
-                r.CD = DrStr(dr, "SIRSK_BNR_CD")
-                r.NM = DrStr(dr, "SIRSK_BNR_NM")
-                r.TRK_YMD = DrYmd(dr, "TRK_YMD")
-                r.MNT_YMD = DrYmd(dr, "MNT_YMD")
-                r.INPMAN = DrStr(dr, "INPMAN")
-                r.INPMAN_RM = DrStr(dr, "INPMAN_RM")
-                r.CNTER = DrInt(dr, "CNTER")
-                PO_DataList.Add(r)
-            Next
-            GetSirskBnr = 0
-        Catch ex As Exception
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & "CLS_M41_SirskBnr" & vbCrLf & "GetSirskBnr"
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
+        Return ReadBnr(m_Com01, "M41_SIRSK_BNR", "SIRSK_BNR", "仕入先分類マスタ", "CLS_M41_SirskBnr" & vbCrLf & "GetSirskBnr", PI_Kbn, PO_DataList, PO_ErrMsg)
     End Function
 
 End Class

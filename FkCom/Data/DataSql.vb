@@ -225,6 +225,53 @@ Friend Module DataSql
         Return l.ToArray
     End Function
 
+    ''' <summary>
+    ''' 分類マスタ (M31_TOKSK_BNR / M41_SIRSK_BNR / M51_HIN_BNR) の区分 PI_Kbn の一覧を MstDef.gtypBnr で読む。
+    ''' PI_Col は列名の頭 (TOKSK_BNR など)、PI_Owner はエラー文に付けるクラスと関数。戻値 0:正常  15:該当なし  -255:エラー
+    ''' </summary>
+    Friend Function ReadBnr(ByVal PI_Com01 As Com01, ByVal PI_Table As String, ByVal PI_Col As String, ByVal PI_What As String, ByVal PI_Owner As String,
+                            ByVal PI_Kbn As String, ByRef PO_DataList As List(Of MstDef.gtypBnr), ByRef PO_ErrMsg As String) As Integer
+        Dim ds As DataSet = Nothing
+        ReadBnr = -255
+        Try
+            PO_ErrMsg = ""
+            If PO_DataList Is Nothing Then
+                PO_ErrMsg = PI_What & "のデータを設定するリストがNothingです"
+                Exit Try
+            End If
+            PO_DataList.Clear()
+            Select Case SqlRead(PI_Com01, "SELECT B." & PI_Col & "_KBN, B." & PI_Col & "_CD, B." & PI_Col & "_NM, B.TRK_YMD, B.MNT_YMD, B.INPMAN, B.CNTER, T.TAN_RM AS INPMAN_RM FROM " & PI_Table & " AS B " &
+                                "LEFT JOIN M29_TANTO AS T ON T.KAISYA_CD = B.KAISYA_CD AND T.TAN_CD = B.INPMAN " &
+                                "WHERE B.KAISYA_CD = @P1 AND B." & PI_Col & "_KBN = @P2 ORDER BY B." & PI_Col & "_CD", ds, gstrKaiCd, NzStr(PI_Kbn))
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.Inv
+                    ReadBnr = 15
+                    Exit Try
+                Case Else
+                    PO_ErrMsg = PI_What & "の読み込みに失敗しました。"
+                    Exit Try
+            End Select
+            For Each dr As DataRow In ds.Tables(0).Rows
+                Dim r As New MstDef.gtypBnr
+                r.Initialize()
+                r.KBN = DrStr(dr, PI_Col & "_KBN")
+                r.CD = DrStr(dr, PI_Col & "_CD")
+                r.NM = DrStr(dr, PI_Col & "_NM")
+                r.TRK_YMD = DrYmd(dr, "TRK_YMD")
+                r.MNT_YMD = DrYmd(dr, "MNT_YMD")
+                r.INPMAN = DrStr(dr, "INPMAN")
+                r.INPMAN_RM = DrStr(dr, "INPMAN_RM")
+                r.CNTER = DrInt(dr, "CNTER")
+                PO_DataList.Add(r)
+            Next
+            ReadBnr = 0
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & PI_Owner
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Function
+
     '--- DataRow の値 (NULL は空・0) ---
     Friend Function DrStr(ByVal PI_Row As DataRow, ByVal PI_Col As String) As String
         If Not PI_Row.Table.Columns.Contains(PI_Col) OrElse IsDBNull(PI_Row(PI_Col)) Then Return ""
