@@ -332,36 +332,8 @@ Public Class CLS_M32_Toksk
     '得意先マスタの一覧を m_Joken の条件で読む (戻値 0:正常 15:該当なし -255:エラー)
     '-----------------------------------------------------------
     Public Function GetToksk(ByRef PO_DataList As List(Of gtypToksk), ByRef PO_ErrMsg As String) As Integer
-        Dim ds As DataSet = Nothing
-        Dim vals As New List(Of Object)
-        GetToksk = -255
-        Try
-            PO_ErrMsg = ""
-            If PO_DataList Is Nothing Then
-                PO_ErrMsg = C_WHAT & "データを設定するリストがNothingです"
-                Exit Try
-            End If
-            PO_DataList.Clear()
-            Dim sql As String = FncSelect() & "WHERE M.KAISYA_CD = @P1 " & FncMakeWhere(vals) & "ORDER BY M.TOKSK_CD" & If(m_Joken.Junjo = 0, "", " DESC")
-            vals.Insert(0, gstrKaiCd)
-            Select Case SqlRead(m_Com01, sql, ds, vals.ToArray)
-                Case Com01Def.Com01Err.Ok
-                Case Com01Def.Com01Err.Inv
-                    GetToksk = 15
-                    Exit Try
-                Case Else
-                    PO_ErrMsg = C_WHAT & "の読み込みに失敗しました。"
-                    Exit Try
-            End Select
-            For Each dr As DataRow In ds.Tables(0).Rows
-                PO_DataList.Add(SetToStruct(dr))
-            Next
-            GetToksk = 0
-        Catch ex As Exception
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & "CLS_M32_Toksk" & vbCrLf & "GetToksk"
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
+        Return ReadMstList(m_Com01, Function(v) FncSelect() & "WHERE M.KAISYA_CD = @P1 " & FncMakeWhere(v) & "ORDER BY M.TOKSK_CD" & If(m_Joken.Junjo = 0, "", " DESC"),
+                           AddressOf SetToStruct, C_WHAT, "CLS_M32_Toksk" & vbCrLf & "GetToksk", PO_DataList, PO_ErrMsg)
     End Function
 
     ' m_Joken の条件 (値は vals に足し、@P2 から)
@@ -392,7 +364,6 @@ Public Class CLS_M32_Toksk
         Return s
     End Function
 
-    ' 条件を1つ足す: @P は vals の次の番号
     Private Function SetToStruct(ByVal PI_Row As DataRow) As gtypToksk
         Dim r As New gtypToksk
         r.Initialize()

@@ -58,36 +58,8 @@ Public Class CLS_M65_Tuka
     '通貨マスタの一覧を m_Joken の条件で読む (戻値 0:正常 15:該当なし -255:エラー)
     '-----------------------------------------------------------
     Public Function GetTuka(ByRef PO_DataList As List(Of gtypTuka), ByRef PO_ErrMsg As String) As Integer
-        Dim ds As DataSet = Nothing
-        Dim vals As New List(Of Object)
-        GetTuka = -255
-        Try
-            PO_ErrMsg = ""
-            If PO_DataList Is Nothing Then
-                PO_ErrMsg = C_WHAT & "データを設定するリストがNothingです"
-                Exit Try
-            End If
-            PO_DataList.Clear()
-            Dim sql As String = FncSelect() & "WHERE M.KAISYA_CD = @P1 " & FncMakeWhere(vals) & "ORDER BY M.TUKA_CD" & If(m_Joken.Junjo = 0, "", " DESC")
-            vals.Insert(0, gstrKaiCd)
-            Select Case SqlRead(m_Com01, sql, ds, vals.ToArray)
-                Case Com01Def.Com01Err.Ok
-                Case Com01Def.Com01Err.Inv
-                    GetTuka = 15
-                    Exit Try
-                Case Else
-                    PO_ErrMsg = C_WHAT & "の読み込みに失敗しました。"
-                    Exit Try
-            End Select
-            For Each dr As DataRow In ds.Tables(0).Rows
-                PO_DataList.Add(SetToStruct(dr))
-            Next
-            GetTuka = 0
-        Catch ex As Exception
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & "CLS_M65_Tuka" & vbCrLf & "GetTuka"
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
+        Return ReadMstList(m_Com01, Function(v) FncSelect() & "WHERE M.KAISYA_CD = @P1 " & FncMakeWhere(v) & "ORDER BY M.TUKA_CD" & If(m_Joken.Junjo = 0, "", " DESC"),
+                           AddressOf SetToStruct, C_WHAT, "CLS_M65_Tuka" & vbCrLf & "GetTuka", PO_DataList, PO_ErrMsg)
     End Function
 
     ' m_Joken の条件 (値は vals に足し、@P2 から)
@@ -99,12 +71,6 @@ Public Class CLS_M65_Tuka
         End With
         Return s
     End Function
-
-    ' 条件を1つ足す: @P は vals の次の番号
-    Private Shared Sub AddCond(ByRef s As String, ByVal vals As List(Of Object), ByVal PI_Cond As String, ByVal PI_Val As Object)
-        vals.Add(PI_Val)
-        s &= " AND " & PI_Cond.Replace("@P", "@P" & (vals.Count + 1)) & " "
-    End Sub
 
     Private Function SetToStruct(ByVal PI_Row As DataRow) As gtypTuka
         Dim r As New gtypTuka

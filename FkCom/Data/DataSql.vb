@@ -272,6 +272,45 @@ Friend Module DataSql
         End Try
     End Function
 
+    ''' <summary>
+    ''' マスタの一覧を読む (CLS_M* の GetXxx)。PI_MakeSql は条件の値を渡された vals に足して SQL を返す (@P1 は会社コード、
+    ''' 条件は @P2 から)。行は PI_ToStruct で構造体にする。PI_Owner はエラー文に付けるクラスと関数。
+    ''' 戻値 0:正常  15:該当なし  -255:エラー
+    ''' </summary>
+    Friend Function ReadMstList(Of T)(ByVal PI_Com01 As Com01, ByVal PI_MakeSql As Func(Of List(Of Object), String), ByVal PI_ToStruct As Func(Of DataRow, T),
+                                      ByVal PI_What As String, ByVal PI_Owner As String, ByRef PO_DataList As List(Of T), ByRef PO_ErrMsg As String) As Integer
+        Dim ds As DataSet = Nothing
+        Dim vals As New List(Of Object)
+        ReadMstList = -255
+        Try
+            PO_ErrMsg = ""
+            If PO_DataList Is Nothing Then
+                PO_ErrMsg = PI_What & "データを設定するリストがNothingです"
+                Exit Try
+            End If
+            PO_DataList.Clear()
+            Dim sql As String = PI_MakeSql(vals)
+            vals.Insert(0, gstrKaiCd)
+            Select Case SqlRead(PI_Com01, sql, ds, vals.ToArray)
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.Inv
+                    ReadMstList = 15
+                    Exit Try
+                Case Else
+                    PO_ErrMsg = PI_What & "の読み込みに失敗しました。"
+                    Exit Try
+            End Select
+            For Each dr As DataRow In ds.Tables(0).Rows
+                PO_DataList.Add(PI_ToStruct(dr))
+            Next
+            ReadMstList = 0
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & PI_Owner
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Function
+
     '--- DataRow の値 (NULL は空・0) ---
     Friend Function DrStr(ByVal PI_Row As DataRow, ByVal PI_Col As String) As String
         If Not PI_Row.Table.Columns.Contains(PI_Col) OrElse IsDBNull(PI_Row(PI_Col)) Then Return ""
