@@ -177,26 +177,7 @@ Public Class CLS_M28_Buka
     End Function
 
     Private Function FncCheckBmn(ByVal PI_Col As String, ByVal PI_Cd As String, ByVal PI_Bmn As String, ByRef PO_UseNm As String, ByRef PO_ErrMsg As String) As Integer
-        Dim ds As DataSet = Nothing
-        PO_UseNm = ""
-        PO_ErrMsg = ""
-        Try
-            Select Case SqlRead(m_Com01, "SELECT BUKA_CD, BUKA_NM FROM M28_BUKA WHERE KAISYA_CD = @P1 AND " & PI_Col & " = @P2 AND BUKA_CD <> @P3 ORDER BY BUKA_CD", ds, gstrKaiCd, NzStr(PI_Bmn), NzStr(PI_Cd))
-                Case Com01Def.Com01Err.Ok
-                    PO_UseNm = DrStr(ds.Tables(0).Rows(0), "BUKA_CD").Trim & " " & DrStr(ds.Tables(0).Rows(0), "BUKA_NM").Trim
-                    Return -100
-                Case Com01Def.Com01Err.Inv
-                    Return 0
-                Case Else
-                    PO_ErrMsg = "部課マスタの部門コードのチェックに失敗しました。"
-                    Return -255
-            End Select
-        Catch ex As Exception
-            PO_ErrMsg = ex.Message
-            Return -255
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
+        Return C_TBL.OtherUse(m_Com01, PI_Col, PI_Cd, PI_Bmn, "BUKA_NM", "部課マスタの部門コードのチェックに失敗しました。", PO_UseNm, PO_ErrMsg)
     End Function
 
 End Class

@@ -711,26 +711,7 @@ Public Class CLS_M32_Toksk
     End Function
 
     Private Function FncCheckOtherUse(ByVal PI_Col As String, ByVal PI_Cd As String, ByVal PI_Val As String, ByRef PO_ExistCd As String, ByRef PO_ErrMsg As String) As Integer
-        Dim ds As DataSet = Nothing
-        PO_ExistCd = ""
-        PO_ErrMsg = ""
-        Try
-            Select Case SqlRead(m_Com01, "SELECT TOKSK_CD, TOKSK_RM FROM M32_TOKSK WHERE KAISYA_CD = @P1 AND " & PI_Col & " = @P2 AND TOKSK_CD <> @P3 ORDER BY TOKSK_CD", ds, gstrKaiCd, NzStr(PI_Val), NzStr(PI_Cd))
-                Case Com01Def.Com01Err.Ok
-                    PO_ExistCd = DrStr(ds.Tables(0).Rows(0), "TOKSK_CD").Trim & " " & DrStr(ds.Tables(0).Rows(0), "TOKSK_RM").Trim
-                    Return -100
-                Case Com01Def.Com01Err.Inv
-                    Return 0
-                Case Else
-                    PO_ErrMsg = "得意先の会計連動コードのチェックに失敗しました。"
-                    Return -255
-            End Select
-        Catch ex As Exception
-            PO_ErrMsg = ex.Message
-            Return -255
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
+        Return C_TBL.OtherUse(m_Com01, PI_Col, PI_Cd, PI_Val, "TOKSK_RM", "得意先の会計連動コードのチェックに失敗しました。", PO_ExistCd, PO_ErrMsg)
     End Function
 
     '-----------------------------------------------------------

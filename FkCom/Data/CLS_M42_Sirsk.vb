@@ -647,26 +647,7 @@ Public Class CLS_M42_Sirsk
     End Function
 
     Private Function FncCheckOtherUse(ByVal PI_Col As String, ByVal PI_Cd As String, ByVal PI_Val As String, ByRef PO_ExistCd As String, ByRef PO_ErrMsg As String) As Integer
-        Dim ds As DataSet = Nothing
-        PO_ExistCd = ""
-        PO_ErrMsg = ""
-        Try
-            Select Case SqlRead(m_Com01, "SELECT SIRSK_CD, SIRSK_RM FROM M42_SIRSK WHERE KAISYA_CD = @P1 AND " & PI_Col & " = @P2 AND SIRSK_CD <> @P3 ORDER BY SIRSK_CD", ds, gstrKaiCd, NzStr(PI_Val), NzStr(PI_Cd))
-                Case Com01Def.Com01Err.Ok
-                    PO_ExistCd = DrStr(ds.Tables(0).Rows(0), "SIRSK_CD").Trim & " " & DrStr(ds.Tables(0).Rows(0), "SIRSK_RM").Trim
-                    Return -100
-                Case Com01Def.Com01Err.Inv
-                    Return 0
-                Case Else
-                    PO_ErrMsg = "仕入先の会計連動コードのチェックに失敗しました。"
-                    Return -255
-            End Select
-        Catch ex As Exception
-            PO_ErrMsg = ex.Message
-            Return -255
-        Finally
-            If ds IsNot Nothing Then ds.Dispose()
-        End Try
+        Return C_TBL.OtherUse(m_Com01, PI_Col, PI_Cd, PI_Val, "SIRSK_RM", "仕入先の会計連動コードのチェックに失敗しました。", PO_ExistCd, PO_ErrMsg)
     End Function
 
     '-----------------------------------------------------------

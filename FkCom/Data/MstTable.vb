@@ -206,4 +206,33 @@ Friend NotInheritable Class MstTable
         End Try
     End Function
 
+    '-----------------------------------------------------------
+    'ほかの行 (コード PI_Cd 以外) が列 PI_Col に PI_Val を使っているか
+    '(戻値) 0:なし  -100:あり (PO_UseNm に最初の行のコードと PI_NmCol)  -255:エラー (PO_ErrMsg は PI_FailMsg)
+    '-----------------------------------------------------------
+    Public Function OtherUse(ByVal PI_Com01 As Com01, ByVal PI_Col As String, ByVal PI_Cd As String, ByVal PI_Val As String, ByVal PI_NmCol As String,
+                             ByVal PI_FailMsg As String, ByRef PO_UseNm As String, ByRef PO_ErrMsg As String) As Integer
+        Dim ds As DataSet = Nothing
+        PO_UseNm = ""
+        PO_ErrMsg = ""
+        Try
+            Select Case SqlRead(PI_Com01, "SELECT " & m_CdCol & ", " & PI_NmCol & " FROM " & m_Table & " WHERE KAISYA_CD = @P1 AND " & PI_Col & " = @P2 AND " &
+                                m_CdCol & " <> @P3 ORDER BY " & m_CdCol, ds, gstrKaiCd, NzStr(PI_Val), NzStr(PI_Cd))
+                Case Com01Def.Com01Err.Ok
+                    PO_UseNm = DrStr(ds.Tables(0).Rows(0), m_CdCol).Trim & " " & DrStr(ds.Tables(0).Rows(0), PI_NmCol).Trim
+                    Return -100
+                Case Com01Def.Com01Err.Inv
+                    Return 0
+                Case Else
+                    PO_ErrMsg = PI_FailMsg
+                    Return -255
+            End Select
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message
+            Return -255
+        Finally
+            If ds IsNot Nothing Then ds.Dispose()
+        End Try
+    End Function
+
 End Class
