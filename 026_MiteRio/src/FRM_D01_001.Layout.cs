@@ -28,6 +28,7 @@ namespace MiteRio
         internal virtual Ctl_ColorRadio radMitState_Kari { get; set; }
         internal virtual Ctl_ColorRadio radMitState_Sicyu { get; set; }
         internal virtual Ctl_GcColorCombo cboApprove { get; set; }
+        internal virtual Label lblKinSum { get; set; }
 
         private int m_LineLeft;
 
@@ -149,13 +150,14 @@ namespace MiteRio
             pnlBd = new Panel { Name = "pnlBd", Dock = DockStyle.Fill };
             pnlBd.Controls.Add(spd1);
 
-            // 下部: 説明、内/外税計、即時発行
+            // 下部: 説明、金額計、内/外税計、即時発行
             txtZeiSum = new Ctl_GcColorNum { Name = "txtZeiSum", Size = new Size(120, 21) };
             txtZeiSum.SetInputFields(12, 0, "#,##0");
             txtZeiSum.SetDisplayFields(0, ",");
             chkSokuden_Mit = new Ctl_ColorCheck { Name = "chkSokuden_Mit", Text = "即時発行", Size = new Size(90, 21) };
             lblSetumei = new Label { Name = "lblSetumei", Dock = DockStyle.Bottom, Height = 21, TextAlign = ContentAlignment.MiddleLeft, BorderStyle = BorderStyle.FixedSingle };
-            var zeiLine = Line(0, "内/外税計", txtZeiSum, null, chkSokuden_Mit);
+            lblKinSum = new Label { Name = "lblKinSum", Size = new Size(120, 21), TextAlign = ContentAlignment.MiddleRight, BorderStyle = BorderStyle.FixedSingle };
+            var zeiLine = Line(0, "金額計", lblKinSum, "内/外税計", txtZeiSum, null, chkSokuden_Mit);
             zeiLine.Dock = DockStyle.Top;
             pnlBottom = new Panel { Name = "pnlBottom", Dock = DockStyle.Bottom, Height = 46 };
             pnlBottom.Controls.Add(zeiLine);

@@ -13,7 +13,8 @@ namespace MiteRio
             Non,
             Add_1,      // 新規
             Edit_1,     // 修正
-            Delete_1    // 削除
+            Delete_1,   // 削除
+            Sansyo      // 参照 (承認確認から: 見るだけ)
         }
 
         /// <summary>処理対象の見積</summary>
@@ -175,6 +176,12 @@ namespace MiteRio
         // 表示してから (パネルの表示状態が読めるようになってから) 権限が許すモードで始める
         private void FRM_D01_001_Shown(object sender, EventArgs e)
         {
+            // 承認確認から「0 参照 見積データNo」で起動されたときは、その見積を見るだけで開く
+            if (FK01.gstrAddParam.Length >= 4 && FK01.gstrAddParam[2] == "参照" && int.TryParse(FK01.gstrAddParam[3], out int dataNo)
+                && (m_Kengen.Edit || m_Kengen.Syokai) && SubModeSansyo(dataNo))
+            {
+                return;
+            }
             if (m_Kengen.Add)
             {
                 SubModeAdd_1();
@@ -222,8 +229,9 @@ namespace MiteRio
             string msg = "";
             m_Mode = PI_Mode;
             m_GamenKyoka.Initialize();
-            // 削除と、修正権限のない修正は見るだけ
-            if (PI_Mode == MyMode.Non || PI_Mode == MyMode.Delete_1 || (PI_Mode == MyMode.Edit_1 && !m_Kengen.Edit))
+            // 削除、参照と、修正権限のない修正は見るだけ
+            bool isSansyo = PI_Mode == MyMode.Sansyo;
+            if (PI_Mode == MyMode.Non || PI_Mode == MyMode.Delete_1 || isSansyo || (PI_Mode == MyMode.Edit_1 && !m_Kengen.Edit))
             {
                 m_GamenKyoka.EditValue = false;
                 m_GamenKyoka.RowAdd = false;
@@ -242,6 +250,9 @@ namespace MiteRio
                     break;
                 case MyMode.Delete_1:
                     lblMode.Text = "削除";
+                    break;
+                case MyMode.Sansyo:
+                    lblMode.Text = "参照";
                     break;
                 default:
                     lblMode.Text = "";
@@ -280,14 +291,85 @@ namespace MiteRio
             }
             SetMeisaiKakudai(false);
 
-            // 更新・複写は見積の読込と明細の入力がこのプログラムにないので使えない
+            // 更新・複写は見積の保存と明細の入力がこのプログラムにないので使えない。参照は見るだけで、他のモードへは移らない
             SyoriBtnChg(SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse);
-            SyoriBtnChg(SyoriBtnIdxCom.F6, PI_Mode != MyMode.Non ? SyoriBtnState.CanUse : SyoriBtnState.OutOfUse);
-            SyoriBtnChg(SyoriBtnIdxCom.F7, m_Kengen.Add ? (PI_Mode == MyMode.Add_1 ? SyoriBtnState.InUse : SyoriBtnState.CanUse) : SyoriBtnState.OutOfUse);
-            SyoriBtnChg(SyoriBtnIdxCom.F8, (m_Kengen.Edit || m_Kengen.Syokai) ? (PI_Mode == MyMode.Edit_1 ? SyoriBtnState.InUse : SyoriBtnState.CanUse) : SyoriBtnState.OutOfUse);
-            SyoriBtnChg(SyoriBtnIdxCom.F9, m_Kengen.Delete ? (PI_Mode == MyMode.Delete_1 ? SyoriBtnState.InUse : SyoriBtnState.CanUse) : SyoriBtnState.OutOfUse);
+            SyoriBtnChg(SyoriBtnIdxCom.F6, PI_Mode != MyMode.Non && !isSansyo ? SyoriBtnState.CanUse : SyoriBtnState.OutOfUse);
+            SyoriBtnChg(SyoriBtnIdxCom.F7, m_Kengen.Add && !isSansyo ? (PI_Mode == MyMode.Add_1 ? SyoriBtnState.InUse : SyoriBtnState.CanUse) : SyoriBtnState.OutOfUse);
+            SyoriBtnChg(SyoriBtnIdxCom.F8, (m_Kengen.Edit || m_Kengen.Syokai) && !isSansyo ? (PI_Mode == MyMode.Edit_1 ? SyoriBtnState.InUse : SyoriBtnState.CanUse) : SyoriBtnState.OutOfUse);
+            SyoriBtnChg(SyoriBtnIdxCom.F9, m_Kengen.Delete && !isSansyo ? (PI_Mode == MyMode.Delete_1 ? SyoriBtnState.InUse : SyoriBtnState.CanUse) : SyoriBtnState.OutOfUse);
             SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse);
             SyoriBtnChg(SyoriBtnIdxCom.F11, PI_Mode != MyMode.Non ? SyoriBtnState.CanUse : SyoriBtnState.OutOfUse);
+        }
+
+        /// <summary>参照: 見積 (ヘッダと明細) を CLS_D01_Mit で読み、見るだけで出す。読めなければ false</summary>
+        private bool SubModeSansyo(int PI_DataNo)
+        {
+            string msg = "";
+            var hd = new CLS_D01_Mit.gtypMitHd();
+            int r = new CLS_D01_Mit(ref FK01.gcnnMain).GetOneDenpyo(PI_DataNo, ref hd, ref msg);
+            if (r != 0)
+            {
+                MessageBox.Show(r == 15 ? "指定された見積は存在しません。" : msg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                return false;
+            }
+            m_Target.Initialize();
+            m_Target.MDATA_NO = hd.MDATA_NO;
+            txtMitNo.Text = hd.MIT_NO;
+            lblJyuRelayFl.Visible = hd.JYU_RELAY_FL == FKDef.genmJyuRelayFl.Ari;
+            txtTokskCd.Text = hd.TOKSK_CD;
+            txtTokskNm1.Text = hd.TOKSK_NM1;
+            txtTokskNm2.Text = hd.TOKSK_NM2;
+            SetSelectedIndex_CboTaxProcFl(hd.TAX_PROC_FL);
+            txtDenYmd.Text = hd.DEN_YMD;
+            radMitState_Mit.Checked = hd.MIT_STATE == FKDef.genmMitState.Mitumori;
+            radMitState_Kari.Checked = hd.MIT_STATE == FKDef.genmMitState.KariMitumori;
+            radMitState_Sicyu.Checked = hd.MIT_STATE == FKDef.genmMitState.Sittyu;
+            for (int i = 0; i < cboApprove.Items.Count; i++)
+            {
+                if ((int)cboApprove.Items[i].Tag == (int)hd.APPROVAL_FL) cboApprove.SelectedIndex = i;
+            }
+            txtTanCd.Text = hd.TAN_CD;
+            txtNounyuNm1.Text = hd.NOUNYU_NM1;
+            txtNounyuNm2.Text = hd.NOUNYU_NM2;
+            txtBusyoCd.Text = hd.BUKA_CD;
+            txtKenmei.Text = hd.KENMEI;
+            int idx = MDL_FK25.FK25_GetTukaIdx(ref m_TukaLst, hd.TUKA_CD);
+            cboTuka.SelectedIndex = idx >= 0 ? idx : m_nTukaIdx_Jpy;
+            txtRate.Value = hd.RATE;
+            SubChangeMode(MyMode.Sansyo);
+            ShowBd(hd.Bd);
+            return true;
+        }
+
+        // 明細を一覧に出し (入力不可)、金額計と内/外税計を出す
+        private void ShowBd(List<CLS_D01_Mit.gtypMitBd> PI_Bd)
+        {
+            var sheet = spd1_Main;
+            decimal kin = 0, zei = 0;
+            foreach (var b in PI_Bd)
+            {
+                int row = sheet.RowCount;
+                SpdComm2.AddNewRow(ref m_SpdInfo, ref sheet, row, SpdComm2.cellBorderType.Meisai_Top, "");
+                // 項目の並び (GS.SPR.SprFld_D01) の値。削除・失注はない
+                object[] v = { "", "", b.DENKU_RM, b.JYU_SUMI_FL == FKDef.genmJyuSumiFl.JyutyuZumi ? "済" : "", b.HIN_CD, b.HIN_NM1, b.KIKAKU,
+                               b.IRI_SUR, b.CASE_SUR, b.HIN_SYU_RM, b.SUR, b.TANI_NM, b.GENTANKA, b.GENKA, b.TANKA, b.KIN, b.GAI_TANKA, b.GAI_KIN,
+                               b.SOUKO_RM, b.SIRSK_CD, b.BIKOU, b.KAZEI_RM, b.CHECK_MK != 0 ? b.CHECK_MK.ToString() : "", b.MMEI_SEQ, b.CNTER };
+                for (int i = 0; i < v.Length; i++)
+                {
+                    var cell = sheet.Cells[row, m_SpdInfo.Fld[i].Retu];
+                    cell.Value = v[i];
+                    if (!(v[i] is decimal d)) continue;
+                    bool isTanka = i == (int)GS.SPR.SprFld_D01.txtGent || i == (int)GS.SPR.SprFld_D01.txtTanka || i == (int)GS.SPR.SprFld_D01.txtGaiTanka;
+                    bool isSur = i == (int)GS.SPR.SprFld_D01.txtIrisuNum || i == (int)GS.SPR.SprFld_D01.txtCaseNum || i == (int)GS.SPR.SprFld_D01.txtSyoNum;
+                    cell.Value = d.ToString(isTanka ? FK01.gstrFmtTankaSyosuDisp : isSur ? FK01.gstrFmtSurSyosuDisp : "#,##0");
+                    cell.HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right;
+                }
+                kin += b.KIN;
+                zei += b.ZEI;
+            }
+            if (sheet.RowCount > 0) SpdComm.SetCellState(ref sheet, 0, 0, sheet.RowCount - 1, m_SpdInfo.ColCnt_All - 1, SpdComm.genmCellState.UnEditable_Skip);
+            lblKinSum.Text = kin.ToString("#,##0");
+            txtZeiSum.Value = zei;
         }
 
         // 基本情報の入力項目を有効・無効にする

@@ -9,7 +9,7 @@ namespace MiteRio
     public class EstimateEntryTests : FormTest
     {
         protected override string Kai => "T01";
-        protected override string[] Tables => new[] { "C05_SAIBAN", "M32_TOKSK", "M65_TUKA", "M66_TUKA_RATE" };
+        protected override string[] Tables => new[] { "C05_SAIBAN", "M32_TOKSK", "M65_TUKA", "M66_TUKA_RATE", "D01_MIT_HD", "D02_MIT_BD" };
         private FRM_D01_001 m_frm;
 
         [SetUp]
@@ -91,6 +91,36 @@ namespace MiteRio
             Press(f, "btnF7");
             Assert.That(Mode(f), Is.EqualTo("Add_1"));
             Assert.That(Get<Control>(f, "txtMitNo").Text, Is.EqualTo("8"));
+        }
+
+        [Test]
+        public void Sansyo_FromTheApprovalListOpensTheQuoteReadOnly()
+        {
+            var t = new System.DateTime(2024, 7, 5, 9, 0, 0);
+            Ins("D01_MIT_HD", "MDATA_NO", 21, "MIT_NO", "31".PadLeft(9), "DEN_YMD", "2024/07/01", "TOKSK_CD", "K1", "TOKSK_NM1", "国内商店", "TAN_CD", "0001",
+                "TAX_PROC_FL", 1, "TUKA_CD", "JPY", "RATE", 1m, "APPROVAL_FL", 1, "KENMEI", "棚の見積", "TRK_YMD", t, "MNT_YMD", t, "CHG_YMD", t);
+            Ins("D02_MIT_BD", "MDATA_NO", 21, "MMEI_SEQ", 1, "LINE_NO", 1, "HIN_CD", "H1", "HIN_NM1", "棚", "SUR", 2m, "TANKA", 1500m, "KIN", 3000m, "ZEI", 300m);
+            Ins("D02_MIT_BD", "MDATA_NO", 21, "MMEI_SEQ", 2, "LINE_NO", 2, "HIN_CD", "H2", "HIN_NM1", "棚板", "SUR", 5m, "TANKA", 100m, "KIN", 500m, "ZEI", 50m);
+            FK01.gstrAddParam = new[] { "", "0", "参照", "21" };
+            var f = NewForm();
+            Assert.That(Messages, Is.Empty);
+            Assert.That(Mode(f), Is.EqualTo("Sansyo"));
+            Assert.That(Get<Label>(f, "lblMode").Text, Is.EqualTo("参照"));
+            Assert.That(Get<Control>(f, "txtMitNo").Text, Is.EqualTo("31"));
+            Assert.That(Get<Control>(f, "txtTokskNm1").Text, Is.EqualTo("国内商店"));
+            Assert.That(Get<Control>(f, "txtDenYmd").Text, Is.EqualTo("2024/07/01"));
+            Assert.That(Get<Control>(f, "cboApprove").Text, Is.EqualTo("申請中"));
+            var sheet = Get<FarPoint.Win.Spread.SheetView>(f, "spd1_Main");
+            Assert.That(sheet.RowCount, Is.EqualTo(2));
+            Assert.That(sheet.Cells[1, (int)GS.SPR.SprFld_D01.txtSyoNm1].Value, Is.EqualTo("棚板"));
+            Assert.That(sheet.Cells[0, (int)GS.SPR.SprFld_D01.txtKin].Value, Is.EqualTo("3,000"));
+            Assert.That(Get<Label>(f, "lblKinSum").Text, Is.EqualTo("3,500"));
+            Assert.That(Get<Ctl_GcColorNum>(f, "txtZeiSum").Value, Is.EqualTo(350m));
+            // 見るだけ: 入力も更新も他のモードへの切替もない
+            Assert.That(sheet.Cells[0, (int)GS.SPR.SprFld_D01.txtSyoNum].Locked, Is.True);
+            Assert.That(Get<Control>(f, "txtDenYmd").Enabled, Is.False);
+            Assert.That(Get<Control>(f, "txtTokskNm1").Enabled, Is.False);
+            foreach (string b in new[] { "btnF5", "btnF6", "btnF7", "btnF8", "btnF9" }) Assert.That(Get<Button>(f, b).Enabled, Is.False, b);
         }
 
         [TestCase(FK01.KENGEN_ALL, "Add_1", true)]
