@@ -490,9 +490,14 @@ namespace MiteRio
                     int idx = MDL_FK25.FK25_GetTukaIdx(ref m_TukaLst, m_Toksk.TUKA_CD);
                     cboTuka.SelectedIndex = idx >= 0 ? idx : m_nTukaIdx_Jpy;
                 }
-                else if (r != 15)
+                else
                 {
+                    // 無い得意先は言って得意先コードに戻す。税処理区分・通貨は新規の初めのものにする
+                    SetSelectedIndex_CboTaxProcFl(FKDef.genmTaxProcFl.SeiqSoto);
+                    cboTuka.SelectedIndex = m_nTukaIdx_Jpy;
+                    if (r == 15) msg = "入力された得意先コードは存在しません。";
                     MessageBox.Show(msg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                    txtTokskCd.Focus();
                 }
             }
             txtZeiSum.Enabled = m_GamenKyoka.EditValue && m_Target.GAIKOKU_FL == FKDef.genmGaikokuFl.Uti;

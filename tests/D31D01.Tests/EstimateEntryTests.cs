@@ -94,6 +94,18 @@ namespace MiteRio
         }
 
         [Test]
+        public void UnknownCustomer_IsSaidAndLeavesNoneOfTheLastCustomersTaxOrCurrency()
+        {
+            var f = NewForm();
+            Toksk("G1");
+            Toksk("9999");
+            Assert.That(Messages, Is.EqualTo(new[] { "入力された得意先コードは存在しません。" }));
+            Assert.That(Get<Control>(f, "txtTokskNm1").Text, Is.EqualTo(""));
+            Assert.That(Get<Control>(f, "cboTaxProcFl").Text, Is.EqualTo("請求時外税"));
+            Assert.That(Get<Control>(f, "cboTuka").Text, Is.EqualTo("JPY"));
+        }
+
+        [Test]
         public void Sansyo_FromTheApprovalListOpensTheQuoteReadOnly()
         {
             var t = new System.DateTime(2024, 7, 5, 9, 0, 0);
