@@ -57,6 +57,7 @@ namespace MiteRio
                 txtDenNo.Modified = false;
                 txtJyuNo.Text = "";
                 txtJyuNo.Modified = false;
+                SetNumericLabelText(lblJLineNo, "");
                 txtKanseihinCd.Text = "";
                 txtKanseihinCd.Modified = false;
                 lblKanseihinNm.Text = "";
@@ -109,6 +110,7 @@ namespace MiteRio
                     txtDenNo.Modified = false;
                     txtJyuNo.Text = "";
                     txtJyuNo.Modified = false;
+                    SetNumericLabelText(lblJLineNo, "");
                     txtKanseihinCd.Text = "";
                     txtKanseihinCd.Modified = false;
                     lblKanseihinNm.Text = "";

@@ -428,6 +428,31 @@ namespace MiteRio
             Assert.That(Mode(), Is.EqualTo("Add_1"));
         }
 
+        [Test]
+        public void AfterSavingASlipOfAnOrderLine_TheKeyShowsNoLineNumber()
+        {
+            Ins("D06_JYU_HD", "JDATA_NO", 71, "JYU_NO", "71".PadLeft(9), "DEN_YMD", "2024/07/01", "TOKSK_CD", "C1", "TAN_CD", "0001",
+                "CHG_YMD", Ymd, "TRK_YMD", Ymd, "MNT_YMD", Ymd, "CNTER", 0);
+            Ins("D07_JYU_BD", "JDATA_NO", 71, "JYU_NO", "71".PadLeft(9), "JMEI_SEQ", 1, "LINE_NO", 3, "DENKU_CD", "410", "SOUKO_CD", "S1", "HIN_CD", "F1", "SUR", 2,
+                "CHG_YMD", Ymd, "TRK_YMD", Ymd, "MNT_YMD", Ymd, "CNTER", 0);
+            NewForm();
+            SetTarget(71, 1);
+            NewFrom("");
+            Assert.That(Text("lblJLineNo"), Is.EqualTo("3"));
+            Type("txtYoteiYmd", "2024/07/09");
+            Press("btnF5");
+            Assert.That(Messages, Is.Empty);
+            Assert.That(Mode(), Is.EqualTo("Add_1"));
+            Assert.That(Text("lblJLineNo"), Is.EqualTo(""), "back to a new slip");
+            Open("btnF8", "11");
+            Assert.That(Text("lblJLineNo"), Is.EqualTo("3"));
+            InputNum(0, C_KOUSEI, 3m);
+            Press("btnF5");
+            Assert.That(Messages, Is.Empty);
+            Assert.That(Mode(), Is.EqualTo("Edit_1"));
+            Assert.That(Text("lblJLineNo"), Is.EqualTo(""), "back to the slip number");
+        }
+
         // 受注明細の一覧で選んだのと同じく、キー部の受注明細を決める
         private void SetTarget(int PI_JDataNo, int PI_JMeiSeq)
         {
