@@ -121,8 +121,7 @@ Partial Public Class frmSysMenu
             ' This shrinks the form by the tab header height, which is the difference between the
             ' tab control and its first page. For example, 500 and 474 shrink the form by 26.
             Me.Height = Me.Height - (tabMenu.Size.Height - tabMenu.TabPages(0).Size.Height)
-            ' Zero width is the closed state that btnUriDoc_Click tests, so both side panels start
-            ' closed.
+            ' Both side panels start closed (hidden, as btnUriDoc_Click tests).
             pnlDoc.Width = 0
             pnlDoc.Visible = False
             pnlInfo.Width = 0
@@ -838,9 +837,10 @@ Partial Public Class frmSysMenu
         SetStyle(ControlStyles.UserPaint, True)
         SetStyle(ControlStyles.AllPaintingInWmPaint, True)
 
-        ' Width 0 means closed. The form grows or shrinks by the width saved in the constructor;
-        ' for example, a 300-pixel panel takes a 640-pixel form to 940 and back.
-        If pnlDoc.Width = 0 Then
+        ' A hidden panel is closed (under Mono a docked panel does not keep the width 0 that Load
+        ' gives it). The form grows or shrinks by the width saved in the constructor; for example,
+        ' a 300-pixel panel takes a 640-pixel form to 940 and back.
+        If pnlDoc.Visible = False Then
             btnUriDoc.Text = "管理帳票　《"
             btnSirDoc.Text = "管理帳票　《"
             btnZaiDoc.Text = "管理帳票　《"

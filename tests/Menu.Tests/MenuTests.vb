@@ -98,6 +98,20 @@ Public Class MenuTests
     End Sub
 
     <Test>
+    Public Sub ReportPanel_OpensOnTheFirstClick_AndKeepsTheNoticesInView()
+        Using f = OpenMenu(), dlg As New ModalCatcher
+            Dim pnlInfo = Ctl(f, "pnlInfo")
+            Assert.That(pnlInfo.Visible, "お知らせ shown")
+            For Each blnOpen As Boolean In {True, False}
+                DirectCast(Ctl(f, "btnUriDoc"), Button).PerformClick()
+                Application.DoEvents()
+                Assert.That(Ctl(f, "pnlDoc").Visible, [Is].EqualTo(blnOpen))
+                Assert.That(pnlInfo.Right, [Is].LessThanOrEqualTo(f.ClientSize.Width), "お知らせ in view")
+            Next
+        End Using
+    End Sub
+
+    <Test>
     Public Sub ProgramButton_ProgramShown_IsBroughtForward_NotStartedAgain()
         Using f = OpenMenu(), shown As New Form, dlg As New ModalCatcher
             shown.Show()
