@@ -367,6 +367,8 @@ Public Module FK01
                 gstrKaiMei = CStr(NzDb(ds.Tables(0).Rows(0)("KAISYA_NM"), "")).Trim
                 gstrKaiRyk = CStr(NzDb(ds.Tables(0).Rows(0)("KAISYA_RYK"), "")).Trim
             Case Com01Def.Com01Err.Inv
+                PO_ErrMsg = "会社コード[" & gstrKaiCd & "]は会社マスタに登録されていません。"
+                Return -1
             Case Else
                 PO_ErrMsg = "会社マスタの読み込みに失敗しました。"
                 Return -1

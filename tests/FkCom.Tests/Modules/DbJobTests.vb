@@ -7,7 +7,7 @@ Public Class DbJobTests
     Private Const C_KAI As String = "TM"
     Private Shared ReadOnly C_TABLES As String() = {"C05_SAIBAN", "C14_ACTIVE_PG", "C15_UNYO", "C16_OPERATION_LOG", "M30_KENGEN", "D06_JYU_HD", "D21_HTU_HD",
                                                    "M01_KAZEI_HD", "M01_KAZEI_BD", "M65_TUKA", "M66_TUKA_RATE", "C06_DENKU", "M52_HIN", "M53_SOUKO_HIN",
-                                                   "R31_SOUKO_HIN", "M32_TOKSK", "M63_SEQSK_ZAN", "R11_URINYUKN", "LU10_SEIQ"}
+                                                   "R31_SOUKO_HIN", "M32_TOKSK", "M63_SEQSK_ZAN", "R11_URINYUKN", "LU10_SEIQ", "M02_KAISYA"}
     Private m_cn As Com01
 
     <SetUp>
@@ -254,6 +254,10 @@ Public Class DbJobTests
         gstrPgID = "D11"
         Dim msg As String = ""
         Try
+            Assert.That(FK01_InitializeWith({C_KAI, "0002", "PT03", "受付"}, exeDir, True, msg), [Is].Not.EqualTo(0), "a company not in M02_KAISYA")
+            Assert.That(msg, Does.Contain(C_KAI))
+            gcnnMain.Close()
+            m_cn.RunSql("INSERT INTO M02_KAISYA (KAISYA_CD, KAISYA_NM) VALUES (@P1, 'テスト会社')", 0, C_KAI)
             Assert.That(FK01_InitializeWith({C_KAI, "0002", "PT03", "受付", "0", "参照", "12"}, exeDir, True, msg), [Is].EqualTo(0), msg)
             Assert.That({gstrKaiCd, gstrInpMan, gstrTanmatu, gstrTanmatuName}, [Is].EqualTo({C_KAI, "0002", "PT03", "受付"}))
             Assert.That(gstrAddParam, [Is].EqualTo({"", "0", "参照", "12"}))
