@@ -1,4 +1,5 @@
-''' <summary>会社選択: the companies of M02_KAISYA; OK makes the chosen one the menu's company.</summary>
+''' <summary>会社選択: the companies of M02_KAISYA; OK makes the chosen one the menu's company and reads its
+''' names and the user's name and department in it, as the start does.</summary>
 Public Class frmKaisyaSet
     Inherits System.Windows.Forms.Form
 
@@ -37,7 +38,9 @@ Public Class frmKaisyaSet
         If lstKaisya.SelectedIndex < 0 Then Exit Sub
         Dim dr As DataRow = m_dtKaisya.Rows(lstKaisya.SelectedIndex)
         gstrKaiCd = Trim(CStr(dr("KAISYA_CD")))
-        gstrFormCaption = Trim(CStr(dr("KAISYA_NM")))
+        Dim strMsg As String = ""
+        If FK01_ReadLoginInfo(strMsg) < 0 Then MessageBox.Show(strMsg, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        SetLoginInfo()
         Me.Close()
     End Sub
 

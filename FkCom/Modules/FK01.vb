@@ -360,8 +360,9 @@ Public Module FK01
     End Function
 
     ''' <summary>会社名、ログイン担当者の部課・事業所と入力可能期間を読む。</summary>
-    Private Function FK01_ReadLoginInfo(ByRef PO_ErrMsg As String) As Integer
+    Public Function FK01_ReadLoginInfo(ByRef PO_ErrMsg As String) As Integer
         Dim ds As New DataSet
+        gstrInpBuka = "" : gstrInpJigyou = ""
         Select Case gcnnMain.ExecuteAdapter("SELECT KAISYA_NM, KAISYA_RYK FROM M02_KAISYA WHERE KAISYA_CD = @P1", ds, "", gstrKaiCd)
             Case Com01Def.Com01Err.Ok
                 gstrKaiMei = CStr(NzDb(ds.Tables(0).Rows(0)("KAISYA_NM"), "")).Trim

@@ -178,8 +178,10 @@ Public Class MenuTests
     Public Sub CompanySelect_MakesTheChosenCompanyTheMenus_AndDeleteRefusesIt()
         Sql("DELETE FROM M02_KAISYA WHERE KAISYA_CD = '0002'")
         Sql("DELETE FROM C12_PROGRAM WHERE KAISYA_CD = '0002'")
-        Sql("INSERT INTO M02_KAISYA (KAISYA_CD, KAISYA_NM) VALUES ('0002', '第二商事')")
+        Sql("DELETE FROM M29_TANTO WHERE KAISYA_CD = '0002'")
+        Sql("INSERT INTO M02_KAISYA (KAISYA_CD, KAISYA_NM, KAISYA_RYK) VALUES ('0002', '第二商事', '第二')")
         Sql("INSERT INTO C12_PROGRAM (KAISYA_CD, PG_ID, PG_NM) VALUES ('0002', 'D11', '売上入力')")
+        Sql("INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, BUKA_CD) VALUES ('0002', '0001', '二社 太郎', '0002')")
         Try
             Using f As New frmKaisyaSet, dlg As New ModalCatcher
                 f.Show()
@@ -190,6 +192,7 @@ Public Class MenuTests
             End Using
             Assert.That(gstrKaiCd, [Is].EqualTo("0002"))
             Assert.That(gstrFormCaption, [Is].EqualTo("第二商事"))
+            Assert.That({gstrKaiRyk, m_InpManNm, gstrInpBuka}, [Is].EqualTo({"第二", "二社 太郎", "0002"}), "read again as the start reads them")
             Using f As New frmDelKaisyaData, dlg As New ModalCatcher
                 f.Show()
                 Application.DoEvents()
@@ -199,6 +202,8 @@ Public Class MenuTests
             End Using
         Finally
             gstrKaiCd = "0001"
+            FK01_ReadLoginInfo("")
+            SetLoginInfo()
         End Try
         Using f As New frmDelKaisyaData, dlg As New ModalCatcher
             f.Show()
