@@ -204,6 +204,10 @@ Partial Public Class frmSysMenu
             Me.Enabled = True
             Me.Cursor = Cursors.Default
             If strMsgErr <> "" Then
+                ' The start failed (Process.Start throws for a missing exe): undo this start's
+                ' registration and stop the progress, as btnSyori_Click does.
+                If mstrPgid <> "" Then FK01_FncClear_PGID(mstrPgid, "")
+                Ani_ProgressRev1.EndDsp()
                 MessageBox.Show(strMsgErr, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
 

@@ -1,7 +1,6 @@
--- The programs that the tree holds (and C16, the operation log that the menu starts), all in use.
+-- The programs that the tree holds, all in use (a row shows the program's item in the menu).
 INSERT INTO C12_PROGRAM (KAISYA_CD, PG_ID, PG_NM, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
 ('0001', 'C15', '運用設定', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
-('0001', 'C16', '操作ログ', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
 ('0001', 'D01', '見積入力', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
 ('0001', 'D06', '受注入力', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
 ('0001', 'D11', '売上入力', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),

@@ -98,6 +98,21 @@ Public Class MenuTests
     End Sub
 
     <Test>
+    Public Sub OperationLog_ProgramNotBuilt_GivesAMessage_AndUndoesTheRegistration()
+        Sql("INSERT INTO C12_PROGRAM (KAISYA_CD, PG_ID, PG_NM, SIYO_KBN) VALUES ('0001', 'C16', '操作ログ', 1)")
+        Try
+            Using f = OpenMenu(), dlg As New ModalCatcher
+                DirectCast(DirectCast(Ctl(f, "menuMain"), MenuStrip).Items("その他SToolStripMenuItem"), ToolStripMenuItem).DropDownItems("menuItemOpelog").PerformClick()
+                Assert.That(dlg.Messages.Count, [Is].EqualTo(1))
+                Assert.That(Count("SELECT COUNT(*) FROM C14_ACTIVE_PG"), [Is].EqualTo(0))
+                Assert.That(Ctl(f, "Ani_ProgressRev1").Visible, [Is].False, "the progress stops")
+            End Using
+        Finally
+            Sql("DELETE FROM C12_PROGRAM WHERE PG_ID = 'C16'")
+        End Try
+    End Sub
+
+    <Test>
     Public Sub ReportPanel_OpensOnTheFirstClick_AndKeepsTheNoticesInView()
         Using f = OpenMenu(), dlg As New ModalCatcher
             Dim pnlInfo = Ctl(f, "pnlInfo")
