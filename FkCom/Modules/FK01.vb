@@ -360,13 +360,16 @@ Public Module FK01
     End Function
 
     ''' <summary>会社名、ログイン担当者の部課・事業所と入力可能期間を読む。</summary>
-    Private Function FK01_ReadLoginInfo(ByRef PO_ErrMsg As String) As Integer
+    Public Function FK01_ReadLoginInfo(ByRef PO_ErrMsg As String) As Integer
         Dim ds As New DataSet
+        gstrInpBuka = "" : gstrInpJigyou = ""
         Select Case gcnnMain.ExecuteAdapter("SELECT KAISYA_NM, KAISYA_RYK FROM M02_KAISYA WHERE KAISYA_CD = @P1", ds, "", gstrKaiCd)
             Case Com01Def.Com01Err.Ok
                 gstrKaiMei = CStr(NzDb(ds.Tables(0).Rows(0)("KAISYA_NM"), "")).Trim
                 gstrKaiRyk = CStr(NzDb(ds.Tables(0).Rows(0)("KAISYA_RYK"), "")).Trim
             Case Com01Def.Com01Err.Inv
+                PO_ErrMsg = "会社コード[" & gstrKaiCd & "]は会社マスタに登録されていません。"
+                Return -1
             Case Else
                 PO_ErrMsg = "会社マスタの読み込みに失敗しました。"
                 Return -1

@@ -98,6 +98,35 @@ Public Class MenuTests
     End Sub
 
     <Test>
+    Public Sub OperationLog_ProgramNotBuilt_GivesAMessage_AndUndoesTheRegistration()
+        Sql("INSERT INTO C12_PROGRAM (KAISYA_CD, PG_ID, PG_NM, SIYO_KBN) VALUES ('0001', 'C16', '操作ログ', 1)")
+        Try
+            Using f = OpenMenu(), dlg As New ModalCatcher
+                DirectCast(DirectCast(Ctl(f, "menuMain"), MenuStrip).Items("その他SToolStripMenuItem"), ToolStripMenuItem).DropDownItems("menuItemOpelog").PerformClick()
+                Assert.That(dlg.Messages.Count, [Is].EqualTo(1))
+                Assert.That(Count("SELECT COUNT(*) FROM C14_ACTIVE_PG"), [Is].EqualTo(0))
+                Assert.That(Ctl(f, "Ani_ProgressRev1").Visible, [Is].False, "the progress stops")
+            End Using
+        Finally
+            Sql("DELETE FROM C12_PROGRAM WHERE PG_ID = 'C16'")
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub ReportPanel_OpensOnTheFirstClick_AndKeepsTheNoticesInView()
+        Using f = OpenMenu(), dlg As New ModalCatcher
+            Dim pnlInfo = Ctl(f, "pnlInfo")
+            Assert.That(pnlInfo.Visible, "お知らせ shown")
+            For Each blnOpen As Boolean In {True, False}
+                DirectCast(Ctl(f, "btnUriDoc"), Button).PerformClick()
+                Application.DoEvents()
+                Assert.That(Ctl(f, "pnlDoc").Visible, [Is].EqualTo(blnOpen))
+                Assert.That(pnlInfo.Right, [Is].LessThanOrEqualTo(f.ClientSize.Width), "お知らせ in view")
+            Next
+        End Using
+    End Sub
+
+    <Test>
     Public Sub ProgramButton_ProgramShown_IsBroughtForward_NotStartedAgain()
         Using f = OpenMenu(), shown As New Form, dlg As New ModalCatcher
             shown.Show()
@@ -164,8 +193,10 @@ Public Class MenuTests
     Public Sub CompanySelect_MakesTheChosenCompanyTheMenus_AndDeleteRefusesIt()
         Sql("DELETE FROM M02_KAISYA WHERE KAISYA_CD = '0002'")
         Sql("DELETE FROM C12_PROGRAM WHERE KAISYA_CD = '0002'")
-        Sql("INSERT INTO M02_KAISYA (KAISYA_CD, KAISYA_NM) VALUES ('0002', '第二商事')")
+        Sql("DELETE FROM M29_TANTO WHERE KAISYA_CD = '0002'")
+        Sql("INSERT INTO M02_KAISYA (KAISYA_CD, KAISYA_NM, KAISYA_RYK) VALUES ('0002', '第二商事', '第二')")
         Sql("INSERT INTO C12_PROGRAM (KAISYA_CD, PG_ID, PG_NM) VALUES ('0002', 'D11', '売上入力')")
+        Sql("INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, BUKA_CD) VALUES ('0002', '0001', '二社 太郎', '0002')")
         Try
             Using f As New frmKaisyaSet, dlg As New ModalCatcher
                 f.Show()
@@ -176,6 +207,7 @@ Public Class MenuTests
             End Using
             Assert.That(gstrKaiCd, [Is].EqualTo("0002"))
             Assert.That(gstrFormCaption, [Is].EqualTo("第二商事"))
+            Assert.That({gstrKaiRyk, m_InpManNm, gstrInpBuka}, [Is].EqualTo({"第二", "二社 太郎", "0002"}), "read again as the start reads them")
             Using f As New frmDelKaisyaData, dlg As New ModalCatcher
                 f.Show()
                 Application.DoEvents()
@@ -185,6 +217,8 @@ Public Class MenuTests
             End Using
         Finally
             gstrKaiCd = "0001"
+            FK01_ReadLoginInfo("")
+            SetLoginInfo()
         End Try
         Using f As New frmDelKaisyaData, dlg As New ModalCatcher
             f.Show()
