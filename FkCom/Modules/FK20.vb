@@ -105,7 +105,7 @@ Public Module FK20
             ret = gcnnMain.ExecuteAdapter("SELECT ISNULL(SUM((R.ZEIOFF + R.ZEI + R.IKKATUZEI) * DK.URIK_FUGO), 0) AS URIKK, " &
                                           "ISNULL(SUM((R.ZEIOFF + R.ZEI + R.IKKATUZEI) * DK.MUKE_FUGO), 0) AS MUKE " &
                                           "FROM R11_URINYUKN AS R INNER JOIN C06_DENKU AS DK ON DK.KAISYA_CD = R.KAISYA_CD AND DK.DENKU_CD = R.DENKU_CD " &
-                                          "WHERE R.KAISYA_CD = @P1 AND R.SEQSK_CD = @P2 AND R.DEN_YMD > @P3 AND R.DEN_YMD <= @P4 " &
+                                          "WHERE R.KAISYA_CD = @P1 AND R.SEQSK_CD = @P2 AND REPLACE(R.DEN_YMD, '/', '') > @P3 AND REPLACE(R.DEN_YMD, '/', '') <= @P4 " &
                                           "AND NOT (R.DEN_BNR_CD = '5' AND R.DATA_NO = @P5) AND NOT (R.DEN_BNR_CD <> '5' AND R.DATA_NO = @P6)",
                                           ds, "", gstrKaiCd, cd, stYmd, ymd, PO_Saiken.JogaiUriDataNo, PO_Saiken.JogaiNykDataNo)
             If ret < 0 Then
@@ -116,6 +116,9 @@ Public Module FK20
                 PO_Saiken.UrikkZan += CDec(NzDb(ds.Tables(0).Rows(0)("URIKK"), 0))
                 PO_Saiken.MukeZan += CDec(NzDb(ds.Tables(0).Rows(0)("MUKE"), 0))
             End If
+            ' 除く伝票 (画面の伝票) を除いた残高
+            PO_Saiken.UrikkZan_Other = PO_Saiken.UrikkZan
+            PO_Saiken.MukeZan_Other = PO_Saiken.MukeZan
 
             ' 受注残
             ds = New DataSet

@@ -96,4 +96,38 @@ Partial Public Class SalesInputTests
         Assert.That(shown, [Is].EqualTo("3001 みらい工業"))
     End Sub
 
+    ''' <summary>The 売掛金残高 that 得意先債権情報 shows on a new slip of 4102 dated PI_Ymd (the slip date typed as the user does).</summary>
+    Private Function ShownBalance(ByVal PI_Ymd As Date) As Decimal
+        Start()
+        TypeEnter("txtTokskCd", "4102")
+        SetDenYmd(PI_Ymd)
+        Dim shown As String = Nothing
+        WithDialog(Of FRM_FK20_URI)(Function(dlg)
+                                        shown = CType(Priv(dlg, "lblValue"), Dictionary(Of String, Label))("売掛金残高").Text
+                                        dlg.Close()
+                                        Return True
+                                    End Function, Sub() ClickTitleMenu("得意先債権情報を表示(&U)"))
+        m_frm.Dispose()
+        Return CDec(shown)
+    End Function
+
+    Private Sub SetDenYmd(ByVal PI_Ymd As Date)
+        Dim box As Ctl_GcColorDate = Ctl(Of Ctl_GcColorDate)("txtDenYmd")
+        box.Text = PI_Ymd.ToString("yyyy/MM/dd")
+        box.Modified = True
+        CallForm("txtDenYmd_Validated", box, EventArgs.Empty)
+    End Sub
+
+    <Test>
+    Public Sub ReceivablesDialog_ShowsTheCustomersOtherSlipsUpToTheSlipDate()
+        Dim tomorrow As Date = Date.Today.AddDays(1)
+        Dim beforeToday As Decimal = ShownBalance(Date.Today)
+        Dim beforeTomorrow As Decimal = ShownBalance(tomorrow)
+        Dim denNo As String = ""
+        SaveNewSlip("4102", denNo, Sub() SetDenYmd(tomorrow))     ' 3 x 2,500 + 2 x 8,000 and 10% tax
+        m_frm.Dispose()
+        Assert.That(ShownBalance(tomorrow), [Is].EqualTo(beforeTomorrow + 25850D))
+        Assert.That(ShownBalance(Date.Today), [Is].EqualTo(beforeToday), "a slip after the slip date is not in the balance")
+    End Sub
+
 End Class
