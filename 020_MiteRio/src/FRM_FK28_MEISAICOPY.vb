@@ -98,6 +98,8 @@ Partial Public Class FRM_FK28_MEISAICOPY
     ''' Blocks the calling thread for the given number of milliseconds. On the UI thread the form
     ''' stops repainting and responding until the call returns.
     ''' </summary>
-    Private Declare Ansi Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 End Class

@@ -254,10 +254,10 @@ Partial Public Class SalesInputForm
 
     ''' <summary>
     ''' Sleep blocks the calling thread for the given number of milliseconds. Called on the UI
-    ''' thread, the form stops painting and taking input for that long. The argument is declared
-    ''' Integer but the API takes an unsigned DWORD. A negative value therefore arrives as a very
-    ''' large wait, and -1 becomes INFINITE and never returns.
+    ''' thread, the form stops painting and taking input for that long. -1 waits forever.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 End Class

@@ -67,7 +67,9 @@ Public Class FRM_D06_008
     Private m_nKyokaKbn_HtuInp As Integer
     Private m_exePath_HtuInp As String 'マイナンバー保護のために追加
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
     ''' <summary>
     ''' Errors during initialization are shown here rather than thrown, so construction always

@@ -130,4 +130,27 @@ Partial Public Class SalesInputTests
         Assert.That(ShownBalance(Date.Today), [Is].EqualTo(beforeToday), "a slip after the slip date is not in the balance")
     End Sub
 
+    <Test>
+    Public Sub MasterStartedWithF3_ItsWorkerWaitsForTheMasterToRegisterWithoutAnError()
+        ' KickMstExe_NoWait has started M32 and its worker; M32 registers itself in C14_ACTIVE_PG as it starts.
+        Start()
+        m_cn.RunSql("INSERT INTO C14_ACTIVE_PG (KAISYA_CD, TANID, PG_ID, HWND) VALUES (@P1, @P2, 'M32', 1)", 0, gstrKaiCd, gstrTanmatu)
+        Dim f As Reflection.FieldInfo = GetType(SalesInputForm).GetField("m_BgKick_NoWait", BF)
+        Dim kick As ValueType = CType(f.GetValue(m_frm), ValueType)     ' not Object: VB would copy the box
+        kick.GetType().GetField("TargetPgId").SetValue(kick, "M32")
+        kick.GetType().GetField("TaskType").SetValue(kick, [Enum].Parse(kick.GetType().GetField("TaskType").FieldType, "Mst_NoWait"))
+        f.SetValue(m_frm, kick)
+        m_frm.Enabled = False
+        Dim bgw As ComponentModel.BackgroundWorker = Ctl(Of ComponentModel.BackgroundWorker)("bgwKick_NoWait")
+        bgw.RunWorkerAsync()
+        Dim sw As Stopwatch = Stopwatch.StartNew
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop Until (m_frm.Enabled AndAlso Not bgw.IsBusy) OrElse sw.ElapsedMilliseconds > 10000
+        Application.DoEvents()
+        Assert.That(m_msg.Messages, [Is].Empty)
+        Assert.That(m_frm.Enabled, [Is].True)
+    End Sub
+
 End Class
