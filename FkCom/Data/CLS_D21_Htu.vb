@@ -360,7 +360,7 @@ Public Class CLS_D21_Htu
         Return h
     End Function
 
-    ' 明細を読む (伝区・倉庫・品種・課税の名称、商品マスタの値、この明細からの仕入明細数)
+    ' 明細を読む (伝区・倉庫・品種・課税の名称、商品マスタの値、この明細からの仕入明細数、受注明細の行No)
     Private Function ReadBd(ByRef PIO_Hd As gtypHtuHd, ByRef PO_ErrMsg As String) As Integer
         Dim ds As DataSet = Nothing
         Try
@@ -369,8 +369,10 @@ Public Class CLS_D21_Htu
                                 "ISNULL(KH.KAZEI_RM, '') AS KAZEI_RM, ISNULL(HN.TUKA_CD, '') AS Hin_TUKA_CD, ISNULL(HN.JIGYOU_CD, '') AS Hin_JIGYOU_CD, " &
                                 "ISNULL(HN.KAZEI_SIRCD, '') AS Hin_KAZEI_SIRCD, ISNULL(HN.TANI_JUR, 0) AS Hin_TANI_JUR, ISNULL(HN.HIRI_SUR, 0) AS Hin_HIRI_SUR, " &
                                 "ISNULL(HN.ZAIKO_YOUHI, 0) AS Hin_ZAIKO_YOUHI, " &
-                                "(SELECT COUNT(*) FROM D32_SIR_BD AS SB WHERE SB.KAISYA_CD = HB.KAISYA_CD AND SB.HDATA_NO = HB.HDATA_NO AND SB.HMEI_SEQ = HB.HMEI_SEQ) AS RelaySirMeiCnt " &
+                                "(SELECT COUNT(*) FROM D32_SIR_BD AS SB WHERE SB.KAISYA_CD = HB.KAISYA_CD AND SB.HDATA_NO = HB.HDATA_NO AND SB.HMEI_SEQ = HB.HMEI_SEQ) AS RelaySirMeiCnt, " &
+                                "ISNULL(JB.LINE_NO, 0) AS JLINE_NO " &
                                 "FROM D22_HTU_BD AS HB " &
+                                "LEFT JOIN D07_JYU_BD AS JB ON JB.KAISYA_CD = HB.KAISYA_CD AND JB.JDATA_NO = HB.JDATA_NO AND JB.JMEI_SEQ = HB.JMEI_SEQ " &
                                 "LEFT JOIN C06_DENKU AS DK ON DK.KAISYA_CD = HB.KAISYA_CD AND DK.DENKU_CD = HB.DENKU_CD " &
                                 "LEFT JOIN M50_SOUKO AS SK ON SK.KAISYA_CD = HB.KAISYA_CD AND SK.SOUKO_CD = HB.SOUKO_CD " &
                                 "LEFT JOIN M62_HIN_SYU AS HS ON HS.KAISYA_CD = HB.KAISYA_CD AND HS.HIN_SYU_CD = HB.HIN_SYU_CD " &
@@ -417,6 +419,7 @@ Public Class CLS_D21_Htu
                 b.JDATA_NO = DrInt(dr, "JDATA_NO")
                 b.JYU_NO = DrStr(dr, "JYU_NO").Trim
                 b.JMEI_SEQ = DrInt(dr, "JMEI_SEQ")
+                b.JLINE_NO = DrInt(dr, "JLINE_NO")
                 b.PDATA_NO = DrInt(dr, "PDATA_NO")
                 b.PMEI_SEQ = DrInt(dr, "PMEI_SEQ")
                 b.NYUUKA_SUR = DrDec(dr, "NYUUKA_SUR")

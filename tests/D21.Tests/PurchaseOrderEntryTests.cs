@@ -355,6 +355,21 @@ namespace MiteRio
         }
 
         [Test]
+        public void QuickEdit_AnOrderLinkedLineShowsTheOrderNoAndTheOrderLinesNo()
+        {
+            int n = 0;
+            m_cn.RunSql("UPDATE D07_JYU_BD SET LINE_NO = 5 WHERE KAISYA_CD = @P1 AND JDATA_NO = 71 AND JMEI_SEQ = 2", ref n, Kai);
+            Ins("D21_HTU_HD", "HDATA_NO", 5, "HTU_NO", "5".PadLeft(9), "JDATA_NO", 71, "JYU_NO", "71".PadLeft(9), "DEN_YMD", "2024/07/01", "NOUKI_YMD", "2024/07/31",
+                "SIRSK_CD", "S1", "TAN_CD", "0001", "HTU_STATE", 2, "TAX_PROC_FL", 1, "GENKAKE_FL", 1, "TUKA_CD", "JPY", "RATE", 1, "CNTER", 0);
+            Ins("D22_HTU_BD", "HDATA_NO", 5, "HMEI_SEQ", 1, "LINE_NO", 1, "DENKU_CD", "010", "HIN_CD", "H2", "SUR", 3, "JDATA_NO", 71, "JYU_NO", "71".PadLeft(9),
+                "JMEI_SEQ", 2, "CNTER", 0);
+            FK01.gstrAddParam = new[] { "", "0", "即時修正", "5" };
+            NewForm();
+            Assert.That(Messages, Is.Empty);
+            Assert.That(Cell(0, 1), Is.EqualTo("71-5"));
+        }
+
+        [Test]
         public void CopyToAnotherSupplier_ReplacesSupplierStaffAndKindsForANewOrder()
         {
             Ins("D21_HTU_HD", "HDATA_NO", 5, "HTU_NO", "5".PadLeft(9), "DEN_YMD", "2024/07/01", "NOUKI_YMD", "2024/07/31", "SIRSK_CD", "S1", "TAN_CD", "0009",
