@@ -292,6 +292,7 @@ namespace MiteRio
                 }
                 for (int r = 0; r < DataRowCount(); r++)
                 {
+                    if (CellStr(r, TBL_IDX.DENKU_CD) == "" && CellStr(r, TBL_IDX.HIN_CD) == "" && CellStr(r, TBL_IDX.HIN_NM1) == "") continue;
                     var b = RowBd(r);
                     b.DelChk = CellBool(r, TBL_IDX.DEL_FL);
                     b.DENKU_CD = CellStr(r, TBL_IDX.DENKU_CD);

@@ -370,6 +370,21 @@ namespace MiteRio
         }
 
         [Test]
+        public void BlankRowInserted_IsLeftOutOfTheSavedLines()
+        {
+            NewForm();
+            Kakutei("71", "", "S1");
+            Call(m_frm, "ShowEditor", 1, C_HIN, true, false);
+            Key(Keys.Control | Keys.I);
+            Assert.That(Sheet.RowCount, Is.EqualTo(5), "three lines, the blank row and the input line");
+            Press("btnF5");
+            Assert.That(Messages, Is.Empty);
+            var bd = Rows("SELECT LINE_NO, DENKU_CD FROM D22_HTU_BD WHERE KAISYA_CD = @P1 AND HDATA_NO = 11 ORDER BY LINE_NO");
+            Assert.That(bd.Select(r => r["DENKU_CD"]), Is.EqualTo(new[] { "010", "010", "090" }));
+            Assert.That(bd.Select(r => r["LINE_NO"]), Is.EqualTo(new[] { 1, 2, 3 }));
+        }
+
+        [Test]
         public void CopyToAnotherSupplier_ReplacesSupplierStaffAndKindsForANewOrder()
         {
             Ins("D21_HTU_HD", "HDATA_NO", 5, "HTU_NO", "5".PadLeft(9), "DEN_YMD", "2024/07/01", "NOUKI_YMD", "2024/07/31", "SIRSK_CD", "S1", "TAN_CD", "0009",
