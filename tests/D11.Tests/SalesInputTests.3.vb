@@ -122,8 +122,8 @@ Partial Public Class SalesInputTests
     <Test>
     Public Sub LastPurchasePrice_IsTheLatestPriceUpdatingPurchaseUpToTheCostDate()
         Try
-            ' 同じ年の原価基準日の前 (100) と後 (300) の仕入、単価を更新しない返品 (200)
-            For Each p In {New Object() {99901, "2026/03/01", "110", 100D}, New Object() {99902, "2026/09/01", "110", 300D}, New Object() {99903, "2026/05/01", "120", 200D}}
+            ' 同じ年の原価基準日の前 (100) と後 (300) の仕入、単価を更新しない値引 (200)
+            For Each p In {New Object() {99901, "2026/03/01", "110", 100D}, New Object() {99902, "2026/09/01", "110", 300D}, New Object() {99903, "2026/05/01", "112", 200D}}
                 m_cn.RunSql("INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIRSK_CD) VALUES (@P1, @P2, @P2, @P3, '000001')", 0, gstrKaiCd, p(0), p(1))
                 m_cn.RunSql("INSERT INTO D32_SIR_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, DENKU_CD, TANKA_FL, TANKA_ZEIOFF) VALUES (@P1, @P2, 1, 1, 'T11H', @P3, 0, @P4)", 0, gstrKaiCd, p(0), p(2), p(3))
             Next
