@@ -12,7 +12,7 @@ INSERT INTO M01_KAZEI_HD (KAISYA_CD, KAZEI, KAZEI_RM, ZEIBUN, SIYO_KBN, TRK_YMD,
 INSERT INTO M01_KAZEI_HD (KAISYA_CD, KAZEI, KAZEI_RM, ZEIBUN, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
 ('0001', 'A2', '課税売上', 1, 1, '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0),
 ('0001', 'Q2', '課税仕入', 2, 1, '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0);
--- The reduced-rate and tax-free purchase classes that purchase orders made from orders and copied lines take (Q3 軽減, Q9 非課税; Q2 above).
+-- The reduced-rate and tax-free purchase classes (ZEIBUN 2) that purchase orders made from orders and copied lines take (Q3 軽減, Q9 非課税; Q2 above).
 INSERT INTO M01_KAZEI_HD (KAISYA_CD, KAZEI, KAZEI_RM, ZEIBUN, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
-('0001', 'Q3', '軽減仕入', 0, 1, '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0),
-('0001', 'Q9', '非課税仕入', 1, 1, '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0);
+('0001', 'Q3', '軽減仕入', 2, 1, '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0),
+('0001', 'Q9', '非課税仕入', 2, 1, '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0);

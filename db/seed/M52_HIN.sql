@@ -1,6 +1,7 @@
--- One product whose changes MR52 shows (history in MR52_HIN_LOG).
-INSERT INTO M52_HIN (KAISYA_CD, HIN_NM, HIN_RM, TANI_NM, HURI_TNK_NUKI, ZAIKO_YOUHI, SIYO_KBN, HIN_CD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
-('0001', '見本ボールペン 黒', 'ボールペン黒', 'ダース', 1200, 1, 1, '000001', '2024-04-01 10:00:00', '2024-06-10 09:30:00', '0001', 2);
+-- One product whose changes MR52 shows (history in MR52_HIN_LOG), stocked in its warehouse S01 (the master asks a stocked
+-- product for its warehouse).
+INSERT INTO M52_HIN (KAISYA_CD, HIN_NM, HIN_RM, TANI_NM, HURI_TNK_NUKI, ZAIKO_YOUHI, SOUKO_CD, SIYO_KBN, HIN_CD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', '見本ボールペン 黒', 'ボールペン黒', 'ダース', 1200, 1, 'S01', 1, '000001', '2024-04-01 10:00:00', '2024-06-10 09:30:00', '0001', 2);
 -- Two stocked products of warehouse S01 (D51 棚卸入力), valued at the last purchase price (TANA_HOU 1) and at the warehouse moving average (12).
 INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, TANI_NM, HIN_BNR_CD1, SOUKO_CD, TANA_HOU, GENKA_HOU, HGEN_TNK_NUKI, ZAIKO_YOUHI, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
 ('0001', '000002', '見本ノート A5', 'ノートA5', '冊', '01', 'S01', 1, 1, 80, 1, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
@@ -16,3 +17,8 @@ INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_NM2, HIN_RM, TANI_NM, TANI_J
 -- A finished product made from the two materials (D61 生産入力: KOUSEI_FL 2, parts list in M59_KOUSEI_BD), at the standard cost.
 INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_NM2, HIN_RM, TANI_NM, SOUKO_CD, HIN_SYU_CD_PRD, KOUSEI_FL, GENKA_HOU, HGEN_TNK_NUKI, ZAIKO_YOUHI, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
 ('0001', '000021', '見本セット', 'A+B', 'セット', '組', 'S01', '01', 2, 0, 500, 1, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
+-- As the master saves a product: its sales and purchase tax classes are the settings' defaults (C15 KAZEI_URI_CD 10,
+-- KAZEI_SIR_CD Q2) where none was chosen, and its currency yen.
+UPDATE M52_HIN SET KAZEI_URICD = '10' WHERE KAZEI_URICD = '';
+UPDATE M52_HIN SET KAZEI_SIRCD = 'Q2' WHERE KAZEI_SIRCD = '';
+UPDATE M52_HIN SET TUKA_CD = 'JPY' WHERE TUKA_CD = '';
