@@ -9,3 +9,8 @@ INSERT INTO D21_HTU_HD (KAISYA_CD, HDATA_NO, HTU_NO, JDATA_NO, JYU_NO, DEN_YMD, 
 -- A purchase order of staff 0002 waiting for 0001's approval (承認確認 F81).
 INSERT INTO D21_HTU_HD (KAISYA_CD, HDATA_NO, HTU_NO, DEN_YMD, NOUKI_YMD, SIRSK_CD, SIRSK_NM1, TAN_CD, INPMAN, APPROVAL_FL, HTU_STATE, TAX_PROC_FL, KENMEI, DENHA_FL, CHECK_FL, CHG_YMD, TRK_YMD, MNT_YMD, CNTER) VALUES
 ('0001', 81001, '    81001', '2024/07/05', '2024/07/15', '1001', 'サンプル部品', '0002', '0002', 1, 2, 1, '部品 補充', 0, 0, '2024-07-05 09:00:00', '2024-07-05 09:00:00', '2024-07-05 09:00:00', 0);
+-- As the purchase order entry saves a purchase order: on the supplier's credit terms (掛), in yen at rate 1, in the
+-- staff's department 0001 (office 01).
+UPDATE D21_HTU_HD SET GENKAKE_FL = 1 WHERE GENKAKE_FL = 0;
+UPDATE D21_HTU_HD SET TUKA_CD = 'JPY', RATE = 1 WHERE TUKA_CD = '';
+UPDATE D21_HTU_HD SET BUKA_CD = '0001', JIGYOU_CD = '01' WHERE BUKA_CD = '';
