@@ -54,6 +54,21 @@ Partial Public Class SalesInputTests
     End Sub
 
     <Test>
+    Public Sub SeededMonthlyCustomer_SavesASaleOfASeededProduct()
+        ' 2001 closes at each month end (99), 000001 has the standard sales tax class (10)
+        Start()
+        TypeEnter("txtTokskCd", "2001")
+        TypeCell(0, 5, "000001")
+        TypeCell(0, 12, "2")
+        Dim denNo As String = Ctl(Of Control)("txtDenNo").Text
+        PressF5()
+        Dim dataNo As Object = Scalar("SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @P1 AND DEN_NO = @P2", gstrKaiCd, CInt(denNo))
+        Assert.That(dataNo, [Is].Not.Null, String.Join("/", m_msg.Messages))
+        Assert.That(Scalar("SELECT SIME_YMD FROM D11_URI_HD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", gstrKaiCd, dataNo), [Is].EqualTo(Today.ToString("yyyyMM") & "99"))
+        Assert.That(Scalar("SELECT KAZEI_CD FROM D12_URI_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", gstrKaiCd, dataNo), [Is].EqualTo("10"))
+    End Sub
+
+    <Test>
     Public Sub F8_ChangedSlipIsSaved()
         Dim denNo As String = ""
         Dim dataNo As Integer = SaveNewSlip("4101", denNo)
