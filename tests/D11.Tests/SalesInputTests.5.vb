@@ -54,6 +54,21 @@ Partial Public Class SalesInputTests
     End Sub
 
     <Test>
+    Public Sub SeededMonthlyCustomer_SavesASaleOfASeededProduct()
+        ' 2001 closes at each month end (99), 000001 has the standard sales tax class (10)
+        Start()
+        TypeEnter("txtTokskCd", "2001")
+        TypeCell(0, 5, "000001")
+        TypeCell(0, 12, "2")
+        Dim denNo As String = Ctl(Of Control)("txtDenNo").Text
+        PressF5()
+        Dim dataNo As Object = Scalar("SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @P1 AND DEN_NO = @P2", gstrKaiCd, CInt(denNo))
+        Assert.That(dataNo, [Is].Not.Null, String.Join("/", m_msg.Messages))
+        Assert.That(Scalar("SELECT SIME_YMD FROM D11_URI_HD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", gstrKaiCd, dataNo), [Is].EqualTo(Today.ToString("yyyyMM") & "99"))
+        Assert.That(Scalar("SELECT KAZEI_CD FROM D12_URI_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", gstrKaiCd, dataNo), [Is].EqualTo("10"))
+    End Sub
+
+    <Test>
     Public Sub F8_ChangedSlipIsSaved()
         Dim denNo As String = ""
         Dim dataNo As Integer = SaveNewSlip("4101", denNo)
@@ -158,7 +173,7 @@ Partial Public Class SalesInputTests
         PressF5()
         Dim newDataNo As Object = Scalar("SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @P1 AND TOKSK_CD = '4102' AND DEN_NO = @P2", gstrKaiCd, CInt(newDenNo))
         Assert.That(newDataNo, [Is].Not.Null, String.Join("/", m_msg.Messages))
-        Assert.That(CInt(Scalar("SELECT COUNT(*) FROM D12_URI_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2 AND LINE_NO < 900", gstrKaiCd, CInt(newDataNo))), [Is].EqualTo(2))
+        Assert.That(CInt(Scalar("SELECT COUNT(*) FROM D12_URI_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2 AND LINE_NO < 256", gstrKaiCd, CInt(newDataNo))), [Is].EqualTo(2))
         Assert.That(m_msg.Messages, Has.Some.StartsWith("複写元の伝票を削除しますか？"))
         Assert.That(Mode, [Is].EqualTo("DeleteCancelToSlipSearch"))
         Assert.That(Ctl(Of Control)("txtDenNo").Text, [Is].EqualTo(denNo))
@@ -182,7 +197,7 @@ Partial Public Class SalesInputTests
             Dim dataNo As Integer = SaveNewSlip("4102", denNo, Sub() Ctl(Of CheckBox)("PostedCheckBox").Checked = True)
             Assert.That(String.Join("/", m_msg.Messages), [Is].Empty)
             ' 伝票毎外税: 消費税行 (10%) と、税込の回収予定 (回収方法 01: 翌月末)
-            Assert.That(CDec(Scalar("SELECT IKKATUZEI FROM D12_URI_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2 AND LINE_NO = 999", gstrKaiCd, dataNo)), [Is].EqualTo(2350D))
+            Assert.That(CDec(Scalar("SELECT IKKATUZEI FROM D12_URI_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2 AND LINE_NO = 256", gstrKaiCd, dataNo)), [Is].EqualTo(2350D))
             Assert.That(CDec(Scalar("SELECT TOTAL_KIN FROM D11_URI_HD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", gstrKaiCd, dataNo)), [Is].EqualTo(25850D))
             Assert.That(CDec(Scalar("SELECT SUM(KAISYU_KIN) FROM R13_KAISYU_YOTEI WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", gstrKaiCd, dataNo)), [Is].EqualTo(25850D))
             Dim kaisyuYmd As Date = New Date(Today.Year, Today.Month, 1).AddMonths(2).AddDays(-1)
