@@ -167,7 +167,7 @@ Public Class MenuTests
             Dim texts = Ctl(f, "pnlInfoMain").Controls.Cast(Of Control).Select(Function(c) c.Text).ToList()
             Assert.That(texts, Has.Some.StartsWith("■新機能"))
             Assert.That(texts, Has.None.Contains("終了済み"))
-            Assert.That(texts, Has.Some.EqualTo("1件の見積伝票が承認待ちです。"))
+            Assert.That(texts, Has.Some.EqualTo("3件の見積伝票が承認待ちです。")) ' the seed's two and this one
         End Using
     End Sub
 

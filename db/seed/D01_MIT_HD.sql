@@ -1,0 +1,4 @@
+-- Two quotes of staff 0002 waiting for 0001's approval (承認確認 F81; a double-click opens them in D01 参照).
+INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, MIT_STATE, APPROVAL_FL, DEN_YMD, YUKO_YMD, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, KENMEI, GENKAKE_FL, TAX_PROC_FL, TAN_CD, BUKA_CD, JIGYOU_CD, TUKA_CD, RATE, CHG_YMD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', 81001, '    81001', 0, 1, '2024/07/01', '2024/07/31', '2001', 'サンプル商店', '株式会社サンプル商店', 'コピー用紙と設置', 1, 1, '0002', '0001', '01', 'JPY', 1, '2024-07-01 09:00:00', '2024-07-01 09:00:00', '2024-07-01 09:00:00', '0002', 0),
+('0001', 81002, '    81002', 0, 1, '2024/07/03', '2024/08/02', '2002', 'みなと電機', 'みなと電機株式会社', '事務用品', 1, 1, '0002', '0001', '01', 'JPY', 1, '2024-07-03 09:00:00', '2024-07-03 09:00:00', '2024-07-03 09:00:00', '0002', 0);
