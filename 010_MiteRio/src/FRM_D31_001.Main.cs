@@ -209,10 +209,9 @@ namespace MiteRio
                 MessageBox.Show(msg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
             }
 
-            // 伝票一覧などから「0 参照 伝票No」で起動されたときは、その伝票を開く
+            // 承認確認などから「0 参照 データNo」で起動されたときは、その伝票を開く (伝票Noは読んだ伝票から出す)
             if (FK01.gstrAddParam.Length >= 4 && FK01.gstrAddParam[2] == "参照" && FK01.gstrAddParam[3].Trim() != "")
             {
-                txtDenNo.Text = FK01.gstrAddParam[3].Trim();
                 SubModeQuickEdit_2(FK01.gstrAddParam[3].Trim());
                 return;
             }
@@ -512,16 +511,15 @@ namespace MiteRio
             }
         }
 
-        /// <summary>起動の引数の伝票Noの伝票を、修正モードで直接開く</summary>
-        private void SubModeQuickEdit_2(string PI_DenNo)
+        /// <summary>起動の引数のデータNoの伝票を、修正モードで直接開く</summary>
+        private void SubModeQuickEdit_2(string PI_DataNo)
         {
             string msg = "";
             if (FK01.FK01_GetSaiban(false, C_DEN_BNR, m_KjnDate.DefaultDenYmd, ref m_Saiban.SAIBANHOU, ref m_Saiban.DATA_NO, ref m_Saiban.DEN_NO, ref msg, ref m_Saiban.MIN_NO, ref m_Saiban.MAX_NO) != 0
-                || FindDataNo(PI_DenNo, ref m_Target.DATA_NO, ref msg) != 0)
+                || !int.TryParse(PI_DataNo, out m_Target.DATA_NO))
             {
                 SubModeEdit_1(MyMode.Edit_1);
-                txtDenNo.Text = PI_DenNo;
-                if (msg == "") msg = "入力された伝票Noは存在しません。";
+                if (msg == "") msg = "指定された仕入伝票は存在しません。";
                 MessageBox.Show(msg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                 return;
             }

@@ -204,6 +204,17 @@ namespace MiteRio
         }
 
         [Test]
+        public void Sansyo_FromTheApprovalListOpensTheSlipOfTheGivenDataNo()
+        {
+            FK01.gstrAddParam = new[] { "", "0", "参照", "51" };
+            var f = NewForm();
+            Assert.That(Messages, Is.Empty);
+            Assert.That(Mode(f), Is.EqualTo("Edit_2"));
+            Assert.That(Get<Control>(f, "txtDenNo").Text, Is.EqualTo("61"), "data No 51 is slip 61");
+            Assert.That(Get<FarPoint.Win.Spread.SheetView>(f, "spd1_Sheet1").RowCount, Is.EqualTo(1));
+        }
+
+        [Test]
         public void EditOfAnOpenSlip_SavesTheCashOrCreditChoice()
         {
             var f = NewForm();
