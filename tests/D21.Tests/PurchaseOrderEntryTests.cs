@@ -355,6 +355,23 @@ namespace MiteRio
         }
 
         [Test]
+        public void Sansyo_FromTheApprovalListOpensTheGivenOrderToViewOnly()
+        {
+            Ins("D21_HTU_HD", "HDATA_NO", 5, "HTU_NO", "6".PadLeft(9), "DEN_YMD", "2024/07/01", "SIRSK_CD", "S1", "TAN_CD", "0001", "HTU_STATE", 2,
+                "APPROVAL_FL", 1, "TAX_PROC_FL", 1, "GENKAKE_FL", 1, "TUKA_CD", "JPY", "RATE", 1, "CNTER", 0);
+            Ins("D22_HTU_BD", "HDATA_NO", 5, "HMEI_SEQ", 1, "LINE_NO", 1, "DENKU_CD", "010", "HIN_CD", "H1", "SUR", 2, "TANKA", 60, "KIN", 120, "CNTER", 0);
+            FK01.gstrAddParam = new[] { "", "0", "参照", "5" };
+            NewForm();
+            Assert.That(Messages, Is.Empty);
+            Assert.That(Mode(), Is.EqualTo("Edit_2"));
+            Assert.That(Get<Control>(m_frm, "txtHtuNo").Text, Is.EqualTo("6"), "data No 5 is purchase order 6");
+            Assert.That(Get<Label>(m_frm, "lblMode").Text, Is.EqualTo("照会"));
+            Assert.That(Dec(0, C_KIN), Is.EqualTo(120m));
+            Assert.That(Sheet.OperationMode, Is.EqualTo(OperationMode.ReadOnly));
+            Assert.That(Get<Button>(m_frm, "btnF5").Enabled, Is.False);
+        }
+
+        [Test]
         public void QuickEdit_AnOrderLinkedLineShowsTheOrderNoAndTheOrderLinesNo()
         {
             int n = 0;
