@@ -92,14 +92,14 @@ Partial Public Class FRM_C15_001
                                         System.Windows.Forms.MessageBoxButtons.OK,
                                         System.Windows.Forms.MessageBoxIcon.Information)
 
-                                ' A blank entry puts the default into column 2.
+                                ' A blank entry puts the default into column 4, the value saved.
                                 If strData = "" Then
-                                    .Cells(intRow, 2).Text = "ZEIKIN"
+                                    .Cells(intRow, 4).Text = "ZEIKIN"
                                 End If
 
                             Case "TAX_LAST_LINE_NO"
                                 If strData = "" Then
-                                    .Cells(intRow, 2).Text = "256"
+                                    .Cells(intRow, 4).Text = "256"
                                 End If
 
                             Case "INP_MIN_YMD"

@@ -315,6 +315,17 @@ Public Class SettingsTests
     End Sub
 
     <Test>
+    Public Sub BlankTaxLineNumber_IsSavedAsTheDefault256()
+        Using dlg As New ModalCatcher, f = Open()
+            ' blanked, then F5 with the editor still open
+            Enter(f, "TAX_LAST_LINE_NO").Text = ""
+            F5(f)
+            Assert.That(dlg.Messages, [Is].Empty)
+            Assert.That(Unyo(C_KAI, "TAX_LAST_LINE_NO"), [Is].EqualTo("256"))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub LogKeepingMonths_ForTheSystemManager_OutsideOneToTwelve_IsRefused()
         gstrInpMan = "9999"
         Using dlg As New ModalCatcher, f = Open()
