@@ -344,6 +344,19 @@ Public Class InvoiceTests
     End Sub
 
     <Test>
+    Public Sub Csv_AllChooseAfterTheSearchSelectedAll_WritesEachPartyOnce()
+        Search()
+        m_frm.btnAllChoose.PerformClick()
+        Dim csv As String = Path.Combine(m_dir, "請求書.csv")
+        Using c As New FormCatcher(Sub(f) SaveAs(f, csv))
+            m_frm.btnF9.PerformClick()
+        End Using
+        Dim rows As String()() = File.ReadAllLines(csv, System.Text.Encoding.GetEncoding(932)).Select(Function(l) l.Trim(""""c).Split({""","""}, StringSplitOptions.None)).ToArray
+        Dim col As Integer = Array.IndexOf(rows(0), "請求先コード")
+        Assert.That(rows.Skip(1).Count(Function(r) r(col) = "A1"), [Is].EqualTo(3))       '伝票 902 の 3 行を一度ずつ
+    End Sub
+
+    <Test>
     Public Sub Syosai_SavesTheConditionsAndPrinters_ClosingSavesTheWindowAndPrintSettings()
         Search()
         Using c As New FormCatcher(Sub(f)

@@ -183,6 +183,7 @@ namespace FarPoint.Win.Spread
         public void AddSelection(int row, int column, int rowCount, int columnCount)
         {
             if (model.SelectionPolicy == SelectionPolicy.Single || model.SelectionPolicy == SelectionPolicy.Range) model.Selections.Clear();
+            if (model.Selections.Exists(s => s.Row == row && s.Column == column && s.RowCount == rowCount && s.ColumnCount == columnCount)) return;   // a range already selected is not added again
             model.Selections.Add(new CellRange(row, column, rowCount, columnCount));
             Changed();
             Owner?.RaiseSelectionChanged(this, model.Selections[model.Selections.Count - 1]);
