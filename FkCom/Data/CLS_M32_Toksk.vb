@@ -278,7 +278,7 @@ Public Class CLS_M32_Toksk
             TOKSK_KBN5 = ""
             UNSOU_CD = ""
             SOUFU_CD = ""
-            SIYO_KBN = 0
+            SIYO_KBN = MstDef.defSiyoKbn.SiyoOn
             SEIQ_FL = 0
             SEIQ_SIM_YMD = ""
             SEIQ_KAKUTEI_YMD = ""

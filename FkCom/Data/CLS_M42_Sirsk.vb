@@ -250,7 +250,7 @@ Public Class CLS_M42_Sirsk
             SIRSK_KBN3 = ""
             SIRSK_KBN4 = ""
             SIRSK_KBN5 = ""
-            SIYO_KBN = 0
+            SIYO_KBN = MstDef.defSiyoKbn.SiyoOn
             SHA_FL = 0
             SHA_SIM_YMD = ""
             TRK_YMD = ""

@@ -258,7 +258,7 @@ Public Class CLS_M52_Hin
             BIKOU2 = ""
             BIKOU3 = ""
             GAZO_PATH = ""
-            SIYO_KBN = 0
+            SIYO_KBN = MstDef.defSiyoKbn.SiyoOn
             JAN_CD = ""
             denCount = 0
             TRK_YMD = ""

@@ -127,6 +127,7 @@ Public Class MasterImportTests
         Assert.That(Val("M52_HIN", "HIN_CD", "P001", "HIN_RM"), [Is].EqualTo("ボールペン 赤"))
         Assert.That(Val("M52_HIN", "HIN_CD", "P001", "KAZEI_URICD"), [Is].EqualTo("A2"))
         Assert.That(Val("M52_HIN", "HIN_CD", "P001", "HIN_KBN1"), [Is].EqualTo("A"))
+        Assert.That(Val("M52_HIN", "HIN_CD", "P001", "SIYO_KBN"), [Is].EqualTo(1), "a new master is in use")
         Assert.That(Val("M52_HIN", "HIN_CD", "P002", "HURI_TNK_NUKI"), [Is].EqualTo(250.5D))
         Assert.That(Val("M52_HIN", "HIN_CD", "P002", "HIN_RM"), [Is].EqualTo("旧略名"))
         Assert.That(Val("M52_HIN", "HIN_CD", "P002", "TANI_NM"), [Is].EqualTo("冊"))
@@ -148,6 +149,7 @@ Public Class MasterImportTests
         Assert.That(Val("M42_SIRSK", "SIRSK_CD", "S001", "KAISYU_CD1"), [Is].EqualTo("01"))
         Assert.That(Val("M42_SIRSK", "SIRSK_CD", "S001", "EIG_TNT_CD"), [Is].EqualTo("T01"))
         Assert.That(Val("M42_SIRSK", "SIRSK_CD", "S001", "SIRSK_KBN1"), [Is].EqualTo("K"))
+        Assert.That(Val("M42_SIRSK", "SIRSK_CD", "S001", "SIYO_KBN"), [Is].EqualTo(1), "a new master is in use")
         Assert.That(Val("M42_SIRSK", "SIRSK_CD", "S002", "ADR1"), [Is].EqualTo("大阪市住之江区南港2-2"))
         Assert.That(Val("M42_SIRSK", "SIRSK_CD", "S002", "SIRSK_RM"), [Is].EqualTo("旧略名"))
         Assert.That(Val("M42_SIRSK", "SIRSK_CD", "S002", "TELNO"), [Is].EqualTo("06-1111-1111"))
@@ -168,6 +170,7 @@ Public Class MasterImportTests
         Assert.That(Val("M32_TOKSK", "TOKSK_CD", "C001", "TOKSK_NM1"), [Is].EqualTo("青葉商店"))
         Assert.That(Val("M32_TOKSK", "TOKSK_CD", "C001", "SEQSK_CD"), [Is].EqualTo("C001"))
         Assert.That(Val("M32_TOKSK", "TOKSK_CD", "C001", "TUKA_CD"), [Is].EqualTo("JPY"))
+        Assert.That(Val("M32_TOKSK", "TOKSK_CD", "C001", "SIYO_KBN"), [Is].EqualTo(1), "a new master is in use")
         Assert.That(Val("M32_TOKSK", "TOKSK_CD", "C002", "TOKSK_RM"), [Is].EqualTo("若葉"))
         Assert.That(Val("M32_TOKSK", "TOKSK_CD", "C002", "TELNO"), [Is].EqualTo("03-8765-4321"))
     End Sub
