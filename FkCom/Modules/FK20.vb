@@ -102,8 +102,8 @@ Public Module FK20
                 End With
             End If
             ds = New DataSet
-            ret = gcnnMain.ExecuteAdapter("SELECT ISNULL(SUM((R.ZEIOFF + R.ZEI + R.IKKATUZEI) * DK.URIK_FUGO), 0) AS URIKK, " &
-                                          "ISNULL(SUM((R.ZEIOFF + R.ZEI + R.IKKATUZEI) * DK.MUKE_FUGO), 0) AS MUKE " &
+            ret = gcnnMain.ExecuteAdapter("SELECT ISNULL(SUM((R.ZEIOFF + R.IKKATUZEI) * DK.URIK_FUGO), 0) AS URIKK, " &
+                                          "ISNULL(SUM((R.ZEIOFF + R.IKKATUZEI) * DK.MUKE_FUGO), 0) AS MUKE " &
                                           "FROM R11_URINYUKN AS R INNER JOIN C06_DENKU AS DK ON DK.KAISYA_CD = R.KAISYA_CD AND DK.DENKU_CD = R.DENKU_CD " &
                                           "WHERE R.KAISYA_CD = @P1 AND R.SEQSK_CD = @P2 AND REPLACE(R.DEN_YMD, '/', '') > @P3 AND REPLACE(R.DEN_YMD, '/', '') <= @P4 " &
                                           "AND NOT (R.DEN_BNR_CD = '5' AND R.DATA_NO = @P5) AND NOT (R.DEN_BNR_CD <> '5' AND R.DATA_NO = @P6)",

@@ -231,7 +231,7 @@ Public Class DbJobTests
         m_cn.RunSql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_RM, SEQSK_CD, YSN_T_DAY, YSN_T_GAK, YSN_R_DAY, YSN_R_GAK) VALUES (@P1, 'T1', 'テスト', 'T1', '', 1000000, '20240430', 2000000)", 0, C_KAI)
         m_cn.RunSql("INSERT INTO M63_SEQSK_ZAN (KAISYA_CD, SEQSK_CD, ST_URZN_YMD, ST_URZN_KIN) VALUES (@P1, 'T1', '20240331', 50000)", 0, C_KAI)
         m_cn.RunSql("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, URIK_FUGO) VALUES (@P1, '510', 1), (@P1, '710', -1)", 0, C_KAI)
-        m_cn.RunSql("INSERT INTO R11_URINYUKN (KAISYA_CD, SEQSK_CD, DEN_YMD, DEN_BNR_CD, DATA_NO, DENKU_CD, ZEIOFF, ZEI) VALUES " &
+        m_cn.RunSql("INSERT INTO R11_URINYUKN (KAISYA_CD, SEQSK_CD, DEN_YMD, DEN_BNR_CD, DATA_NO, DENKU_CD, ZEIOFF, IKKATUZEI) VALUES " &
                     "(@P1, 'T1', '20240410', '5', 1, '510', 10000, 1000), (@P1, 'T1', '20240412', '5', 2, '510', 20000, 2000), " &
                     "(@P1, 'T1', '20240420', '7', 3, '710', 30000, 0), (@P1, 'T1', '20240501', '5', 4, '510', 99999, 0)", 0, C_KAI)
         Dim s As New FK20.typFK20Saiken, msg As String = ""
