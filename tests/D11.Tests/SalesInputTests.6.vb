@@ -85,30 +85,27 @@ Partial Public Class SalesInputTests
 
     <Test>
     Public Sub ReceivablesDialog_ShowsTheBillingPartysBalance()
-        Start()
-        TypeEnter("txtTokskCd", "3001")
-        Dim shown As String = Nothing
-        WithDialog(Of FRM_FK20_URI)(Function(dlg)
-                                        shown = CType(Priv(dlg, "lblValue"), Dictionary(Of String, Label))("請求先").Text
-                                        dlg.Close()
-                                        Return True
-                                    End Function, Sub() ClickTitleMenu("得意先債権情報を表示(&U)"))
-        Assert.That(shown, [Is].EqualTo("3001 みらい工業"))
+        Assert.That(ShownReceivable("3001", "請求先"), [Is].EqualTo("3001 みらい工業"))
     End Sub
 
-    ''' <summary>The 売掛金残高 that 得意先債権情報 shows on a new slip of 4102 dated PI_Ymd (the slip date typed as the user does).</summary>
+    ''' <summary>The 売掛金残高 that 得意先債権情報 shows on a new slip of 4102 dated PI_Ymd.</summary>
     Private Function ShownBalance(ByVal PI_Ymd As Date) As Decimal
+        Return CDec(ShownReceivable("4102", "売掛金残高", PI_Ymd))
+    End Function
+
+    ''' <summary>The item PI_Item that 得意先債権情報 shows on a new slip of customer PI_Cd (dated PI_Ymd, typed as the user does, when given).</summary>
+    Private Function ShownReceivable(ByVal PI_Cd As String, ByVal PI_Item As String, Optional ByVal PI_Ymd As Date? = Nothing) As String
         Start()
-        TypeEnter("txtTokskCd", "4102")
-        SetDenYmd(PI_Ymd)
+        TypeEnter("txtTokskCd", PI_Cd)
+        If PI_Ymd.HasValue Then SetDenYmd(PI_Ymd.Value)
         Dim shown As String = Nothing
         WithDialog(Of FRM_FK20_URI)(Function(dlg)
-                                        shown = CType(Priv(dlg, "lblValue"), Dictionary(Of String, Label))("売掛金残高").Text
+                                        shown = CType(Priv(dlg, "lblValue"), Dictionary(Of String, Label))(PI_Item).Text
                                         dlg.Close()
                                         Return True
                                     End Function, Sub() ClickTitleMenu("得意先債権情報を表示(&U)"))
         m_frm.Dispose()
-        Return CDec(shown)
+        Return shown
     End Function
 
     Private Sub SetDenYmd(ByVal PI_Ymd As Date)
