@@ -209,9 +209,11 @@ namespace MiteRio
                 MessageBox.Show(msg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
             }
 
-            // 承認確認などから「0 参照 データNo」で起動されたときは、その伝票を開く (伝票Noは読んだ伝票から出す)
+            // 承認確認などから「0 参照 データNo」で起動されたときは、その伝票を照会 (修正・削除の権限のないときと同じ、見るだけ) で開く (伝票Noは読んだ伝票から出す)
             if (FK01.gstrAddParam.Length >= 4 && FK01.gstrAddParam[2] == "参照" && FK01.gstrAddParam[3].Trim() != "")
             {
+                m_Kengen.Edit = false;
+                m_Kengen.Delete = false;
                 SubModeQuickEdit_2(FK01.gstrAddParam[3].Trim());
                 return;
             }
@@ -511,7 +513,7 @@ namespace MiteRio
             }
         }
 
-        /// <summary>起動の引数のデータNoの伝票を、修正モードで直接開く</summary>
+        /// <summary>起動の引数のデータNoの伝票を、修正モード (修正権限がなければ照会) で直接開く</summary>
         private void SubModeQuickEdit_2(string PI_DataNo)
         {
             string msg = "";

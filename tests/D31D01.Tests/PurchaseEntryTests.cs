@@ -204,7 +204,7 @@ namespace MiteRio
         }
 
         [Test]
-        public void Sansyo_FromTheApprovalListOpensTheSlipOfTheGivenDataNo()
+        public void Sansyo_FromTheApprovalListOpensTheSlipOfTheGivenDataNoToViewOnly()
         {
             FK01.gstrAddParam = new[] { "", "0", "参照", "51" };
             var f = NewForm();
@@ -212,6 +212,10 @@ namespace MiteRio
             Assert.That(Mode(f), Is.EqualTo("Edit_2"));
             Assert.That(Get<Control>(f, "txtDenNo").Text, Is.EqualTo("61"), "data No 51 is slip 61");
             Assert.That(Get<FarPoint.Win.Spread.SheetView>(f, "spd1_Sheet1").RowCount, Is.EqualTo(1));
+            Assert.That(Get<Label>(f, "lblMode").Text, Is.EqualTo("照会"));
+            Assert.That(Get<Control>(f, "pnlGenkakeFl").Enabled, Is.False);
+            Assert.That(Get<Button>(f, "btnF5").Enabled, Is.False);
+            Assert.That(Get<Button>(f, "btnF9").Enabled, Is.False);
         }
 
         [Test]
