@@ -202,7 +202,7 @@ Partial Public Class SalesInputForm
 
     ''' <summary>
     ''' 同時仕入 PI_Idx の仕入入力を起動し、終わるのをバックグラウンドで待つ。
-    ''' 修正は仕入伝票を「参照」(修正) で、追加は売上明細・発注明細を渡して開く。
+    ''' 修正は仕入伝票を「即時修正」(データNo) で、追加は売上明細・発注明細を渡して開く。
     ''' </summary>
     ''' <returns>起動して待ち始めたら True</returns>
     Private Function KickDoujiSir(ByVal PI_Idx As Integer) As Boolean
@@ -227,7 +227,7 @@ Partial Public Class SalesInputForm
                         Case enmDoujiSirType.Edit
                             Dim sir As New CLS_D31_Sir.gtypSirHd
                             If New CLS_D31_Sir(gcnnMain).GetOneDenpyo(.SDATA_NO, sir, strErrMsg, True) <> 0 Then Exit Try
-                            args = "参照 " & sir.DEN_NO
+                            args = "即時修正 " & .SDATA_NO
                         Case enmDoujiSirType.UriRelayAdd
                             args = "売上同時仕入 " & m_UriNew.DATA_NO & " " & .SIRSK_CD.Trim & " " & String.Join(",", .UMEI_SEQ)
                         Case Else

@@ -219,6 +219,16 @@ namespace MiteRio
         }
 
         [Test]
+        public void SokujiSyusei_FromTheSimultaneousPurchaseOfASaleOpensTheSlipOfTheGivenDataNoToEdit()
+        {
+            FK01.gstrAddParam = new[] { "", "0", "即時修正", "51" };
+            var f = NewForm();
+            Assert.That(Get<Control>(f, "txtDenNo").Text, Is.EqualTo("61"));
+            Assert.That(Get<Label>(f, "lblMode").Text, Is.EqualTo("修正"));
+            Assert.That(Get<Button>(f, "btnF5").Enabled, Is.True);
+        }
+
+        [Test]
         public void EditOfAnOpenSlip_SavesTheCashOrCreditChoice()
         {
             var f = NewForm();
