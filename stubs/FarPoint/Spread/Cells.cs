@@ -66,7 +66,7 @@ namespace FarPoint.Win.Spread
             }
         }
 
-        /// <summary>The value as its cell type shows it; setting parses the text through the cell type.</summary>
+        /// <summary>The value as its cell type shows it; setting parses the text through the cell type (empty text: no value).</summary>
         public string Text
         {
             get
@@ -84,7 +84,7 @@ namespace FarPoint.Win.Spread
                 {
                     var ct = sheet.Resolve(area, r, c).CellType;
                     object v;
-                    try { v = ct == null ? (object)(value ?? "") : ct.Parse(value ?? ""); }
+                    try { v = string.IsNullOrEmpty(value) ? null : ct == null ? (object)value : ct.Parse(value); }
                     catch (FormatException) { v = value; }
                     d.Value = v;
                 }
