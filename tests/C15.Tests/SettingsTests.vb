@@ -326,6 +326,21 @@ Public Class SettingsTests
     End Sub
 
     <Test>
+    Public Sub TaxLineNumberOutOfRange_IsCleared_AndTheCellOpensAgainForAValue()
+        Using dlg As New ModalCatcher, f = Open()
+            Dim ed As TextBox = DirectCast(Enter(f, "TAX_LAST_LINE_NO"), TextBox)
+            ed.SelectAll()
+            ed.SelectedText = "300"
+            Enter(f, "KESSAN_MD")
+            Assert.That(Shown(f, "TAX_LAST_LINE_NO"), [Is].EqualTo(""), "typed out of range, refused")
+            Enter(f, "TAX_LAST_LINE_NO").Text = "255"
+            F5(f)
+            Assert.That(dlg.Messages, [Is].Empty)
+            Assert.That(Unyo(C_KAI, "TAX_LAST_LINE_NO"), [Is].EqualTo("255"))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub LogKeepingMonths_ForTheSystemManager_OutsideOneToTwelve_IsRefused()
         gstrInpMan = "9999"
         Using dlg As New ModalCatcher, f = Open()
