@@ -3,6 +3,7 @@
 using System;
 using System.ComponentModel;
 using System.Drawing;
+using System.Reflection;
 using System.Windows.Forms;
 
 namespace GrapeCity.Win.Editors
@@ -160,6 +161,26 @@ namespace GrapeCity.Win.Editors
         {
             foreach (SideButtonBase b in SideButtons) b.UpdateState();
             base.OnReadOnlyChanged(e);
+        }
+
+        protected override void OnBorderStyleChanged(EventArgs e)
+        {
+            LayOutSideButtons();
+            base.OnBorderStyleChanged(e);
+        }
+
+        /// <summary>Ends the text area where the shown side buttons begin: Mono's text box aligns its text to its
+        /// document's right margin (set anew with the border), which grows here by the buttons' width.</summary>
+        internal void LayOutSideButtons()
+        {
+            const BindingFlags inner = BindingFlags.Instance | BindingFlags.NonPublic;
+            object doc = typeof(TextBoxBase).GetField("document", inner)?.GetValue(this);
+            FieldInfo margin = doc?.GetType().GetField("right_margin", inner);
+            if (margin == null) return;
+            doc.GetType().GetMethod("UpdateMargins", inner).Invoke(doc, null);
+            foreach (SideButtonBase b in SideButtons)
+                if (b.View != null && b.Visible != ButtonVisibility.NotShown) margin.SetValue(doc, (int)margin.GetValue(doc) + b.View.Width);
+            typeof(TextBoxBase).GetMethod("CalculateDocument", inner).Invoke(this, null);
         }
 
         private bool _disabledColorsShown;

@@ -43,6 +43,7 @@ namespace GrapeCity.Win.Editors
             if (View == null || Owner == null) return;
             View.Visible = _visible != ButtonVisibility.NotShown;
             View.Enabled = _enabled && Owner.Enabled && !Owner.ReadOnly;
+            Owner.LayOutSideButtons();
         }
     }
 
@@ -99,6 +100,7 @@ namespace GrapeCity.Win.Editors
             if (b.View != null) { _owner.Controls.Remove(b.View); b.View.Dispose(); b.View = null; }
             b.Owner = null;
             base.RemoveItem(index);
+            _owner.LayOutSideButtons();
         }
 
         protected override void ClearItems()

@@ -70,6 +70,15 @@ Partial Public Class SalesInputTests
     End Sub
 
     <Test>
+    Public Sub FromPart032_ReferenceShowsTheSlipNoBesideItsDropDownButton()
+        gstrAddParam = New String() {"", "0", "参照", "81001"}
+        Start()
+        Dim box As TextBoxBase = Ctl(Of TextBoxBase)("txtDenNo")
+        Assert.That(box.Text, [Is].EqualTo("81001"))
+        Assert.That(box.GetPositionFromCharIndex(box.TextLength).X, [Is].LessThanOrEqualTo(box.Controls.OfType(Of Button).Single().Left), "the text ends where ▼ begins")
+    End Sub
+
+    <Test>
     Public Sub F6_ReturnsToCustomerEntryOnlyWhenTheUserAgrees()
         Start()
         TypeEnter("txtTokskCd", "000001")
