@@ -15,6 +15,7 @@ Partial Public Class FRM_DL18_001
         Dim intLP2 As Integer
         Dim intLP3 As Integer
         Dim intRow As Integer
+        Dim hsRow As New HashSet(Of Integer)
         Dim drCopy1() As DataRow
         Dim drCopy2() As DataRow
         Dim dtCsvRecord As DataTable
@@ -38,13 +39,13 @@ Partial Public Class FRM_DL18_001
             Me.Cursor = Cursors.WaitCursor
 
             ' Clone copies only the schema. Each selected range is then imported by sheet row
-            ' index, so sheet row N must be table row N. Overlapping ranges import the same row
-            ' more than once.
+            ' index, so sheet row N must be table row N. A row in overlapping ranges is imported
+            ' once.
             m_dtPrintOn = gdtFK26_Seqsk.Clone
             For intLP1 = 0 To spdRange.Length - 1 Step 1
                 For intLP2 = 0 To spdRange(intLP1).RowCount - 1 Step 1
                     intRow = spdRange(intLP1).Row + intLP2
-                    m_dtPrintOn.ImportRow(gdtFK26_Seqsk.Rows(intRow))
+                    If hsRow.Add(intRow) Then m_dtPrintOn.ImportRow(gdtFK26_Seqsk.Rows(intRow))
                 Next
             Next
             ' Sumi is added after the import, so every copied row starts with DBNull there.
@@ -366,6 +367,7 @@ Partial Public Class FRM_DL18_001
         Dim intLP2 As Integer
         Dim intLP3 As Integer
         Dim intRow As Integer
+        Dim hsRow As New HashSet(Of Integer)
         Dim frmTmpParent As Form
         Dim frmTmpPreview As FRM_COM01_Preview
         Dim hWnd As IntPtr
@@ -415,7 +417,7 @@ Partial Public Class FRM_DL18_001
             For intLP1 = 0 To spdRange.Length - 1 Step 1
                 For intLP2 = 0 To spdRange(intLP1).RowCount - 1 Step 1
                     intRow = spdRange(intLP1).Row + intLP2
-                    m_dtPrintOn.ImportRow(gdtFK26_Seqsk.Rows(intRow))
+                    If hsRow.Add(intRow) Then m_dtPrintOn.ImportRow(gdtFK26_Seqsk.Rows(intRow))
                 Next
             Next
             m_dtPrintOn.Columns.Add("Sumi", System.Type.GetType("System.Int32"))

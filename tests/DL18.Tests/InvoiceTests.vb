@@ -344,8 +344,8 @@ Public Class InvoiceTests
     End Sub
 
     <Test>
-    Public Sub Csv_AllChooseAfterTheSearchSelectedAll_WritesEachPartyOnce()
-        Search()
+    Public Sub CsvAndPrint_AllChooseOverTheRowTheSearchSelected_GiveEachPartyOnce()
+        Search(m_frm.rdoHakkoAll)       '検索が行 0 を選び、全て選択がそれに重なる
         m_frm.btnAllChoose.PerformClick()
         Dim csv As String = Path.Combine(m_dir, "請求書.csv")
         Using c As New FormCatcher(Sub(f) SaveAs(f, csv))
@@ -354,6 +354,11 @@ Public Class InvoiceTests
         Dim rows As String()() = File.ReadAllLines(csv, System.Text.Encoding.GetEncoding(932)).Select(Function(l) l.Trim(""""c).Split({""","""}, StringSplitOptions.None)).ToArray
         Dim col As Integer = Array.IndexOf(rows(0), "請求先コード")
         Assert.That(rows.Skip(1).Count(Function(r) r(col) = "A1"), [Is].EqualTo(3))       '伝票 902 の 3 行を一度ずつ
+        m_frm.chkInsatuOn_Hikae.Checked = False
+        Print()
+        Using wb As New XLWorkbook(Printed("請求書").Single)
+            Assert.That(wb.Worksheets.Select(Function(w) w.Name), [Is].EqualTo({"請求書", "Billing Statement", "合計請求書", "請求書 (2)", "請求書 (3)"}))       'A1, F1, G (G1, G2) を一度ずつ
+        End Using
     End Sub
 
     <Test>
