@@ -106,7 +106,7 @@ Public Module FK20
                                           "ISNULL(SUM((R.ZEIOFF + R.IKKATUZEI) * DK.MUKE_FUGO), 0) AS MUKE " &
                                           "FROM R11_URINYUKN AS R INNER JOIN C06_DENKU AS DK ON DK.KAISYA_CD = R.KAISYA_CD AND DK.DENKU_CD = R.DENKU_CD " &
                                           "WHERE R.KAISYA_CD = @P1 AND R.SEQSK_CD = @P2 AND REPLACE(R.DEN_YMD, '/', '') > @P3 AND REPLACE(R.DEN_YMD, '/', '') <= @P4 " &
-                                          "AND NOT (R.DEN_BNR_CD = '5' AND R.DATA_NO = @P5) AND NOT (R.DEN_BNR_CD <> '5' AND R.DATA_NO = @P6)",
+                                          "AND NOT (R.DEN_BNR_CD IN ('5', '9') AND R.DATA_NO = @P5) AND NOT (R.DEN_BNR_CD NOT IN ('5', '9') AND R.DATA_NO = @P6)",
                                           ds, "", gstrKaiCd, cd, stYmd, ymd, PO_Saiken.JogaiUriDataNo, PO_Saiken.JogaiNykDataNo)
             If ret < 0 Then
                 PO_ErrMsg = "売掛残の読み込みに失敗しました。"

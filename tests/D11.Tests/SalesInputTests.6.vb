@@ -93,10 +93,15 @@ Partial Public Class SalesInputTests
         Return CDec(ShownReceivable("4102", "売掛金残高", PI_Ymd))
     End Function
 
-    ''' <summary>The item PI_Item that 得意先債権情報 shows on a new slip of customer PI_Cd (dated PI_Ymd, typed as the user does, when given).</summary>
-    Private Function ShownReceivable(ByVal PI_Cd As String, ByVal PI_Item As String, Optional ByVal PI_Ymd As Date? = Nothing) As String
+    ''' <summary>The item PI_Item that 得意先債権情報 shows on a new slip of customer PI_Cd (dated PI_Ymd, typed as the user does, when given), or in 修正 of slip PI_DenNo.</summary>
+    Private Function ShownReceivable(ByVal PI_Cd As String, ByVal PI_Item As String, Optional ByVal PI_Ymd As Date? = Nothing, Optional ByVal PI_DenNo As String = "") As String
         Start()
-        TypeEnter("txtTokskCd", PI_Cd)
+        If PI_DenNo <> "" Then
+            Ctl(Of Button)("btnF8").PerformClick()
+            TypeEnter("txtDenNo", PI_DenNo)
+        Else
+            TypeEnter("txtTokskCd", PI_Cd)
+        End If
         If PI_Ymd.HasValue Then SetDenYmd(PI_Ymd.Value)
         Dim shown As String = Nothing
         WithDialog(Of FRM_FK20_URI)(Function(dlg)
@@ -125,6 +130,20 @@ Partial Public Class SalesInputTests
         m_frm.Dispose()
         Assert.That(ShownBalance(tomorrow), [Is].EqualTo(beforeTomorrow + 25850D))
         Assert.That(ShownBalance(Date.Today), [Is].EqualTo(beforeToday), "a slip after the slip date is not in the balance")
+    End Sub
+
+    <Test>
+    Public Sub ReceivablesDialog_InEditMode_CountsTheSlipAndItsTaxLineOnce()
+        Try
+            SetUnyo("URI_APPROVAL_DENPYO", "0")
+            Dim before As Decimal = ShownBalance(Date.Today)
+            Dim denNo As String = ""
+            SaveNewSlip("4102", denNo)                              ' 23,500 and its tax line of 2,350
+            m_frm.Dispose()
+            Assert.That(CDec(ShownReceivable("4102", "売掛金残高", PI_DenNo:=denNo)), [Is].EqualTo(before + 25850D))
+        Finally
+            SetUnyo("URI_APPROVAL_DENPYO", "1")
+        End Try
     End Sub
 
     <Test>
