@@ -14,7 +14,6 @@ namespace MiteRio
     public class FRM_LU10_002 : Form
     {
         private const string C_GAMEN_NAME = "請求額参考";
-        private const int C_IKKATUZEI_DEN_NO = 999999999;     // 請求締の一括税伝票の伝票番号
 
         private readonly Label lblSeqsk = new Label { Name = "lblSeqsk" };
         private readonly Label lblKaisiYmd = new Label { Name = "lblKaisiYmd" };
@@ -85,16 +84,16 @@ namespace MiteRio
             decimal uriKin = 0, zei = 0, nyuKin = 0;
 
             PO_ErrMsg = "";
-            // 掛売上: 開始残高日の後の締日から今回締切日まで (一括税伝票は一括税額)
+            // 掛売上: 開始残高日の後の締日から今回締切日まで (消費税は一括税額: 明細の消費税は同じ税なので足さない)
             var ds = new DataSet();
             var err = FK01.gcnnMain.ExecuteAdapter(
                 "SELECT ISNULL(SUM(UB.ZEIOFF), 0) AS ZEIOFF, " +
-                "ISNULL(SUM(CASE WHEN UH.DEN_NO = @P7 THEN UB.IKKATUZEI ELSE UB.ZEI END), 0) AS ZEI " +
+                "ISNULL(SUM(UB.IKKATUZEI), 0) AS ZEI " +
                 "FROM D11_URI_HD AS UH INNER JOIN D12_URI_BD AS UB ON UB.KAISYA_CD = UH.KAISYA_CD AND UB.DATA_NO = UH.DATA_NO " +
                 "WHERE UH.KAISYA_CD = @P1 AND UH.SEQSK_CD = @P2 AND UH.GENKAKE_FL = @P3 AND UH.KEIJO_FL = @P4 " +
                 "AND UH.SIME_YMD > @P5 AND UH.SIME_YMD <= @P6",
                 ref ds, "", FK01.gstrKaiCd, (info.SEQSK_CD ?? "").Trim(), (int)FKDef.genmGenKakeFl.Kake, (int)FKDef.genmKeijoFl.Keijo,
-                stYmd == "" ? "" : Com06.Com06_DDto99(stYmd), Com06.Com06_DDto99(konYmd), C_IKKATUZEI_DEN_NO);
+                stYmd == "" ? "" : Com06.Com06_DDto99(stYmd), Com06.Com06_DDto99(konYmd));
             if (err < 0)
             {
                 PO_ErrMsg = "売上データの読み込みに失敗しました。";

@@ -26,6 +26,9 @@ namespace MiteRio
             Ins("D11_URI_HD", "DATA_NO", 1, "DEN_NO", 1, "DEN_YMD", "2024/05/20", "SEQSK_CD", "C2", "TOKSK_CD", "C2", "SIME_YMD", "20240599", "KEIJO_FL", 1, "GENKAKE_FL", 1);
             Ins("D11_URI_HD", "DATA_NO", 2, "DEN_NO", 2, "DEN_YMD", "2024/05/10", "SEQSK_CD", "C1", "TOKSK_CD", "C1", "SIME_YMD", "20240599", "KEIJO_FL", 1, "GENKAKE_FL", 1);
             Ins("D12_URI_BD", "DATA_NO", 2, "MEI_SEQ", 1, "LINE_NO", 1, "ZEIOFF", 20000, "ZEI", 2000, "KIN", 20000);
+            // C1 は請求時外税: 明細の ZEI と同じ税を一括税伝票 (999999999) の 961 行が IKKATUZEI に持つ
+            Ins("D11_URI_HD", "DATA_NO", 4, "DEN_NO", 999999999, "DEN_YMD", "2024/05/31", "SEQSK_CD", "C1", "TOKSK_CD", "C1", "SIME_YMD", "20240599", "KEIJO_FL", 1, "GENKAKE_FL", 1);
+            Ins("D12_URI_BD", "DATA_NO", 4, "MEI_SEQ", 1, "LINE_NO", 256, "DENKU_CD", "961", "IKKATUZEI", 2000);
             Ins("M63_SEQSK_ZAN", "SEQSK_CD", "C1", "ST_SEZN_YMD", "2024/04/30", "ST_SEZN_KIN", 10000);
             Ins("C06_DENKU", "DENKU_CD", "710", "DENKU_RM", "入金", "KNG_FUGO", 1, "GENKAKE_FL", 1);
             Ins("D71_NYUKN_HD", "DATA_NO", 3, "DEN_NO", 3, "DEN_YMD", "2024/05/15", "TOKSK_CD", "C1", "SEQSK_CD", "C1");
@@ -73,7 +76,7 @@ namespace MiteRio
             };
             Click(f, "btnSankou");
             Assert.That(seqsk, Is.EqualTo("C1  C1略"));
-            Assert.That(kon, Is.EqualTo("27,000"), "10,000 + 20,000 + tax 2,000 - receipt 5,000");
+            Assert.That(kon, Is.EqualTo("27,000"), "10,000 + 20,000 + tax 2,000 (once) - receipt 5,000");
             Assert.That(Messages, Is.Empty);
         }
 
