@@ -255,7 +255,7 @@ Partial Module YayoiJournalExport
     '返り値    :True=仕訳にする, False=出さない (転送後に未計上にした伝票の黒)
     '
     '機能説明  :科目は弥生科目設定 (仕入の品目科目は品目マスタが優先)、補助科目は相手先・口座・品目、部門は部課。
-    '            売上・仕入の金額は税込 (税抜額＋消費税) で、売上は貸方・仕入は借方に税区分と税額を付ける。
+    '            売上・仕入の金額は税込 (税抜額＋売上は一括税額・仕入は消費税) で、売上は貸方・仕入は借方に税区分と税額を付ける。
     '            消費税の伝票明細は金額そのもの (一括税額があればそれ) を税区分なしで出す。
     '            入金・支払は金額そのままで、手形番号と期日を番号・期日に書く。
     '***************************************************************************************
@@ -286,8 +286,10 @@ Partial Module YayoiJournalExport
                 decGak = DbDec(PI_Row, "IKKATUZEI")
                 If decGak = 0D Then decGak = DbDec(PI_Row, "KIN")
             Else
-                decGak = DbDec(PI_Row, "ZEIOFF") + DbDec(PI_Row, "ZEI")
-                decZei = DbDec(PI_Row, "ZEI")
+                '売上の税は一括税額 (請求時外税・伝票毎外税の税は消費税行・一括税伝票が持つ)、仕入は明細の消費税
+                Dim strZeiCol As String = If(PI_Info.Syu = enmSiwakeSyu.Uri, "IKKATUZEI", "ZEI")
+                decGak = DbDec(PI_Row, "ZEIOFF") + DbDec(PI_Row, strZeiCol)
+                decZei = DbDec(PI_Row, strZeiCol)
                 Dim decRit As Decimal = DbDec(PI_Row, "ZEIRIT")
                 If decRit <> 0D Then
                     strZeiKbn = If(PI_Info.Syu = enmSiwakeSyu.Uri, "課税売上内", "課対仕入内") & decRit.ToString("0.##", CultureInfo.InvariantCulture) & "%"

@@ -100,14 +100,14 @@ Public Class YayoiJournalExportTests
                     ByVal PI_Mnt As Date, ByVal PI_Denku As String, ByVal PI_ZeiOff As Decimal)
         Ins("D11_URI_HD", "DATA_NO", PI_DataNo, "DEN_NO", PI_DataNo - 900, "DEN_YMD", PI_Ymd, "TOKSK_CD", PI_Tok, "BUKA_CD", "B01", "TAX_PROC_FL", 1,
             "KEIJO_FL", PI_Keijo, "TENSO_FL", PI_Tenso, "MNT_YMD", PI_Mnt)
-        Ins("D12_URI_BD", "DATA_NO", PI_DataNo, "MEI_SEQ", 1, "LINE_NO", 1, "DENKU_CD", PI_Denku, "KAZEI_CD", "10", "ZEIRIT", 10, "KIN", PI_ZeiOff, "ZEIOFF", PI_ZeiOff, "ZEI", PI_ZeiOff / 10)
+        Ins("D12_URI_BD", "DATA_NO", PI_DataNo, "MEI_SEQ", 1, "LINE_NO", 1, "DENKU_CD", PI_Denku, "KAZEI_CD", "10", "ZEIRIT", 10, "KIN", PI_ZeiOff, "ZEIOFF", PI_ZeiOff, "ZEI", PI_ZeiOff / 10, "IKKATUZEI", PI_ZeiOff / 10)
     End Sub
 
     Private Sub UriLog(ByVal PI_DataNo As Integer, ByVal PI_Ymd As String, ByVal PI_Tenso As Integer, ByVal PI_Keijo As Integer, ByVal PI_LogFl As Integer,
                        ByVal PI_Mnt As Date, ByVal PI_ZeiOff As Decimal)
         Ins("DR11_URI_HD_LOG", "DATA_NO", PI_DataNo, "DEN_NO", PI_DataNo - 900, "DEN_YMD", PI_Ymd, "TOKSK_CD", "T001", "BUKA_CD", "B01", "TAX_PROC_FL", 1,
             "KEIJO_FL", PI_Keijo, "TENSO_FL", PI_Tenso, "LOG_FL", PI_LogFl, "MNT_YMD", PI_Mnt)
-        Ins("DR12_URI_BD_LOG", "DATA_NO", PI_DataNo, "MEI_SEQ", 1, "LINE_NO", 1, "DENKU_CD", "510", "KAZEI_CD", "10", "ZEIRIT", 10, "KIN", PI_ZeiOff, "ZEIOFF", PI_ZeiOff, "ZEI", PI_ZeiOff / 10, "MNT_YMD", PI_Mnt)
+        Ins("DR12_URI_BD_LOG", "DATA_NO", PI_DataNo, "MEI_SEQ", 1, "LINE_NO", 1, "DENKU_CD", "510", "KAZEI_CD", "10", "ZEIRIT", 10, "KIN", PI_ZeiOff, "ZEIOFF", PI_ZeiOff, "ZEI", PI_ZeiOff / 10, "IKKATUZEI", PI_ZeiOff / 10, "MNT_YMD", PI_Mnt)
     End Sub
 
     Private Function Run(ByRef PO_ErrMsg As String, Optional ByRef PO_Cnt As Integer = 0) As Integer
@@ -181,6 +181,23 @@ Public Class YayoiJournalExportTests
         ' 転送済になったので次は出すものがない
         Assert.That(Run(strErr), [Is].EqualTo(15))
         Assert.That(strErr, [Is].EqualTo("出力するデータがありません"))
+    End Sub
+
+    <Test>
+    Public Sub SaleTaxedAtBilling_ItsTaxIsJournaledOnce_ByTheLumpTaxSlip()
+        Ins("C06_DENKU", "DENKU_CD", "961", "DENKU_RM", "消費税", "SIWAKE_FL", 1, "ZEIDEN_FL", 1)
+        Ins("C81_YAYOI", "TENKI_KBN", 1, "DENKU_CD", "961", "KARI_KMK", "売掛金", "KASI_KMK", "仮受消費税")
+        '請求時外税の売上 (明細の消費税は一括税伝票が持つ) と、その一括税伝票
+        For Each d As Object() In {New Object() {1001, 101, "2024/04/10", 1, "510", 10000, 1000, 0}, New Object() {1002, 999999999, "2024/04/30", 256, "961", 0, 0, 1000}}
+            Ins("D11_URI_HD", "DATA_NO", d(0), "DEN_NO", d(1), "DEN_YMD", d(2), "TOKSK_CD", "T001", "BUKA_CD", "B01", "TAX_PROC_FL", 0, "KEIJO_FL", 1, "TENSO_FL", 0, "MNT_YMD", MNT1)
+            Ins("D12_URI_BD", "DATA_NO", d(0), "MEI_SEQ", 1, "LINE_NO", d(3), "DENKU_CD", d(4), "KAZEI_CD", "10", "ZEIRIT", 10, "KIN", d(5), "ZEIOFF", d(5), "ZEI", d(6), "IKKATUZEI", d(7))
+        Next
+
+        Dim strErr As String = ""
+        Assert.That(Run(strErr), [Is].EqualTo(0), strErr)
+        Assert.That(ReadFile().Skip(1).Select(Function(f) Cols(f)).ToArray, [Is].EqualTo({
+            "2000|101|2024/04/10|売掛金|青山商店|10000|0|売上高||10000|0|売上 No.101",
+            "2000|999999|2024/04/30|売掛金|青山商店|1000|0|仮受消費税||1000|0|売上 No.999999999"}))
     End Sub
 
     <Test>
