@@ -26,6 +26,12 @@ Public Class FRM_F21_001
     End Sub
 
     Private Sub FRM_F21_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        'PG活性
+        Dim strErrMsg As String = ""
+        If AppContext.FK01_UpdateActivePG(AppContext.gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
         '期間は今月、出力ファイルは作業フォルダ
         Dim dtToday As Date = Date.Today
         Dim dtFirst As New Date(dtToday.Year, dtToday.Month, 1)

@@ -22,6 +22,12 @@ Public Class FRM_LS32_001
     End Sub
 
     Private Sub FRM_LS32_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        'PG活性
+        Dim strErrMsg As String = ""
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
         cboTyohyo.AddList("仕入先コード順", MDL_LS32_001.TyohyoSyu.Cd)
         cboTyohyo.AddList("仕入先分類別", MDL_LS32_001.TyohyoSyu.Bnr1)
         cboTyohyo.AddList("担当者別", MDL_LS32_001.TyohyoSyu.Tanto)

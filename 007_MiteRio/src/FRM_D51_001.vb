@@ -59,6 +59,12 @@ Public Class FRM_D51_001
     End Sub
 
     Private Sub FRM_D51_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        'PG活性
+        Dim strErrMsg As String = ""
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
         txtDenYmd.Text = Date.Today.ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture)
     End Sub
 

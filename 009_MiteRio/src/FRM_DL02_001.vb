@@ -24,6 +24,12 @@ Public Class FRM_DL02_001
     End Sub
 
     Private Sub FRM_DL02_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        'PG活性
+        Dim strErrMsg As String = ""
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
         cboHakkoKbn.AddList("すべて", MDL_DL02_001.enmHakkoKbn.All)
         cboHakkoKbn.AddList("未発行", MDL_DL02_001.enmHakkoKbn.Yet)
         cboHakkoKbn.AddList("発行済", MDL_DL02_001.enmHakkoKbn.Already)

@@ -31,6 +31,12 @@ Public Class FRM_F70_001
     End Sub
 
     Private Sub FRM_F70_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        'PG活性
+        Dim strErrMsg As String = ""
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
         '履歴に書く担当者名
         If FK02_Search_Tanto(gstrInpMan, False, FK02.FK02Siyokbn.SiyoAll) = 0 Then
             m_inpmanNm = gusrFK02_Tanto.TAN_NM.Trim

@@ -25,6 +25,12 @@ Public Class FRM_DL21_001
     End Sub
 
     Private Sub FRM_DL21_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        'PG活性
+        Dim strErrMsg As String = ""
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
         cboTyohyo.AddList("注文書", MDL_DL21_001.enmTyohyo.Chyumon)
         cboTyohyo.AddList("見積依頼書", MDL_DL21_001.enmTyohyo.Irai)
         cboHakkoKbn.AddList("すべて", MDL_DL21_001.enmHakkoKbn.All)

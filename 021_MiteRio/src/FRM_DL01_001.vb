@@ -9,6 +9,12 @@ Public Class FRM_DL01_001
     End Sub
 
     Private Sub FRM_DL01_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        'PG活性
+        Dim strErrMsg As String = ""
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
         '条件の初期値（共有設定は運用設定から）
         m_Joken.Initialize()
         btnF5.Text = ""

@@ -19,6 +19,14 @@ Public Class FRM_F01_001
         radHin.Checked = True
     End Sub
 
+    Private Sub FRM_F01_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        'PG活性
+        Dim strErrMsg As String = ""
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End If
+    End Sub
+
     ''' <summary>マスタを選び直したら、そのマスタのインポート項目を一覧に入れる。</summary>
     Private Sub radMst_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles radHin.CheckedChanged, radSirsk.CheckedChanged, radToksk.CheckedChanged
         If Not CType(sender, RadioButton).Checked Then Exit Sub

@@ -132,6 +132,12 @@ Public Class FRM_LZ62_001
     End Sub
 
     Private Sub FRM_LZ62_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        'PG活性
+        Dim strErrMsg As String = ""
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
         txtOutFile.Text = Path.Combine(If(gstrMyTmpDirNm <> "", gstrMyTmpDirNm, gstrExeDirNm), "生産明細表.csv")
         SetJokenList("")
     End Sub
