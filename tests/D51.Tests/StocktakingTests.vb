@@ -7,7 +7,7 @@ Public Class StocktakingTests
 
     Private Const C_KAI As String = "TD"
     Private Shared ReadOnly C_TABLES As String() = {"M50_SOUKO", "M51_HIN_BNR", "M52_HIN", "M53_SOUKO_HIN", "R31_SOUKO_HIN", "C06_DENKU", "M42_SIRSK",
-        "D31_SIR_HD", "D32_SIR_BD", "WD15_TANA"}
+        "D31_SIR_HD", "D32_SIR_BD", "WD15_TANA", "C14_ACTIVE_PG"}
 
     Private m_cn As Com01
     Private m_frm As FRM_D51_001
@@ -195,6 +195,11 @@ Public Class StocktakingTests
         m_frm.txtHinBnrCd.Text = ""
         Hyoji("S1", "2024/06/30")
         Assert.That(Grid(FRM_D51_001.enmCol.HinCd), [Is].EqualTo({"H1"}))
+    End Sub
+
+    <Test>
+    Public Sub Load_RegistersItsWindowForTheMenu()
+        AssertShownFormRegistersItsWindow("D51", New FRM_D51_001)
     End Sub
 
 End Class

@@ -13,7 +13,7 @@ Public Class SlipPrintTests
 
     Private Const C_KAI As String = "DL"
     Private Shared ReadOnly C_TABLES As String() = {"M02_KAISYA", "M29_TANTO", "M32_TOKSK", "M42_SIRSK", "D06_JYU_HD", "D07_JYU_BD",
-        "D21_HTU_HD", "D22_HTU_BD", "C15_UNYO", "C16_OPERATION_LOG"}
+        "D21_HTU_HD", "D22_HTU_BD", "C14_ACTIVE_PG", "C15_UNYO", "C16_OPERATION_LOG"}
 
     Private m_cn As Com01
     Private m_dir As String
@@ -252,6 +252,21 @@ Public Class SlipPrintTests
         MDL_DL01_Main.m_Joken.Initialize()
         Assert.That(MDL_DL01_Main.m_Joken.Annai, [Is].EqualTo("毎度ありがとうございます"))
         Assert.That(MDL_DL01_Main.m_Joken.TankaInjiDecZero, [Is].EqualTo(MDL_DL01_001.enmInjiDecimalZero.Nasi))
+    End Sub
+
+    <Test>
+    Public Sub DL01_Load_RegistersItsWindowForTheMenu()
+        AssertShownFormRegistersItsWindow("DL01", New FRM_DL01_001)
+    End Sub
+
+    <Test>
+    Public Sub DL02_Load_RegistersItsWindowForTheMenu()
+        AssertShownFormRegistersItsWindow("DL02", New FRM_DL02_001)
+    End Sub
+
+    <Test>
+    Public Sub DL21_Load_RegistersItsWindowForTheMenu()
+        AssertShownFormRegistersItsWindow("DL21", New FRM_DL21_001)
     End Sub
 
 End Class

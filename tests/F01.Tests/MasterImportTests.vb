@@ -8,7 +8,7 @@ Public Class MasterImportTests
 
     Private Const C_KAI As String = "F01T"
     Private Shared ReadOnly C_TABLES As String() = {"M52_HIN", "MR52_HIN_LOG", "M42_SIRSK", "MR42_SIRSK_LOG", "M32_TOKSK", "MR32_TOKSK_LOG",
-        "M01_KAZEI_HD", "M23_KAISYU", "M29_TANTO", "M65_TUKA", "M50_SOUKO"}
+        "M01_KAZEI_HD", "M23_KAISYU", "M29_TANTO", "M65_TUKA", "M50_SOUKO", "C14_ACTIVE_PG"}
 
     Private m_cn As Com01
     Private m_File As String
@@ -281,6 +281,11 @@ Public Class MasterImportTests
         Assert.That(msgs(1), Does.Contain("弥生補助「青葉」は他の得意先「C001 青葉商店」で既に使用されています"))
         Assert.That(msgs.Last, Does.Contain("新規登録 2 件　更新 0 件"))
         Assert.That(Val("M32_TOKSK", "TOKSK_CD", "C002", "YAYOI_HJO"), [Is].EqualTo("青葉"))
+    End Sub
+
+    <Test>
+    Public Sub Load_RegistersItsWindowForTheMenu()
+        AssertShownFormRegistersItsWindow("F01", New FRM_F01_001)
     End Sub
 
 End Class

@@ -9,7 +9,7 @@ Public Class YayoiJournalExportTests
     Private Const C_KAI As String = "TF"
     Private Shared ReadOnly C_TABLES As String() = {"C06_DENKU", "C81_YAYOI", "M32_TOKSK", "M42_SIRSK", "M28_BUKA", "M24_KOZA", "M52_HIN",
         "D11_URI_HD", "D12_URI_BD", "DR11_URI_HD_LOG", "DR12_URI_BD_LOG", "D71_NYUKN_HD", "D72_NYUKN_BD",
-        "D31_SIR_HD", "D32_SIR_BD", "D81_SHA_HD", "D82_SHA_BD"}
+        "D31_SIR_HD", "D32_SIR_BD", "D81_SHA_HD", "D82_SHA_BD", "C14_ACTIVE_PG"}
     Private Shared ReadOnly MNT1 As New Date(2024, 4, 5, 10, 0, 0, 123)
     Private Shared ReadOnly MNT2 As New Date(2024, 4, 8, 9, 30, 0, 456)
     Private Shared ReadOnly MNT3 As New Date(2024, 4, 9, 15, 0, 0, 789)
@@ -332,6 +332,11 @@ Public Class YayoiJournalExportTests
             "2110|2024/04/06|青山商店|13200|掛売上 合計",
             "2100|2024/04/06|北川工業|5500|掛売上 合計",
             "2101|2024/04/06||1100|返品 合計"}))
+    End Sub
+
+    <Test>
+    Public Sub Load_RegistersItsWindowForTheMenu()
+        AssertShownFormRegistersItsWindow("F21", New FRM_F21_001)
     End Sub
 
 End Class

@@ -266,4 +266,9 @@ Public Class CodeChangeTests
         End Using
     End Sub
 
+    <Test>
+    Public Sub Load_RegistersItsWindowForTheMenu()
+        AssertShownFormRegistersItsWindow("F70", New FRM_F70_001)
+    End Sub
+
 End Class

@@ -9,7 +9,7 @@ Public Class BalanceListTests
 
     Private Const C_KAI As String = "TL"
     Private Shared ReadOnly C_TABLES As String() = {"C06_DENKU", "M29_TANTO", "M31_TOKSK_BNR", "M32_TOKSK", "M42_SIRSK", "M63_SEQSK_ZAN", "M64_SIHSK_ZAN",
-                                                   "R14_URINYUKNMAE", "R24_SIRSHAMAE", "WLS32_MAESHA_1", "WLS32_MAESHA_2", "WLU32_MAEURI_1", "WLU32_MAEURI_2"}
+                                                   "R14_URINYUKNMAE", "R24_SIRSHAMAE", "C14_ACTIVE_PG", "WLS32_MAESHA_1", "WLS32_MAESHA_2", "WLU32_MAEURI_1", "WLU32_MAEURI_2"}
     Private m_cn As Com01
 
     <SetUp>
@@ -193,6 +193,16 @@ Public Class BalanceListTests
         Dim msg As String = ""
         Assert.That(RunLU32(dt, msg), [Is].EqualTo(0), msg)
         Assert.That(Rows(dt, "URI", "NYK"), [Is].EqualTo(New String() {"C3|自社|20000|-11000|0|9000", "|＊　テスト計　＊|20000|-11000|0|9000"}))
+    End Sub
+
+    <Test>
+    Public Sub LS32_Load_RegistersItsWindowForTheMenu()
+        AssertShownFormRegistersItsWindow("LS32", New FRM_LS32_001)
+    End Sub
+
+    <Test>
+    Public Sub LU32_Load_RegistersItsWindowForTheMenu()
+        AssertShownFormRegistersItsWindow("LU32", New FRM_LU32_001)
     End Sub
 
 End Class

@@ -102,4 +102,9 @@ Public Class ReportTests
         Assert.That(Column(0), [Is].EqualTo({"102", "103"}))
     End Sub
 
+    <Test>
+    Public Sub Load_RegistersItsWindowForTheMenu()
+        AssertShownFormRegistersItsWindow("LZ62", New FRM_LZ62_001)
+    End Sub
+
 End Class
