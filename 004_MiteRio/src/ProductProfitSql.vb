@@ -266,23 +266,23 @@ Partial Module ProductProfitSql
 
             ' These names resolve to the joined subquery columns, not the ISNULL aliases above.
             ' The ISNULL around the whole expression gives 0 when that flag has no rows for the
-            ' product.
+            ' product; the combined columns count each column of that missing side as 0.
             strSQL.AppendLine(" ISNULL(Z_ZEN_ZAN_KIN + Z_SIR_KIN - Z_KON_ZAN_KIN,0) AS Z_GENKA,")
             strSQL.AppendLine(" ISNULL(C_ZEN_ZAN_KIN + C_SIR_KIN - C_KON_ZAN_KIN,0) AS C_GENKA,")
 
 
-            strSQL.AppendLine(" ISNULL((Z_ZEN_ZAN_KIN + C_ZEN_ZAN_KIN) + (Z_SIR_KIN + C_SIR_KIN) - (Z_KON_ZAN_KIN + C_KON_ZAN_KIN),0) AS GENKA,")
+            strSQL.AppendLine(" ISNULL((ISNULL(Z_ZEN_ZAN_KIN,0) + ISNULL(C_ZEN_ZAN_KIN,0)) + (ISNULL(Z_SIR_KIN,0) + ISNULL(C_SIR_KIN,0)) - (ISNULL(Z_KON_ZAN_KIN,0) + ISNULL(C_KON_ZAN_KIN,0)),0) AS GENKA,")
 
             strSQL.AppendLine(" ISNULL(Z_URI_KIN-(Z_ZEN_ZAN_KIN + Z_SIR_KIN - Z_KON_ZAN_KIN),0) AS Z_SONEKI,")
             strSQL.AppendLine(" ISNULL(C_URI_KIN-(C_ZEN_ZAN_KIN + C_SIR_KIN - C_KON_ZAN_KIN),0) AS C_SONEKI,")
 
-            strSQL.AppendLine(" ISNULL((Z_URI_KIN + C_URI_KIN) - ((Z_ZEN_ZAN_KIN + C_ZEN_ZAN_KIN) + (Z_SIR_KIN + C_SIR_KIN) - (Z_KON_ZAN_KIN + C_KON_ZAN_KIN)),0) AS SONEKI,")
+            strSQL.AppendLine(" ISNULL((ISNULL(Z_URI_KIN,0) + ISNULL(C_URI_KIN,0)) - ((ISNULL(Z_ZEN_ZAN_KIN,0) + ISNULL(C_ZEN_ZAN_KIN,0)) + (ISNULL(Z_SIR_KIN,0) + ISNULL(C_SIR_KIN,0)) - (ISNULL(Z_KON_ZAN_KIN,0) + ISNULL(C_KON_ZAN_KIN,0))),0) AS SONEKI,")
 
             ' Same rate rule as the combined RITU: a zero sales total gives 0, and rounding
             ' happens before the ×100.
             strSQL.AppendLine(" ROUND(ISNULL((Z_URI_KIN-(Z_ZEN_ZAN_KIN + Z_SIR_KIN - Z_KON_ZAN_KIN))/NULLIF(Z_URI_KIN,0),0),3)*100 AS Z_RITU,")
             strSQL.AppendLine(" ROUND(ISNULL((C_URI_KIN-(C_ZEN_ZAN_KIN + C_SIR_KIN - C_KON_ZAN_KIN))/NULLIF(C_URI_KIN,0),0),3)*100 AS C_RITU,")
-            strSQL.AppendLine(" ROUND(ISNULL(((Z_URI_KIN + C_URI_KIN)-((Z_ZEN_ZAN_KIN + C_ZEN_ZAN_KIN) + (Z_SIR_KIN + C_SIR_KIN) - (Z_KON_ZAN_KIN + C_KON_ZAN_KIN)))/NULLIF((Z_URI_KIN + C_URI_KIN ),0),0),3)*100 AS RITU")
+            strSQL.AppendLine(" ROUND(ISNULL(((ISNULL(Z_URI_KIN,0) + ISNULL(C_URI_KIN,0))-((ISNULL(Z_ZEN_ZAN_KIN,0) + ISNULL(C_ZEN_ZAN_KIN,0)) + (ISNULL(Z_SIR_KIN,0) + ISNULL(C_SIR_KIN,0)) - (ISNULL(Z_KON_ZAN_KIN,0) + ISNULL(C_KON_ZAN_KIN,0))))/NULLIF((ISNULL(Z_URI_KIN,0) + ISNULL(C_URI_KIN,0) ),0),0),3)*100 AS RITU")
             strSQL.AppendLine(" FROM")
             strSQL.AppendLine(" (")
             ' The distinct product list drives the query, so a product with rows under only one
@@ -415,14 +415,14 @@ Partial Module ProductProfitSql
             ' referenced here. The switch and scale follow the same rules as in GetData_Hin.
             If m_Joken.Ritubasui Then
                 If m_Joken.RituSwitch = 0 Then
-                    strSQL.AppendLine(" AND ROUND(ISNULL(((Z_URI_KIN + C_URI_KIN)-((Z_ZEN_ZAN_KIN + C_ZEN_ZAN_KIN) + " _
-                                      & "(Z_SIR_KIN + C_SIR_KIN)- (Z_KON_ZAN_KIN + C_KON_ZAN_KIN)))/" _
-                                      & "NULLIF((Z_URI_KIN + C_URI_KIN ),0),0),3)*100 >=" & m_Joken.Ritu & " ")
+                    strSQL.AppendLine(" AND ROUND(ISNULL(((ISNULL(Z_URI_KIN,0) + ISNULL(C_URI_KIN,0))-((ISNULL(Z_ZEN_ZAN_KIN,0) + ISNULL(C_ZEN_ZAN_KIN,0)) + " _
+                                      & "(ISNULL(Z_SIR_KIN,0) + ISNULL(C_SIR_KIN,0))- (ISNULL(Z_KON_ZAN_KIN,0) + ISNULL(C_KON_ZAN_KIN,0))))/" _
+                                      & "NULLIF((ISNULL(Z_URI_KIN,0) + ISNULL(C_URI_KIN,0) ),0),0),3)*100 >=" & m_Joken.Ritu & " ")
 
                 Else
-                    strSQL.AppendLine(" AND ROUND(ISNULL(((Z_URI_KIN + C_URI_KIN)-((Z_ZEN_ZAN_KIN + C_ZEN_ZAN_KIN) + " _
-                                      & "(Z_SIR_KIN + C_SIR_KIN)- (Z_KON_ZAN_KIN + C_KON_ZAN_KIN)))/" _
-                                      & "NULLIF((Z_URI_KIN + C_URI_KIN ),0),0),3)*100 <=" & m_Joken.Ritu & " ")
+                    strSQL.AppendLine(" AND ROUND(ISNULL(((ISNULL(Z_URI_KIN,0) + ISNULL(C_URI_KIN,0))-((ISNULL(Z_ZEN_ZAN_KIN,0) + ISNULL(C_ZEN_ZAN_KIN,0)) + " _
+                                      & "(ISNULL(Z_SIR_KIN,0) + ISNULL(C_SIR_KIN,0))- (ISNULL(Z_KON_ZAN_KIN,0) + ISNULL(C_KON_ZAN_KIN,0))))/" _
+                                      & "NULLIF((ISNULL(Z_URI_KIN,0) + ISNULL(C_URI_KIN,0) ),0),0),3)*100 <=" & m_Joken.Ritu & " ")
                 End If
             End If
 

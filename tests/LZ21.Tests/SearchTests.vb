@@ -1,3 +1,4 @@
+Imports System.IO
 Imports System.Threading
 Imports NUnit.Framework
 Imports FarPoint.Win.Spread
@@ -56,8 +57,12 @@ Public Class SearchTests
 
     <Test>
     Public Sub TwoLines_PutStockAboveAndTheRestBelow()
+        ' 詳細設定の保存: 利益率 30% 以上 (計の利益率で抜粋)
+        File.WriteAllLines(gstrMyPgIniFullPath, {"[FRM_LZ21_001]", "chkRitu=1", "txtRitu=30", "RituSwitch=0"})
         OpenForm()
-        Search("2024/07/01", "2024/07/31", 6, 3)
+        Using New ModalCatcher()
+            Search("2024/07/01", "2024/07/31", 6, 3)
+        End Using
         Dim rows As List(Of String()) = ResultRows()
         ' 商品ごとに 2 行 (在庫分、在庫分以外)、最後に 3 行の計
         Assert.That(rows.Count, [Is].EqualTo(3 * 2 + 3))
@@ -65,6 +70,8 @@ Public Class SearchTests
         Assert.That({Num(rows(2)(12)), Num(rows(3)(12))}, [Is].EqualTo({0D, 900D}))
         Assert.That({rows(6)(0), rows(7)(0), rows(8)(1)}, [Is].EqualTo({"（在庫分）", "（在庫分以外）", "＊ サンプル商事 計"}))
         Assert.That({Num(rows(6)(12)), Num(rows(7)(12)), Num(rows(8)(12))}, [Is].EqualTo({2600D, 900D, 3500D}))
+        ' 計の原価・損益・利益率 (18～20 列) は片側だけの品も両側の和: 在庫分だけの TP001、在庫分以外だけの TP002
+        Assert.That({Num(rows(0)(19)), Num(rows(0)(20)), Num(rows(2)(18)), Num(rows(2)(19))}, [Is].EqualTo({800D, 50D, 600D, 300D}))
     End Sub
 
     <Test>
