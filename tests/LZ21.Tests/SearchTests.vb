@@ -57,8 +57,8 @@ Public Class SearchTests
 
     <Test>
     Public Sub TwoLines_PutStockAboveAndTheRestBelow()
-        ' 詳細設定の保存: 利益率 30% 以上 (計の利益率で抜粋)
-        File.WriteAllLines(gstrMyPgIniFullPath, {"[FRM_LZ21_001]", "chkRitu=1", "txtRitu=30", "RituSwitch=0"})
+        ' 詳細設定の保存: 全て0の行を除外、利益率 30% 以上 (計の利益率で抜粋)
+        File.WriteAllLines(gstrMyPgIniFullPath, {"[FRM_LZ21_001]", "JogaiZero=1", "chkRitu=1", "txtRitu=30", "RituSwitch=0"})
         OpenForm()
         Using New ModalCatcher()
             Search("2024/07/01", "2024/07/31", 6, 3)
