@@ -90,10 +90,13 @@ Public Class SearchTests
 
     <Test>
     Public Sub Search_RebuildsOnlyThisTerminalsWorkRows()
-        Sql("INSERT INTO WLZ21_SONEKI (TANID, KAISYA_CD, HIN_CD) VALUES ('PC01','T21','OLD'), ('PC99','T21','OTHER')")
-        Sql("INSERT INTO WLZ21_SONEKI_2 (TANID, KAISYA_CD, HIN_CD, URI_KIN) VALUES ('PC01','T21','OLD',1), ('PC99','T21','OTHER',1)")
+        ' この端末の別会社 (0001) の行は残り、この会社の集計を妨げない
+        Sql("INSERT INTO WLZ21_SONEKI (TANID, KAISYA_CD, HIN_CD) VALUES ('PC01','T21','OLD'), ('PC99','T21','OTHER'), ('PC01','0001','ELSE')")
+        Sql("INSERT INTO WLZ21_SONEKI_2 (TANID, KAISYA_CD, HIN_CD, URI_KIN) VALUES ('PC01','T21','OLD',1), ('PC99','T21','OTHER',1), ('PC01','0001','ELSE',1)")
         OpenForm()
-        Search("2024/07/01", "2024/07/31")
+        Using New ModalCatcher()
+            Search("2024/07/01", "2024/07/31")
+        End Using
         Dim ds As New DataSet
         gcnnMain.ExecuteAdapter("SELECT TANID, HIN_CD FROM WLZ21_SONEKI_2 WHERE HIN_CD IN ('OLD','OTHER') " &
                                 "UNION ALL SELECT TANID, HIN_CD FROM WLZ21_SONEKI WHERE HIN_CD IN ('OLD','OTHER')", ds, "")
