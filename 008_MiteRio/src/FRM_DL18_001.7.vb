@@ -221,7 +221,7 @@ Partial Public Class FRM_DL18_001
                     m_SeiqNow.nowDenNo = CType(PI_dr("DEN_NO"), Integer)
                 End If
                 .Cell("**明細_品名１", 0, iRow).Value = CType(PI_dr("HIN_NM1"), String)
-                .Cell("**明細_金額", 0, iRow).Value = ToCurrency(PI_dr("KIN").ToString)
+                .Cell("**明細_金額", 0, iRow).Value = ToCurrency(PI_dr("IKKATUZEI").ToString)
             End With
             iRtn = 0
         Catch ex As System.Exception

@@ -289,6 +289,21 @@ Public Class InvoiceTests
     End Sub
 
     <Test>
+    Public Sub Print_ASlipsTaxLinePrintsTheTaxItHolds()
+        Uri(6, "A1", "2024/05/21", 906, "20240599", {"10", 10, "鉛筆", 1000, 0})
+        Ins("D12_URI_BD", "DATA_NO", 6, "MEI_SEQ", 2, "LINE_NO", 999, "DENKU_CD", "961", "HIN_CD", "ZEI", "HIN_NM1", "消費税",
+            "KAZEI_CD", "10", "ZEIRIT", 10, "KIN", 0, "IKKATUZEI", 100)     'D11 の伝票毎外税: 伝票の税は消費税行の一括税に
+        Search()
+        SelectOnly("A1")
+        m_frm.chkInsatuOn_Hikae.Checked = False
+        Print()
+        Using wb As New XLWorkbook(Printed("請求書").Single)
+            Dim ws As IXLWorksheet = wb.Worksheet("請求書")
+            Assert.That({Text(ws, 25, "E"), Text(ws, 25, "I")}, [Is].EqualTo({"消費税", "100"}))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub Print_CopyOnly_LeavesTheInvoiceUnissued()
         Search()
         SelectOnly("A1")
