@@ -221,13 +221,13 @@ namespace MiteRio
             }
 
             // 受注入力の発注状況 (FRM_D06_008) から「呼出し元 即時修正 発注データNo」で起動されたときは、その発注を修正で開く
-            // 承認確認 (F81) から「0 参照 発注データNo」で起動されたときは、その発注を照会 (修正権限のないときと同じ、見るだけ) で開く
+            // 承認確認 (F81) から「0 参照 発注データNo」で起動されたときは、その発注を照会 (照会の権限だけのときと同じ、見るだけ。新規・削除・複写もしない) で開く
             if (FK01.gstrAddParam.Length == 4 && Microsoft.VisualBasic.Information.IsNumeric(FK01.gstrAddParam[1])
                 && (FK01.gstrAddParam[2] == "即時修正" || FK01.gstrAddParam[2] == "参照") && Microsoft.VisualBasic.Information.IsNumeric(FK01.gstrAddParam[3])
                 && (m_Kengen.Edit || m_Kengen.Syokai))
             {
                 int.TryParse(FK01.gstrAddParam[1], out m_Yobidasimoto_Handle);
-                if (FK01.gstrAddParam[2] == "参照") m_Kengen.Edit = false;
+                if (FK01.gstrAddParam[2] == "参照") m_Kengen.Add = m_Kengen.Edit = m_Kengen.Delete = false;
                 SubModeQuickEdit(Convert.ToInt32(FK01.gstrAddParam[3]));
                 return;
             }

@@ -369,6 +369,7 @@ namespace MiteRio
             Assert.That(Dec(0, C_KIN), Is.EqualTo(120m));
             Assert.That(Sheet.OperationMode, Is.EqualTo(OperationMode.ReadOnly));
             Assert.That(Get<Button>(m_frm, "btnF5").Enabled, Is.False);
+            Assert.That(new[] { "btnF7", "btnF9", "btnF10" }.Select(b => Get<Button>(m_frm, b).Enabled), Is.All.False, "no 新規, 削除 or 複写");
         }
 
         [Test]
