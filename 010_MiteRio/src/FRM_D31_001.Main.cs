@@ -209,11 +209,11 @@ namespace MiteRio
                 MessageBox.Show(msg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
             }
 
-            // 承認確認などから「0 参照 データNo」で起動されたときは、その伝票を照会 (修正・削除の権限のないときと同じ、見るだけ) で開く (伝票Noは読んだ伝票から出す)
+            // 承認確認などから「0 参照 データNo」で起動されたときは、その伝票を照会 (照会の権限だけのときと同じ、見るだけ。新規・削除もしない) で開く (伝票Noは読んだ伝票から出す)
             // 売上入力の同時仕入の修正から「即時修正 データNo」で起動されたときは、その伝票を修正で開く
             if (FK01.gstrAddParam.Length >= 4 && (FK01.gstrAddParam[2] == "参照" || FK01.gstrAddParam[2] == "即時修正") && FK01.gstrAddParam[3].Trim() != "")
             {
-                if (FK01.gstrAddParam[2] == "参照") m_Kengen.Edit = m_Kengen.Delete = false;
+                if (FK01.gstrAddParam[2] == "参照") m_Kengen.Add = m_Kengen.Edit = m_Kengen.Delete = false;
                 SubModeQuickEdit_2(FK01.gstrAddParam[3].Trim());
                 return;
             }

@@ -216,6 +216,7 @@ namespace MiteRio
             Assert.That(Get<Control>(f, "pnlGenkakeFl").Enabled, Is.False);
             Assert.That(Get<Button>(f, "btnF5").Enabled, Is.False);
             Assert.That(Get<Button>(f, "btnF9").Enabled, Is.False);
+            Assert.That(Get<Button>(f, "btnF7").Enabled, Is.False);
         }
 
         [Test]
