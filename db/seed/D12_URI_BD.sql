@@ -13,10 +13,11 @@ INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, SOUKO_CD
 ('0001', 90004, 2, 256, '961', '', 'ZEI', '消費税', '', '10', 10, 0, '', 0, 0, 0, 0, 600, 0, 0, 0, '', '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0);
 -- The sales input (D11) reads every line's change date (CHG_YMD): the seeded lines take their maintenance date.
 UPDATE D12_URI_BD SET CHG_YMD = MNT_YMD WHERE CHG_YMD IS NULL;
--- The lines of the cash sale waiting for approval (D11_URI_HD 81001): its cash-sale line and its slip's tax in the cash tax line (971).
-INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, KAZEI_CD, ZEIRIT, SUR, TANKA, KIN, ZEIOFF, ZEI, IKKATUZEI, GEN_ZEIOFF, CHG_YMD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
-('0001', 81001, 1, 1, '520', '', '保守作業', '10', 10, 1, 30000, 30000, 30000, 3000, 0, 20000, '2024-07-05 09:00:00', '2024-07-05 09:00:00', '2024-07-05 09:00:00', '0002', 0),
-('0001', 81001, 2, 256, '971', 'ZEI', '消費税', '10', 10, 0, 0, 0, 0, 0, 3000, 0, '2024-07-05 09:00:00', '2024-07-05 09:00:00', '2024-07-05 09:00:00', '0002', 0);
+-- The lines of the cash sale waiting for approval (D11_URI_HD 81001): its cash-sale line at cost 20,000 (unit cost, cost
+-- and its tax-exclusive amount, as the sales input saves a typed cost) and its slip's tax in the cash tax line (971).
+INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, KAZEI_CD, ZEIRIT, SUR, TANKA, KIN, ZEIOFF, ZEI, IKKATUZEI, GENTANKA, GENKA, GEN_ZEIOFF, CHG_YMD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', 81001, 1, 1, '520', '', '保守作業', '10', 10, 1, 30000, 30000, 30000, 3000, 0, 20000, 20000, 20000, '2024-07-05 09:00:00', '2024-07-05 09:00:00', '2024-07-05 09:00:00', '0002', 0),
+('0001', 81001, 2, 256, '971', 'ZEI', '消費税', '10', 10, 0, 0, 0, 0, 0, 3000, 0, 0, 0, '2024-07-05 09:00:00', '2024-07-05 09:00:00', '2024-07-05 09:00:00', '0002', 0);
 -- Lines of 4101's June sale (D11_URI_HD 90101) and of its lump-tax slip (90102).
 INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, KAZEI_CD, ZEIRIT, SUR, TANI_NM, TANKA, KIN, ZEIOFF, ZEI, IKKATUZEI, CHG_YMD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
 ('0001', 90101, 1, 1, '510', '100001', 'コピー用紙 A4', '10', 10, 4, '箱', 2500, 10000, 10000, 1000, 0, '2024-06-10 09:00:00', '2024-06-10 09:00:00', '2024-06-10 09:00:00', '0001', 0),
