@@ -189,9 +189,26 @@ namespace FarPoint.Win.Spread
             Owner?.RaiseSelectionChanged(this, model.Selections[model.Selections.Count - 1]);
         }
 
+        /// <summary>Takes the cells of the block out of the selection, cutting the ranges that reach into it (-1 as a start: all
+        /// rows or all columns). Where rows are chosen (RowMode and the select modes) the block's rows go out whole.</summary>
         public void RemoveSelection(int row, int column, int rowCount, int columnCount)
         {
-            model.Selections.RemoveAll(s => s.Row == row && s.Column == column && s.RowCount == rowCount && s.ColumnCount == columnCount);
+            var mode = model.OperationMode;
+            if (mode == OperationMode.RowMode || mode == OperationMode.SingleSelect || mode == OperationMode.MultiSelect || mode == OperationMode.ExtendedSelect) column = -1;
+            int br0 = row < 0 ? 0 : row, br1 = row < 0 ? RowCount : row + rowCount, bc0 = column < 0 ? 0 : column, bc1 = column < 0 ? ColumnCount : column + columnCount;
+            var kept = new List<CellRange>();
+            foreach (var s in model.Selections)
+            {
+                int r0 = s.Row < 0 ? 0 : s.Row, r1 = s.Row < 0 ? RowCount : s.Row + s.RowCount, c0 = s.Column < 0 ? 0 : s.Column, c1 = s.Column < 0 ? ColumnCount : s.Column + s.ColumnCount;
+                int i0 = Math.Max(r0, br0), i1 = Math.Min(r1, br1), j0 = Math.Max(c0, bc0), j1 = Math.Min(c1, bc1);
+                if (i0 >= i1 || j0 >= j1) { kept.Add(s); continue; }
+                if (i0 > r0) kept.Add(new CellRange(r0, s.Column, i0 - r0, s.ColumnCount));
+                if (i1 < r1) kept.Add(new CellRange(i1, s.Column, r1 - i1, s.ColumnCount));
+                if (j0 > c0) kept.Add(new CellRange(i0, c0, i1 - i0, j0 - c0));
+                if (j1 < c1) kept.Add(new CellRange(i0, j1, i1 - i0, c1 - j1));
+            }
+            model.Selections.Clear();
+            model.Selections.AddRange(kept);
             Changed();
         }
 
