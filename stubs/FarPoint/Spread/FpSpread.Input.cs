@@ -31,6 +31,7 @@ namespace FarPoint.Win.Spread
         int resizeCol = -1, resizeRow = -1, resizeStart, resizeOrig;
         bool selecting;
         int anchorRow, anchorCol;
+        Keys clickKeys;
 
         void InitEditor()
         {
@@ -122,29 +123,72 @@ namespace FarPoint.Win.Spread
         // ---- the active cell ------------------------------------------------------------------------------------------
 
         /// <summary>Moves the active cell as the user does: LeaveCell (which may cancel), then EnterCell.</summary>
-        bool MoveActive(int row, int column)
+        bool MoveActive(int row, int column) => MoveOrClick(row, column, null);
+
+        /// <summary>MoveActive, for a click with the keys held (<paramref name="click"/>), which in MultiSelect or
+        /// ExtendedSelect chooses rows as ClickRows says.</summary>
+        bool MoveOrClick(int row, int column, Keys? click)
         {
             var s = ActiveSheet;
             if (s == null || row < 0 || column < 0 || row >= s.RowCount || column >= s.ColumnCount) return false;
             int oldRow = s.ActiveRowIndex, oldCol = s.ActiveColumnIndex;
             if (editing) EndEdit(true);
-            if (row == oldRow && column == oldCol) { ShowCell(row, column, VerticalPosition.Nearest, HorizontalPosition.Nearest); return true; }
+            var mode = s.Model.OperationMode;
+            bool rows = click != null && (mode == OperationMode.MultiSelect || mode == OperationMode.ExtendedSelect);
+            if (row == oldRow && column == oldCol)
+            {
+                if (rows) { ClickRows(s, row, click.Value); Invalidate(); }
+                ShowCell(row, column, VerticalPosition.Nearest, HorizontalPosition.Nearest);
+                return true;
+            }
             var leave = new LeaveCellEventArgs(oldRow, oldCol, row, column);
             LeaveCell?.Invoke(this, leave);
             if (leave.Cancel) return false;
             s.Model.ActiveRow = row;
             s.Model.ActiveColumn = column;
-            var mode = s.Model.OperationMode;
-            s.Model.Selections.Clear();
-            if (mode == OperationMode.RowMode || mode == OperationMode.SingleSelect || mode == OperationMode.MultiSelect || mode == OperationMode.ExtendedSelect)
+            if (rows) ClickRows(s, row, click.Value);
+            else
             {
-                s.Model.Selections.Add(new CellRange(row, -1, 1, -1));
-                RaiseSelectionChanged(s, s.Model.Selections[0]);
+                anchorRow = row;
+                s.Model.Selections.Clear();
+                if (mode == OperationMode.RowMode || mode == OperationMode.SingleSelect || mode == OperationMode.MultiSelect || mode == OperationMode.ExtendedSelect)
+                {
+                    s.Model.Selections.Add(new CellRange(row, -1, 1, -1));
+                    RaiseSelectionChanged(s, s.Model.Selections[0]);
+                }
             }
             ShowCell(row, column, VerticalPosition.Nearest, HorizontalPosition.Nearest);
             Invalidate();
             EnterCell?.Invoke(this, new EnterCellEventArgs(row, column));
             return true;
+        }
+
+        /// <summary>The rows a click chooses: in ExtendedSelect the row alone, with Ctrl the row added or taken out (the others
+        /// stay), with Shift the rows from the last row clicked without Shift to this one; in MultiSelect each click adds the
+        /// row or takes it out.</summary>
+        void ClickRows(SheetView s, int row, Keys keys)
+        {
+            var range = new CellRange(row, -1, 1, -1);
+            bool extended = s.Model.OperationMode == OperationMode.ExtendedSelect;
+            if (extended && (keys & Keys.Shift) != 0)
+            {
+                int from = Math.Min(anchorRow, s.RowCount - 1);
+                range = new CellRange(Math.Min(from, row), -1, Math.Abs(row - from) + 1, -1);
+                s.Model.Selections.Clear();
+            }
+            else
+            {
+                anchorRow = row;
+                if (extended && (keys & Keys.Control) == 0) s.Model.Selections.Clear();
+                else if (s.Model.Selections.Exists(x => x.Row < 0 || (row >= x.Row && row < x.Row + x.RowCount)))
+                {
+                    s.RemoveSelection(row, -1, 1, -1);
+                    RaiseSelectionChanged(s, range);
+                    return;
+                }
+            }
+            s.Model.Selections.Add(range);
+            RaiseSelectionChanged(s, range);
         }
 
         bool Focusable(SheetView s, int r, int c, bool tab)
@@ -377,10 +421,16 @@ namespace FarPoint.Win.Spread
             return -1;
         }
 
-        /// <summary>A click on the grid raises MouseDown before the grid takes the focus (and raises Enter).</summary>
+        /// <summary>A click on the grid raises MouseDown before the grid takes the focus (and raises Enter). The keys held
+        /// at a left click come with its message (MK_SHIFT, MK_CONTROL).</summary>
         protected override void WndProc(ref Message m)
         {
-            const int WM_LBUTTONDOWN = 0x201, WM_RBUTTONDOWN = 0x204, WM_MBUTTONDOWN = 0x207;
+            const int WM_LBUTTONDOWN = 0x201, WM_LBUTTONDBLCLK = 0x203, WM_RBUTTONDOWN = 0x204, WM_MBUTTONDOWN = 0x207;
+            if (m.Msg == WM_LBUTTONDOWN || m.Msg == WM_LBUTTONDBLCLK)
+            {
+                int wp = (int)(long)m.WParam;
+                clickKeys = ((wp & 4) != 0 ? Keys.Shift : Keys.None) | ((wp & 8) != 0 ? Keys.Control : Keys.None);
+            }
             if ((m.Msg == WM_LBUTTONDOWN || m.Msg == WM_RBUTTONDOWN || m.Msg == WM_MBUTTONDOWN) && !ContainsFocus)
             {
                 SetStyle(ControlStyles.Selectable, false);
@@ -418,7 +468,7 @@ namespace FarPoint.Win.Spread
                         if (e.Button == MouseButtons.Left)
                         {
                             if (!Focusable(s, row, col, false)) break;
-                            if (!MoveActive(row, col)) break;
+                            if (!MoveOrClick(row, col, clickKeys)) break;
                             if ((SelectionBlockOptions & SelectionBlockOptions.Cells) != 0 && s.Model.OperationMode == OperationMode.Normal)
                             {
                                 selecting = true; anchorRow = row; anchorCol = col; Capture = true;
@@ -449,7 +499,8 @@ namespace FarPoint.Win.Spread
                 case HitArea.RowHeader:
                     if (e.Button == MouseButtons.Left && (SelectionBlockOptions & SelectionBlockOptions.Rows) != 0 && s.ColumnCount > 0)
                     {
-                        if (MoveActive(row, Math.Max(0, s.ActiveColumnIndex)))
+                        var mode = s.Model.OperationMode;
+                        if (MoveOrClick(row, Math.Max(0, s.ActiveColumnIndex), clickKeys) && mode != OperationMode.MultiSelect && mode != OperationMode.ExtendedSelect)
                         {
                             s.Model.Selections.Clear();
                             s.Model.Selections.Add(new CellRange(row, -1, 1, -1));
