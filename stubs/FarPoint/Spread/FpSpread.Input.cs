@@ -31,6 +31,7 @@ namespace FarPoint.Win.Spread
         int resizeCol = -1, resizeRow = -1, resizeStart, resizeOrig;
         bool selecting;
         int anchorRow, anchorCol;
+        int activeRow;      // the row the grid itself last made active
         Keys clickKeys;
 
         void InitEditor()
@@ -132,6 +133,7 @@ namespace FarPoint.Win.Spread
             var s = ActiveSheet;
             if (s == null || row < 0 || column < 0 || row >= s.RowCount || column >= s.ColumnCount) return false;
             int oldRow = s.ActiveRowIndex, oldCol = s.ActiveColumnIndex;
+            if (oldRow != activeRow) anchorRow = activeRow = oldRow;   // the program moved the active cell: Shift extends from it
             if (editing) EndEdit(true);
             var mode = s.Model.OperationMode;
             bool rows = click != null && (mode == OperationMode.MultiSelect || mode == OperationMode.ExtendedSelect);
@@ -144,7 +146,7 @@ namespace FarPoint.Win.Spread
             var leave = new LeaveCellEventArgs(oldRow, oldCol, row, column);
             LeaveCell?.Invoke(this, leave);
             if (leave.Cancel) return false;
-            s.Model.ActiveRow = row;
+            s.Model.ActiveRow = activeRow = row;
             s.Model.ActiveColumn = column;
             if (rows) ClickRows(s, row, click.Value);
             else
@@ -164,8 +166,8 @@ namespace FarPoint.Win.Spread
         }
 
         /// <summary>The rows a click chooses: in ExtendedSelect the row alone, with Ctrl the row added or taken out (the others
-        /// stay), with Shift the rows from the last row clicked without Shift to this one; in MultiSelect each click adds the
-        /// row or takes it out.</summary>
+        /// stay), with Shift the rows from the last row clicked without Shift (or made active by the program) to this one; in
+        /// MultiSelect each click adds the row or takes it out.</summary>
         void ClickRows(SheetView s, int row, Keys keys)
         {
             var range = new CellRange(row, -1, 1, -1);
