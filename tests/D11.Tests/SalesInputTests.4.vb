@@ -26,6 +26,19 @@ Partial Public Class SalesInputTests
     End Sub
 
     <Test>
+    Public Sub DeleteTick_TheLinesRowHeaderShowsNoNumber()
+        Start()
+        TypeEnter("txtTokskCd", "000001")
+        TypeCell(0, 5, "100001")
+        TypeCell(2, 5, "100002")
+        Dim sh = Ctl(Of FarPoint.Win.Spread.SheetView)("spd1_Main")
+        ClickRow(sh, 2, 0)      '2行目の削除
+        Dim shown = Function(r As Integer) GetType(FarPoint.Win.Spread.FpSpread).GetMethod("HeaderText", BF).Invoke(sh.FpSpread,
+                        {sh, Priv(Priv(sh, "model"), "RowHeader"), r, 0, False})     '行ヘッダーに描く文字
+        Assert.That({shown(0), shown(2)}, [Is].EqualTo({"1", ""}))
+    End Sub
+
+    <Test>
     Public Sub TitleMenu_FontSizeIsChangedAndKeptForTheUser()
         Try
             Start()

@@ -528,7 +528,7 @@ namespace FarPoint.Win.Spread
         string HeaderText(SheetView s, Area area, int r, int c, bool columnHeader)
         {
             var cd = area.Find(r, c);
-            if (cd?.Value != null && !(cd.Value is DBNull) && cd.Value.ToString().Length > 0) return cd.Value.ToString();
+            if (cd?.Value != null && !(cd.Value is DBNull)) return cd.Value.ToString();     // a value set to "" shows blank
             if (columnHeader)
             {
                 if (r != area.RowAxis.Count - 1) return "";
