@@ -654,7 +654,7 @@ Partial Public Class ProductProfitLossForm
             '損益
             ReportMain.Cell("**損益", 0, row).Value = _summaryTotals.Soneki_Kei
             '利益率
-            ReportMain.Cell("**利益率", 0, row).Value = If(_summaryTotals.Uri_Kin_Kei <> 0 AndAlso _summaryTotals.Soneki_Kei <> 0, _summaryTotals.Soneki_Kei / _summaryTotals.Uri_Kin_Kei * 100, 0D)
+            ReportMain.Cell("**利益率", 0, row).Value = If(_summaryTotals.Uri_Kin_Kei <> 0 AndAlso _summaryTotals.Soneki_Kei <> 0, Math.Round(_summaryTotals.Soneki_Kei / _summaryTotals.Uri_Kin_Kei, 3, MidpointRounding.AwayFromZero) * 100, 0D)
 
             '総計（ラインの１行前）
             MaxRowCnt = m_Design_StartRow + m_xlsOutRowCount - 1

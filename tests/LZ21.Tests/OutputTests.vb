@@ -50,9 +50,9 @@ Public Class OutputTests
     Public Sub F10_PrintsTheTotalRowsRates_AsTheScreenComputesThem()
         OpenForm()
         Ctl(Of Ctl_ColorCheck)(m_Form, "chkPreview").Checked = False
-        ' 合算: 会社計 (12 行目、R 列) は 損益計 / 売上計 (1800 / 3500)、各行の率の和 (50 + 33.3 + 70) ではない
+        ' 合算: 会社計 (12 行目、R 列) は 損益計 / 売上計 (1800 / 3500) を各行と同じく小数 1 桁に丸めたもの、各行の率の和 (50 + 33.3 + 70) ではない
         Search("2024/07/01", "2024/07/31")
-        Assert.That(PrintedRates("R", 12, 1), [Is].EqualTo(ScreenRates(1)).Within(0.000001))
+        Assert.That(PrintedRates("R", 12, 1), [Is].EqualTo({51.4}).Within(0.000001))
         ' 2行: 在庫分・在庫分以外・会社計 (15～17 行目、S 列)
         Search("2024/07/01", "2024/07/31", 6, 3)
         Assert.That(PrintedRates("S", 15, 3), [Is].EqualTo(ScreenRates(3)).Within(0.000001))
