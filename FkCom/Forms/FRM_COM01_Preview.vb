@@ -28,4 +28,11 @@ Partial Public Class FRM_COM01_Preview
         Me.ShowInTaskbar = False
     End Sub
 
+    ' Windows は CenterParent のフォームを持ち主の画面の作業領域に収める (Mono は収めないので、ここで寄せる)
+    Protected Overrides Sub OnShown(ByVal e As EventArgs)
+        Dim area As Rectangle = Screen.FromControl(If(Me.Owner, Me)).WorkingArea
+        Me.Location = New Point(Math.Max(area.Left, Math.Min(Me.Left, area.Right - Me.Width)), Math.Max(area.Top, Math.Min(Me.Top, area.Bottom - Me.Height)))
+        MyBase.OnShown(e)
+    End Sub
+
 End Class

@@ -78,6 +78,28 @@ Public Class OutputTests
     End Function
 
     <Test>
+    Public Sub F10_WithPreview_OpensThePreviewOnTheScreen()
+        OpenForm()
+        Ctl(Of Ctl_ColorCheck)(m_Form, "chkPreview").Checked = True
+        Search("2024/07/01", "2024/07/31")
+        ' プレビュー (900x640) は画面より小さい持ち主の中央に出るが、Windows と同じく画面の作業領域に収まる
+        Dim shown As Point, area As Rectangle
+        Dim t As New System.Windows.Forms.Timer() With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               Dim prev As Form = Application.OpenForms.OfType(Of FRM_COM01_Preview)().FirstOrDefault(Function(f) f.Visible)
+                               If prev Is Nothing Then Exit Sub
+                               t.Stop()
+                               shown = prev.Location
+                               area = Screen.FromControl(m_Form).WorkingArea
+                               prev.Close()
+                           End Sub
+        t.Start()
+        PressKey(Keys.F10)
+        t.Dispose()
+        Assert.That(area.Contains(shown), [Is].True, shown.ToString())
+    End Sub
+
+    <Test>
     Public Sub F11_SavesTheWorkbookWhereTheUserChose_AndRunsTheMacroStep()
         OpenForm()
         Search("2024/07/01", "2024/07/31", 6, 3)
