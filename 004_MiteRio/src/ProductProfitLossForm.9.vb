@@ -263,7 +263,7 @@ Partial Public Class ProductProfitLossForm
                 .Cell("**当月在庫金額在庫分", 0, nowRowIndex).Value = _groupTotals.Z_Kon_Zan_Kin_Kei
                 .Cell("**売上原価在庫分", 0, nowRowIndex).Value = _groupTotals.Z_Genka_Kei
                 .Cell("**損益在庫分", 0, nowRowIndex).Value = _groupTotals.Z_Soneki_Kei
-                .Cell("**利益率在庫分", 0, nowRowIndex).Value = If(_groupTotals.Z_Uri_Kin_Kei <> 0 AndAlso _groupTotals.Z_Soneki_Kei <> 0, _groupTotals.Z_Soneki_Kei / _groupTotals.Z_Uri_Kin_Kei * 100, 0D)
+                .Cell("**利益率在庫分", 0, nowRowIndex).Value = If(_groupTotals.Z_Uri_Kin_Kei <> 0 AndAlso _groupTotals.Z_Soneki_Kei <> 0, Math.Round(_groupTotals.Z_Soneki_Kei / _groupTotals.Z_Uri_Kin_Kei, 3, MidpointRounding.AwayFromZero) * 100, 0D)
 
                 ' In total 2, non-stock opening stock, transfers and closing stock are always
                 ' printed as 0, even though each item prints its own C_ values for these columns.
@@ -281,7 +281,7 @@ Partial Public Class ProductProfitLossForm
                 .Cell("**当月在庫金額在庫以外", 0, nowRowIndex).Value = 0
                 .Cell("**売上原価在庫以外", 0, nowRowIndex).Value = _groupTotals.C_Genka_Kei
                 .Cell("**損益在庫以外", 0, nowRowIndex).Value = _groupTotals.C_Soneki_Kei
-                .Cell("**利益率在庫以外", 0, nowRowIndex).Value = If(_groupTotals.C_Uri_Kin_Kei <> 0 AndAlso _groupTotals.C_Soneki_Kei <> 0, _groupTotals.C_Soneki_Kei / _groupTotals.C_Uri_Kin_Kei * 100, 0D)
+                .Cell("**利益率在庫以外", 0, nowRowIndex).Value = If(_groupTotals.C_Uri_Kin_Kei <> 0 AndAlso _groupTotals.C_Soneki_Kei <> 0, Math.Round(_groupTotals.C_Soneki_Kei / _groupTotals.C_Uri_Kin_Kei, 3, MidpointRounding.AwayFromZero) * 100, 0D)
 
                 '計種で１明細行の行数とイコールなので位置を戻し出力する
                 '再度同じ行位置から開始するのが原則だが会計２のみ計行数が2倍にならないため位置を調整する
@@ -341,7 +341,7 @@ Partial Public Class ProductProfitLossForm
                 .Cell("**当月在庫金額在庫分", 0, nowRowIndex).Value = _groupTotals.Z_Kon_Zan_Kin_Kei
                 .Cell("**売上原価在庫分", 0, nowRowIndex).Value = _groupTotals.Z_Genka_Kei + _groupTotals.C_Genka_Kei
                 .Cell("**損益在庫分", 0, nowRowIndex).Value = _groupTotals.Z_Soneki_Kei + _groupTotals.C_Soneki_Kei
-                .Cell("**利益率在庫分", 0, nowRowIndex).Value = If(_groupTotals.Z_Uri_Kin_Kei + _groupTotals.C_Uri_Kin_Kei <> 0 AndAlso _groupTotals.Z_Soneki_Kei + _groupTotals.C_Soneki_Kei <> 0, (_groupTotals.Z_Soneki_Kei + _groupTotals.C_Soneki_Kei) / (_groupTotals.Z_Uri_Kin_Kei + _groupTotals.C_Uri_Kin_Kei) * 100, 0D)
+                .Cell("**利益率在庫分", 0, nowRowIndex).Value = If(_groupTotals.Z_Uri_Kin_Kei + _groupTotals.C_Uri_Kin_Kei <> 0 AndAlso _groupTotals.Z_Soneki_Kei + _groupTotals.C_Soneki_Kei <> 0, Math.Round((_groupTotals.Z_Soneki_Kei + _groupTotals.C_Soneki_Kei) / (_groupTotals.Z_Uri_Kin_Kei + _groupTotals.C_Uri_Kin_Kei), 3, MidpointRounding.AwayFromZero) * 100, 0D)
 
                 '計種で１明細行の行数とイコールなので位置を戻し出力する
                 target = m_Design_StartRow + m_xlsOutRowCount - 1

@@ -53,16 +53,10 @@ Public Class OutputTests
         ' 合算: 会社計 (12 行目、R 列) は 損益計 / 売上計 (1800 / 3500) を各行と同じく小数 1 桁に丸めたもの、各行の率の和 (50 + 33.3 + 70) ではない
         Search("2024/07/01", "2024/07/31")
         Assert.That(PrintedRates("R", 12, 1), [Is].EqualTo({51.4}).Within(0.000001))
-        ' 2行: 在庫分・在庫分以外・会社計 (15～17 行目、S 列)
+        ' 2行: 在庫分・在庫分以外・会社計 (15～17 行目、S 列) も小数 1 桁
         Search("2024/07/01", "2024/07/31", 6, 3)
-        Assert.That(PrintedRates("S", 15, 3), [Is].EqualTo(ScreenRates(3)).Within(0.000001))
+        Assert.That(PrintedRates("S", 15, 3), [Is].EqualTo({57.7, 33.3, 51.4}).Within(0.000001))
     End Sub
-
-    ''' <summary>画面の最後の PI_Count 行 (計の行) の利益率 (列 17)。</summary>
-    Private Function ScreenRates(ByVal PI_Count As Integer) As Double()
-        Dim rows As List(Of String()) = ResultRows()
-        Return rows.Skip(rows.Count - PI_Count).Select(Function(r) CDbl(Num(r(17)))).ToArray()
-    End Function
 
     ''' <summary>F10 で印刷し、PI_Col 列の PI_Row 行から PI_Count 行の値を読む。</summary>
     Private Function PrintedRates(ByVal PI_Col As String, ByVal PI_Row As Integer, ByVal PI_Count As Integer) As Double()
