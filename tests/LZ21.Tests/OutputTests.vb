@@ -50,19 +50,13 @@ Public Class OutputTests
     Public Sub F10_PrintsTheTotalRowsRates_AsTheScreenComputesThem()
         OpenForm()
         Ctl(Of Ctl_ColorCheck)(m_Form, "chkPreview").Checked = False
-        ' 合算: 会社計 (12 行目、R 列) は 損益計 / 売上計 (1800 / 3500)、各行の率の和 (50 + 33.3 + 70) ではない
+        ' 合算: 会社計 (12 行目、R 列) は 損益計 / 売上計 (1800 / 3500) を各行と同じく小数 1 桁に丸めたもの、各行の率の和 (50 + 33.3 + 70) ではない
         Search("2024/07/01", "2024/07/31")
-        Assert.That(PrintedRates("R", 12, 1), [Is].EqualTo(ScreenRates(1)).Within(0.000001))
-        ' 2行: 在庫分・在庫分以外・会社計 (15～17 行目、S 列)
+        Assert.That(PrintedRates("R", 12, 1), [Is].EqualTo({51.4}).Within(0.000001))
+        ' 2行: 在庫分・在庫分以外・会社計 (15～17 行目、S 列) も小数 1 桁
         Search("2024/07/01", "2024/07/31", 6, 3)
-        Assert.That(PrintedRates("S", 15, 3), [Is].EqualTo(ScreenRates(3)).Within(0.000001))
+        Assert.That(PrintedRates("S", 15, 3), [Is].EqualTo({57.7, 33.3, 51.4}).Within(0.000001))
     End Sub
-
-    ''' <summary>画面の最後の PI_Count 行 (計の行) の利益率 (列 17)。</summary>
-    Private Function ScreenRates(ByVal PI_Count As Integer) As Double()
-        Dim rows As List(Of String()) = ResultRows()
-        Return rows.Skip(rows.Count - PI_Count).Select(Function(r) CDbl(Num(r(17)))).ToArray()
-    End Function
 
     ''' <summary>F10 で印刷し、PI_Col 列の PI_Row 行から PI_Count 行の値を読む。</summary>
     Private Function PrintedRates(ByVal PI_Col As String, ByVal PI_Row As Integer, ByVal PI_Count As Integer) As Double()
@@ -76,6 +70,28 @@ Public Class OutputTests
             File.Delete(printed)
         End Try
     End Function
+
+    <Test>
+    Public Sub F10_WithPreview_OpensThePreviewOnTheScreen()
+        OpenForm()
+        Ctl(Of Ctl_ColorCheck)(m_Form, "chkPreview").Checked = True
+        Search("2024/07/01", "2024/07/31")
+        ' プレビュー (900x640) は画面より小さい持ち主の中央に出るが、Windows と同じく画面の作業領域に収まる
+        Dim shown As Point, area As Rectangle
+        Dim t As New System.Windows.Forms.Timer() With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               Dim prev As Form = Application.OpenForms.OfType(Of FRM_COM01_Preview)().FirstOrDefault(Function(f) f.Visible)
+                               If prev Is Nothing Then Exit Sub
+                               t.Stop()
+                               shown = prev.Location
+                               area = Screen.FromControl(m_Form).WorkingArea
+                               prev.Close()
+                           End Sub
+        t.Start()
+        PressKey(Keys.F10)
+        t.Dispose()
+        Assert.That(area.Contains(shown), [Is].True, shown.ToString())
+    End Sub
 
     <Test>
     Public Sub F11_SavesTheWorkbookWhereTheUserChose_AndRunsTheMacroStep()
