@@ -78,7 +78,7 @@ Public Class Ctl_GcColorNum
                 .IntegerPart.GroupSeparator = ChrW(0)
             End If
             .DecimalPart.MaxDigits = PI_DecKeta
-            .DecimalPart.MinDigits = 0
+            .DecimalPart.MinDigits = PI_DecKeta
         End With
         Me.Value = Me.Value
     End Sub

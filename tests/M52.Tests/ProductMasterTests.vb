@@ -501,6 +501,20 @@ Public Class ProductMasterTests
         Assert.That(Hin("TM52S", "HIN_NM"), [Is].EqualTo("更新"))
         Assert.That(Hin("TM52T", "HIN_NM"), [Is].Null, "the added row is rolled back with the failed one")
     End Sub
+
+    <Test>
+    Public Sub List_AVisitedPriceCellMarksTheRowOnlyWhenChanged()
+        AddProduct("TM52U", "価格")
+        Start()
+        ShowList("TM52")
+        Dim r As Integer = ListRow("TM52U")
+        CallForm("ShowEditor", r, 80)           ' 標準原価単価(抜) 0.00, left as it is
+        CallForm("HideEditor", True)
+        Assert.That(Sheet.Cells(r, 0).Text, [Is].Not.EqualTo("1"))
+        TypeCell(r, 80, "45")
+        Press(5)
+        Assert.That(Hin("TM52U", "HGEN_TNK_NUKI"), [Is].EqualTo(45D))
+    End Sub
 #End Region
 
 End Class
