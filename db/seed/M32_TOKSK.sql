@@ -34,11 +34,11 @@ INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, SEQSK
 ('0001', '4101', '株式会社みどり商会', 'みどり商会', 'ﾐﾄﾞﾘｼｮｳｶｲ', '4101', 1, '0001', 'JPY', 1, 0, 0, 99, '01', '', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
 ('0001', '4102', 'わかば工房', 'わかば工房', 'ﾜｶﾊﾞｺｳﾎﾞｳ', '4102', 1, '0001', 'JPY', 1, 1, 2, 0, '', '01', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
 -- As the master saves a customer: a domestic one in yen (its currency cell is locked and filled with JPY), with a sales
--- staff member and an office (the detail view's office list has no blank), on credit unless its row says otherwise, and
--- a monthly closing on a day the closing dialog offers (month end, 99) with its collection method (01); a per-sale
--- closing (SIME_TYPE 2) keeps its day 0.
+-- staff member and an office (the detail view's office list has no blank), a monthly closing on a day the closing dialog
+-- offers (month end, 99) with its collection method (01), a per-sale closing (SIME_TYPE 2) keeping its day 0, and its
+-- 大臣 補助 code right-aligned in four places, blank as four spaces.
 UPDATE M32_TOKSK SET TUKA_CD = 'JPY' WHERE GAIKOKU_FL = 0 AND TUKA_CD = '';
 UPDATE M32_TOKSK SET EIG_TNT_CD = '0001' WHERE EIG_TNT_CD = '';
 UPDATE M32_TOKSK SET JIGYOU_CD = '01' WHERE JIGYOU_CD = '';
-UPDATE M32_TOKSK SET GENKAKE_FL = 1 WHERE GENKAKE_FL = 0;
 UPDATE M32_TOKSK SET SIME_YMD1 = 99, KAISYU_CD1 = '01' WHERE SIME_TYPE = 0 AND SIME_YMD1 = 0;
+UPDATE M32_TOKSK SET DAIJIN_HJO = '    ' WHERE DAIJIN_HJO = '';

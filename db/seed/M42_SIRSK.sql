@@ -17,8 +17,6 @@ INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_NM2, SIRSK_RM, SIRS
 ('0001', '3002', 'Sample Trading Inc.', '', 'Sample Trading', 'SAMPLE', '3002', '0001', '02', 1, 'USD', 1, 0, 0, 0, 'Mr. Smith', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
 -- Suppliers paying under their own code are payees (支払先として使用: OYA_FL 1).
 UPDATE M42_SIRSK SET OYA_FL = 1 WHERE SIRSK_CD = SIHSK_CD;
--- A supplier is bought from on credit unless its row says otherwise (GENKAKE_FL 0 is no type, and D31 finds no slip kind for it).
-UPDATE M42_SIRSK SET GENKAKE_FL = 1 WHERE GENKAKE_FL = 0;
 -- As the master saves a supplier: a domestic one in yen (its currency cell is locked and filled with JPY), with a staff
 -- member and an office (the detail view's office list has no blank), and a monthly closing on a day the closing dialog
 -- offers (month end, 99) with its payment method (01).
@@ -26,3 +24,5 @@ UPDATE M42_SIRSK SET TUKA_CD = 'JPY' WHERE GAIKOKU_FL = 0 AND TUKA_CD = '';
 UPDATE M42_SIRSK SET EIG_TNT_CD = '0001' WHERE EIG_TNT_CD = '';
 UPDATE M42_SIRSK SET JIGYOU_CD = '01' WHERE JIGYOU_CD = '';
 UPDATE M42_SIRSK SET SIME_YMD1 = 99, KAISYU_CD1 = '01' WHERE SIME_TYPE = 0 AND SIME_YMD1 = 0;
+-- Its 大臣 補助 code right-aligned in four places, blank as four spaces.
+UPDATE M42_SIRSK SET DAIJIN_HJO = '    ' WHERE DAIJIN_HJO = '';

@@ -193,10 +193,12 @@ Public Class SupplierMasterTests
         Assert.That(m_frm.txtNm1.Text, [Is].EqualTo("既存仕入先"))
         Assert.That(m_frm.chkOyaFl.Checked, [Is].True, "its own payee")
         Assert.That(m_frm.btnF5.Enabled, [Is].False, "nothing changed yet")
+        Dim fb As Object() = {Col("T4001", "FB_KOZA_SYU"), Col("T4001", "FB_FURI_HOU_FL")}
         Type(m_frm.txtNm2, "営業部")
         Press(m_frm.btnF5, m_frm.bgWorkerKousin)
         Assert.That(m_msg.Messages, [Is].Empty)
         Assert.That(Col("T4001", "SIRSK_NM2"), [Is].EqualTo("営業部"))
+        Assert.That({Col("T4001", "FB_KOZA_SYU"), Col("T4001", "FB_FURI_HOU_FL")}, [Is].EqualTo(fb), "the row's FB choices (the schema's defaults) kept")
         Assert.That(Col("T4001", "CNTER"), [Is].EqualTo(1))
         Assert.That(OpeLog(), Does.Contain("修正 仕入先コード: T4001"))
         Assert.That(m_frm.txtCd.Text, [Is].Empty, "the detail view starts again")
