@@ -1,16 +1,17 @@
 -- One customer whose changes MR32 shows (history in MR32_TOKSK_LOG).
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_NM1, TOKSK_RM, TELNO, ADR1, SEQSK_CD, SEIQ_SIM_YMD, SIYO_KBN, TOKSK_CD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
-('0001', '見本商事株式会社', '見本商事', '03-2222-2222', '東京都港区芝公園2-2', '000001', '2024/05/31', 1, '000001', '2024-04-01 10:00:00', '2024-06-10 09:30:00', '0001', 3);
+('0001', '見本商事株式会社', '見本商事', '03-2222-2222', '東京都港区芝公園2-2', '000001', '20240599', 1, '000001', '2024-04-01 10:00:00', '2024-06-10 09:30:00', '0001', 3);
 -- Three customers in use, each its own billing party, with advance receipts (see M63_SEQSK_ZAN, R14_URINYUKNMAE); 2003 is the company's own office.
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, SEQSK_CD, EIG_TNT_CD, TIKU_CD, TOKSK_BNR_CD1, TOKSK_SYUBETU, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
 ('0001', '2001', '株式会社サンプル商店', 'サンプル商店', 'ｻﾝﾌﾟﾙｼｮｳﾃﾝ', '2001', '0001', '01', '01', 0, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
 ('0001', '2002', 'みなと電機株式会社', 'みなと電機', 'ﾐﾅﾄﾃﾞﾝｷ', '2002', '0001', '02', '02', 0, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
 ('0001', '2003', 'サンプル商事 大阪営業所', '大阪営業所', 'ｵｵｻｶｴｲｷﾞｮｳｼｮ', '2003', '0001', '02', '01', 1, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);
--- Billing parties of the invoices (DL18): 3001 alone, 3002 and 3003 in deposit group 01; payments go to account 01.
-INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, TOKSK_KM, KEISYO_NM, POST_NO, ADR1, ADR2, SEQSK_CD, NYUKIN_GRP_KBN, KOZA_CD, EIG_TNT_CD, TAX_PROC_FL, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
-('0001', '3001', '株式会社みらい工業', '経理部', 'みらい工業', 'ﾐﾗｲｺｳｷﾞｮｳ', '御中', '530-0001', '大阪府大阪市北区梅田1-1-1', 'みらいビル5F', '3001', '', '01', '0001', 1, 1, '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0),
-('0001', '3002', '有限会社ひかり文具', '', 'ひかり文具', 'ﾋｶﾘﾌﾞﾝｸﾞ', '御中', '460-0008', '愛知県名古屋市中区栄2-2-2', '', '3002', '01', '01', '0001', 1, 1, '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0),
-('0001', '3003', 'ひかり文具 栄店', '', 'ひかり栄店', 'ﾋｶﾘｻｶｴﾃﾝ', '様', '460-0008', '愛知県名古屋市中区栄3-3-3', '', '3003', '01', '01', '0001', 1, 1, '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0);
+-- Billing parties of the invoices (DL18): 3001 alone, 3002 and 3003 in deposit group 01; payments go to account 01; each
+-- closed last on 2024/05/31 (LU10_SEIQ 20240599, its invoice not issued yet).
+INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, TOKSK_KM, KEISYO_NM, POST_NO, ADR1, ADR2, SEQSK_CD, NYUKIN_GRP_KBN, KOZA_CD, EIG_TNT_CD, TAX_PROC_FL, SEIQ_SIM_YMD, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
+('0001', '3001', '株式会社みらい工業', '経理部', 'みらい工業', 'ﾐﾗｲｺｳｷﾞｮｳ', '御中', '530-0001', '大阪府大阪市北区梅田1-1-1', 'みらいビル5F', '3001', '', '01', '0001', 1, '20240599', 1, '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0),
+('0001', '3002', '有限会社ひかり文具', '', 'ひかり文具', 'ﾋｶﾘﾌﾞﾝｸﾞ', '御中', '460-0008', '愛知県名古屋市中区栄2-2-2', '', '3002', '01', '01', '0001', 1, '20240599', 1, '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0),
+('0001', '3003', 'ひかり文具 栄店', '', 'ひかり栄店', 'ﾋｶﾘｻｶｴﾃﾝ', '様', '460-0008', '愛知県名古屋市中区栄3-3-3', '', '3003', '01', '01', '0001', 1, '20240599', 1, '2024-06-01 09:00:00', '2024-06-01 09:00:00', '0001', 0);
 -- A foreign customer billed in dollars (見積入力 lays out its header for foreign trade).
 INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, SEQSK_CD, GAIKOKU_FL, TUKA_CD, TAX_PROC_FL, EIG_TNT_CD, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
 ('0001', '2004', 'Sample Trading Inc.', 'Sample Trading', 'ｻﾝﾌﾟﾙﾄﾚｰﾃﾞｨﾝｸﾞ', '2004', 1, 'USD', 9, '0001', 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0);

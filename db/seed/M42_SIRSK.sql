@@ -1,6 +1,6 @@
 -- One supplier whose changes MR42 shows (history in MR42_SIRSK_LOG), with the tax per slip (伝票毎外税) as its slips have it.
 INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_NM1, SIRSK_RM, TELNO, ADR1, SIHSK_CD, SHA_SIM_YMD, TAX_PROC_FL, SIYO_KBN, SIRSK_CD, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
-('0001', '見本工業株式会社', '見本工業', '06-2222-2222', '大阪府大阪市中央区2-2', '000001', '2024/05/31', 1, 1, '000001', '2024-04-01 10:00:00', '2024-06-10 09:30:00', '0001', 3);
+('0001', '見本工業株式会社', '見本工業', '06-2222-2222', '大阪府大阪市中央区2-2', '000001', '20240599', 1, 1, '000001', '2024-04-01 10:00:00', '2024-06-10 09:30:00', '0001', 3);
 -- Three suppliers in use, each its own payee, with advance payments (see M64_SIHSK_ZAN, R24_SIRSHAMAE).
 INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIRSK_KM, SIHSK_CD, EIG_TNT_CD, TIKU_CD, SIRSK_BNR_CD1, SIRSK_SYUBETU, SIYO_KBN, TRK_YMD, MNT_YMD, INPMAN, CNTER) VALUES
 ('0001', '1001', '株式会社サンプル部品', 'サンプル部品', 'ｻﾝﾌﾟﾙﾌﾞﾋﾝ', '1001', '0001', '01', '01', 0, 1, '2024-04-01 09:00:00', '2024-04-01 09:00:00', '0001', 0),
