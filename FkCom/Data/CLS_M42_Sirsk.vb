@@ -581,7 +581,8 @@ Public Class CLS_M42_Sirsk
         {"M52_HIN", "SIRSK_CD", "商品マスタ"}}
 
     ' 追加・更新・削除 (C_COLS・C_USED_BY の後に置く)
-    Private Shared ReadOnly C_TBL As New MstTable(C_TABLE, C_LOG_TABLE, "SIRSK_CD", C_COLS, C_USED_BY, C_WHAT, "CLS_M42_Sirsk")
+    '支払の締切の状態 (SHA_*) は支払締切が書く: 更新では変えない
+    Private Shared ReadOnly C_TBL As New MstTable(C_TABLE, C_LOG_TABLE, "SIRSK_CD", C_COLS, C_USED_BY, C_WHAT, "CLS_M42_Sirsk", "SHA_")
 
     ' 親(請求先・支払先)を OyaData に読む
     Private Function FncReadOya(ByRef PI_Data As gtypSirsk, ByRef PO_ErrMsg As String) As Integer

@@ -600,7 +600,8 @@ Public Class CLS_M52_Hin
         {"D62_PRD_BD", "HIN_CD", "生産データ"}}
 
     ' 追加・更新・削除 (C_COLS・C_USED_BY の後に置く)
-    Private Shared ReadOnly C_TBL As New MstTable(C_TABLE, C_LOG_TABLE, "HIN_CD", C_COLS, C_USED_BY, C_WHAT, "CLS_M52_Hin")
+    '構成 (KOUSEI_FL: 完成品・セット品) は商品登録では変えない (画面は表示だけ): 更新では変えない
+    Private Shared ReadOnly C_TBL As New MstTable(C_TABLE, C_LOG_TABLE, "HIN_CD", C_COLS, C_USED_BY, C_WHAT, "CLS_M52_Hin", "KOUSEI_")
 
     ' この商品を使う伝票明細の数 (一覧の列 M.HIN_CD に対して)
     Private Shared Function FncDenCountSql() As String

@@ -187,6 +187,7 @@ Public Class SupplierMasterTests
     <Test>
     Public Sub Detail_ACodeOfTheMasterOpensIt_F5SavesTheChangeWithItsLogLine()
         Sup("T4001", "既存仕入先")
+        m_cn.RunSql("UPDATE M42_SIRSK SET SHA_SIM_YMD = '20240599' WHERE SIRSK_CD = 'T4001'", 0)
         Start()
         OpenCode("T4001")
         Assert.That(m_frm.lblMode.Text, [Is].EqualTo("修正"))
@@ -200,6 +201,7 @@ Public Class SupplierMasterTests
         Assert.That(Col("T4001", "SIRSK_NM2"), [Is].EqualTo("営業部"))
         Assert.That({Col("T4001", "FB_KOZA_SYU"), Col("T4001", "FB_FURI_HOU_FL")}, [Is].EqualTo(fb), "the row's FB choices (the schema's defaults) kept")
         Assert.That(Col("T4001", "CNTER"), [Is].EqualTo(1))
+        Assert.That(Col("T4001", "SHA_SIM_YMD"), [Is].EqualTo("20240599"), "the last payment closing kept")
         Assert.That(OpeLog(), Does.Contain("修正 仕入先コード: T4001"))
         Assert.That(m_frm.txtCd.Text, [Is].Empty, "the detail view starts again")
     End Sub

@@ -259,6 +259,7 @@ Public Class ProductMasterTests
     <Test>
     Public Sub ExistingCode_ChangedAndSaved()
         AddProduct("TM52B", "変更前")
+        m_cn.RunSql("UPDATE M52_HIN SET KOUSEI_FL = 2 WHERE KAISYA_CD = @P1 AND HIN_CD = 'TM52B'", 0, gstrKaiCd)
         Start()
         EnterCode("TM52B")
         Assert.That(m_frm.lblMode.Text, [Is].EqualTo("修正"))
@@ -268,6 +269,7 @@ Public Class ProductMasterTests
         Assert.That(Messages, [Is].Empty)
         Assert.That(Hin("TM52B", "HIN_NM2"), [Is].EqualTo("A4"))
         Assert.That(Hin("TM52B", "CNTER"), [Is].EqualTo(1))
+        Assert.That(Hin("TM52B", "KOUSEI_FL"), [Is].EqualTo(2), "完成品 stays (the screen only shows it)")
     End Sub
 
     <Test>
