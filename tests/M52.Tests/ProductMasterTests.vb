@@ -505,13 +505,15 @@ Public Class ProductMasterTests
     End Sub
 
     <Test>
-    Public Sub List_AVisitedPriceCellMarksTheRowOnlyWhenChanged()
+    Public Sub List_AVisitedNumberCellMarksTheRowOnlyWhenChanged()
         AddProduct("TM52U", "価格")
         Start()
         ShowList("TM52")
         Dim r As Integer = ListRow("TM52U")
-        CallForm("ShowEditor", r, 80)           ' 標準原価単価(抜) 0.00, left as it is
-        CallForm("HideEditor", True)
+        For Each c As Integer In {77, 80}       ' 標準入数 0 and 標準原価単価(抜) 0.00, left as they are
+            CallForm("ShowEditor", r, c)
+            CallForm("HideEditor", True)
+        Next
         Assert.That(Sheet.Cells(r, 0).Text, [Is].Not.EqualTo("1"))
         TypeCell(r, 80, "45")
         Press(5)
