@@ -65,15 +65,6 @@ Partial Public Class SalesInputTests
         Assert.That(Cell(0, 31), [Is].EqualTo("510"), "a credit sale line for the credit customer")
     End Sub
 
-    ''' <summary>A left click on a grid row with Ctrl (8) or Shift (4) held, sent to the grid as the window's button messages.</summary>
-    Private Shared Sub ClickRow(ByVal PI_Sheet As FarPoint.Win.Spread.SheetView, ByVal PI_Row As Integer, ByVal PI_Keys As Integer)
-        Dim r As Rectangle = PI_Sheet.FpSpread.GetCellRectangle(0, 0, PI_Row, 0)
-        Dim xy As New IntPtr((r.Y + r.Height \ 2) << 16 Or (r.X + 4))
-        For Each m As Integer In {&H201, &H202}
-            GetType(Control).GetMethod("WndProc", BF).Invoke(PI_Sheet.FpSpread, {Message.Create(PI_Sheet.FpSpread.Handle, m, New IntPtr(If(m = &H201, 1, 0) Or PI_Keys), xy)})
-        Next
-    End Sub
-
     <Test>
     Public Sub CopyLines_TakesTheLinesChosenWithAClickAndCtrlClick()
         Start()

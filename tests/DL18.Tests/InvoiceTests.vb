@@ -376,21 +376,12 @@ Public Class InvoiceTests
         End Using
     End Sub
 
-    ''' <summary>A click on the list row PI_Row with the keys of its message PI_Keys (4 Shift, 8 Ctrl).</summary>
-    Private Sub ClickRow(ByVal PI_Row As Integer, ByVal PI_Keys As Integer)
-        Dim r As Rectangle = m_frm.spdBody.GetCellRectangle(0, 0, PI_Row, 0)
-        For Each m As Integer In {&H201, &H202}
-            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(m_frm.spdBody,
-                {Message.Create(m_frm.spdBody.Handle, m, New IntPtr(If(m = &H201, 1, 0) Or PI_Keys), New IntPtr((r.Y + r.Height \ 2) << 16 Or (r.X + 4)))})
-        Next
-    End Sub
-
     <Test>
     Public Sub ShiftClick_AfterASearch_ChoosesFromTheRowTheSearchMadeActive()
         Search(m_frm.rdoHakkoAll)
-        ClickRow(2, 8)                  'Ctrl+click G1
+        ClickRow(m_frm.spdBody.ActiveSheet, 2, 8)   'Ctrl+click G1
         Search(m_frm.rdoHakkoAll)       '行 0 がアクティブ
-        ClickRow(1, 4)                  'Shift+click F1: A1 と F1
+        ClickRow(m_frm.spdBody.ActiveSheet, 1, 4)   'Shift+click F1: A1 と F1
         Print()
         Assert.That(SeiqFl(), [Is].EqualTo("A1=1 F1=1 G1=0 G2=0"))
     End Sub
