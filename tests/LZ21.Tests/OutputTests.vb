@@ -53,17 +53,22 @@ Public Class OutputTests
         ' 合算: 会社計 (12 行目、R 列) は 損益計 / 売上計 (1800 / 3500) を各行と同じく小数 1 桁に丸めたもの、各行の率の和 (50 + 33.3 + 70) ではない
         Search("2024/07/01", "2024/07/31")
         Assert.That(PrintedRates("R", 12, 1), [Is].EqualTo({51.4}).Within(0.000001))
-        ' 2行: 在庫分・在庫分以外・会社計 (15～17 行目、S 列) も小数 1 桁
+        ' 2行: 在庫分・在庫分以外・会社計 (15～17 行目、S 列) も小数 1 桁。2 品目め (11・12 行目) も雛形の区分を持ち、
+        ' 在庫分の合計 (15 行目) の仕入金額 (L 列) は品目と同じく桁区切り
         Search("2024/07/01", "2024/07/31", 6, 3)
-        Assert.That(PrintedRates("S", 15, 3), [Is].EqualTo({57.7, 33.3, 51.4}).Within(0.000001))
+        Assert.That(PrintedRates("S", 15, 3, Sub(ws) Assert.That({ws.Cell("D11").GetString(), ws.Cell("D12").GetString(), ws.Cell("L15").GetFormattedString()},
+                                                                 [Is].EqualTo({"在庫分", "在庫以外", "3,200"}))),
+                    [Is].EqualTo({57.7, 33.3, 51.4}).Within(0.000001))
     End Sub
 
-    ''' <summary>F10 で印刷し、PI_Col 列の PI_Row 行から PI_Count 行の値を読む。</summary>
-    Private Function PrintedRates(ByVal PI_Col As String, ByVal PI_Row As Integer, ByVal PI_Count As Integer) As Double()
+    ''' <summary>F10 で印刷し、PI_Check があれば印刷したシートを見せ、PI_Col 列の PI_Row 行から PI_Count 行の値を読む。</summary>
+    Private Function PrintedRates(ByVal PI_Col As String, ByVal PI_Row As Integer, ByVal PI_Count As Integer,
+                                  Optional ByVal PI_Check As Action(Of IXLWorksheet) = Nothing) As Double()
         PressKey(Keys.F10)
         Dim printed As String = Directory.GetFiles(Path.Combine(m_Dir, "out"), "*.xlsx").Single()
         Try
             Using wb As New XLWorkbook(printed)
+                If PI_Check IsNot Nothing Then PI_Check(wb.Worksheet(1))
                 Return Enumerable.Range(PI_Row, PI_Count).Select(Function(r) wb.Worksheet(1).Cell(PI_Col & r).GetDouble()).ToArray()
             End Using
         Finally
