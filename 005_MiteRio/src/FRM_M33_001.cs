@@ -185,7 +185,7 @@ namespace MiteRio
 
                 // Add rights apply only to rows with an empty registered-at cell in column 28 (new
                 // rows), and edit rights only to rows where it is filled (loaded rows). Without
-                // either, the whole row from column 1 onward stays read-only.
+                // either, the whole row from column 2 onward stays read-only.
                 if ((MDL_M33_Main.m_kengenAdd & Operators.CompareString(spdMaster.ActiveSheet.Cells[PI_FirstRow, 28].Text, "", false) == 0) | ((MDL_M33_Main.m_kengenEdt & Operators.CompareString(spdMaster.ActiveSheet.Cells[PI_FirstRow, 28].Text, "", false) != 0)))
                 {
                     var argspdData2 = this.spdMaster.ActiveSheet;
@@ -222,7 +222,7 @@ namespace MiteRio
                 else
                 {
                     var argspdData7 = this.spdMaster.ActiveSheet;
-                    SpdComm.SetCellState(ref argspdData7, PI_FirstRow, 1, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip);
+                    SpdComm.SetCellState(ref argspdData7, PI_FirstRow, 2, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip);
                     this.spdMaster.ActiveSheet = argspdData7;
                 }
 

@@ -75,6 +75,11 @@ namespace MiteRio
             Click(f, "btnHyoji");
             Assert.That(Sheet(f).RowCount, Is.EqualTo(2), "no new row without add rights");
             Assert.That(Enabled(f, "btnF11"), Is.False);
+
+            FK01.gintKyokaKbn = FK01.KENGEN_USE | FK01.KENGEN_SYOKAI | FK01.KENGEN_DELETE;
+            f = Show(new FRM_M33_001());
+            Click(f, "btnHyoji");
+            Assert.That(!Sheet(f).Cells[0, 1].Locked && Sheet(f).Cells[0, 3].Locked, "delete rights without edit rights: only the delete box");
         }
 
         [Test]
