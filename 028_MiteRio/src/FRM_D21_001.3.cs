@@ -46,8 +46,8 @@ namespace MiteRio
                 PO_HtuData.Initialize();                                // 発注データ初期化
                 PO_HtuData.DEN_YMD = PI_PrdData.DEN_YMD;                    // 伝票日付
                 PO_HtuData.NOUKI_YMD = m_KjnDate.StartUpSysYmd;                        // 納期日付
-                PO_HtuData.GENKAKE_FL = m_Target.GENKAKE_FL;                // 原価掛区分
-                PO_HtuData.TAX_PROC_FL = m_Target.TAX_PROC_FL;              // 税計算方式
+                PO_HtuData.GENKAKE_FL = m_Sirsk.GENKAKE_FL;                 // 原価掛区分
+                PO_HtuData.TAX_PROC_FL = m_Sirsk.TAX_PROC_FL;               // 税計算方式
                 PO_HtuData.JDATA_NO = 0;                                    // 受注データNO
                 PO_HtuData.JYU_NO = "";                                     // 受注NO
                 PO_HtuData.PDATA_NO = PI_PrdData.DATA_NO;                    // 生産データNO
@@ -55,8 +55,8 @@ namespace MiteRio
                                                                  // m_Targetも更新する　※この後　関数や月日決定呼んでるので
                 m_Target.JDATA_NO = 0;                                    // 受注データNO
                 m_Target.PDATA_NO = PI_PrdData.DATA_NO;                   // 生産データNO
-                // Only m_Target takes the supplier's GENKAKE_FL and TAX_PROC_FL. PO_HtuData copied
-                // m_Target's values before this overwrite, so the two can differ.
+                // m_Target also takes the supplier's GENKAKE_FL and TAX_PROC_FL, so it matches
+                // PO_HtuData.
                 m_Target.GENKAKE_FL = m_Sirsk.GENKAKE_FL;                 // 原価掛区分
                 m_Target.TAX_PROC_FL = m_Sirsk.TAX_PROC_FL;               // 税計算方式
                 m_Target.HTU_STATE = FKDef.genmHtuState.Hattyu;        // 発注状況=発注

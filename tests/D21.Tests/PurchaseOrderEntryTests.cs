@@ -296,6 +296,19 @@ namespace MiteRio
         }
 
         [Test]
+        public void FromProduction_TheHeaderTakesTheSuppliersTaxMethodAsItsLinesDo()
+        {
+            NewForm();
+            Type("txtPrdNo", "81");
+            Type("txtSirskCd", "S1");
+            Call(m_frm, "txtSirskCd_Validated", m_frm, EventArgs.Empty);
+            Get<Ctl_GcColorCombo>(m_frm, "cboTaxProcFl").SelectedIndex = 3;
+            Press("btnF5");
+            Assert.That(Mode(), Is.EqualTo("Add_2"));
+            Assert.That(Get<Control>(m_frm, "cboTaxProcFl").Text, Is.EqualTo("伝票毎外税"), "S1's method, with which the lines were taxed");
+        }
+
+        [Test]
         public void CopiedLines_TakeThePurchaseKindsTaxClassesAndCostOfTheSourceLines()
         {
             NewForm();
