@@ -63,9 +63,9 @@ Partial Public Class StaffRegistrationForm
                 Call SetCellState(spdMaster.ActiveSheet, PI_FirstRow, FirstCol, PI_LastRow, LastCol, genmCellState.UnEditable_Skip)
 
             Else
-                ' Without the matching right, every column from 1 to the end is locked, including
-                ' the delete check column.
-                Call SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, genmCellState.UnEditable_Skip)
+                ' Without the matching right, every column from 2 to the end is locked. The delete
+                ' check column keeps the state set above.
+                Call SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, genmCellState.UnEditable_Skip)
             End If
 
             SetSpdCellLockBuka = 0
@@ -101,18 +101,6 @@ Partial Public Class StaffRegistrationForm
                 If spdMaster.ActiveSheet.Cells(PI_FirstRow, 25).Text <> "" Then
                     Call SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 4, PI_LastRow, 4, genmCellState.UnEditable_Skip)
                 End If
-                ' This per-row pass must stay after the range-wide delete setting. Otherwise that
-                ' setting would unlock the delete cell again on rows whose column 4 is "9999". It
-                ' only runs inside the rights branch, because the Else branch already locks every
-                ' column.
-                For i As Integer = PI_FirstRow To PI_LastRow
-                    '部課コード９９９９は入力不可にする
-                    If spdMaster.ActiveSheet.Cells(i, 4).Text = "9999" Then
-                        spdMaster.ActiveSheet.Cells(i, 1).Locked = True
-                        Call SetCellState(spdMaster.ActiveSheet, i, 1, genmCellState.UnEditable_Skip)
-                    End If
-                Next
-
                 ' Column 3 is always read-only on this sheet once the row is editable.
                 FirstCol = 3
                 LastCol = 3
@@ -123,8 +111,17 @@ Partial Public Class StaffRegistrationForm
                 Call SetCellState(spdMaster.ActiveSheet, PI_FirstRow, FirstCol, PI_LastRow, LastCol, genmCellState.UnEditable_Skip)
 
             Else
-                Call SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, genmCellState.UnEditable_Skip)
+                Call SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, genmCellState.UnEditable_Skip)
             End If
+            ' This per-row pass must stay after the range-wide delete setting. Otherwise that
+            ' setting would unlock the delete cell again on rows whose column 4 is "9999".
+            For i As Integer = PI_FirstRow To PI_LastRow
+                '部課コード９９９９は入力不可にする
+                If spdMaster.ActiveSheet.Cells(i, 4).Text = "9999" Then
+                    spdMaster.ActiveSheet.Cells(i, 1).Locked = True
+                    Call SetCellState(spdMaster.ActiveSheet, i, 1, genmCellState.UnEditable_Skip)
+                End If
+            Next
 
             SetSpdCellLockTanto = 0
         Catch ex As Exception

@@ -415,7 +415,7 @@ Partial Public Class StaffRegistrationForm
                 Call SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, colFrom, PI_LastRow, colTo, SpdComm.genmCellState.UnEditable_Skip)
             Else
                 '入力不可
-                Call SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, Me.spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
+                Call SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, Me.spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
             End If
 
             '正常終了

@@ -786,8 +786,8 @@ Partial Public Class CustomerMasterForm
                 '########################################
                 ' 編集不可
                 '########################################
-                ' すべて編集不可にする
-                SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
+                ' 削除列以外すべて編集不可にする
+                SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
 
             End If
 

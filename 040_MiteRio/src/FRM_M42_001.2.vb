@@ -397,9 +397,7 @@ Partial Public Class FRM_M42_001
                 '閲覧権限ON or 追加行 の場合は、チェックボックスは解除
                 SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, 1, SpdComm.genmCellState.Editable_Skip)
                 ' The delete checkbox opens for any row when m_kengenDel is set, and for unsaved
-                ' rows regardless of that right. The Else branch below can lock it again when the
-                ' row gives no add or edit right. Locked is set here as well as through
-                ' SetCellState.
+                ' rows regardless of that right. Locked is set here as well as through SetCellState.
                 spdMaster.ActiveSheet.Cells(PI_FirstRow, 1, PI_LastRow, 1).Locked = False
             Else
                 SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, 1, SpdComm.genmCellState.UnEditable_Skip)
@@ -472,9 +470,9 @@ Partial Public Class FRM_M42_001
                 If (SetSpdCellLock_ByLine_Tesu(PI_FirstRow, PI_LastRow, PO_ErrMsg) < 0) Then Exit Function
                 If (SetSpdCellLock_ByLine_FBTesu(PI_FirstRow, PI_LastRow, PO_ErrMsg) < 0) Then Exit Function
             Else
-                ' With no add or edit right for this row's state, every column from 1 is locked.
-                ' That includes the delete checkbox even if it was just opened above.
-                SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
+                ' With no add or edit right for this row's state, every column from 2 is locked.
+                ' The delete checkbox keeps the state set above.
+                SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
             End If
 
             SetSpdCellLock = 0

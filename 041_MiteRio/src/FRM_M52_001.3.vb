@@ -620,10 +620,9 @@ Partial Class FRM_M52_001
                 ' it can refine them. It writes into the same PO_ErrMsg.
                 SetSpdCellLock_ByVal(PI_FirstRow, PI_LastRow, PO_ErrMsg)
             Else
-                ' This range starts at column 2. Without the matching add or edit right, the
-                ' delete checkbox is also set UnEditable_Skip, whatever state the first branch
-                ' gave it.
-                SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
+                ' This range starts at column 3, after the delete checkbox, which keeps the state
+                ' the first branch gave it.
+                SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 3, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
             End If
 
             SetSpdCellLock = 0
