@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class ProductProfitLossForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 #Region " Windows フォーム デザイナで生成されたコード "
 

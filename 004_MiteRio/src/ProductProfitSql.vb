@@ -15,7 +15,7 @@ Partial Module ProductProfitSql
     Public Function GetData_Hin(ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
 
         Dim strSQL As New StringBuilder
-        Dim intRet As CommonDefinitions.Com01Err
+        Dim intRet As Com01Def.Com01Err
 
         ' Starts as failure so that every early exit and any exception return -255. Only full
         ' success sets 0.
@@ -155,7 +155,7 @@ Partial Module ProductProfitSql
             ' rows at or above Ritu, and any other value keeps rows at or below it. Ritu is on the
             ' same ×100 percentage scale.
             If m_Joken.Ritubasui Then
-                If m_Joken.RituSwitch = 0 Then
+                If m_Joken.RituSwitch = RituSwitch.Over Then
                     strSQL.AppendLine(" ROUND(ISNULL((URI_KIN-(ZEN_ZAN_KIN + SIR_KIN - KON_ZAN_KIN))/NULLIF(URI_KIN,0),0),3)*100 >=" & m_Joken.Ritu & " AND")
                 Else
                     strSQL.AppendLine(" ROUND(ISNULL((URI_KIN-(ZEN_ZAN_KIN + SIR_KIN - KON_ZAN_KIN))/NULLIF(URI_KIN,0),0),3)*100 <=" & m_Joken.Ritu & " AND")
@@ -190,7 +190,7 @@ Partial Module ProductProfitSql
 
             ' Inv is tested after the negative check, so it is treated as a separate "no data"
             ' message.
-            If intRet = CommonDefinitions.Com01Err.Inv Then
+            If intRet = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "該当するデータはありませんでした"
                 Exit Function
             End If
@@ -220,7 +220,7 @@ Partial Module ProductProfitSql
         ' Builds one row per product with stock (flag '1', Z_ columns) and direct supply (flag
         ' '2', C_ columns) side by side, plus combined cost, profit and rate.
         Dim strSQL As New StringBuilder
-        Dim intRet As CommonDefinitions.Com01Err
+        Dim intRet As Com01Def.Com01Err
 
         GetData_Hin_2 = -255
 
@@ -414,7 +414,7 @@ Partial Module ProductProfitSql
             ' Must stay identical to the RITU expression in the SELECT, since the alias cannot be
             ' referenced here. The switch and scale follow the same rules as in GetData_Hin.
             If m_Joken.Ritubasui Then
-                If m_Joken.RituSwitch = 0 Then
+                If m_Joken.RituSwitch = RituSwitch.Over Then
                     strSQL.AppendLine(" AND ROUND(ISNULL(((ISNULL(Z_URI_KIN,0) + ISNULL(C_URI_KIN,0))-((ISNULL(Z_ZEN_ZAN_KIN,0) + ISNULL(C_ZEN_ZAN_KIN,0)) + " _
                                       & "(ISNULL(Z_SIR_KIN,0) + ISNULL(C_SIR_KIN,0))- (ISNULL(Z_KON_ZAN_KIN,0) + ISNULL(C_KON_ZAN_KIN,0))))/" _
                                       & "NULLIF((ISNULL(Z_URI_KIN,0) + ISNULL(C_URI_KIN,0) ),0),0),3)*100 >=" & m_Joken.Ritu & " ")
@@ -445,7 +445,7 @@ Partial Module ProductProfitSql
                 Exit Function
             End If
 
-            If intRet = CommonDefinitions.Com01Err.Inv Then
+            If intRet = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "該当するデータはありませんでした"
                 Exit Function
             End If

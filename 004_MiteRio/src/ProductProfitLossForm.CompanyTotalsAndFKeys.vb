@@ -1,13 +1,13 @@
 Option Strict Off
 Option Explicit On
-Imports MiteRio.BaseReportForm
+Imports MiteRio.FRM_COM01_001
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 Imports FarPoint.Win
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ProductProfitLossForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 #Region " 定数/変数定義 "
 

@@ -18,7 +18,7 @@ Partial Module ProductProfitSql
         '***** ローカル変数宣言 *****************************************
         Dim strSQL As New System.Text.StringBuilder()
         Dim intRtn As Integer
-        Dim exCode As CommonDefinitions.Com01Err
+        Dim exCode As Com01Def.Com01Err
         ' The result stays -255 unless the query succeeds and returns rows.
         intRtn = -255
 
@@ -104,8 +104,8 @@ Partial Module ProductProfitSql
             End Select
             ' The work table holds rows for several terminals. Only rows written for this terminal
             ' and company are read.
-            strSQL.AppendLine(" WLZ21.TANID = '" + Replace(SessionContext.gstrTanmatu, "'", "''") + "' AND")
-            strSQL.AppendLine(" WLZ21.KAISYA_CD ='" + Replace(SessionContext.CompanyCode, "'", "''") + "'")
+            strSQL.AppendLine(" WLZ21.TANID = '" + Replace(FK01.gstrTanmatu, "'", "''") + "' AND")
+            strSQL.AppendLine(" WLZ21.KAISYA_CD ='" + Replace(FK01.CompanyCode, "'", "''") + "'")
             strSQL.AppendLine(" GROUP BY")
             strSQL.AppendLine(" WLZ21.KAISYA_CD,")
             strSQL.AppendLine(" WLZ21.KAISYA_RYK,")
@@ -137,11 +137,11 @@ Partial Module ProductProfitSql
             End Select
             ' A negative code means the read failed. Inv means no rows matched. In both cases the
             ' method returns -255 together with a message.
-            exCode = SessionContext.gcnnMain.ExecuteAdapter(strSQL.ToString(), PO_ds, "")
+            exCode = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString(), PO_ds, "")
             If exCode < 0 Then
                 PO_ErrMsg = ("商品損益一覧ワークの読み込みに失敗しました（商品分類別）")
                 Exit Try
-            ElseIf exCode = CommonDefinitions.Com01Err.Inv Then
+            ElseIf exCode = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "該当するデータはありませんでした"
                 Exit Try
             End If
@@ -171,7 +171,7 @@ Partial Module ProductProfitSql
         '***** ローカル変数宣言 *****************************************
         Dim strSQL As New System.Text.StringBuilder()
         Dim intRtn As Integer
-        Dim exCode As CommonDefinitions.Com01Err
+        Dim exCode As Com01Def.Com01Err
         intRtn = -255
 
         Try
@@ -363,14 +363,14 @@ Partial Module ProductProfitSql
             ' The terminal and company limits inside the derived table restrict the rows being
             ' grouped. The outer WHERE repeats them so that the optional conditions below can all
             ' begin with AND.
-            strSQL.AppendLine(" WK.TANID ='" + Replace(SessionContext.gstrTanmatu, "'", "''") + "'")
-            strSQL.AppendLine(" AND WK.KAISYA_CD ='" + Replace(SessionContext.CompanyCode, "'", "''") + "'")
+            strSQL.AppendLine(" WK.TANID ='" + Replace(FK01.gstrTanmatu, "'", "''") + "'")
+            strSQL.AppendLine(" AND WK.KAISYA_CD ='" + Replace(FK01.CompanyCode, "'", "''") + "'")
             strSQL.AppendLine(" GROUP BY")
             strSQL.AppendLine(" WK.TANID,WK.KAISYA_CD,WK.KAISYA_RYK,WK.HIN_BNR_CD,WK.HIN_BNR_NM")
             strSQL.AppendLine(" ) AS WK_BNR")
             strSQL.AppendLine(" WHERE")
-            strSQL.AppendLine(" TANID ='" + Replace(SessionContext.gstrTanmatu, "'", "''") + "'")
-            strSQL.AppendLine(" AND KAISYA_CD ='" + Replace(SessionContext.CompanyCode, "'", "''") + "'")
+            strSQL.AppendLine(" TANID ='" + Replace(FK01.gstrTanmatu, "'", "''") + "'")
+            strSQL.AppendLine(" AND KAISYA_CD ='" + Replace(FK01.CompanyCode, "'", "''") + "'")
 
             ' Here zero exclusion tests the combined stock and direct totals after grouping. A
             ' category is dropped only when every summed pair is 0, including pairs where the two
@@ -414,13 +414,13 @@ Partial Module ProductProfitSql
                 Case Else
                     strSQL.AppendLine(" RITU DESC")
             End Select
-            exCode = SessionContext.gcnnMain.ExecuteAdapter(strSQL.ToString(), PO_ds, "")
+            exCode = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString(), PO_ds, "")
             ' Both failure messages are the same as in GetData_Bnr, so a caller cannot tell which
             ' routine failed from the message text alone.
             If exCode < 0 Then
                 PO_ErrMsg = ("商品損益一覧ワークの読み込みに失敗しました（商品分類別）")
                 Exit Try
-            ElseIf exCode = CommonDefinitions.Com01Err.Inv Then
+            ElseIf exCode = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "該当するデータはありませんでした"
                 Exit Try
             End If

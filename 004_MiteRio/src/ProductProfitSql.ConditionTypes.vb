@@ -49,7 +49,7 @@ Partial Module ProductProfitSql
         Dim VoucherKind As ReportKind
         Dim DisplayMode As ProductProfitSql.DisplayMode        ' 2019/03/04 TYPE 変更「帳票出力タイプ」    String → ProductProfitSql.DisplayMode
         Dim ZaiChokuFl As ZaiChoku  '2019/03/04 ADD     「在庫直送フラグ」
-        Dim KikanFrZen As String    ' 2018/09/26 VACS02-1891【直接修正】期間前以外の出力に対応する
+        Dim KikanFrZen As String    ' 2018/09/26 期間前以外の出力に対応する
         Dim KikanFr As String
         Dim KikanTo As String
         Dim ProductCodeFrom As String
@@ -65,7 +65,7 @@ Partial Module ProductProfitSql
         Dim JogaiZero As Boolean
         Dim Sort As ProductProfitSql.Sort   ' 2019/03/04 TYPE 変更「ソート順」          Integer → ProductProfitSql.Sort
         Dim Reyout As Reyout        ' 2019/03/04 TYPE 変更      「帳票タイプ定数」  Integer → ProductProfitSql.Reyout
-        Dim ProductBannerNo As Integer     ' 2018/12/11 VACS02-3688【直接修正】印字順No0の商品分類が求める場所に印字されない
+        Dim ProductBannerNo As Integer     ' 2018/12/11 印字順No0の商品分類が求める場所に印字されない
 
         ''' <summary>
         ''' A New Joken leaves ZaiChokuFl at 0, which matches no ZaiChoku member, and leaves strings

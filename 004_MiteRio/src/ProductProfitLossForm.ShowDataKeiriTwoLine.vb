@@ -1,10 +1,10 @@
 Imports System.Windows.Forms
-Imports MiteRio.ProductConstants
+Imports MiteRio.FK01
 Imports MiteRio.ProductProfitSql
 Imports MiteRio.SpdComm
 
 Partial Public Class ProductProfitLossForm
-	Inherits BaseReportForm
+	Inherits FRM_COM01_001
 
 	Private Function ShowDataKeiri_2Line() As Integer
 		Dim strMSG As String = ""

@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports FarPoint.Win.Spread
 Partial Public Class ProductProfitLossForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     Private m_prtJoken As New System.Text.StringBuilder
 

@@ -9,7 +9,7 @@ Imports FarPoint.Win.Spread.CellType
 Partial Public Class ProductProfitLossForm
 
 
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 #Region " 定数定義 "
 

@@ -40,15 +40,15 @@ Partial Module ProductProfitSql
             m_strSQL.AppendLine(" WHERE")
             ' The terminal filter sits inside the subquery, so only this terminal's rows can pick
             ' up a sum. All other rows fall to the ISNULL default.
-            m_strSQL.AppendLine(" WLZ21_SONEKI.TANID = '" & FncSqlStr(SessionContext.gstrTanmatu) & "' AND")
-            m_strSQL.AppendLine(" R31.KAISYA_CD ='" & FncSqlStr(SessionContext.CompanyCode) & "' AND")
+            m_strSQL.AppendLine(" WLZ21_SONEKI.TANID = '" & FncSqlStr(FK01.gstrTanmatu) & "' AND")
+            m_strSQL.AppendLine(" R31.KAISYA_CD ='" & FncSqlStr(FK01.CompanyCode) & "' AND")
             m_strSQL.AppendLine(" R31.KAISYA_CD = WLZ21_SONEKI.KAISYA_CD AND")
             m_strSQL.AppendLine(" R31.HIN_CD = WLZ21_SONEKI.HIN_CD AND")
             m_strSQL.AppendLine(" R31.SOUKO_CD = WLZ21_SONEKI.SOUKO_CD AND ")
             ' The balance date field follows the session's stock basis: INOUT_YMD for HaitYmd,
             ' otherwise DEN_YMD. All balance functions must use the same basis or opening and
             ' closing figures will not match.
-            If SessionContext.gunyZAIKO_KJN = AppDefinitions.genmZaikoKjn.HaitYmd Then
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 ' Movements dated after the row's ST_KAZN_YMD and on or before KikanFrZen are
                 ' counted. The start is exclusive and the end inclusive, and both are compared as
                 ' stored values.
@@ -64,7 +64,7 @@ Partial Module ProductProfitSql
             m_strSQL.AppendLine(" GROUP BY R31.KAISYA_CD,R31.HIN_CD),0)")
 
             ' A True result from RunSql is handled as failure.
-            If SessionContext.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
+            If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
                 PO_ErrMsg = "商品損益ワーク残高金額(計算用)の更新に失敗しました。"
                 GoTo Bye_King
             End If
@@ -112,12 +112,12 @@ Bye_King:
             m_strSQL.AppendLine(" FROM")
             m_strSQL.AppendLine(" R31_SOUKO_HIN AS R31")
             m_strSQL.AppendLine(" WHERE")
-            m_strSQL.AppendLine(" WLZ21_SONEKI.TANID = '" & FncSqlStr(SessionContext.gstrTanmatu) & "' AND")
-            m_strSQL.AppendLine(" R31.KAISYA_CD ='" & FncSqlStr(SessionContext.CompanyCode) & "' AND")
+            m_strSQL.AppendLine(" WLZ21_SONEKI.TANID = '" & FncSqlStr(FK01.gstrTanmatu) & "' AND")
+            m_strSQL.AppendLine(" R31.KAISYA_CD ='" & FncSqlStr(FK01.CompanyCode) & "' AND")
             m_strSQL.AppendLine(" R31.KAISYA_CD = WLZ21_SONEKI.KAISYA_CD AND")
             m_strSQL.AppendLine(" R31.HIN_CD = WLZ21_SONEKI.HIN_CD AND")
             m_strSQL.AppendLine(" R31.SOUKO_CD = WLZ21_SONEKI.SOUKO_CD AND ")
-            If SessionContext.gunyZAIKO_KJN = AppDefinitions.genmZaikoKjn.HaitYmd Then
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 ' The window ends at KikanTo here, so this is the closing balance. The ZenRui
                 ' functions stop at KikanFrZen instead.
                 m_strSQL.AppendLine(" R31.INOUT_YMD > WLZ21_SONEKI.ST_KAZN_YMD AND")
@@ -129,7 +129,7 @@ Bye_King:
 
             m_strSQL.AppendLine(" GROUP BY R31.KAISYA_CD,R31.HIN_CD),0)")
 
-            If SessionContext.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
+            If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
                 PO_ErrMsg = "商品損益ワーク残高数量(計算用)の更新に失敗しました。"
                 GoTo Bye_King
             End If
@@ -175,12 +175,12 @@ Bye_King:
             m_strSQL.AppendLine(" FROM")
             m_strSQL.AppendLine(" R31_SOUKO_HIN AS R31")
             m_strSQL.AppendLine(" WHERE")
-            m_strSQL.AppendLine(" WLZ21_SONEKI.TANID = '" & FncSqlStr(SessionContext.gstrTanmatu) & "' AND")
-            m_strSQL.AppendLine(" R31.KAISYA_CD ='" & FncSqlStr(SessionContext.CompanyCode) & "' AND")
+            m_strSQL.AppendLine(" WLZ21_SONEKI.TANID = '" & FncSqlStr(FK01.gstrTanmatu) & "' AND")
+            m_strSQL.AppendLine(" R31.KAISYA_CD ='" & FncSqlStr(FK01.CompanyCode) & "' AND")
             m_strSQL.AppendLine(" R31.KAISYA_CD = WLZ21_SONEKI.KAISYA_CD AND")
             m_strSQL.AppendLine(" R31.HIN_CD = WLZ21_SONEKI.HIN_CD AND")
             m_strSQL.AppendLine(" R31.SOUKO_CD = WLZ21_SONEKI.SOUKO_CD AND ")
-            If SessionContext.gunyZAIKO_KJN = AppDefinitions.genmZaikoKjn.HaitYmd Then
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 m_strSQL.AppendLine(" R31.INOUT_YMD > WLZ21_SONEKI.ST_KAZN_YMD AND")
                 m_strSQL.AppendLine(" R31.INOUT_YMD <= '" & FncSqlStr(MDL_LZ21_Main.m_Joken.KikanTo) & "'")
             Else
@@ -190,7 +190,7 @@ Bye_King:
 
             m_strSQL.AppendLine(" GROUP BY R31.KAISYA_CD,R31.HIN_CD),0)")
 
-            If SessionContext.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
+            If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
                 PO_ErrMsg = "商品損益ワーク残高金額(計算用)の更新に失敗しました。"
                 GoTo Bye_King
             End If
@@ -231,15 +231,15 @@ Bye_King:
             m_strSQL.AppendLine(" SET")
             m_strSQL.AppendLine(" ZEN_ZAN_KIN_IDOU = 0")
             m_strSQL.AppendLine(" WHERE")
-            m_strSQL.AppendLine(" TANID = '" & FncSqlStr(SessionContext.gstrTanmatu) & "'" & " AND")
+            m_strSQL.AppendLine(" TANID = '" & FncSqlStr(FK01.gstrTanmatu) & "'" & " AND")
             ' Reads ZEN_ZAN_SUR_KEI as it stands when this runs, so the opening quantity must
             ' already be set for the current run. Otherwise amounts are cleared on stale
             ' quantities.
             m_strSQL.AppendLine(" ZEN_ZAN_SUR_KEI = 0  AND")
-            m_strSQL.AppendLine(" KAISYA_CD ='" & FncSqlStr(SessionContext.CompanyCode) & "'")
+            m_strSQL.AppendLine(" KAISYA_CD ='" & FncSqlStr(FK01.CompanyCode) & "'")
 
 
-            If SessionContext.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
+            If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
                 PO_ErrMsg = "商品損益ワーク残高金額(計算用)の更新に失敗しました。"
                 GoTo Bye_King
             End If
@@ -280,14 +280,14 @@ Bye_King:
             m_strSQL.AppendLine(" SET")
             m_strSQL.AppendLine(" KON_ZAN_KIN_IDOU = 0")
             m_strSQL.AppendLine(" WHERE")
-            m_strSQL.AppendLine(" TANID = '" & FncSqlStr(SessionContext.gstrTanmatu) & "'" & " AND")
+            m_strSQL.AppendLine(" TANID = '" & FncSqlStr(FK01.gstrTanmatu) & "'" & " AND")
             ' Reads KON_ZAN_SUR_KEI as it stands, so the closing quantity must be filled before
             ' this runs.
             m_strSQL.AppendLine(" KON_ZAN_SUR_KEI = 0  AND")
-            m_strSQL.AppendLine(" KAISYA_CD ='" & FncSqlStr(SessionContext.CompanyCode) & "'")
+            m_strSQL.AppendLine(" KAISYA_CD ='" & FncSqlStr(FK01.CompanyCode) & "'")
 
 
-            If SessionContext.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
+            If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
                 PO_ErrMsg = "商品損益ワーク残高金額(計算用)の更新に失敗しました。"
                 GoTo Bye_King
             End If
@@ -378,14 +378,14 @@ Bye_King:
                 Else
                     m_strSQL.AppendLine(" WK.DATA_FL='5' AND ZAICHOKU_FL= '" & 2 & "' AND")
                 End If
-                m_strSQL.AppendLine(" WK.TANID = '" & FncSqlStr(SessionContext.gstrTanmatu) & "' AND")
-                m_strSQL.AppendLine(" WK.KAISYA_CD = '" & FncSqlStr(SessionContext.CompanyCode) & "'")
+                m_strSQL.AppendLine(" WK.TANID = '" & FncSqlStr(FK01.gstrTanmatu) & "' AND")
+                m_strSQL.AppendLine(" WK.KAISYA_CD = '" & FncSqlStr(FK01.CompanyCode) & "'")
                 m_strSQL.AppendLine("  AND WK.HIN_CD=URI_DATA.HIN_CD")
 
 
                 ' A True result from RunSql is handled as failure. The loop stops there, and
                 ' passes already run are not undone here.
-                If SessionContext.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
+                If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
                     PO_ErrMsg = "商品損益ワーク売上数量の更新に失敗しました。"
                     ' Leaves intRtn at -255 so the caller sees failure along with PO_ErrMsg.
                     GoTo Bye_King
@@ -459,12 +459,12 @@ Bye_King:
                 Else
                     m_strSQL.AppendLine(" WK.DATA_FL='5' AND ZAICHOKU_FL= '" & 2 & "' AND")
                 End If
-                m_strSQL.AppendLine(" WK.TANID = '" & FncSqlStr(SessionContext.gstrTanmatu) & "' AND")
-                m_strSQL.AppendLine(" WK.KAISYA_CD = '" & FncSqlStr(SessionContext.CompanyCode) & "'")
+                m_strSQL.AppendLine(" WK.TANID = '" & FncSqlStr(FK01.gstrTanmatu) & "' AND")
+                m_strSQL.AppendLine(" WK.KAISYA_CD = '" & FncSqlStr(FK01.CompanyCode) & "'")
                 m_strSQL.AppendLine("  AND WK.HIN_CD=URI_DATA.HIN_CD")
 
 
-                If SessionContext.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
+                If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
                     PO_ErrMsg = "商品損益ワーク売上金額の更新に失敗しました。"
                     GoTo Bye_King
                 End If
@@ -547,12 +547,12 @@ Bye_King:
                     ' ZAICHOKU_FL '2'.
                     m_strSQL.AppendLine(" WK.DATA_FL='1' AND ZAICHOKU_FL= '" & 2 & "' AND")
                 End If
-                m_strSQL.AppendLine(" WK.TANID = '" & FncSqlStr(SessionContext.gstrTanmatu) & "' AND")
-                m_strSQL.AppendLine(" WK.KAISYA_CD = '" & FncSqlStr(SessionContext.CompanyCode) & "'")
+                m_strSQL.AppendLine(" WK.TANID = '" & FncSqlStr(FK01.gstrTanmatu) & "' AND")
+                m_strSQL.AppendLine(" WK.KAISYA_CD = '" & FncSqlStr(FK01.CompanyCode) & "'")
                 m_strSQL.AppendLine("  AND WK.HIN_CD=SIR_DATA.HIN_CD")
 
 
-                If SessionContext.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
+                If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
                     PO_ErrMsg = "商品損益ワーク仕入数量の更新に失敗しました。"
                     GoTo Bye_King
                 End If
@@ -626,12 +626,12 @@ Bye_King:
                 Else
                     m_strSQL.AppendLine(" WK.DATA_FL='1' AND ZAICHOKU_FL= '" & 2 & "' AND")
                 End If
-                m_strSQL.AppendLine(" WK.TANID = '" & FncSqlStr(SessionContext.gstrTanmatu) & "' AND")
-                m_strSQL.AppendLine(" WK.KAISYA_CD = '" & FncSqlStr(SessionContext.CompanyCode) & "'")
+                m_strSQL.AppendLine(" WK.TANID = '" & FncSqlStr(FK01.gstrTanmatu) & "' AND")
+                m_strSQL.AppendLine(" WK.KAISYA_CD = '" & FncSqlStr(FK01.CompanyCode) & "'")
                 m_strSQL.AppendLine("  AND WK.HIN_CD=SIR_DATA.HIN_CD")
 
 
-                If SessionContext.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
+                If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
                     PO_ErrMsg = "商品損益ワーク仕入金額の更新に失敗しました。"
                     GoTo Bye_King
                 End If

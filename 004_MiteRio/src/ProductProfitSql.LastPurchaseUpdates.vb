@@ -194,7 +194,7 @@ Partial Module ProductProfitSql
             ' CalcTnk derives the price from the line amount over the quantity; otherwise the
             ' stored unit price is used. In both modes TAX_PROC_FL 2 picks the tax-excluded
             ' column.
-            If gunyCALC_LAST_SIR_TNK = AppDefinitions.genmCalcLastSirTnk.CalcTnk Then
+            If gunyCALC_LAST_SIR_TNK = FKDef.genmCalcLastSirTnk.CalcTnk Then
                 SQLStr.AppendLine(" CASE SH.TAX_PROC_FL  ")
                 SQLStr.AppendLine(" WHEN 2 THEN  ")
                 ' NULLIF turns a zero quantity into NULL, so the division gives NULL instead of an
@@ -595,7 +595,7 @@ Partial Module ProductProfitSql
             SQLStr.AppendLine("UPDATE WLZ21_SONEKI SET")
             SQLStr.AppendLine(" LSR_TANKA_TO = ")
 
-            If gunyCALC_LAST_SIR_TNK = AppDefinitions.genmCalcLastSirTnk.CalcTnk Then
+            If gunyCALC_LAST_SIR_TNK = FKDef.genmCalcLastSirTnk.CalcTnk Then
                 SQLStr.AppendLine(" CASE SH.TAX_PROC_FL  ")
                 SQLStr.AppendLine(" WHEN 2 THEN  ")
                 SQLStr.AppendLine(" ISNULL(SB.ZEIOFF / NULLIF(SB.SUR,0) ,0) ")

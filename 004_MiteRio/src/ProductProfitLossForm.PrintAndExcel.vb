@@ -3,7 +3,7 @@ Imports AdvanceSoftware.VBReport8
 
 
 Partial Public Class ProductProfitLossForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     Protected Overrides Sub SubF10Syori()
 
@@ -252,7 +252,7 @@ Partial Public Class ProductProfitLossForm
 
             ' These two values are also passed to the workbook macro in SubF11Syori, so that macro
             ' call must come after this function.
-            m_Design_StartRow = 9     '明細開始行
+            m_Design_StartRow = C_DSN_START_ROW     '明細開始行
             m_Design_PageRow = C_DSN_PAGEROW        '1ページの行数
 
             ' Index 6 picks the product sheets and every other index picks the category sheets.
@@ -261,26 +261,26 @@ Partial Public Class ProductProfitLossForm
             ' 6. The index test there must stay in step with this one.
             If AggregationCombo.SelectedIndex = 6 Then
                 'レイアウト設定  棚卸在庫評価（棚卸だけは帳票として表示できるので判定が違う）
-                If m_Joken.Reyout = 0 Then
+                If m_Joken.Reyout = ProductProfitSql.Reyout.Keiri Then
                     '1行レイアウト
                     If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.Choku Then
                         'デザイン選択  1行
-                        m_Design_Rows = 1
+                        m_Design_Rows = C_DSN_ROWS
                         m_Design_ShtNm = C_XLS_SHEET_NM_HIN_CHOKU
-                        m_Design_Cols = 12
+                        m_Design_Cols = C_DSN_COLS_HIN_CHOKU
 
                     Else
                         If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.TowLine Then
                             'デザイン選択  2行
-                            m_Design_Rows = 2
+                            m_Design_Rows = C_DSN_ROWS_2
                             m_Design_ShtNm = C_XLS_SHEET_NM_HIN_2
-                            m_Design_Cols = 21
+                            m_Design_Cols = C_DSN_COLS_HIN_2
 
                         Else
                             'デザイン選択  1行
-                            m_Design_Rows = 1
+                            m_Design_Rows = C_DSN_ROWS
                             m_Design_ShtNm = C_XLS_SHEET_NM_HIN
-                            m_Design_Cols = 18
+                            m_Design_Cols = C_DSN_COLS_HIN
 
                         End If
                     End If
@@ -290,21 +290,21 @@ Partial Public Class ProductProfitLossForm
                     '2行(端数改行あり)
                     If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.Choku Then
                         'デザイン選択  1行
-                        m_Design_Rows = 1
+                        m_Design_Rows = C_DSN_ROWS
                         m_Design_ShtNm = C_XLS_SHEET_NM_HIN_EIGYO_CHOKU
-                        m_Design_Cols = 12
+                        m_Design_Cols = C_DSN_COLS_HIN_EIGYO_CHOKU
                     Else
                         If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.TowLine Then
                             'デザイン選択  2行
-                            m_Design_Rows = 2
+                            m_Design_Rows = C_DSN_ROWS_2
                             m_Design_ShtNm = C_XLS_SHEET_NM_HIN_EIGYO_2
-                            m_Design_Cols = 21
+                            m_Design_Cols = C_DSN_COLS_HIN_EIGYO_2
 
                         Else
                             'デザイン選択  1行
-                            m_Design_Rows = 1
+                            m_Design_Rows = C_DSN_ROWS
                             m_Design_ShtNm = C_XLS_SHEET_NM_HIN_EIGYO
-                            m_Design_Cols = 18
+                            m_Design_Cols = C_DSN_COLS_HIN_EIGYO
 
                         End If
                     End If
@@ -313,26 +313,26 @@ Partial Public Class ProductProfitLossForm
             Else
                 ' As above, Reyout 0 selects the plain sheets and any other value selects the
                 ' EIGYO sheets. m_Design_Rows is 2 only for TowLine.
-                If m_Joken.Reyout = 0 Then
+                If m_Joken.Reyout = ProductProfitSql.Reyout.Keiri Then
                     '1行レイアウト
                     If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.Choku Then
                         'デザイン選択  1行
-                        m_Design_Rows = 1
+                        m_Design_Rows = C_DSN_ROWS
                         m_Design_ShtNm = C_XLS_SHEET_NM_BNR_CHOKU
-                        m_Design_Cols = 11
+                        m_Design_Cols = C_DSN_COLS_BNR_CHOKU
 
                     Else
                         If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.TowLine Then
                             'デザイン選択  2行
-                            m_Design_Rows = 2
+                            m_Design_Rows = C_DSN_ROWS_2
                             m_Design_ShtNm = C_XLS_SHEET_NM_BNR_2
-                            m_Design_Cols = 20
+                            m_Design_Cols = C_DSN_COLS_BNR_2
 
                         Else
                             'デザイン選択  1行
-                            m_Design_Rows = 1
+                            m_Design_Rows = C_DSN_ROWS
                             m_Design_ShtNm = C_XLS_SHEET_NM_BNR
-                            m_Design_Cols = 17
+                            m_Design_Cols = C_DSN_COLS_BNR
 
                         End If
                     End If
@@ -342,21 +342,21 @@ Partial Public Class ProductProfitLossForm
                     '2行(端数改行あり)
                     If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.Choku Then
                         'デザイン選択  1行
-                        m_Design_Rows = 1
+                        m_Design_Rows = C_DSN_ROWS
                         m_Design_ShtNm = C_XLS_SHEET_NM_BNR_EIGYO_CHOKU
-                        m_Design_Cols = 11
+                        m_Design_Cols = C_DSN_COLS_BNR_EIGYO_CHOKU
                     Else
                         If m_Joken.DisplayMode = ProductProfitSql.DisplayMode.TowLine Then
                             'デザイン選択  2行
-                            m_Design_Rows = 2
+                            m_Design_Rows = C_DSN_ROWS_2
                             m_Design_ShtNm = C_XLS_SHEET_NM_BNR_EIGYO_2
-                            m_Design_Cols = 20
+                            m_Design_Cols = C_DSN_COLS_BNR_EIGYO_2
 
                         Else
                             'デザイン選択  1行
-                            m_Design_Rows = 1
+                            m_Design_Rows = C_DSN_ROWS
                             m_Design_ShtNm = C_XLS_SHEET_NM_BNR_EIGYO
-                            m_Design_Cols = 17
+                            m_Design_Cols = C_DSN_COLS_BNR_EIGYO
 
                         End If
                     End If
@@ -432,7 +432,7 @@ Partial Public Class ProductProfitLossForm
             ReportMain.Cell("**帳票種類", 0, 0).Value = Me.AggregationCombo.Text
 
             '並び順を格納
-            If m_Joken.Sort = 0 Then
+            If m_Joken.Sort = ProductProfitSql.Sort.ByCode Then
                 ' Sort 0 is code order. Any value other than SonekiKin falls through to the 利益率
                 ' label.
                 ReportMain.Cell("**並び順", 0, 0).Value = "並び順：ｺｰﾄﾞ順"

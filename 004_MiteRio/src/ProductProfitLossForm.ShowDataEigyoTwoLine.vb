@@ -1,7 +1,7 @@
 Imports MiteRio.ProductProfitSql
 
 Partial Public Class ProductProfitLossForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     ''-------------------------------------------------------------------------------
     ''　機能：商品帳票共通合計の計算と印字実行(２行)
@@ -39,27 +39,27 @@ Partial Public Class ProductProfitLossForm
             ' A ReportKind not listed here keeps the header text the template already has.
             Select Case v_Tyohyo
                 Case ReportKind.Banner1
-                    w_sheet001.ColumnHeader.Cells(0, 0).Text = ProductConstants.gstrHIN_BNR1 & "コード"
-                    w_sheet001.ColumnHeader.Cells(0, 1).Text = ProductConstants.gstrHIN_BNR1 & "名"
+                    w_sheet001.ColumnHeader.Cells(0, 0).Text = FK01.gstrHIN_BNR1 & "コード"
+                    w_sheet001.ColumnHeader.Cells(0, 1).Text = FK01.gstrHIN_BNR1 & "名"
                 Case ReportKind.Banner2
-                    w_sheet001.ColumnHeader.Cells(0, 0).Text = ProductConstants.gstrHIN_BNR2 & "コード"
-                    w_sheet001.ColumnHeader.Cells(0, 1).Text = ProductConstants.gstrHIN_BNR2 & "名"
+                    w_sheet001.ColumnHeader.Cells(0, 0).Text = FK01.gstrHIN_BNR2 & "コード"
+                    w_sheet001.ColumnHeader.Cells(0, 1).Text = FK01.gstrHIN_BNR2 & "名"
 
                 Case ReportKind.Banner3
-                    w_sheet001.ColumnHeader.Cells(0, 0).Text = ProductConstants.gstrHIN_BNR3 & "コード"
-                    w_sheet001.ColumnHeader.Cells(0, 1).Text = ProductConstants.gstrHIN_BNR3 & "名"
+                    w_sheet001.ColumnHeader.Cells(0, 0).Text = FK01.gstrHIN_BNR3 & "コード"
+                    w_sheet001.ColumnHeader.Cells(0, 1).Text = FK01.gstrHIN_BNR3 & "名"
 
                 Case ReportKind.Banner4
-                    w_sheet001.ColumnHeader.Cells(0, 0).Text = ProductConstants.gstrHIN_BNR4 & "コード"
-                    w_sheet001.ColumnHeader.Cells(0, 1).Text = ProductConstants.gstrHIN_BNR4 & "名"
+                    w_sheet001.ColumnHeader.Cells(0, 0).Text = FK01.gstrHIN_BNR4 & "コード"
+                    w_sheet001.ColumnHeader.Cells(0, 1).Text = FK01.gstrHIN_BNR4 & "名"
 
                 Case ReportKind.Banner5
-                    w_sheet001.ColumnHeader.Cells(0, 0).Text = ProductConstants.gstrHIN_BNR5 & "コード"
-                    w_sheet001.ColumnHeader.Cells(0, 1).Text = ProductConstants.gstrHIN_BNR5 & "名"
+                    w_sheet001.ColumnHeader.Cells(0, 0).Text = FK01.gstrHIN_BNR5 & "コード"
+                    w_sheet001.ColumnHeader.Cells(0, 1).Text = FK01.gstrHIN_BNR5 & "名"
 
                 Case ReportKind.Banner6
-                    w_sheet001.ColumnHeader.Cells(0, 0).Text = ProductConstants.gstrHIN_BNR6 & "コード"
-                    w_sheet001.ColumnHeader.Cells(0, 1).Text = ProductConstants.gstrHIN_BNR6 & "名"
+                    w_sheet001.ColumnHeader.Cells(0, 0).Text = FK01.gstrHIN_BNR6 & "コード"
+                    w_sheet001.ColumnHeader.Cells(0, 1).Text = FK01.gstrHIN_BNR6 & "名"
 
                 Case ReportKind.Product
                     w_sheet001.ColumnHeader.Cells(0, 0).Text = "商品コード"
@@ -162,7 +162,7 @@ Partial Public Class ProductProfitLossForm
                         ''''''-----------------------------------------------------
 
                         If i Mod 2 = 1 Then '偶数
-                            w_sheet.Cells(gyo, 0, gyo, w_sheet.ColumnCount - 1).BackColor = ProductConstants.gcolorLightBlue
+                            w_sheet.Cells(gyo, 0, gyo, w_sheet.ColumnCount - 1).BackColor = FK01.gcolorLightBlue
                         End If
 
                         If x = 0 Then
@@ -284,8 +284,8 @@ Partial Public Class ProductProfitLossForm
 
                         ' The total colours are set after all detail rows, so they override any
                         ' light blue banding on these rows.
-                        w_sheet.Cells(w_sheet.RowCount - 3, 0, w_sheet.RowCount - 1, w_sheet.ColumnCount - 1).BackColor = ProductConstants.gcolorGokeiBack
-                        w_sheet.Cells(w_sheet.RowCount - 3, 0, w_sheet.RowCount - 1, w_sheet.ColumnCount - 1).ForeColor = ProductConstants.gcolorGokeiFore
+                        w_sheet.Cells(w_sheet.RowCount - 3, 0, w_sheet.RowCount - 1, w_sheet.ColumnCount - 1).BackColor = FK01.gcolorGokeiBack
+                        w_sheet.Cells(w_sheet.RowCount - 3, 0, w_sheet.RowCount - 1, w_sheet.ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
                     End If
                     w_sheet = Nothing
                 Next

@@ -4,7 +4,7 @@ Imports MiteRio.MDL_LZ21_Main
 Imports MiteRio.ProductProfitSql
 
 Partial Public Class ProductProfitLossForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 
 #Region "共通定数/変数"
@@ -243,7 +243,7 @@ Partial Public Class ProductProfitLossForm
     ''' <returns>実行結果</returns>
     ''' <remarks></remarks>
     Private Function ReadPgHandle(ByVal PI_PgId As String, ByRef PO_ErrMsg As String) As Integer
-        Dim rtn As CommonDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
         Dim cnt As Integer = -255
@@ -274,7 +274,7 @@ Partial Public Class ProductProfitLossForm
                 Exit Try
             End If
             ' The result is 15 when no row matches, 0 when a row exists and -255 on any failure.
-            If rtn = CommonDefinitions.Com01Err.Inv Then
+            If rtn = Com01Def.Com01Err.Inv Then
                 '対象データがない場合
                 cnt = 15
                 Exit Try
@@ -329,22 +329,16 @@ Partial Public Class ProductProfitLossForm
                 .Sheets(1).RowHeader.Visible = False
 
                 '名前付きスタイルを追加
-                Dim intRtn1 As Integer = SpdComm.AddNamedStyle_Text(spdMain, C_STYLENAME_TEXT, strRec, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Left, FarPoint.Win.Spread.CellVerticalAlignment.Center)
-                If intRtn1 <> 0 Then Exit Try
-                Dim intRtn2 As Integer = SpdComm.AddNamedStyle_Text(spdMain, C_STYLENAME_TEXT_RIGHT, strRec, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center)
-                If intRtn2 <> 0 Then Exit Try
+                If SpdComm.AddNamedStyle_Text(spdMain, C_STYLENAME_TEXT, strRec, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Left, FarPoint.Win.Spread.CellVerticalAlignment.Center) <> 0 Then Exit Try
+                If SpdComm.AddNamedStyle_Text(spdMain, C_STYLENAME_TEXT_RIGHT, strRec, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center) <> 0 Then Exit Try
                 ' The quantity styles take their decimal places from the global display digits and
                 ' allow ±9999999.
-                Dim intRtn3 As Integer = SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, strRec, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional)
-                If intRtn3 <> 0 Then Exit Try
-                Dim intRtn4 As Integer = SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_JUR, gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, strRec, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional)
-                If intRtn4 <> 0 Then Exit Try
+                If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, strRec, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then Exit Try
+                If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_JUR, gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, strRec, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then Exit Try
                 ' Currency allows up to 14 digits with no decimals. The styRitu style below uses
                 ' the same range with one decimal.
-                Dim intRtn5 As Integer = SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_CURRENCY, 0, -99999999999999, 99999999999999, True, strRec, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional)
-                If intRtn5 <> 0 Then Exit Try
-                Dim intRtn6 As Integer = SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_RITU, 1, -99999999999999, 99999999999999, True, strRec, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional)
-                If intRtn6 <> 0 Then Exit Try
+                If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_CURRENCY, 0, -99999999999999, 99999999999999, True, strRec, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then Exit Try
+                If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_RITU, 1, -99999999999999, 99999999999999, True, strRec, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then Exit Try
 
             End With
 

@@ -4,7 +4,7 @@ Imports MiteRio.ProductProfitSql
 Imports MiteRio.MDL_LZ21_Main
 
 Partial Public Class ProductProfitLossForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Values are fixed explicitly, so code that stores or compares them as integers keeps working
@@ -79,7 +79,7 @@ Partial Public Class ProductProfitLossForm
         KaiPage = False
 
         ' When neither filter is on, the cell shows only this label.
-        Dim msg4 As String = "抜粋条件："
+        Dim strJoken As String = "抜粋条件："
 
         '改ページのタイミングは 次の条件のいずれか一つ
         'A.１ページに出力する分類別の行数を超える場合
@@ -126,17 +126,17 @@ Partial Public Class ProductProfitLossForm
                 If m_Joken.Ritubasui Then
                     If m_Joken.Ritubasui Then
                         If m_Joken.RituSwitch = RituSwitch.Over Then
-                            msg4 &= "[利益率 " & CStr(m_Joken.Ritu) & "％以上を出力] "
+                            strJoken &= "[利益率 " & CStr(m_Joken.Ritu) & "％以上を出力] "
                         Else
-                            msg4 &= "[利益率 " & CStr(m_Joken.Ritu) & "％以下を出力] "
+                            strJoken &= "[利益率 " & CStr(m_Joken.Ritu) & "％以下を出力] "
                         End If
                     End If
                 End If
 
                 If m_Joken.JogaiZero Then
-                    msg4 &= "[全て0除外]"
+                    strJoken &= "[全て0除外]"
                 End If
-                .Cell("**抜粋条件").Value = msg4
+                .Cell("**抜粋条件").Value = strJoken
 
                 .Cell("**表示").Value = "表示：" & DisplayCombo.Text
 

@@ -1,5 +1,5 @@
 Partial Public Class ProductProfitLossForm
-    Inherits ReportBaseForm
+    Inherits FRM_COM01_001
 
     '**************************************************************
     '* 処理名    : PrintProfitLossData
@@ -10,7 +10,7 @@ Partial Public Class ProductProfitLossForm
     '**************************************************************
     Private Function PrintProfitLossData(ByVal PI_ForExcel As Boolean) As Integer
         Dim strErrMsg As String = "" '処理結果
-        Dim TorR As Integer '印刷中止フラグ
+        Dim intRet As Integer '印刷中止フラグ
         Dim dt As DataTable
         ' This is an offset from the template's named cell, passed as the row argument of Cell. It
         ' is not a sheet row number.
@@ -20,7 +20,7 @@ Partial Public Class ProductProfitLossForm
 
         ' Stays -255 unless every step below finishes; each Exit Try, a cancel and any exception
         ' all return it, and only reaching the end of the With block sets 0.
-        TorR = -255 '戻り値に中断をセット
+        intRet = -255 '戻り値に中断をセット
 
         '印刷開始
         Try
@@ -31,7 +31,7 @@ Partial Public Class ProductProfitLossForm
 
                 ' The template is opened from the session's Excel directory. The file name must be
                 ' set before Report.Start.
-                .FileName = SessionContext.gstrXlsDirNm + "\" + m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm + "\" + m_ExcelTemplateNm
                 'レポート オブジェクトの開始
                 .Report.Start("商品損益一覧表")
                 'Excel ファイルの作成開始
@@ -42,7 +42,7 @@ Partial Public Class ProductProfitLossForm
                 .Page.Repeat(1, m_Design_PageRow)
 
                 '会社名（ダミーヘッダーセル）
-                .Cell("**会社").Value = "会社：[" + SessionContext.CompanyCode + "] " + SessionContext.gstrKaiRyk
+                .Cell("**会社").Value = "会社：[" + FK01.CompanyCode + "] " + FK01.gstrKaiRyk
                 '出力帳票指定
                 .Cell("**帳票種類").Value = AggregationCombo.Text
 
@@ -89,23 +89,23 @@ Partial Public Class ProductProfitLossForm
                 '帳票指定に従いヘッダ項目を制御
                 Select Case m_Joken.VoucherKind
                     Case ProductProfitSql.ReportKind.Banner1
-                        .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = SessionContext.gstrHIN_BNR1 + "ｺｰﾄﾞ"
-                        .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = SessionContext.gstrHIN_BNR1 + "名"
+                        .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR1 + "ｺｰﾄﾞ"
+                        .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR1 + "名"
                     Case ProductProfitSql.ReportKind.Banner2
-                        .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = SessionContext.gstrHIN_BNR2 + "ｺｰﾄﾞ"
-                        .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = SessionContext.gstrHIN_BNR2 + "名"
+                        .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR2 + "ｺｰﾄﾞ"
+                        .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR2 + "名"
                     Case ProductProfitSql.ReportKind.Banner3
-                        .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = SessionContext.gstrHIN_BNR3 + "ｺｰﾄﾞ"
-                        .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = SessionContext.gstrHIN_BNR3 + "名"
+                        .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR3 + "ｺｰﾄﾞ"
+                        .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR3 + "名"
                     Case ProductProfitSql.ReportKind.Banner4
-                        .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = SessionContext.gstrHIN_BNR4 + "ｺｰﾄﾞ"
-                        .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = SessionContext.gstrHIN_BNR4 + "名"
+                        .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR4 + "ｺｰﾄﾞ"
+                        .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR4 + "名"
                     Case ProductProfitSql.ReportKind.Banner5
-                        .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = SessionContext.gstrHIN_BNR5 + "ｺｰﾄﾞ"
-                        .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = SessionContext.gstrHIN_BNR5 + "名"
+                        .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR5 + "ｺｰﾄﾞ"
+                        .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR5 + "名"
                     Case ProductProfitSql.ReportKind.Banner6
-                        .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = SessionContext.gstrHIN_BNR5 + "ｺｰﾄﾞ"
-                        .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = SessionContext.gstrHIN_BNR5 + "名"
+                        .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR5 + "ｺｰﾄﾞ"
+                        .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR5 + "名"
                     Case ProductProfitSql.ReportKind.Product
                         .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = "商品ｺｰﾄﾞ"
                         .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = "商品略名"
@@ -135,31 +135,31 @@ Partial Public Class ProductProfitLossForm
                     ' Formats are set on every item before its values are written. Quantities use
                     ' the session's decimal format and amounts use whole numbers with grouping.
                     ' The margin cells get no format here.
-                    .Cell("**前月在庫数量在庫分", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                    .Cell("**前月在庫数量在庫分", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                     .Cell("**前月在庫金額在庫分", 0, nowRowIndex).Attr.Format = "#,##0"
-                    .Cell("**入出庫数量在庫分", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                    .Cell("**入出庫数量在庫分", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                     .Cell("**入出庫金額在庫分", 0, nowRowIndex).Attr.Format = "#,##0"
-                    .Cell("**当月在庫数量在庫分", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                    .Cell("**当月在庫数量在庫分", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                     .Cell("**当月在庫金額在庫分", 0, nowRowIndex).Attr.Format = "#,##0"
-                    .Cell("**仕入数量在庫分", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                    .Cell("**仕入数量在庫分", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                     .Cell("**仕入金額在庫分", 0, nowRowIndex).Attr.Format = "#,##0"
-                    .Cell("**生産数量在庫分", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                    .Cell("**生産数量在庫分", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                     .Cell("**生産金額在庫分", 0, nowRowIndex).Attr.Format = "#,##0"
-                    .Cell("**売上数量在庫分", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                    .Cell("**売上数量在庫分", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                     .Cell("**売上金額在庫分", 0, nowRowIndex).Attr.Format = "#,##0"
                     .Cell("**売上原価在庫分", 0, nowRowIndex).Attr.Format = "#,##0"
                     .Cell("**損益在庫分", 0, nowRowIndex).Attr.Format = "#,##0"
-                    .Cell("**前月在庫数量在庫以外", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                    .Cell("**前月在庫数量在庫以外", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                     .Cell("**前月在庫金額在庫以外", 0, nowRowIndex).Attr.Format = "#,##0"
-                    .Cell("**入出庫数量在庫以外", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                    .Cell("**入出庫数量在庫以外", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                     .Cell("**入出庫金額在庫以外", 0, nowRowIndex).Attr.Format = "#,##0"
-                    .Cell("**当月在庫数量在庫以外", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                    .Cell("**当月在庫数量在庫以外", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                     .Cell("**当月在庫金額在庫以外", 0, nowRowIndex).Attr.Format = "#,##0"
-                    .Cell("**仕入数量在庫以外", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                    .Cell("**仕入数量在庫以外", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                     .Cell("**仕入金額在庫以外", 0, nowRowIndex).Attr.Format = "#,##0"
-                    .Cell("**生産数量在庫以外", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                    .Cell("**生産数量在庫以外", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                     .Cell("**生産金額在庫以外", 0, nowRowIndex).Attr.Format = "#,##0"
-                    .Cell("**売上数量在庫以外", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                    .Cell("**売上数量在庫以外", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                     .Cell("**売上金額在庫以外", 0, nowRowIndex).Attr.Format = "#,##0"
                     .Cell("**売上原価在庫以外", 0, nowRowIndex).Attr.Format = "#,##0"
                     .Cell("**損益在庫以外", 0, nowRowIndex).Attr.Format = "#,##0"
@@ -226,17 +226,17 @@ Partial Public Class ProductProfitLossForm
 
                 'セット
                 nowRowIndex = m_xlsOutRowCount
-                .Cell("**前月在庫数量", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                .Cell("**前月在庫数量", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**前月在庫金額", 0, nowRowIndex).Attr.Format = "#,##0"
-                .Cell("**仕入数量", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                .Cell("**仕入数量", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**仕入金額", 0, nowRowIndex).Attr.Format = "#,##0"
-                .Cell("**入出庫数量", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                .Cell("**入出庫数量", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**入出庫金額", 0, nowRowIndex).Attr.Format = "#,##0"
-                .Cell("**生産数量", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                .Cell("**生産数量", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**生産金額", 0, nowRowIndex).Attr.Format = "#,##0"
-                .Cell("**売上数量", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                .Cell("**売上数量", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**売上金額", 0, nowRowIndex).Attr.Format = "#,##0"
-                .Cell("**当月在庫数量", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                .Cell("**当月在庫数量", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**当月在庫数量", 0, nowRowIndex).Attr.Format = "#,##0"
                 .Cell("**売上原価", 0, nowRowIndex).Attr.Format = "#,##0"
                 .Cell("**損益", 0, nowRowIndex).Attr.Format = "#,##0"
@@ -303,24 +303,24 @@ Partial Public Class ProductProfitLossForm
 
                 'セット
                 nowRowIndex = m_xlsOutRowCount
-                .Cell("**前月在庫数量", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                .Cell("**前月在庫数量", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**前月在庫金額", 0, nowRowIndex).Attr.Format = "#,##0"
-                .Cell("**仕入数量", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                .Cell("**仕入数量", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**仕入金額", 0, nowRowIndex).Attr.Format = "#,##0"
-                .Cell("**入出庫数量", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                .Cell("**入出庫数量", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**入出庫金額", 0, nowRowIndex).Attr.Format = "#,##0"
-                .Cell("**生産数量", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                .Cell("**生産数量", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**生産金額", 0, nowRowIndex).Attr.Format = "#,##0"
-                .Cell("**売上数量", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                .Cell("**売上数量", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**売上金額", 0, nowRowIndex).Attr.Format = "#,##0"
-                .Cell("**当月在庫数量", 0, nowRowIndex).Attr.Format = SessionContext.gstrFmtSurSyosuDisp
+                .Cell("**当月在庫数量", 0, nowRowIndex).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**当月在庫数量", 0, nowRowIndex).Attr.Format = "#,##0"
                 .Cell("**売上原価", 0, nowRowIndex).Attr.Format = "#,##0"
                 .Cell("**損益", 0, nowRowIndex).Attr.Format = "#,##0"
 
                 'ヘッダー項目
                 '略名（通常は複数行にわたる開始行で行うが、合計１では「計」行も同じ出力行位置に出力する）
-                .Cell("**略名", 0, nowRowIndex).Value = SessionContext.gstrKaiRyk & "　計"
+                .Cell("**略名", 0, nowRowIndex).Value = FK01.gstrKaiRyk & "　計"
 
                 'データ
                 '在庫分・以外分
@@ -372,7 +372,7 @@ Partial Public Class ProductProfitLossForm
             End With
 
             ' Reached only when no Exit Try was taken and nothing threw.
-            TorR = 0
+            intRet = 0
 
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is this method, so the message names this class and
@@ -395,6 +395,6 @@ Partial Public Class ProductProfitLossForm
                 MessageBox.Show(strErrMsg, "商品損益一覧表", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         End Try
-        Return TorR
+        Return intRet
     End Function
 End Class
