@@ -243,7 +243,7 @@ Partial Public Class FRM_DL18_001
         Dim iRtn As Integer = -255
         Try
             With Me.XlsxReport1
-                For Each t As typTotalByZeirit In m_TotalByZeirit.OrderByDescending(Function(x) x.ZEIRIT)
+                For Each t As FKDef.gtypTotalByZeirit In m_TotalByZeirit.OrderByDescending(Function(x) x.ZEIRIT)
                     Dim rows As New List(Of KeyValuePair(Of String, Decimal))
                     If t.ZEIRIT <> 0 Then
                         rows.Add(New KeyValuePair(Of String, Decimal)(t.KAZEI_RM.Trim & " " & CInt(t.ZEIRIT) & "%対象", t.ZEIOFF))
@@ -280,7 +280,7 @@ Partial Public Class FRM_DL18_001
                                    ByVal PI_Kin As Decimal, ByVal PI_Zeioff As Decimal, ByVal PI_Ikkatuzei As Decimal)
         Dim cd As String = PI_KazeiCd.Trim
         Dim idx As Integer = m_TotalByZeirit.FindIndex(Function(x) x.KAZEI_CD = cd AndAlso x.ZEIRIT = PI_Zeirit)
-        Dim t As typTotalByZeirit = Nothing
+        Dim t As FKDef.gtypTotalByZeirit = Nothing
         If idx < 0 Then
             t.Initialize()
             t.KAZEI_CD = cd

@@ -280,6 +280,6 @@ Partial Public Class FRM_DL18_001
 
     ' 印刷チェックボタン管理用
     Private m_chkInsatuOn(-1 + 2) As Ctl_ColorCheck
-    Private m_TotalByZeirit As New List(Of typTotalByZeirit)
+    Private m_TotalByZeirit As New List(Of FKDef.gtypTotalByZeirit)
 
 End Class

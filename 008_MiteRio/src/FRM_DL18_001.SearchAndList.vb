@@ -36,11 +36,11 @@ Partial Public Class FRM_DL18_001
 
     Private Sub btnSyosai_Click(sender As Object, e As EventArgs) Handles btnSyosai.Click
         Dim strMSG As String = ""
-        Dim frmHaffaile As FRM_DL18_002 = Nothing
+        Dim frmSyosai As FRM_DL18_002 = Nothing
 
         Try
-            frmHaffaile = New FRM_DL18_002()
-            Dim result As DialogResult = frmHaffaile.ShowDialog(Me)
+            frmSyosai = New FRM_DL18_002()
+            Dim result As DialogResult = frmSyosai.ShowDialog(Me)
             If result = Windows.Forms.DialogResult.OK Then
                 ' Re-running the search after OK makes the grid reflect the newly registered
                 ' destinations; with no user event behind it, sender and e are Nothing.
@@ -63,11 +63,11 @@ Partial Public Class FRM_DL18_001
             If strMSG <> "" Then
                 MessageBox.Show(strMSG, "請求書", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
-            If frmHaffaile IsNot Nothing Then
+            If frmSyosai IsNot Nothing Then
                 ' A form shown with ShowDialog is not disposed when it closes, so it is disposed
                 ' here on every path.
-                frmHaffaile.Dispose()
-                frmHaffaile = Nothing
+                frmSyosai.Dispose()
+                frmSyosai = Nothing
             End If
 
         End Try

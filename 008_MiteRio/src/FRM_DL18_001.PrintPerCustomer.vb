@@ -101,7 +101,7 @@ PRGEND:
                                 ' Only unprinted rows (Sumi = 0) of this deposit group count. A
                                 ' group with a single such row falls through and is printed as a
                                 ' normal invoice.
-                                Dim drs1 As DataRow() = m_dtPrintOn.Select("Sumi = " & "0" & " AND NYUKIN_GRP_KBN ='" & CStr(Com06_ForSql(CStr(m_drSeqsk("NYUKIN_GRP_KBN")).Trim, False)) & "'", "SEQSK_CD ASC")
+                                Dim drs1 As DataRow() = m_dtPrintOn.Select("Sumi = " & "0" & " AND NYUKIN_GRP_KBN ='" & Com06_ForSql(CStr(m_drSeqsk("NYUKIN_GRP_KBN")).Trim, False) & "'", "SEQSK_CD ASC")
                                 If drs1.Length > 1 Then
                                     If Not chkGokeiSeiqsyo.Checked Then GoTo SKIP
                                     If Print_GokeiSeq(CStr(m_drSeqsk("NYUKIN_GRP_KBN")).Trim, drs1) < 0 Then GoTo PRGEND
@@ -206,7 +206,7 @@ PRGEND:
 
                 If chkGokeiSeiqsyo.Checked AndAlso CStr(m_drSeqsk("NYUKIN_GRP_KBN")).Trim <> "" Then
                     If strGokeiTokskCd <> CStr(m_drSeqsk("NYUKIN_GRP_KBN")).Trim Then
-                        Dim drs1 As DataRow() = m_dtPrintOn.Select("Sumi = " & "0" & " AND NYUKIN_GRP_KBN ='" & CStr(Com06_ForSql(CStr(m_drSeqsk("NYUKIN_GRP_KBN")).Trim, False)) & "'", "SEQSK_CD ASC")
+                        Dim drs1 As DataRow() = m_dtPrintOn.Select("Sumi = " & "0" & " AND NYUKIN_GRP_KBN ='" & Com06_ForSql(CStr(m_drSeqsk("NYUKIN_GRP_KBN")).Trim, False) & "'", "SEQSK_CD ASC")
                         If drs1.Length > 1 Then
                             If Not chkGokeiSeiqsyo.Checked Then GoTo SKIP
                             If Print_GokeiSeq(CStr(m_drSeqsk("NYUKIN_GRP_KBN")).Trim, drs1) < 0 Then GoTo PRGEND
@@ -412,7 +412,7 @@ PRGEND:
                     End If
 
                     ' DATA_KBN 0 is a sales slip; any other value is treated as a payment slip.
-                    If CInt(m_SeiqNow.drDen(j)("DATA_KBN")) = 0 Then
+                    If CInt(m_SeiqNow.drDen(j)("DATA_KBN")) = enmDataKbn.Uriage Then
                         If Print_OneDenpyo_Uri() < 0 Then GoTo PRGEND
                     Else
                         If Print_OneDenpyo_Nyk() < 0 Then GoTo PRGEND

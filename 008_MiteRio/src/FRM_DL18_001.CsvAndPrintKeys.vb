@@ -20,7 +20,6 @@ Partial Public Class FRM_DL18_001
         Dim drCopy2() As DataRow
         Dim dtCsvRecord As DataTable
         Dim dtMeisai As DataTable
-        Dim frmTmpParent As Form
         Dim intCount1 As Integer
         Dim intLP4 As Integer
         Dim drCSVRow As DataRow
@@ -51,8 +50,7 @@ Partial Public Class FRM_DL18_001
             ' Sumi is added after the import, so every copied row starts with DBNull there.
             m_dtPrintOn.Columns.Add("Sumi", System.Type.GetType("System.Int32"))
 
-            frmTmpParent = Me
-            m_frmSyori = New FRM_COM09_001(frmTmpParent, True, {"データ取得中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中"})
 
             If GetData_Seiqsyo(mstrMsg) < 0 Then
                 Exit Try
@@ -368,7 +366,6 @@ Partial Public Class FRM_DL18_001
         Dim intLP3 As Integer
         Dim intRow As Integer
         Dim hsRow As New HashSet(Of Integer)
-        Dim frmTmpParent As Form
         Dim frmTmpPreview As FRM_COM01_Preview
         Dim hWnd As IntPtr
         Dim strErrMsg As String
@@ -422,8 +419,7 @@ Partial Public Class FRM_DL18_001
             Next
             m_dtPrintOn.Columns.Add("Sumi", System.Type.GetType("System.Int32"))
 
-            frmTmpParent = Me
-            m_frmSyori = New FRM_COM09_001(frmTmpParent, True, {"データ取得中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中"})
 
             If GetData_Seiqsyo(mstrMsg) < 0 Then
                 Exit Try
