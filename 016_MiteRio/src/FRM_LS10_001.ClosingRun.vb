@@ -858,7 +858,7 @@ Partial Public Class FRM_LS10_001
             w_HasuuZeiSum = CDec(COM07_RoundDecimal(w_HasuuZeiSum, 0, PI_SelData.TAX_HSU_FL, False))
 
             'w_IkkatuZeiの算出
-            PO_IkkatuZei = CType(w_HasuuZeiSum, Decimal)
+            PO_IkkatuZei = w_HasuuZeiSum
             PO_HasuuZei = w_HasuuZeiSum - w_ZeiDdaSum
             Return 0
 

@@ -57,7 +57,7 @@ Partial Public Class FRM_LS10_001
                 .Columns(colIdx.SYOKEI_SIRE).Visible = False
                 ' When approval slips are off, this column stays hidden, and its saved width is
                 ' then never applied.
-                If gunySIR_APPROVAL_DENPYO = 0 Then
+                If gunySIR_APPROVAL_DENPYO = genmSiyoKbn.SiyoOff Then
                     .Columns(colIdx.SIRE_SYONIN).Visible = False
                 End If
                 .DataSource = Nothing
@@ -440,8 +440,8 @@ Partial Public Class FRM_LS10_001
                     ' Visible columns are held at a minimum width of 5, the same floor
                     ' RestoreColWidth accepts, so a saved width below 5 cannot occur from
                     ' dragging.
-                    If spdCol.Visible = True AndAlso spdCol.Width < 5 Then
-                        spdCol.Width = 5
+                    If spdCol.Visible = True AndAlso spdCol.Width < C_DISPCOL_WIDTH_MIN Then
+                        spdCol.Width = C_DISPCOL_WIDTH_MIN
                     End If
                 Next
             Next
@@ -565,7 +565,7 @@ Partial Public Class FRM_LS10_001
                     ' Entries that are missing, not numeric or below 5 are ignored, and the column
                     ' keeps its designer width. The key uses the enum member name, so renaming a
                     ' colIdx member orphans that column's saved width.
-                    If .Visible = True AndAlso Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ColWidth_" & CType(nColIdx, colIdx).ToString, strWork) = 0 AndAlso IsNumeric(strWork) AndAlso CInt(strWork) >= 5 Then
+                    If .Visible = True AndAlso Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ColWidth_" & CType(nColIdx, colIdx).ToString, strWork) = 0 AndAlso IsNumeric(strWork) AndAlso CInt(strWork) >= C_DISPCOL_WIDTH_MIN Then
                         .Width = CInt(strWork)
                     End If
                 End With

@@ -224,7 +224,7 @@ Partial Public Class FRM_LS10_001
         ' Adds one tax line per entry of PI_BdZeiLine to PO_OneHd.Bd and returns 0. An empty list
         ' adds nothing and still returns 0.
         MakeSirStruct_Bd = -255
-        Dim effgBd As New CLS_D31_Sir.gtypSirBd
+        Dim oneBd As New CLS_D31_Sir.gtypSirBd
 
         Try
             PO_ErrMsg = ""
@@ -233,31 +233,31 @@ Partial Public Class FRM_LS10_001
                 For i As Integer = 0 To PI_BdZeiLine.Count - 1
                     ' Reset on each pass so no field from the previous entry carries into the next
                     ' line.
-                    effgBd.Initialize()
+                    oneBd.Initialize()
 
-                    effgBd.MEI_SEQ = PO_nMeiSeq         '明細連番
-                    effgBd.LINE_NO = PO_nLineNo         '行番号
+                    oneBd.MEI_SEQ = PO_nMeiSeq         '明細連番
+                    oneBd.LINE_NO = PO_nLineNo         '行番号
                     PO_nMeiSeq += 1
                     PO_nLineNo += 1
 
-                    effgBd.DENKU_CD = PI_DenkuCd        '伝区コード
-                    effgBd.HIN_CD = FK01.gunyZEI_CD     '品名コード
-                    effgBd.HIN_NM1 = C_SIR_DENPYOUZEI_HINMEI   '品名名称
+                    oneBd.DENKU_CD = PI_DenkuCd        '伝区コード
+                    oneBd.HIN_CD = FK01.gunyZEI_CD     '品名コード
+                    oneBd.HIN_NM1 = C_SIR_DENPYOUZEI_HINMEI   '品名名称
 
                     '2018/10/31 変更
-                    effgBd.HIN_SYU_CD = m_sHinSyuCd_Zei '品種コード
+                    oneBd.HIN_SYU_CD = m_sHinSyuCd_Zei '品種コード
 
-                    effgBd.KAZEI_CD = PI_BdZeiLine(i).KAZEI_CD          '課税区分コード
-                    effgBd.ZEIRIT = PI_BdZeiLine(i).ZEIRIT              '税率
-                    effgBd.ZEI = PI_BdZeiLine(i).ZEI                    '消費税
-                    effgBd.IKKATUZEI = PI_BdZeiLine(i).IKKATUZEI                  '１括税額
-                    effgBd.KAIK_IKKATUZEI = PI_BdZeiLine(i).KAIK_IKKATUZEI        '１括税額（改正前）
-                    effgBd.MIHA_IKKATUZEI = PI_BdZeiLine(i).MIHA_IKKATUZEI        '１括税額（未払分）
-                    effgBd.INPMAN = FK01.gstrInpMan                     '入力担当者
-                    effgBd.CNTER = -1                                   '同時アクセスチェック用カウント
-                    effgBd.KousinSiji = CLS_D31_Sir.enmKouSiji.Add      '更新指示
+                    oneBd.KAZEI_CD = PI_BdZeiLine(i).KAZEI_CD          '課税区分コード
+                    oneBd.ZEIRIT = PI_BdZeiLine(i).ZEIRIT              '税率
+                    oneBd.ZEI = PI_BdZeiLine(i).ZEI                    '消費税
+                    oneBd.IKKATUZEI = PI_BdZeiLine(i).IKKATUZEI                  '１括税額
+                    oneBd.KAIK_IKKATUZEI = PI_BdZeiLine(i).KAIK_IKKATUZEI        '１括税額（改正前）
+                    oneBd.MIHA_IKKATUZEI = PI_BdZeiLine(i).MIHA_IKKATUZEI        '１括税額（未払分）
+                    oneBd.INPMAN = FK01.gstrInpMan                     '入力担当者
+                    oneBd.CNTER = -1                                   '同時アクセスチェック用カウント
+                    oneBd.KousinSiji = CLS_D31_Sir.enmKouSiji.Add      '更新指示
 
-                    PO_OneHd.Bd.Add(effgBd)
+                    PO_OneHd.Bd.Add(oneBd)
                 Next
             End If
 

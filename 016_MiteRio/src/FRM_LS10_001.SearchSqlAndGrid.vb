@@ -543,15 +543,15 @@ Partial Public Class FRM_LS10_001
             For intIndex As Integer = 0 To m_Result.Length - 1
 
                 '仕入先コード
-                SetCellValue_String(spd1_Main, intIndex, 0, m_Result(intIndex).SIHSK_CD)
+                SetCellValue_String(spd1_Main, intIndex, colIdx.SIHSK_CD, m_Result(intIndex).SIHSK_CD)
                 '仕入先名称1
-                SetCellValue_String(spd1_Main, intIndex, 1, m_Result(intIndex).SIHSK_NM1)
+                SetCellValue_String(spd1_Main, intIndex, colIdx.SIHSK_NM1, m_Result(intIndex).SIHSK_NM1)
                 '仕入先名称2
-                SetCellValue_String(spd1_Main, intIndex, 2, m_Result(intIndex).SIHSK_NM2)
+                SetCellValue_String(spd1_Main, intIndex, colIdx.SIHSK_NM2, m_Result(intIndex).SIHSK_NM2)
                 '伝票枚数
-                SetCellValue_Integer(spd1_Main, intIndex, 3, m_Result(intIndex).DENPYO_CNT)
+                SetCellValue_Integer(spd1_Main, intIndex, colIdx.DENPYO_CNT, m_Result(intIndex).DENPYO_CNT)
                 '社内締日
-                SetCellValue_String(spd1_Main, intIndex, 4, Com06_DayFmt(Com06_99toDD(m_Result(intIndex).SHA_SIM_YMD)))
+                SetCellValue_String(spd1_Main, intIndex, colIdx.SHA_SIM_YMD, Com06_DayFmt(Com06_99toDD(m_Result(intIndex).SHA_SIM_YMD)))
                 '締め日＜＝社内締め日の場合、文字色をオレンジにする
                 If Com06_DDto99(txtSimeYmd.Text) <= Com06_DDto99(m_Result(intIndex).SHA_SIM_YMD) Then
                     spd1_Main.Rows(intIndex).ForeColor = Color.OrangeRed
@@ -562,9 +562,9 @@ Partial Public Class FRM_LS10_001
                 If gunySIR_APPROVAL_DENPYO = genmSiyoKbn.SiyoOn Then
                     ' Column 5 is written only when slip approval is in use.
                     If m_Result(intIndex).MI_APPROVAL_CNT > 0 Then
-                        SetCellValue_String(spd1_Main, intIndex, 5, "あり")
+                        SetCellValue_String(spd1_Main, intIndex, colIdx.MI_APPROVAL_CNT, "あり")
                     Else
-                        SetCellValue_String(spd1_Main, intIndex, 5, "なし")
+                        SetCellValue_String(spd1_Main, intIndex, colIdx.MI_APPROVAL_CNT, "なし")
                     End If
                 End If
 
