@@ -373,7 +373,7 @@ Partial Public Class FRM_LZ11_001
                     End If
 
                     ' 期首繰越又は完了は"１"回、次の科目から加算確定する
-                    If Not m_Joken.Tyohyo = 0 And index = m_ds.Tables.Count - 1 Then    '小売学校関連は加算しない 2012/02/06
+                    If Not m_Joken.Tyohyo = TyohyoSyu.Hin And index = m_ds.Tables.Count - 1 Then    '小売学校関連は加算しない 2012/02/06
                         ' When Tyohyo is nonzero, this applies to the last table only. Rows before
                         ' the second-to-last one are summed.
                         If IDx < .Rows.Count - 2 Then   '2009/09/27

@@ -60,7 +60,7 @@ Partial Public Class FRM_LZ11_001
             Dim fmPrev As New FRM_COM01_Preview(C_XLS_SHEET_NM, FK01.gstrMyTmpDirNm & "\商品在庫一覧表", MyCheckedPrinterName)
             fmPrev.SetDocument(Me.XlsxReport1.GetDocument(C_XLS_SHEET_NM))
             If chkPreview.Checked Then
-                fmPrev.ShowDialog(CType(Me, IWin32Window))
+                fmPrev.ShowDialog(Me)
             Else
                 fmPrev.PrintDirect()
             End If
@@ -139,7 +139,7 @@ Partial Public Class FRM_LZ11_001
 
             Call FK01.FK01_FncToTopGamen(Me.Handle, "")
             ' A separate progress form covers the macro step, since PrintCommon closed its own.
-            m_frmSyori = New FRM_COM09_001(CType(Me, Form), True, "エクセル編集中")
+            m_frmSyori = New FRM_COM09_001(Me, True, "エクセル編集中")
             m_frmSyori.SetBarValue(1, 0, 0)
 
             ' This must run after PrintCommon, which sets the page rows (47) and start row (9)
@@ -209,7 +209,7 @@ Partial Public Class FRM_LZ11_001
 
             ' The progress form is closed here only on success. If PrintData fails or an exception
             ' occurs, it stays open and the caller's Finally closes it.
-            m_frmSyori = New FRM_COM09_001(CType(Me, Form), True, "データ出力中")
+            m_frmSyori = New FRM_COM09_001(Me, True, "データ出力中")
             m_frmSyori.SetBarValue(1, 0, 0)
             ' Page numbering restarts for each run.
             m_outPageCount = 0
@@ -225,7 +225,7 @@ Partial Public Class FRM_LZ11_001
                             "～" & txtHinCdTo.Text & " " & lblTokskRmTo.Text)
 
             ' Data starts at template row 9; the macro also uses this value.
-            m_Design_StartRow = 9
+            m_Design_StartRow = C_DSN_START_ROW
             m_Design_Cols = C_DSN_COLS
             m_Design_PageRow = C_DSN_PAGEROW
 
@@ -233,10 +233,10 @@ Partial Public Class FRM_LZ11_001
             ' row.
             If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
                 m_Design_ShtNm = C_XLS_SHEET_NM_USECASE
-                m_Design_Rows = 2
+                m_Design_Rows = C_DSN_ROWS_USECASE
             Else
                 m_Design_ShtNm = C_XLS_SHEET_NM
-                m_Design_Rows = 1
+                m_Design_Rows = C_DSN_ROWS
             End If
 
             '印刷処理

@@ -36,35 +36,27 @@ Partial Public Class FRM_LZ11_001
                 If sWindowStatus = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf sWindowStatus <> CStr(FormWindowState.Minimized) Then
-                    Dim iWidth As Integer
-                    Dim iHeight As Integer
-                    Dim iTop As Integer
-                    Dim iLeft As Integer
                     If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath,
                                                  Me.Name, "GamenWidth",
                                                  sWindowStatus) = 0 And sWindowStatus <> "" Then
                         ' CInt throws on non-numeric ini text. The Catch then reports the error
                         ' and the rest of the setup below is skipped.
-                        iWidth = CInt(sWindowStatus)
-                        Me.Width = iWidth
+                        Me.Width = CInt(sWindowStatus)
                     End If
                     If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath,
                                                  Me.Name, "GamenHeight",
                                                  sWindowStatus) = 0 And sWindowStatus <> "" Then
-                        iHeight = CInt(sWindowStatus)
-                        Me.Height = iHeight
+                        Me.Height = CInt(sWindowStatus)
                     End If
                     If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath,
                                                  Me.Name, "GamenTop",
                                                  sWindowStatus) = 0 And sWindowStatus <> "" Then
-                        iTop = CInt(sWindowStatus)
-                        Me.Top = iTop
+                        Me.Top = CInt(sWindowStatus)
                     End If
                     If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath,
                                                  Me.Name, "GamenLeft",
                                                  sWindowStatus) = 0 And sWindowStatus <> "" Then
-                        iLeft = CInt(sWindowStatus)
-                        Me.Left = iLeft
+                        Me.Left = CInt(sWindowStatus)
                     End If
                 End If
             End If
@@ -328,7 +320,7 @@ Partial Public Class FRM_LZ11_001
                 .Columns(4).Visible = False
                 ' When gunyUSE_IRISU_CASE is 0, column 7 and the whole range 17 to 24 are hidden
                 ' together. Columns(17, 24) is a range, not a single cell.
-                If FK01.gunyUSE_IRISU_CASE = 0 Then
+                If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Nasi Then
                     .Columns(7).Visible = False
                     .Columns(17, 24).Visible = False
                 End If

@@ -356,13 +356,13 @@ PrintKeisen_end:
             ' directly with Nothing arguments, so no Validated event runs first. The dialog is
             ' disposed in the Finally either way.
             If frm.ShowDialog(Me) <> DialogResult.OK Then
-                GoTo btnSearch_Click_007
+                GoTo btnSyosai_Click_end
             End If
 
             '集計処理へ遷移（validatedイベントは走らない）
             btnSearch_Click(Nothing, Nothing)
 
-btnSearch_Click_007:
+btnSyosai_Click_end:
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
             strErrMsg = ex.Message & vbNewLine & vbNewLine & _
