@@ -28,7 +28,7 @@ Public Class FRM_F21_001
     Private Sub FRM_F21_001_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         'PG活性
         Dim strErrMsg As String = ""
-        If AppContext.FK01_UpdateActivePG(AppContext.gstrPgID, Me.Handle, strErrMsg) < 0 Then
+        If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg) < 0 Then
             MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
         End If
@@ -37,7 +37,7 @@ Public Class FRM_F21_001
         Dim dtFirst As New Date(dtToday.Year, dtToday.Month, 1)
         txtDenYmdFr.Text = dtFirst.ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture)
         txtDenYmdTo.Text = dtFirst.AddMonths(1).AddDays(-1).ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture)
-        txtFilePath.Text = Path.Combine(If(AppContext.gstrMyTmpDirNm <> "", AppContext.gstrMyTmpDirNm, AppContext.gstrExeDirNm), "YAYOI_SIWAKE.txt")
+        txtFilePath.Text = Path.Combine(If(FK01.gstrMyTmpDirNm <> "", FK01.gstrMyTmpDirNm, FK01.gstrExeDirNm), "YAYOI_SIWAKE.txt")
     End Sub
 
     Private Sub btnFilePath_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnFilePath.Click

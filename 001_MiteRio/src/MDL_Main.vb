@@ -132,7 +132,7 @@ Partial Module YayoiJournalExport
             PO_OneLine = PO_OneLine & ",""1.01"""
 
             'ROW5:
-            PO_OneLine = PO_OneLine & ",""" & AppContext.gstrKaiMei & """"
+            PO_OneLine = PO_OneLine & ",""" & FK01.gstrKaiMei & """"
 
             'ROW6:
             PO_OneLine = PO_OneLine & ",""" & strKindKbn & """"
@@ -371,7 +371,7 @@ Partial Module YayoiJournalExport
         Dim TEKI_NM1 As String
         Dim TEKI_NM2 As String
         Dim TORISK_CD As String
-        Dim TAX_PROC_FL As AppDefs.genmTaxProcFl
+        Dim TAX_PROC_FL As FKDef.genmTaxProcFl
         Dim TORISK_YAYOI_HJO As String
         Dim BUKA_YAYOI_BMN As String
     End Structure
@@ -442,13 +442,13 @@ Module MDL_Main
                 Application.EnableVisualStyles()
                 Application.SetCompatibleTextRenderingDefault(False)
 
-                AppContext.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
                 ' An early Return skips FK01_Finalize. Finally still shows any error and releases
                 ' the mutex.
-                If AppContext.FK01_Initialize(True, sErrMsg) <> 0 Then
+                If FK01.FK01_Initialize(True, sErrMsg) <> 0 Then
                     Return
                 End If
-                AppContext.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 Dim frm As New FRM_F21_001()
                 ' A form whose constructor sets Abort is disposed without being shown.
@@ -458,7 +458,7 @@ Module MDL_Main
                     frm.Dispose()
                 End If
 
-                AppContext.FK01_Finalize()
+                FK01.FK01_Finalize()
             End If
         Catch ex As Exception
             Dim sm As StackFrame = (New StackTrace()).GetFrame(0)

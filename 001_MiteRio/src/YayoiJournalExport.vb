@@ -41,14 +41,14 @@ Partial Module YayoiJournalExport
             '全レコードの弥生仕訳ワーク(売上)を削除する
             strSQL = ""
             strSQL += "DELETE FROM WF21_SIWAKE_URI "
-            Select Case AppContext.gcnnMain.RunSql(strSQL, 0)
+            Select Case FK01.gcnnMain.RunSql(strSQL, 0)
                 ' A lock result gets its own message naming the table. This lets a user tell a
                 ' table held by another session apart from other failures.
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf &
                                 "(弥生仕訳ワーク(売上))"
                     Exit Try
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '処理なし
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(売上)の更新に失敗しました。"
@@ -58,12 +58,12 @@ Partial Module YayoiJournalExport
             '全レコードの弥生仕訳ワーク(入金)を削除する
             strSQL = ""
             strSQL += "DELETE FROM WF21_SIWAKE_NYK "
-            Select Case AppContext.gcnnMain.RunSql(strSQL, 0)
-                Case DbDefinitions.Com01Err.LockErr
+            Select Case FK01.gcnnMain.RunSql(strSQL, 0)
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf &
                                 "(弥生仕訳ワーク(入金))"
                     Exit Try
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '処理なし
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(入金)の更新に失敗しました。"
@@ -73,12 +73,12 @@ Partial Module YayoiJournalExport
             '全レコードの弥生仕訳ワーク(仕入)を削除する
             strSQL = ""
             strSQL += "DELETE FROM WF21_SIWAKE_SIR "
-            Select Case AppContext.gcnnMain.RunSql(strSQL, 0)
-                Case DbDefinitions.Com01Err.LockErr
+            Select Case FK01.gcnnMain.RunSql(strSQL, 0)
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf &
                                 "(弥生仕訳ワーク(仕入))"
                     Exit Try
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '処理なし
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(仕入)の更新に失敗しました。"
@@ -88,12 +88,12 @@ Partial Module YayoiJournalExport
             '全レコードの弥生仕訳ワーク(支払)を削除する
             strSQL = ""
             strSQL += "DELETE FROM WF21_SIWAKE_SHA "
-            Select Case AppContext.gcnnMain.RunSql(strSQL, 0)
-                Case DbDefinitions.Com01Err.LockErr
+            Select Case FK01.gcnnMain.RunSql(strSQL, 0)
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf &
                                 "(弥生仕訳ワーク(支払))"
                     Exit Try
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '処理なし
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(支払)の更新に失敗しました。"
@@ -136,7 +136,7 @@ Partial Module YayoiJournalExport
             Dim nOutFixed As Integer    '明細書の件数に比例しない処理内容の符号量
 
             '売上仕訳の転送区分を見て件数に比例する処理の見込み量を求める
-            If g_nOutKbn = genmOutKbn.Unposted And AppContext.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+            If g_nOutKbn = genmOutKbn.Unposted And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 ' 300 matches the three 100-unit advances each MakeWkData function makes when
                 ' reversal transfer is on (insert, then two loops). 100 covers the insert alone.
                 ' With all four types enabled and reversal on, PbrMax is 4 × 300 = 1200; with it
@@ -187,7 +187,7 @@ Partial Module YayoiJournalExport
 
             '作業テーブル読込
             '売上仕訳の転送区分を見て件数に比例する処理の見込み量を求める
-            If g_nOutKbn = genmOutKbn.Unposted And AppContext.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+            If g_nOutKbn = genmOutKbn.Unposted And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 ' Example with all four types enabled: 800 when reversal is on, 400 when it is
                 ' off.
                 nOutScale = 200     '処理ステップの一処置に要する符号量
@@ -226,28 +226,28 @@ Partial Module YayoiJournalExport
                     ' payments add 100. Example with all four enabled and reversal on: 100 + 4 ×
                     ' 100 + 200 + 100 + 200 + 100 = 1100.
                     nOutFixed = nOutFixed + (1 * 100)     '100...要する処理量
-                    If AppContext.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+                    If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nOutFixed = nOutFixed + (2 * 100)     '200...要する処理量(黒赤転送)
                     End If
                 End If
                 '弥生仕訳ワーク(入金)に転送区分が"転送する"に設定されたデータが存在する場合は
                 If g_nNykTenkiKbn <> genmTenkiKbn.Nasi Then
                     nOutFixed = nOutFixed + (1 * 100)     '100...要する処理量
-                    If AppContext.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+                    If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nOutFixed = nOutFixed + (1 * 100)     '100...要する処理量(黒赤転送)
                     End If
                 End If
                 '弥生仕訳ワーク(仕入)に転送区分が"転送する"に設定されたデータが存在する場合は
                 If g_nSirTenkiKbn <> genmTenkiKbn.Nasi Then
                     nOutFixed = nOutFixed + (1 * 100)     '100...要する処理量
-                    If AppContext.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+                    If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nOutFixed = nOutFixed + (2 * 100)     '200...要する処理量(黒赤転送)
                     End If
                 End If
                 '弥生仕訳ワーク(支払)に転送区分が"転送する"に設定されたデータが存在する場合は
                 If g_nShaTenkiKbn <> genmTenkiKbn.Nasi Then
                     nOutFixed = nOutFixed + (1 * 100)     '100...要する処理量
-                    If AppContext.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+                    If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nOutFixed = nOutFixed + (1 * 100)     '100...要する処理量(黒赤転送)
                     End If
                 End If
@@ -317,7 +317,7 @@ Partial Module YayoiJournalExport
 
             '@売上データ(赤黒)
             '黒赤転送の場合
-            If g_nOutKbn = genmOutKbn.Unposted And AppContext.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+            If g_nOutKbn = genmOutKbn.Unposted And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 '弥生仕訳ワーク(削除)から、データNo.の重複を除いたものを得る
                 strDelSQL = ""
                 ' Reads the work table just filled by the Kuro insert, so that insert must run
@@ -335,8 +335,8 @@ Partial Module YayoiJournalExport
                 ssData = New DataSet
                 ' Inv is accepted alongside Ok. Any other result exits with -255 and a
                 ' read-failure message.
-                Select Case AppContext.gcnnMain.ExecuteAdapter(strDelSQL, ssData, "")
-                    Case DbDefinitions.Com01Err.Ok, DbDefinitions.Com01Err.Inv
+                Select Case FK01.gcnnMain.ExecuteAdapter(strDelSQL, ssData, "")
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         '処理なし
                     Case Else
                         PO_ErrMsg = "弥生仕訳ワーク(売上)の読み込みに失敗しました。"
@@ -395,11 +395,11 @@ Partial Module YayoiJournalExport
                 ' SQL string literal.
                 strSQL += " UHL.LOG_FL = " & genmLogFrag.Syori_Ichiji_Ari & " AND "     '（赤黒仕訳なので）４"処理一時有り"
                 strSQL += " UHL.TENSO_FL = 2 AND "
-                strSQL += " UHL.KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' "
+                strSQL += " UHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
                 dsList_HD_Log = New DataSet
-                Select Case AppContext.gcnnMain.ExecuteAdapter(strSQL, dsList_HD_Log, "")
-                    Case DbDefinitions.Com01Err.Ok, DbDefinitions.Com01Err.Inv
+                Select Case FK01.gcnnMain.ExecuteAdapter(strSQL, dsList_HD_Log, "")
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         '処理なし
                     Case Else
                         PO_ErrMsg = "売上履歴データヘッダの読み込みに失敗しました。"
@@ -500,7 +500,7 @@ Partial Module YayoiJournalExport
 
             '@入金データ(赤黒)
             '黒赤転送の場合
-            If g_nOutKbn = genmOutKbn.Unposted And AppContext.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+            If g_nOutKbn = genmOutKbn.Unposted And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 '弥生仕訳ワーク(削除)から、データNo.の重複を除いたものを得る
                 strDelSQL = ""
                 strDelSQL += "SELECT "
@@ -513,8 +513,8 @@ Partial Module YayoiJournalExport
                 strDelSQL += " SW.DATA_KBN = 0 "                                         '(通常データなので)０"処理対象データ"
 
                 ssData = New DataSet
-                Select Case AppContext.gcnnMain.ExecuteAdapter(strDelSQL, ssData, "")
-                    Case DbDefinitions.Com01Err.Ok, DbDefinitions.Com01Err.Inv
+                Select Case FK01.gcnnMain.ExecuteAdapter(strDelSQL, ssData, "")
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         '処理なし
                     Case Else
                         PO_ErrMsg = "弥生仕訳ワーク(入金)の読み込みに失敗しました。"
@@ -559,11 +559,11 @@ Partial Module YayoiJournalExport
                 strSQL += "WHERE "
                 strSQL += " NHL.LOG_FL = " & genmLogFrag.Syori_Ichiji_Ari & " AND "     '（赤黒仕訳なので）４"処理一時有り"
                 strSQL += " NHL.TENSO_FL = 2 AND "
-                strSQL += " NHL.KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' "
+                strSQL += " NHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
                 dsList_HD_Log = New DataSet
-                Select Case AppContext.gcnnMain.ExecuteAdapter(strSQL, dsList_HD_Log, "")
-                    Case DbDefinitions.Com01Err.Ok, DbDefinitions.Com01Err.Inv
+                Select Case FK01.gcnnMain.ExecuteAdapter(strSQL, dsList_HD_Log, "")
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         '処理なし
                     Case Else
                         PO_ErrMsg = "入金履歴データヘッダの読み込みに失敗しました。"
@@ -658,7 +658,7 @@ Partial Module YayoiJournalExport
 
             '@仕入データ(赤黒)
             '黒赤転送の場合
-            If g_nOutKbn = genmOutKbn.Unposted And AppContext.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+            If g_nOutKbn = genmOutKbn.Unposted And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 '弥生仕訳ワーク(削除)から、データNo.の重複を除いたものを得る
                 strDelSQL = ""
                 strDelSQL += "SELECT "
@@ -671,8 +671,8 @@ Partial Module YayoiJournalExport
                 strDelSQL += " SW.DATA_KBN = 0 "                                         '(通常データなので)０"処理対象データ"
 
                 ssData = New DataSet
-                Select Case AppContext.gcnnMain.ExecuteAdapter(strDelSQL, ssData, "")
-                    Case DbDefinitions.Com01Err.Ok, DbDefinitions.Com01Err.Inv
+                Select Case FK01.gcnnMain.ExecuteAdapter(strDelSQL, ssData, "")
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         '処理なし
                     Case Else
                         PO_ErrMsg = "弥生仕訳ワーク(仕入)の読み込みに失敗しました。"
@@ -717,11 +717,11 @@ Partial Module YayoiJournalExport
                 strSQL += "WHERE "
                 strSQL += " SHL.LOG_FL = " & genmLogFrag.Syori_Ichiji_Ari & " AND "     '（赤黒仕訳なので）４"処理一時有り"
                 strSQL += " SHL.TENSO_FL = 2 AND "
-                strSQL += " SHL.KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' "
+                strSQL += " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
                 dsList_HD_Log = New DataSet
-                Select Case AppContext.gcnnMain.ExecuteAdapter(strSQL, dsList_HD_Log, "")
-                    Case DbDefinitions.Com01Err.Ok, DbDefinitions.Com01Err.Inv
+                Select Case FK01.gcnnMain.ExecuteAdapter(strSQL, dsList_HD_Log, "")
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         '処理なし
                     Case Else
                         PO_ErrMsg = "仕入履歴データヘッダの読み込みに失敗しました。"

@@ -18,7 +18,7 @@ Partial Module YayoiJournalExport
         ' -255 is the default failure code; only the success path and cancel overwrite it.
         MakeWkData_Sha = -255
 
-        Dim rtn As DbDefinitions.Com01Err        'COM01関数の戻り値
+        Dim rtn As Com01Def.Com01Err        'COM01関数の戻り値
 
         Dim strSQL As String                '実行用SQL文
         Dim DR As DataSet = Nothing
@@ -48,7 +48,7 @@ Partial Module YayoiJournalExport
 
             ' The reversal steps ② and ④ run only for unposted output with red/black posting
             ' enabled; otherwise only the black rows from step ① are staged.
-            If g_nOutKbn = genmOutKbn.Unposted And AppContext.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+            If g_nOutKbn = genmOutKbn.Unposted And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 '-----------------------------------------------------------------------------------------------------
                 '②赤伝票・黒伝票データを１度s弥生仕訳ワークへインサート（赤伝票データ（該当伝票が赤・黒伝票の場合しか計算されない））
                 '-----------------------------------------------------------------------------------------------------
@@ -74,11 +74,11 @@ Partial Module YayoiJournalExport
 
                 'SQL実行
                 DR = New DataSet
-                rtn = AppContext.gcnnMain.ExecuteAdapter(strSQL, DR, "")
+                rtn = FK01.gcnnMain.ExecuteAdapter(strSQL, DR, "")
                 Select Case rtn
                     ' Inv is accepted like Ok here, whereas the Seek functions turn Inv into
                     ' return code 15.
-                    Case DbDefinitions.Com01Err.Ok, DbDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         'O.K.
 
                     Case Else
@@ -141,13 +141,13 @@ Partial Module YayoiJournalExport
                 strSQL = strSQL & " SHL.LOG_FL = " & 4 & " AND "           '売上残ログ
                 strSQL = strSQL & " SHL.TENSO_FL = " & 2 & " AND "         '弥生連動で使う2のデータ
                 ' Doubling single quotes keeps the company code inside its SQL string literal.
-                strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' "
+                strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
                 'SQL実行
                 DR2 = New DataSet
-                rtn = AppContext.gcnnMain.ExecuteAdapter(strSQL, DR2, "")
+                rtn = FK01.gcnnMain.ExecuteAdapter(strSQL, DR2, "")
                 Select Case rtn
-                    Case DbDefinitions.Com01Err.Ok, DbDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         'O.K.
 
                     Case Else
@@ -243,7 +243,7 @@ PrcErr:
         ' failure. PO_MntYmd stays "" in every non-zero case.
         Seek_DR11_URI_HD_LOG = -255
 
-        Dim rtn As DbDefinitions.Com01Err             'COM01関数の戻り値
+        Dim rtn As Com01Def.Com01Err             'COM01関数の戻り値
 
         Dim DR As DataSet = Nothing                 'データリーダー
         Dim strSQL As String                        '実行用SQL文
@@ -268,18 +268,18 @@ PrcErr:
             ' Only history rows with both TENSO_FL 1 and KEIJO_FL 1 count.
             strSQL = strSQL & " UHL.TENSO_FL = " & 1 & " AND "               '売上連動データ
             strSQL = strSQL & " UHL.KEIJO_FL = " & 1 & " AND "               '計上済み
-            strSQL = strSQL & " UHL.KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " UHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             strSQL = strSQL & "ORDER BY "
             strSQL = strSQL & " UHL.MNT_YMD DESC "
 
             'SQL実行
             DR = New DataSet
-            rtn = AppContext.gcnnMain.ExecuteAdapter(strSQL, DR, "")
+            rtn = FK01.gcnnMain.ExecuteAdapter(strSQL, DR, "")
             Select Case rtn
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'O.K.
 
-                Case DbDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     Seek_DR11_URI_HD_LOG = 15       '削除済み
                     PO_ErrMsg = "システムエラーです。" & vbNewLine &
                                 "転記後修正/削除した売上データの履歴データが削除されています。" & vbNewLine &
@@ -335,7 +335,7 @@ PrcErr:
         ' Same contract as Seek_DR11_URI_HD_LOG: 0 with PO_MntYmd set, 15 on Inv, -255 otherwise.
         Seek_DR71_NYUKN_HD_LOG = -255
 
-        Dim rtn As DbDefinitions.Com01Err             'COM01関数の戻り値
+        Dim rtn As Com01Def.Com01Err             'COM01関数の戻り値
 
         Dim DR As DataSet = Nothing                 'データリーダー
         Dim strSQL As String                        '実行用SQL文
@@ -358,18 +358,18 @@ PrcErr:
             ' Unlike the sales and purchase lookups, there is no KEIJO_FL condition; any TENSO_FL
             ' 1 row for the voucher counts.
             strSQL = strSQL & " NHL.TENSO_FL = " & 1 & " AND "               '入金連動データ
-            strSQL = strSQL & " NHL.KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " NHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             strSQL = strSQL & "ORDER BY "
             strSQL = strSQL & " NHL.MNT_YMD DESC "
 
             'SQL実行
             DR = New DataSet
-            rtn = AppContext.gcnnMain.ExecuteAdapter(strSQL, DR, "")
+            rtn = FK01.gcnnMain.ExecuteAdapter(strSQL, DR, "")
             Select Case rtn
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'O.K.
 
-                Case DbDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     Seek_DR71_NYUKN_HD_LOG = 15       '削除済み
                     PO_ErrMsg = "システムエラーです。" & vbNewLine &
                                 "転記後修正/削除した入金データの履歴データが削除されています。" & vbNewLine &
@@ -420,7 +420,7 @@ PrcErr:
         ' Same contract as Seek_DR11_URI_HD_LOG: 0 with PO_MntYmd set, 15 on Inv, -255 otherwise.
         Seek_DR31_SIR_HD_LOG = -255
 
-        Dim rtn As DbDefinitions.Com01Err             'COM01関数の戻り値
+        Dim rtn As Com01Def.Com01Err             'COM01関数の戻り値
 
         Dim DR As DataSet = Nothing                 'データリーダー
         Dim strSQL As String                        '実行用SQL文
@@ -442,18 +442,18 @@ PrcErr:
             strSQL = strSQL & " SHL.DATA_NO = " & PI_DataNo & " AND "
             strSQL = strSQL & " SHL.TENSO_FL = " & 1 & " AND "               '仕入連動データ
             strSQL = strSQL & " SHL.KEIJO_FL = " & 1 & " AND "               '計上済み
-            strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             strSQL = strSQL & "ORDER BY "
             strSQL = strSQL & " SHL.MNT_YMD DESC "
 
             'SQL実行
             DR = New DataSet
-            rtn = AppContext.gcnnMain.ExecuteAdapter(strSQL, DR, "")
+            rtn = FK01.gcnnMain.ExecuteAdapter(strSQL, DR, "")
             Select Case rtn
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'O.K.
 
-                Case DbDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     Seek_DR31_SIR_HD_LOG = 15       '削除済み
                     PO_ErrMsg = "システムエラーです。" & vbNewLine &
                                 "転記後修正/削除した仕入データの履歴データが削除されています。" & vbNewLine &
@@ -505,7 +505,7 @@ PrcErr:
         ' result, 15 included, as fatal.
         Seek_DR81_SHA_HD_LOG = -255
 
-        Dim rtn As DbDefinitions.Com01Err             'COM01関数の戻り値
+        Dim rtn As Com01Def.Com01Err             'COM01関数の戻り値
 
         Dim DR As DataSet = Nothing                 'データリーダー
         Dim strSQL As String                        '実行用SQL文
@@ -528,18 +528,18 @@ PrcErr:
             ' There is no KEIJO_FL condition here, matching the deposit lookup and unlike the
             ' sales and purchase ones.
             strSQL = strSQL & " SHL.TENSO_FL = " & 1 & " AND "               '支払連動データ
-            strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             strSQL = strSQL & "ORDER BY "
             strSQL = strSQL & " SHL.MNT_YMD DESC "
 
             'SQL実行
             DR = New DataSet
-            rtn = AppContext.gcnnMain.ExecuteAdapter(strSQL, DR, "")
+            rtn = FK01.gcnnMain.ExecuteAdapter(strSQL, DR, "")
             Select Case rtn
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'O.K.
 
-                Case DbDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     Seek_DR81_SHA_HD_LOG = 15       '削除済み
                     PO_ErrMsg = "システムエラーです。" & vbNewLine &
                                 "転記後修正/削除した支払データの履歴データが削除されています。" & vbNewLine &
@@ -591,7 +591,7 @@ PrcErr:
         ' Returns 0 on success; otherwise it returns -255 with PO_ErrMsg set.
         Insert_WF21_SIWAKE_URI_Kuro = -255
 
-        Dim rtn As DbDefinitions.Com01Err        'COM01関数の戻り値
+        Dim rtn As Com01Def.Com01Err        'COM01関数の戻り値
 
         Dim strSQL As New StringBuilder     '実行用SQL文
 
@@ -704,7 +704,7 @@ PrcErr:
                 strSQL.AppendLine(" D11.TENSO_FL = " & 1 & " AND ")               '売上データヘッダ.転送済み
                 strSQL.AppendLine(" D11.KEIJO_FL = " & 1 & " AND ")               '売上データヘッダ.計上済み
             Else
-                If AppContext.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+                If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                     '赤黒伝票適用
                     strSQL.AppendLine(" (")
                     strSQL.AppendLine(" (")
@@ -731,22 +731,22 @@ PrcErr:
             End If
             ' The enum is appended as its numeric value and has to match C81.TENKI_KBN.
             strSQL.AppendLine(" C81.TENKI_KBN = " & g_nUriTenkiKbn & " AND ")      'UA02で指定された転記区分に合う弥生科目マスタ.転送区分
-            strSQL.AppendLine(" D11.KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' ")		            '会社CD
+            strSQL.AppendLine(" D11.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")		            '会社CD
 
             'SQL実行
-            rtn = AppContext.gcnnMain.RunSql(strSQL.ToString, 0)
+            rtn = FK01.gcnnMain.RunSql(strSQL.ToString, 0)
             Select Case rtn
-                Case DbDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine &
                                 "(弥生仕訳ワーク(売上))"
                     GoTo PrcErr
 
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine &
                                 "(弥生仕訳ワーク(売上))"
                     GoTo PrcErr
 
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'O.K.
 
                 Case Else

@@ -28,7 +28,7 @@ Partial Module YayoiJournalExport
 
         Try
 
-            Dim cnErr As DbDefinitions.Com01Err
+            Dim cnErr As Com01Def.Com01Err
 
             ' Cleared so that a successful call hands back an empty message.
             PO_ErrMsg = ""
@@ -174,7 +174,7 @@ Partial Module YayoiJournalExport
                 sSQL_Insert = sSQL_Insert & " SH.TENSO_FL = " & 1 & " AND "
                 sSQL_Insert = sSQL_Insert & " SH.KEIJO_FL = " & 1 & " AND "
                 '//集計区分が未処理の場合
-            ElseIf AppContext.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+            ElseIf FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 ' The outer parentheses keep the OR as one condition. Without them, AND binds
                 ' tighter, so the date, transfer class and company filters after it would
                 ' apply only to the second branch, and the first branch would match slips of
@@ -214,17 +214,17 @@ Partial Module YayoiJournalExport
             ' Every condition above ends with AND and this company filter is the only one
             ' without it. It must stay last, and any new condition goes before it with its own
             ' trailing AND.
-            sSQL_Insert = sSQL_Insert & " SH.KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' "
+            sSQL_Insert = sSQL_Insert & " SH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            cnErr = AppContext.gcnnMain.RunSql(sSQL_Insert, 0)
+            cnErr = FK01.gcnnMain.RunSql(sSQL_Insert, 0)
 
             ' Select Case takes the first matching case, so the two specific errors must stay
             ' above Is <> 0. A result of 0 matches no case and falls through to success.
             Select Case cnErr
-                Case DbDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & "(弥生仕訳ワーク(仕入))"
                     Return -255
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(弥生仕訳ワーク(仕入))"
                     Return -255
                 Case Is <> 0
@@ -264,7 +264,7 @@ Partial Module YayoiJournalExport
 
         Try
 
-            Dim cnErr As DbDefinitions.Com01Err
+            Dim cnErr As Com01Def.Com01Err
 
             PO_ErrMsg = ""
 
@@ -412,14 +412,14 @@ Partial Module YayoiJournalExport
             ' above.
             sSQL_Insert = sSQL_Insert & " SHL.MNT_YMD = '" & Replace(PI_MntYmd, "'", "''") & "' AND "
             sSQL_Insert = sSQL_Insert & " YSM.TENKI_KBN = " & g_nSirTenkiKbn & " AND "
-            sSQL_Insert = sSQL_Insert & " SHL.KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' "
-            cnErr = AppContext.gcnnMain.RunSql(sSQL_Insert, 0)
+            sSQL_Insert = sSQL_Insert & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
+            cnErr = FK01.gcnnMain.RunSql(sSQL_Insert, 0)
 
             Select Case cnErr
-                Case DbDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & "(弥生仕訳ワーク(仕入))"
                     Return -255
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(弥生仕訳ワーク(仕入))"
                     Return -255
                 Case Is <> 0
@@ -452,7 +452,7 @@ Partial Module YayoiJournalExport
 
         Try
 
-            Dim cnErr As DbDefinitions.Com01Err
+            Dim cnErr As Com01Def.Com01Err
 
             PO_ErrMsg = ""
 
@@ -587,15 +587,15 @@ Partial Module YayoiJournalExport
             End If
             ' Payment rows use the payment transfer class, not g_nSirTenkiKbn.
             sSQL_Insert = sSQL_Insert & " YSM.TENKI_KBN = " & g_nShaTenkiKbn & " AND "
-            sSQL_Insert = sSQL_Insert & " SH.KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' "
+            sSQL_Insert = sSQL_Insert & " SH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            cnErr = AppContext.gcnnMain.RunSql(sSQL_Insert, 0)
+            cnErr = FK01.gcnnMain.RunSql(sSQL_Insert, 0)
 
             Select Case cnErr
-                Case DbDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & "(弥生仕訳ワーク(支払))"
                     Return -255
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(弥生仕訳ワーク(支払))"
                     Return -255
                 Case Is <> 0

@@ -57,7 +57,7 @@ Partial Module YayoiJournalExport
     End Function
 
     Private Function AkakuroTenki() As Boolean
-        Return g_nOutKbn = genmOutKbn.Unposted And AppContext.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari
+        Return g_nOutKbn = genmOutKbn.Unposted And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari
     End Function
 #End Region
 
@@ -117,8 +117,8 @@ Partial Module YayoiJournalExport
             End If
 
             'ローカルＤＢ更新 (ファイルを書き終えてから確定する)
-            Dim strSyoriTime As String = AppContext.gcnnMain.GetSvrTime(False)
-            If AppContext.gcnnMain.BeginTrans() <> DbDefinitions.Com01Err.Ok Then
+            Dim strSyoriTime As String = FK01.gcnnMain.GetSvrTime(False)
+            If FK01.gcnnMain.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -134,7 +134,7 @@ Partial Module YayoiJournalExport
             If WriteSiwakeTxt(frmSyori, PI_FilePath, strSyoriTime, lstLine, PO_ErrMsg) <> RTN_OK Then Exit Try
             bWritten = True
 
-            If AppContext.gcnnMain.Commit() <> DbDefinitions.Com01Err.Ok Then
+            If FK01.gcnnMain.Commit() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "転送済の更新に失敗しました。"
                 Exit Try
             End If
@@ -150,7 +150,7 @@ Partial Module YayoiJournalExport
             PO_ErrMsg = exp.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod().Name
         Finally
             If bTrans Then
-                AppContext.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 '転送済にできなかったファイルは残さない
                 If bWritten Then
                     Try
@@ -199,8 +199,8 @@ Partial Module YayoiJournalExport
         Try
             PO_ErrMsg = ""
 
-            Select Case AppContext.gcnnMain.ExecuteAdapter("SELECT * FROM " & PI_Info.WkTable & " ORDER BY DEN_YMD, DEN_NO, DATA_NO, DATA_KBN DESC, LINE_NO, MEI_SEQ", ds, "")
-                Case DbDefinitions.Com01Err.Ok, DbDefinitions.Com01Err.Inv
+            Select Case FK01.gcnnMain.ExecuteAdapter("SELECT * FROM " & PI_Info.WkTable & " ORDER BY DEN_YMD, DEN_NO, DATA_NO, DATA_KBN DESC, LINE_NO, MEI_SEQ", ds, "")
+                Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     '処理なし
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(" & PI_Info.Name & ")の読み込みに失敗しました。"
@@ -484,20 +484,20 @@ Partial Module YayoiJournalExport
 
         '伝票を転送済にする
         If Not RunUpdate("UPDATE " & strHd & " SET TENSO_FL = 1, CNTER = CNTER + 1 WHERE KAISYA_CD = @P1 AND " &
-                         String.Format(strWk, strHd, "W.DATA_KBN = 0" & strKeijo), PI_Info, PO_ErrMsg, AppContext.gstrKaiCd) Then Exit Function
+                         String.Format(strWk, strHd, "W.DATA_KBN = 0" & strKeijo), PI_Info, PO_ErrMsg, FK01.gstrKaiCd) Then Exit Function
         StepUpdateDb(PI_frmSyori)
 
-        If AppContext.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+        If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
             '転記した版の履歴と、赤にした削除済の履歴を転送済にする
             If Not RunUpdate("UPDATE " & PI_Info.LogTable & " SET TENSO_FL = 1 WHERE KAISYA_CD = @P1 AND " &
                              String.Format(strWk, PI_Info.LogTable, "((W.DATA_KBN = 0" & strKeijo & ") OR W.DATA_KBN = @P2)"),
-                             PI_Info, PO_ErrMsg, AppContext.gstrKaiCd, CInt(enmDataKbn.Rireki_Del)) Then Exit Function
+                             PI_Info, PO_ErrMsg, FK01.gstrKaiCd, CInt(enmDataKbn.Rireki_Del)) Then Exit Function
             StepUpdateDb(PI_frmSyori)
 
             If PI_Info.Keijo Then
                 '転送後に未計上にした伝票を未転送に戻す
                 If Not RunUpdate("UPDATE " & strHd & " SET TENSO_FL = 0, CNTER = CNTER + 1 WHERE KAISYA_CD = @P1 AND TENSO_FL = 2 AND KEIJO_FL = 0 AND " &
-                                 String.Format(strWk, strHd, "W.DATA_KBN = 0"), PI_Info, PO_ErrMsg, AppContext.gstrKaiCd) Then Exit Function
+                                 String.Format(strWk, strHd, "W.DATA_KBN = 0"), PI_Info, PO_ErrMsg, FK01.gstrKaiCd) Then Exit Function
                 StepUpdateDb(PI_frmSyori)
             End If
         End If
@@ -506,10 +506,10 @@ Partial Module YayoiJournalExport
     End Function
 
     Private Function RunUpdate(ByVal PI_Sql As String, ByVal PI_Info As typSyuInfo, ByRef PO_ErrMsg As String, ByVal ParamArray PI_Params() As Object) As Boolean
-        Select Case AppContext.gcnnMain.RunSql(PI_Sql, 0, PI_Params)
-            Case DbDefinitions.Com01Err.Ok
+        Select Case FK01.gcnnMain.RunSql(PI_Sql, 0, PI_Params)
+            Case Com01Def.Com01Err.Ok
                 Return True
-            Case DbDefinitions.Com01Err.LockErr
+            Case Com01Def.Com01Err.LockErr
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(" & PI_Info.Name & "データ)"
             Case Else
                 PO_ErrMsg = PI_Info.Name & "データの更新に失敗しました。"
@@ -611,12 +611,12 @@ Partial Module YayoiJournalExport
             sSQL.Append(" YSM.TENKI_KBN = @P5 AND ")
             sSQL.Append(" SHL.KAISYA_CD = @P6 ")
 
-            Select Case AppContext.gcnnMain.RunSql(sSQL.ToString, 0, CInt(PI_DataKbn), PI_MntYmd_Del, PI_DataNo, PI_MntYmd, CInt(g_nShaTenkiKbn), AppContext.gstrKaiCd)
-                Case DbDefinitions.Com01Err.PrKeyErr
+            Select Case FK01.gcnnMain.RunSql(sSQL.ToString, 0, CInt(PI_DataKbn), PI_MntYmd_Del, PI_DataNo, PI_MntYmd, CInt(g_nShaTenkiKbn), FK01.gstrKaiCd)
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & "(弥生仕訳ワーク(支払))"
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(弥生仕訳ワーク(支払))"
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     Insert_WF21_SIWAKE_SHA_Aka = 0
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(支払)の追加に失敗しました。"

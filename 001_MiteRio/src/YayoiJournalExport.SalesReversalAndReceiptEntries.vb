@@ -137,12 +137,12 @@ Partial Module YayoiJournalExport
             ' Only Success sets the result to 0. Any other status leaves -255 and puts a user
             ' message in PO_ErrMsg.
             Select Case gcnnMain.RunSql(ls_SQL.ToString, 0)
-                Case DbDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & "(弥生仕訳ワーク(売上))"
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(弥生仕訳ワーク(売上))"
 
-                Case DbDefinitions.Com01Err.Success
+                Case Com01Def.Com01Err.Success
                     intRtn = 0
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(売上)の追加に失敗しました。"
@@ -290,12 +290,12 @@ Partial Module YayoiJournalExport
             SQL = SQL & " NH.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
             Select Case gcnnMain.RunSql(SQL, 0)
-                Case DbDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & "(弥生仕訳ワーク(入金))"
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(弥生仕訳ワーク(入金))"
 
-                Case DbDefinitions.Com01Err.Success
+                Case Com01Def.Com01Err.Success
                     intRtn = 0
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(入金)の追加に失敗しました。"
@@ -421,12 +421,12 @@ Partial Module YayoiJournalExport
             SQL = SQL & " NHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
             Select Case gcnnMain.RunSql(SQL, 0)
-                Case DbDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & "(弥生仕訳ワーク(入金))"
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(弥生仕訳ワーク(入金))"
 
-                Case DbDefinitions.Com01Err.Success
+                Case Com01Def.Com01Err.Success
                     intRtn = 0
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(入金)の追加に失敗しました。"
