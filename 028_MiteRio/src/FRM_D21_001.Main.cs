@@ -769,7 +769,7 @@ namespace MiteRio
             if (r != 0)
             {
                 PO_Ctl = txtSirskCd;
-                if (r == (int)Constants.cNodat) PO_ErrMsg = "入力された仕入先コードは存在しません。";
+                if (r == (int)Com01Def.Com01Err.Inv) PO_ErrMsg = "入力された仕入先コードは存在しません。";
                 return -1;
             }
             txtSirskNm1.Text = m_Sirsk.NM1.Trim();
@@ -930,7 +930,7 @@ namespace MiteRio
                 if (r != 0)
                 {
                     PO_Ctl = txtSirskCd;
-                    if (r == (int)Constants.cNodat) PO_ErrMsg = "入力された仕入先コードは存在しません。";
+                    if (r == (int)Com01Def.Com01Err.Inv) PO_ErrMsg = "入力された仕入先コードは存在しません。";
                     return -1;
                 }
                 if (ReplaceHdFields_ForSirskChanging(ref PO_ErrMsg) != 0)
@@ -963,7 +963,7 @@ namespace MiteRio
             // 金額と消費税を複写先の仕入先で計算し直す
             ClearTotalByZeirit();
             if (PullOutTaxInfoFromBdList(ref PO_ErrMsg) != 0) return -1;
-            if (FK01.FK01_GetSaiban_JyuHtu(false, "0", true, true, m_KjnDate.DefaultDenYmd, ref m_Saiban.SAIBANHOU, ref m_Saiban.DATA_NO, ref m_Saiban.DEN_NO, ref PO_ErrMsg, ref m_Saiban.MIN_NO, ref m_Saiban.MAX_NO) != FKComFunc.RetCode.Normal) return -1;
+            if (FK01.FK01_GetSaiban_JyuHtu(false, "0", true, true, m_KjnDate.DefaultDenYmd, ref m_Saiban.SAIBANHOU, ref m_Saiban.DATA_NO, ref m_Saiban.DEN_NO, ref PO_ErrMsg, ref m_Saiban.MIN_NO, ref m_Saiban.MAX_NO) != (int)Com01Def.Com01Err.Nml) return -1;
             if (m_Saiban.SAIBANHOU != FKDef.genmSaibanHou.Nyuryoku)
             {
                 txtHtuNo.Text = m_Saiban.DEN_NO.ToString();

@@ -886,7 +886,7 @@ namespace MiteRio
             }
             Form frm = this;
             int sel = 0;
-            if (FK05.ShowSansyo(ref frm, "受注明細", cols, data, ref sel) != Constants.cFrmOK) return;
+            if (FK05.ShowSansyo(ref frm, "受注明細", cols, data, ref sel) != FK13.FK13_SELECT) return;
             SetJyuLine(PI_Row, jdatas[sel], keys[sel].JMEI_SEQ, nos[sel], keys[sel].LINE_NO);
         }
 

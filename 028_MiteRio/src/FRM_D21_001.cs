@@ -723,7 +723,7 @@ public partial class FRM_D21_001 : FRM_COM01_001
         try
         {
             // 採番
-            if (FK01.FK01_GetSaiban_JyuHtu(isCountUp: false, PI_JyuHtuKbn: "0", PI_CheckData: true, PI_CheckDen: true, PI_DefaultYmd: m_KjnDate.DefaultDenYmd, POUT_SAIBANHOU: ref m_Saiban.SAIBANHOU, POUT_DATA_NO: ref m_Saiban.DATA_NO, POUT_DEN_NO: ref m_Saiban.DEN_NO, POUT_ERR_MSG: ref myErrorMessage, POUT_MIN_NO: ref m_Saiban.MIN_NO, POUT_MAX_NO: ref m_Saiban.MAX_NO) != FKComFunc.RetCode.Normal)
+            if (FK01.FK01_GetSaiban_JyuHtu(isCountUp: false, PI_JyuHtuKbn: "0", PI_CheckData: true, PI_CheckDen: true, PI_DefaultYmd: m_KjnDate.DefaultDenYmd, POUT_SAIBANHOU: ref m_Saiban.SAIBANHOU, POUT_DATA_NO: ref m_Saiban.DATA_NO, POUT_DEN_NO: ref m_Saiban.DEN_NO, POUT_ERR_MSG: ref myErrorMessage, POUT_MIN_NO: ref m_Saiban.MIN_NO, POUT_MAX_NO: ref m_Saiban.MAX_NO) != (int)Com01Def.Com01Err.Nml)
                 return;
 
             // 続きの動作用の情報を保持

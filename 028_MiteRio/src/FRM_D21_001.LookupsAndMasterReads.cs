@@ -106,7 +106,7 @@ namespace MiteRio {
 
         /// <summary>
         /// Reads the goods, warehouse and date cells of the row starting at PI_FirstRow, works out
-        /// stock and shows the stock lookup. It returns Nml on OK, cFrmEnd if the lookup was closed
+        /// stock and shows the stock lookup. It returns Nml on OK, FK13_CANCEL if the lookup was closed
         /// with that code, and -255 otherwise. PO_SelSouko is cleared whenever the result is not
         /// OK.
         /// </summary>
@@ -152,9 +152,9 @@ namespace MiteRio {
 
                 Form frm = this;
                 intRetCD = FK13.ShowSansyo(ref frm, clsArg, ref PO_SelSouko);
-                if (intRetCD != (int)Constants.cFrmOK) {
-                    if(intRetCD == (int)Constants.cFrmEnd){
-                        functionReturnValue = (int)Constants.cFrmEnd;
+                if (intRetCD != FK13.FK13_SELECT) {
+                    if(intRetCD == FK13.FK13_CANCEL){
+                        functionReturnValue = FK13.FK13_CANCEL;
                     }
                     PO_SelSouko.Initialize();
                     return functionReturnValue;
@@ -282,7 +282,7 @@ namespace MiteRio {
                 Form frm = this;
                 // PO_SelIdx is set by the lookup. It indexes colDataLst, which has the same order
                 // as PI_DataLst, so the caller can use it directly on its own list.
-                if (FK05.ShowSansyo(ref frm, "発注No", gtyp5Cols, colDataLst, ref PO_SelIdx) != (int)Constants.cFrmOK) {
+                if (FK05.ShowSansyo(ref frm, "発注No", gtyp5Cols, colDataLst, ref PO_SelIdx) != FK13.FK13_SELECT) {
                     return functionReturnValue;
                 }
 
@@ -398,7 +398,7 @@ namespace MiteRio {
                     }
                 }
                 Form frm = this;
-                if (FK05.ShowSansyo(ref frm, "受注No", gtyp5Cols, colDataLst, ref PO_SelIdx) != (int)Constants.cFrmOK) {
+                if (FK05.ShowSansyo(ref frm, "受注No", gtyp5Cols, colDataLst, ref PO_SelIdx) != FK13.FK13_SELECT) {
                     return functionReturnValue;
                 }
                 functionReturnValue = (int)Com01Def.Com01Err.Nml;
@@ -505,7 +505,7 @@ namespace MiteRio {
                     }
                 }
                 Form frm = this;
-                if (FK05.ShowSansyo(ref frm, "生産No", gtyp5Cols, colDataLst, ref PO_SelIdx) != (int)Constants.cFrmOK) {
+                if (FK05.ShowSansyo(ref frm, "生産No", gtyp5Cols, colDataLst, ref PO_SelIdx) != FK13.FK13_SELECT) {
                     return functionReturnValue;
                 }
                 functionReturnValue = (int)Com01Def.Com01Err.Nml;
@@ -536,7 +536,7 @@ namespace MiteRio {
 
         private int GetSirskStruct(string PI_SirskCd, string PI_SihskCd, MstDef.defFindSiyoKbn PI_FindSiyoKbn = MstDef.defFindSiyoKbn.SiyoOn) {
             // Fills m_Sirsk and m_Sihsk for a supplier and payee pair. It returns Nml on success,
-            // cNodat if the supplier is not found, and -255 otherwise. On cNodat neither record is
+            // Inv if the supplier is not found, and -255 otherwise. On Inv neither record is
             // filled beyond Initialize.
             const string THIS_METHOD_NAME = " GetSirskStruct()";
 
@@ -552,10 +552,10 @@ namespace MiteRio {
                 
                 //仕入先取得
                 intRetCD = m_clsSirsk.GetOneSirsk(PI_SirskCd, ref strMsg, PI_FindSiyoKbn);
-                if (intRetCD == (int)Constants.cReadOK) {
+                if (intRetCD == (int)Com01Def.Com01Err.Ok) {
                     m_Sirsk = m_clsSirsk.myData;
-                }else if(intRetCD == (int)Constants.cNodat){
-                    functionReturnValue = (int)Constants.cNodat;
+                }else if(intRetCD == (int)Com01Def.Com01Err.Inv){
+                    functionReturnValue = (int)Com01Def.Com01Err.Inv;
                     return functionReturnValue;
                 }else{
                     return functionReturnValue;
@@ -580,12 +580,12 @@ namespace MiteRio {
                     // use can still be found for an existing order.
                     MstDef.defFindSiyoKbn findSiyoKbn = MstDef.defFindSiyoKbn.All;
                     intRetCD = m_clsSirsk.GetOneSirsk(PI_SihskCd, ref strMsg, findSiyoKbn);
-                    if (intRetCD == (int)Constants.cReadOK) {
+                    if (intRetCD == (int)Com01Def.Com01Err.Ok) {
                         // myData is overwritten by this second lookup, which is why m_Sirsk was
                         // copied out beforehand.
                         m_Sihsk = m_clsSirsk.myData;
-                    } else if (intRetCD == (int)Constants.cNodat) {
-                        // A missing payee is treated as a system error, not as cNodat: the method
+                    } else if (intRetCD == (int)Com01Def.Com01Err.Inv) {
+                        // A missing payee is treated as a system error, not as Inv: the method
                         // returns -255 with the message shown.
                         strMsg = "システムエラーです。\r\n処理対象の発注データの支払先のマスタのデータが削除されています。";
                         return functionReturnValue;
