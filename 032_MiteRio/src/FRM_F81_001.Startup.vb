@@ -438,7 +438,7 @@ Partial Public Class FRM_F81_001
 #End Region
 
 #Region "状態切替"
-    ' FRM_F81_001_EnabledChanged: FRM_F81_001.7.vb
+    ' FRM_F81_001_EnabledChanged: FRM_F81_001.BulkButtonsAndMail.vb
 #End Region
 
 #Region "伝票選択"
