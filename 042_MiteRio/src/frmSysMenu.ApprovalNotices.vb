@@ -294,7 +294,7 @@ Partial Public Class frmSysMenu
             ' Reset first so that a kind switched off, or an unknown index, reports not approver.
             PO_IsApprover = False
 
-            Dim gcnn As Connection
+            Dim gcnn As Com01
             Dim strSql As String
             Dim ret As Com01Def.Com01Err
             Dim wstrKengen As String
