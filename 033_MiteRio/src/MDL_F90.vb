@@ -11,8 +11,8 @@ Module MDL_F90_Main
     Private m_mutex As System.Threading.Mutex
 
     '処理状況表示画面用変数
-    Public m_frmSyori As ProgressForm = Nothing
-    Public m_listSyori As New List(Of MasterDefs.gtypValList)
+    Public m_frmSyori As FRM_COM09_001 = Nothing
+    Public m_listSyori As New List(Of MstDef.gtypValList)
 
 
     Public enum enmStepNo
@@ -56,17 +56,17 @@ Module MDL_F90_Main
         Dim Tok_SEQSK_CD As String           '請求先コード
         Dim Tok_TOKSK_NM1 As String          '取引先名１
         Dim Tok_TOKSK_NM2 As String          '取引先名２
-        Dim Tok_GENKAKE_FL As FieldDefs.genmGenKakeFl  '原価掛率フラグ　在庫連動フラグは取込時に表示するため項目無し
-        Dim Tok_TAX_PROC_FL As FieldDefs.genmTaxProcFl '税処理フラグ
-        Dim Tok_KNG_HSU_FL As FieldDefs.genmKngHsuFl  '金額端数処理フラグ　明細見積書の時も同じ
-        Dim Tok_TAX_HSU_FL As FieldDefs.genmTaxHsuFl  '明細見積書の時も同じ   '消費税端数処理フラグ　
+        Dim Tok_GENKAKE_FL As FKDef.genmGenKakeFl  '原価掛率フラグ　在庫連動フラグは取込時に表示するため項目無し
+        Dim Tok_TAX_PROC_FL As FKDef.genmTaxProcFl '税処理フラグ
+        Dim Tok_KNG_HSU_FL As FKDef.genmKngHsuFl  '金額端数処理フラグ　明細見積書の時も同じ
+        Dim Tok_TAX_HSU_FL As FKDef.genmTaxHsuFl  '明細見積書の時も同じ   '消費税端数処理フラグ　
         Dim Tok_BUKA_CD As String           '部課コード
         Dim Tok_JIGYOU_CD As String         '事業コード
-        Dim Hin_ZAIKO_YOUHI As FieldDefs.genmZaikoYouhi '在庫要否  在庫連動フラグは取込時に表示するため項目無し
+        Dim Hin_ZAIKO_YOUHI As FKDef.genmZaikoYouhi '在庫要否  在庫連動フラグは取込時に表示するため項目無し
         Dim Hin_SOUKO_CD As String          '倉庫コード
         Dim Hin_HIN_SYU_CD_JYU As String    '品種コード2
         Dim Hin_KAZEI_URICD As String       '課税売上先コード
-        Dim Hin_GENKA_HOU As FieldDefs.genmGenkaHou   '原価方法　
+        Dim Hin_GENKA_HOU As FKDef.genmGenkaHou   '原価方法　
         Dim Hin_HGEN_TNK_NUKI As Decimal     '品単価抜
 
         '直送先情報 納入先項目を流用
@@ -86,17 +86,17 @@ Module MDL_F90_Main
             Tok_SEQSK_CD = ""           '請求先コード
             Tok_TOKSK_NM1 = ""          '取引先名１
             Tok_TOKSK_NM2 = ""          '取引先名２
-            Tok_GENKAKE_FL = FieldDefs.genmGenKakeFl.None  '原価掛率フラグ
-            Tok_TAX_PROC_FL = FieldDefs.genmTaxProcFl.SeiqSoto '税処理フラグ
-            Tok_KNG_HSU_FL = FieldDefs.genmKngHsuFl.Down  '金額端数処理フラグ　明細見積書の時も同じ
-            Tok_TAX_HSU_FL = FieldDefs.genmTaxHsuFl.Down  '明細見積書の時も同じ   '消費税端数処理フラグ　
+            Tok_GENKAKE_FL = FKDef.genmGenKakeFl.None  '原価掛率フラグ
+            Tok_TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto '税処理フラグ
+            Tok_KNG_HSU_FL = FKDef.genmKngHsuFl.Down  '金額端数処理フラグ　明細見積書の時も同じ
+            Tok_TAX_HSU_FL = FKDef.genmTaxHsuFl.Down  '明細見積書の時も同じ   '消費税端数処理フラグ　
             Tok_BUKA_CD = ""           '部課コード
             Tok_JIGYOU_CD = ""         '事業コード
-            Hin_ZAIKO_YOUHI = FieldDefs.genmZaikoYouhi.NotNeed '在庫要否
+            Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.NotNeed '在庫要否
             Hin_SOUKO_CD = ""          '倉庫コード
             Hin_HIN_SYU_CD_JYU = ""    '品種コード2
             Hin_KAZEI_URICD = ""       '課税売上先コード
-            Hin_GENKA_HOU = FieldDefs.genmGenkaHou.StandardCost   '原価方法　
+            Hin_GENKA_HOU = FKDef.genmGenkaHou.StandardCost   '原価方法　
             Hin_HGEN_TNK_NUKI = 0     '品単価抜
 
             '直送先情報
@@ -110,7 +110,7 @@ Module MDL_F90_Main
 
     End Structure
 
-    Public g_clsJyu As OrderService
+    Public g_clsJyu As CLS_D06_Jyu
 
 
     Public g_Errmsg As New List(Of OrderImport.gtypErrMsg)
@@ -148,14 +148,14 @@ Module MDL_F90_Main
                 Application.EnableVisualStyles()
                 Application.SetCompatibleTextRenderingDefault(False)
 
-                AppContext.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
                 ' On a non-zero return, Exit Sub still runs Finally, so any error text is shown
                 ' and the mutex is released.
-                If AppContext.FK01_Initialize(True, strErrMsg) <> 0 Then
+                If FK01.FK01_Initialize(True, strErrMsg) <> 0 Then
                     Exit Sub
                 End If
 
-                Call AppContext.FK01_WriteOpeLog("起動", "")
+                Call FK01.FK01_WriteOpeLog("起動", "")
 
                 'ﾒｲﾝﾌｫｰﾑ起動
                 frmMain = New OrderImportForm()
@@ -169,7 +169,7 @@ Module MDL_F90_Main
 
                 ' Reached only on the normal path; an exception skips it, though the mutex is
                 ' still released in Finally.
-                AppContext.FK01_Finalize()
+                FK01.FK01_Finalize()
 
             End If
 
@@ -265,35 +265,35 @@ Module ImportQuery
             strSQL.AppendLine("ISNULL(M32.TOKSK_NM1,'') AS Tok_TOKSK_NM1, ")
             strSQL.AppendLine("ISNULL(M32.TOKSK_NM2,'') AS Tok_TOKSK_NM2, ")
             ' Enum fallbacks are written into the SQL as their numeric values.
-            strSQL.AppendLine("ISNULL(M32.GENKAKE_FL," & FieldDefs.genmGenKakeFl.None & ") AS Tok_GENKAKE_FL, ")
-            strSQL.AppendLine("ISNULL(M32.TAX_PROC_FL," & FieldDefs.genmTaxProcFl.SeiqSoto & ") AS Tok_TAX_PROC_FL, ")
-            strSQL.AppendLine("ISNULL(M32.KNG_HSU_FL," & FieldDefs.genmKngHsuFl.Down & ") AS Tok_KNG_HSU_FL, ")
-            strSQL.AppendLine("ISNULL(M32.TAX_HSU_FL," & FieldDefs.genmTaxHsuFl.Down & ") AS Tok_TAX_HSU_FL, ")
+            strSQL.AppendLine("ISNULL(M32.GENKAKE_FL," & FKDef.genmGenKakeFl.None & ") AS Tok_GENKAKE_FL, ")
+            strSQL.AppendLine("ISNULL(M32.TAX_PROC_FL," & FKDef.genmTaxProcFl.SeiqSoto & ") AS Tok_TAX_PROC_FL, ")
+            strSQL.AppendLine("ISNULL(M32.KNG_HSU_FL," & FKDef.genmKngHsuFl.Down & ") AS Tok_KNG_HSU_FL, ")
+            strSQL.AppendLine("ISNULL(M32.TAX_HSU_FL," & FKDef.genmTaxHsuFl.Down & ") AS Tok_TAX_HSU_FL, ")
             strSQL.AppendLine("ISNULL(M28.BUKA_CD,'') AS Tok_BUKA_CD, ")
             strSQL.AppendLine("ISNULL(M28.JIGYOU_CD,'') AS Tok_JIGYOU_CD, ")
-            strSQL.AppendLine("ISNULL(M52.ZAIKO_YOUHI," & FieldDefs.genmZaikoYouhi.NotNeed & ") AS Hin_ZAIKO_YOUHI, ")
+            strSQL.AppendLine("ISNULL(M52.ZAIKO_YOUHI," & FKDef.genmZaikoYouhi.NotNeed & ") AS Hin_ZAIKO_YOUHI, ")
             strSQL.AppendLine("ISNULL(M52.SOUKO_CD,'') AS Hin_SOUKO_CD, ")
             strSQL.AppendLine("ISNULL(M52.HIN_SYU_CD_JYU,'') AS Hin_HIN_SYU_CD_JYU, ")
             strSQL.AppendLine("ISNULL(M52.KAZEI_URICD,'') AS Hin_KAZEI_URICD, ")
-            strSQL.AppendLine("ISNULL(M52.GENKA_HOU," & FieldDefs.genmGenkaHou.StandardCost & ") AS Hin_GENKA_HOU, ")
+            strSQL.AppendLine("ISNULL(M52.GENKA_HOU," & FKDef.genmGenkaHou.StandardCost & ") AS Hin_GENKA_HOU, ")
             strSQL.AppendLine("ISNULL(M52.HGEN_TNK_NUKI,0) AS Hin_HGEN_TNK_NUKI ")
             strSQL.AppendLine("FROM App_CartList AS CL ")
             ' Every join is LEFT, so a cart line with no matching customer, staff, department or
             ' item is still returned with the defaults above.
             strSQL.AppendLine("LEFT JOIN M32_TOKSK AS M32 ON  ")
             strSQL.AppendLine("M32.TOKSK_CD = CL.TOKSK_CD AND  ")
-            strSQL.AppendLine("M32.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+            strSQL.AppendLine("M32.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             ' M29 is joined only to reach the department from the customer's sales staff code;
             ' none of its columns are selected.
             strSQL.AppendLine("LEFT JOIN M29_TANTO AS M29 ON ")
             strSQL.AppendLine("M29.TAN_CD = M32.EIG_TNT_CD AND   ")
-            strSQL.AppendLine("M29.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+            strSQL.AppendLine("M29.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine("LEFT JOIN M28_BUKA AS M28 ON  ")
             strSQL.AppendLine("M28.BUKA_CD = M29.BUKA_CD AND ")
-            strSQL.AppendLine("M28.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+            strSQL.AppendLine("M28.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine("LEFT JOIN M52_HIN AS M52 ON  ")
             strSQL.AppendLine("M52.HIN_CD =CL.HIN_CD AND ")
-            strSQL.AppendLine("M52.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+            strSQL.AppendLine("M52.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine("WHERE  ")
             ' An empty filter adds no condition. An unset Joken also adds none, because in VB a
             ' Nothing string compares equal to "". Every optional condition ends in AND, and the
@@ -323,11 +323,11 @@ Module ImportQuery
             strSQL.AppendLine("CL.STATE = " & enmSyoriFl.Torikomi & " AND ")
             strSQL.AppendLine("CL.MIT_NO <> '' AND  ")
             strSQL.AppendLine("CL.RECORD_NO <>'' AND ")
-            strSQL.AppendLine("CL.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+            strSQL.AppendLine("CL.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine("ORDER BY  ")
             strSQL.AppendLine(OrderByLine & " ")
 
-            If AppContext.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "") < 0 Then
                 PO_ErrMsg = "カートリスト(BotBオプション用の取得に失敗しました"
                 GoTo PROC_EXIT
             End If

@@ -121,7 +121,7 @@ Module OrderImport
         '-- データNo
         Dim DATA_NO As Integer
         '-- 採番方法
-        Dim SAIBANHOU As FieldDefs.genmSaibanHou
+        Dim SAIBANHOU As FKDef.genmSaibanHou
         '-- 伝票番号
         Dim DEN_NO As Integer
         '-- 最低値
@@ -143,7 +143,7 @@ Module OrderImport
     Private m_TotalByZeirit As New List(Of typTotalByZeirit)
 
     '-- 受注リスト（データ）
-    Private m_JyuHdLst As New List(Of OrderService.gtypJyuHd)
+    Private m_JyuHdLst As New List(Of CLS_D06_Jyu.gtypJyuHd)
 
     '-- 取込エラーリスト
     Private m_ImpErrLst As New List(Of typImpErr)
@@ -390,12 +390,12 @@ Module OrderImport
     ''' <param name="PO_ErrMsg"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function MakeJyuLst(ByRef PI_frmSyori As ProgressForm, _
+    Private Function MakeJyuLst(ByRef PI_frmSyori As FRM_COM09_001, _
                                  ByRef PO_ErrMsg As String) As Integer
 
         Dim iRet As Integer
-        Dim gTypJyuHd As OrderService.gtypJyuHd = New OrderService.gtypJyuHd
-        Dim gTypJyuBd As OrderService.gtypJyuBd = New OrderService.gtypJyuBd
+        Dim gTypJyuHd As CLS_D06_Jyu.gtypJyuHd = New CLS_D06_Jyu.gtypJyuHd
+        Dim gTypJyuBd As CLS_D06_Jyu.gtypJyuBd = New CLS_D06_Jyu.gtypJyuBd
         Dim sMitNo As String = ""
         Dim iReadCnt As Integer = 1
 
@@ -540,7 +540,7 @@ Module OrderImport
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function SetJyuStructForAdd(ByVal PI_ImpData As DataRow, _
-                                        ByRef PO_HdStruct As OrderService.gtypJyuHd, _
+                                        ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, _
                                         ByRef PO_ErrMsg As String) As Integer
 
         SetJyuStructForAdd = -255
@@ -557,7 +557,7 @@ Module OrderImport
             '-- 会社コード
             PO_HdStruct.KAISYA_CD = gstrKaiCd
             '-- 受注No
-            If m_Saiban.SAIBANHOU = FieldDefs.genmSaibanHou.Nyuryoku Then
+            If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                 ' Substring(21) keeps MIT_NO from its 22nd character on. A MIT_NO shorter than 21
                 ' characters throws, the header returns -255 and the whole list build stops.
                 PO_HdStruct.JYU_NO = PI_ImpData("MIT_NO").ToString.Substring(21)
@@ -628,7 +628,7 @@ Module OrderImport
             PO_HdStruct.TAX_HSU_FL = CInt(PI_ImpData("Tok_TAX_HSU_FL"))
 
             '-- 入力担当区分が「マスタ」の時
-            If gunyINP_TAN_KBN = FieldDefs.genmInpTanKbn.master Then
+            If gunyINP_TAN_KBN = FKDef.genmInpTanKbn.master Then
                 '-- 得意先マスタの営業担当者コード
                 PO_HdStruct.TAN_CD = PI_ImpData("Tok_EIG_TNT_CD").ToString
                 '-- 得意先マスタの部課コード
@@ -655,7 +655,7 @@ Module OrderImport
             '-- 得意先コンテナインデックス
             PO_HdStruct.CNTER_Tok = -1
             '-- 行更新指示
-            PO_HdStruct.KousinSiji = OrderService.enmKouSiji.Add
+            PO_HdStruct.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
 
             SetJyuStructForAdd = 0
         Catch ex As Exception
@@ -678,8 +678,8 @@ Module OrderImport
     ''' <returns>0:正常終了 -50:取込エラーあり それ以外:異常終了</returns>
     ''' <remarks></remarks>
     Private Function SetJyuBdStructForAdd(ByRef PO_ImpData As DataRow, _
-                                           ByRef PO_HdStruct As OrderService.gtypJyuHd, _
-                                           ByRef PO_BdStruct As OrderService.gtypJyuBd, _
+                                           ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, _
+                                           ByRef PO_BdStruct As CLS_D06_Jyu.gtypJyuBd, _
                                            ByVal PI_BodySeq As Integer, _
                                            ByRef PO_ErrMsg As String) As Integer
 
@@ -709,7 +709,7 @@ Module OrderImport
             PO_BdStruct.LINE_NO = PI_BodySeq
 
             '-- 伝区コード
-            If PO_HdStruct.GENKAKE_FL = FieldDefs.genmGenKakeFl.Kake Then
+            If PO_HdStruct.GENKAKE_FL = FKDef.genmGenKakeFl.Kake Then
                 ' Kake gets 410; any other GENKAKE_FL gets 420.
                 PO_BdStruct.DENKU_CD = "410"
             Else
@@ -717,10 +717,10 @@ Module OrderImport
             End If
 
             '-- 出荷済区分
-            PO_BdStruct.SYUKKA_FL = FieldDefs.genmSyukkaFl.Mi
+            PO_BdStruct.SYUKKA_FL = FKDef.genmSyukkaFl.Mi
 
             '-- 倉庫コード
-            If CInt(PO_ImpData("Hin_ZAIKO_YOUHI")) = 1 Then
+            If CInt(PO_ImpData("Hin_ZAIKO_YOUHI")) = FKDef.genmZaikoYouhi.Need Then
                 ' SOUKO_CD is set only when Hin_ZAIKO_YOUHI = 1. An empty SOUKO_CD makes
                 ' CalcSoukoAvgTnk return -150, and the warehouse cost then stays 0.
                 PO_BdStruct.SOUKO_CD = PO_ImpData("Hin_SOUKO_CD").ToString.Trim
@@ -812,28 +812,28 @@ Module OrderImport
             ' Both helpers set their output to 0 before anything can fail, so any failure leaves
             ' that cost at 0. The warehouse average is taken only when gunyUSE_SOUKO is Ari;
             ' otherwise a SoukoMovingAvg item gets cost 0.
-            If CInt(PO_ImpData("Hin_GENKA_HOU")) = FieldDefs.genmGenkaHou.LastSir Then
+            If CInt(PO_ImpData("Hin_GENKA_HOU")) = FKDef.genmGenkaHou.LastSir Then
                 iRet = GetLastSirTnk(PO_BdStruct.HIN_CD, _
                                      PO_HdStruct.TAX_PROC_FL, PO_BdStruct.ZEIRIT, _
-                                     FieldDefs.genmTankaFl.parSur, PO_BdStruct.NOUKI_YMD, _
+                                     FKDef.genmTankaFl.parSur, PO_BdStruct.NOUKI_YMD, _
                                      decGenTnk_Last, PO_ErrMsg)
             Else
                 decGenTnk_Last = 0
             End If
 
-            If CInt(PO_ImpData("Hin_GENKA_HOU")) = FieldDefs.genmGenkaHou.SoukoMovingAvg _
-                AndAlso gunyUSE_SOUKO = FieldDefs.genmKyokaKbn.Ari Then
+            If CInt(PO_ImpData("Hin_GENKA_HOU")) = FKDef.genmGenkaHou.SoukoMovingAvg _
+                AndAlso gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                 iRet = CalcSoukoAvgTnk(PO_BdStruct.SOUKO_CD, PO_BdStruct.HIN_CD, _
-                                       FieldDefs.genmTankaFl.parSur, 0, PO_HdStruct.TAX_PROC_FL, PO_BdStruct.ZEIRIT, _
+                                       FKDef.genmTankaFl.parSur, 0, PO_HdStruct.TAX_PROC_FL, PO_BdStruct.ZEIRIT, _
                                        PO_BdStruct.NOUKI_YMD, decGenTnk_SoukoAvg, PO_ErrMsg)
             Else
                 decGenTnk_SoukoAvg = 0
             End If
 
             Select Case CInt(PO_ImpData("Hin_GENKA_HOU"))
-                Case FieldDefs.genmGenkaHou.LastSir
+                Case FKDef.genmGenkaHou.LastSir
                     PO_BdStruct.GENTANKA = decGenTnk_Last
-                Case FieldDefs.genmGenkaHou.SoukoMovingAvg
+                Case FKDef.genmGenkaHou.SoukoMovingAvg
                     PO_BdStruct.GENTANKA = decGenTnk_SoukoAvg
                 Case Else
                     PO_BdStruct.GENTANKA = decGenTnk
@@ -884,7 +884,7 @@ Module OrderImport
             PO_BdStruct.INPMAN = gstrInpMan
 
             '-- 行更新指示
-            PO_BdStruct.KousinSiji = OrderService.enmKouSiji.Add
+            PO_BdStruct.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
 
             ' With -50 the line is complete and still added by the caller; its errors sit in
             ' m_ImpErrLst.
@@ -912,12 +912,12 @@ Module OrderImport
     ''' <param name="PO_ErrMsg"></param>
     ''' <returns>0:正常終了 0以外 異常終了</returns>
     ''' <remarks></remarks>
-    Private Function UpdateJyuStruct(ByRef PO_HdStruct As OrderService.gtypJyuHd, _
+    Private Function UpdateJyuStruct(ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, _
                                       ByVal PI_MaxBodySeq As Integer, _
                                       ByRef PO_ErrMsg As String) As Integer
 
         UpdateJyuStruct = -255
-        Dim gTypJyuBd As OrderService.gtypJyuBd = New OrderService.gtypJyuBd
+        Dim gTypJyuBd As CLS_D06_Jyu.gtypJyuBd = New CLS_D06_Jyu.gtypJyuBd
         Dim bln_ReCalcHead As Boolean = False
         Dim str_DenbetuCd As String = ""
         ' Tax lines are numbered from gunyTAX_LAST_LINE_NO upward, apart from the item LINE_NO
@@ -944,7 +944,7 @@ Module OrderImport
             '-- ヘッダの行数、合計金額等を求める
             For i As Integer = 0 To PO_HdStruct.Bd.Count - 1
 
-                gTypJyuBd = CType(PO_HdStruct.Bd(i), OrderService.gtypJyuBd)
+                gTypJyuBd = PO_HdStruct.Bd(i)
 
                 '-- 行数に１を加算
                 m_BdTotal.LineCnt += 1
@@ -971,15 +971,15 @@ Module OrderImport
                 ' DenUti recomputes the per-rate tax and spreads the difference onto the lines.
                 ' DenSoto and DenMeisaiSoto compute it only for the tax lines added below. Any
                 ' other TAX_PROC_FL gets neither.
-                Case FieldDefs.genmTaxProcFl.DenUti
+                Case FKDef.genmTaxProcFl.DenUti
                     '-- 伝票計上時に行別消費税再計算を行うか否かのフラグをセット
                     If AutoCalcDenpyoZei(PO_HdStruct.TAX_PROC_FL, PO_HdStruct.TAX_HSU_FL, PO_ErrMsg) <> 0 Then
                         Exit Try
                     End If
                     bln_ReCalcHead = True
 
-                Case FieldDefs.genmTaxProcFl.DenSoto _
-                    , FieldDefs.genmTaxProcFl.DenMeisaiSoto
+                Case FKDef.genmTaxProcFl.DenSoto _
+                    , FKDef.genmTaxProcFl.DenMeisaiSoto
                     '-- 消費税の端数計算
                     If AutoCalcDenpyoZei(PO_HdStruct.TAX_PROC_FL, PO_HdStruct.TAX_HSU_FL, PO_ErrMsg) <> 0 Then
                         Exit Try
@@ -995,7 +995,7 @@ Module OrderImport
                     If m_TotalByZeirit(i).ZEIRIT <> 0 Then
                         '-- データ部の中で消費税集計と同じ課税区分のものを見つける
                         For j As Integer = 0 To PO_HdStruct.Bd.Count - 1
-                            gTypJyuBd = CType(PO_HdStruct.Bd(j), OrderService.gtypJyuBd)
+                            gTypJyuBd = PO_HdStruct.Bd(j)
 
                             ' Only DenUti sets bln_ReCalcHead. For each nonzero rate, the whole
                             ' HasuuZei goes to the first line with the same KAZEI_CD and ZEIRIT,
@@ -1006,7 +1006,7 @@ Module OrderImport
                             If gTypJyuBd.KAZEI_CD = m_TotalByZeirit(i).KAZEI_CD _
                                 AndAlso gTypJyuBd.ZEIRIT = m_TotalByZeirit(i).ZEIRIT Then
 
-                                If PO_HdStruct.TAX_PROC_FL = FieldDefs.genmTaxProcFl.DenUti Then
+                                If PO_HdStruct.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                                     gTypJyuBd.ZEIOFF = gTypJyuBd.ZEIOFF - m_TotalByZeirit(i).HasuuZei
                                     '-- 行別消費税に端数分を加算
                                     gTypJyuBd.ZEI = gTypJyuBd.ZEI + m_TotalByZeirit(i).HasuuZei
@@ -1030,9 +1030,9 @@ Module OrderImport
             Select Case PO_HdStruct.GENKAKE_FL
                 ' Tax lines use their own DENKU_CD by GENKAKE_FL: Cash gets 971, Mae gets 981 and
                 ' anything else gets 961.
-                Case FieldDefs.genmGenKakeFl.Cash
+                Case FKDef.genmGenKakeFl.Cash
                     str_DenbetuCd = "971"
-                Case FieldDefs.genmGenKakeFl.Mae
+                Case FKDef.genmGenKakeFl.Mae
                     str_DenbetuCd = "981"
                 Case Else
                     str_DenbetuCd = "961"
@@ -1040,8 +1040,8 @@ Module OrderImport
             End Select
 
             '-- 消費税行作成(外税の場合)
-            If FieldDefs.genmTaxProcFl.DenSoto = PO_HdStruct.TAX_PROC_FL _
-                OrElse FieldDefs.genmTaxProcFl.DenMeisaiSoto = PO_HdStruct.TAX_PROC_FL Then
+            If FKDef.genmTaxProcFl.DenSoto = PO_HdStruct.TAX_PROC_FL _
+                OrElse FKDef.genmTaxProcFl.DenMeisaiSoto = PO_HdStruct.TAX_PROC_FL Then
 
                 If m_TotalByZeirit.Count > 0 Then
 
@@ -1058,7 +1058,7 @@ Module OrderImport
                             gTypJyuBd.JMEI_SEQ = PI_MaxBodySeq
                             gTypJyuBd.LINE_NO = iTaxLastLineNo '-- 行番号
                             gTypJyuBd.DENKU_CD = str_DenbetuCd
-                            gTypJyuBd.HIN_CD = AppContext.gunyZEI_CD
+                            gTypJyuBd.HIN_CD = FK01.gunyZEI_CD
                             gTypJyuBd.HIN_NM1 = "消費税"
                             gTypJyuBd.HIN_SYU_CD = m_sHinSyuCd_Zei
                             gTypJyuBd.KAZEI_CD = gTyp_SumByZeirit_Zee(i).KAZEI_CD  '-- 課税区分は暫定
@@ -1071,7 +1071,7 @@ Module OrderImport
                             '-- 入力者
                             gTypJyuBd.INPMAN = gstrInpMan
 
-                            gTypJyuBd.KousinSiji = OrderService.enmKouSiji.Add
+                            gTypJyuBd.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
 
 
                             PO_HdStruct.Bd.Add(gTypJyuBd)
@@ -1107,7 +1107,7 @@ Module OrderImport
     ''' <param name="PO_ErrMsg">エラーの場合メッセージ</param>
     ''' <returns>0:正常終了 0以外 異常終了</returns>
     ''' <remarks></remarks>
-    Private Function UpdateJyuStruct_Approval(ByRef PO_HdStruct As OrderService.gtypJyuHd, _
+    Private Function UpdateJyuStruct_Approval(ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, _
                                                  ByRef PO_ErrMsg As String) As Integer
 
         ' The approval checks read gusrFK02_Tanto as it stands after the FK02_Search_Tanto call.
@@ -1124,27 +1124,27 @@ Module OrderImport
             FK02_Search_Tanto(PO_HdStruct.TAN_CD, False, FK02Siyokbn.SiyoAll, "", "")
 
             '-- 承認情報
-            If gunyJYU_APPROVAL_DENPYO = FieldDefs.genmValChk.Kinsi Then
+            If gunyJYU_APPROVAL_DENPYO = FKDef.genmValChk.Kinsi Then
                 '-- 承認機能なし
-                PO_HdStruct.APPROVAL_FL = FieldDefs.genmApprovalFl.EndApprove
+                PO_HdStruct.APPROVAL_FL = FKDef.genmApprovalFl.EndApprove
             ElseIf gusrFK02_Tanto.JYU_NOT_APPROVAL_FL = 1 And _
                     (-gusrFK02_Tanto.JYU_NOT_APPROVAL_KIN <= m_BdTotal.ZEIOFF) And _
                     (m_BdTotal.ZEIOFF <= gusrFK02_Tanto.JYU_NOT_APPROVAL_KIN) Then
                 '-- 受注入力者マスタに設定された金額範囲の場合は
                 '-- 「承認経由者なし」と同じ扱い
-                PO_HdStruct.APPROVAL_FL = FieldDefs.genmApprovalFl.EndApprove
+                PO_HdStruct.APPROVAL_FL = FKDef.genmApprovalFl.EndApprove
             ElseIf gusrFK02_Tanto.JYU_END_APPROVER_MAIN = "" Then
                 '-- 受注入力者に最終承認者がセットされていない場合、
                 '-- 承認者が存在しないものとする
-                PO_HdStruct.APPROVAL_FL = FieldDefs.genmApprovalFl.EndApprove
+                PO_HdStruct.APPROVAL_FL = FKDef.genmApprovalFl.EndApprove
 
             Else
                 '-- 保存
-                PO_HdStruct.APPROVAL_FL = FieldDefs.genmApprovalFl.Save
+                PO_HdStruct.APPROVAL_FL = FKDef.genmApprovalFl.Save
             End If
 
             ' An order that needs no approval records its own TAN_CD as the approver.
-            If PO_HdStruct.APPROVAL_FL = FieldDefs.genmApprovalFl.EndApprove Then
+            If PO_HdStruct.APPROVAL_FL = FKDef.genmApprovalFl.EndApprove Then
                 PO_HdStruct.APPROVER_CD = PO_HdStruct.TAN_CD
             Else
                 PO_HdStruct.APPROVER_CD = ""
@@ -1169,7 +1169,7 @@ Module OrderImport
     ''' <param name="PO_SaiWrnMsg"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function InsertJyuDataFromList(ByRef PI_frmSyori As ProgressForm, _
+    Private Function InsertJyuDataFromList(ByRef PI_frmSyori As FRM_COM09_001, _
                                              ByRef PO_ErrMsg As String, _
                                              ByRef PO_SaiWrnMsg As String) As Integer
 
@@ -1299,8 +1299,8 @@ Module OrderImport
     ''' <param name="PO_ErrMsg">エラーの場合メッセージ</param>
     ''' <returns>0:正常終了 0以外 異常終了</returns>
     ''' <remarks></remarks>
-    Private Function AutoCalcDenpyoZei(ByVal PI_TaxProcFl As FieldDefs.genmTaxProcFl, _
-                                       ByVal PI_TaxHsuFl As FieldDefs.genmTaxHsuFl, _
+    Private Function AutoCalcDenpyoZei(ByVal PI_TaxProcFl As FKDef.genmTaxProcFl, _
+                                       ByVal PI_TaxHsuFl As FKDef.genmTaxHsuFl, _
                                        ByRef PO_ErrMsg As String, _
                                        Optional blnHasuuOnly As Boolean = False) As Integer
 
@@ -1330,14 +1330,14 @@ Module OrderImport
                         Select Case PI_TaxProcFl
                             ' Tax inside a tax-inclusive amount is KIN × rate / (100 + rate).
                             ' Example: KIN 11,000 at rate 10 gives 1,000.
-                            Case FieldDefs.genmTaxProcFl.DenUti
+                            Case FKDef.genmTaxProcFl.DenUti
                                 '-- 一括消費税の自動計算（伝票計上の時）
                                 decIkkatuZei = (Typ_TotalByZeirit.KIN * Typ_TotalByZeirit.ZEIRIT) / _
                                                (100 + Typ_TotalByZeirit.ZEIRIT)
 
                             ' Here the per-rate tax is the sum of the line taxes, so HasuuZei is 0
                             ' whenever that sum is already a whole number.
-                            Case FieldDefs.genmTaxProcFl.DenMeisaiSoto
+                            Case FKDef.genmTaxProcFl.DenMeisaiSoto
                                 decIkkatuZei = Typ_TotalByZeirit.ZEI
 
                             ' Tax added on top is KIN × rate / 100. Example: KIN 10,000 at rate 10
@@ -1439,7 +1439,7 @@ Module OrderImport
 
             Else
                 '-- 見つかった場合（加算）
-                typWkTotal = CType(m_TotalByZeirit(iWkPos), typTotalByZeirit)
+                typWkTotal = m_TotalByZeirit(iWkPos)
                 '-- 金額
                 typWkTotal.KIN += PI_Kin
                 '-- 金額（税抜）
@@ -1477,8 +1477,8 @@ Module OrderImport
     ''' <returns>0:正常終了 0以外 異常終了</returns>
     ''' <remarks></remarks>
     Public Function AutoCalc_LineZei(ByVal PI_Kin As Decimal, _
-                                     ByVal PI_TaxProcFl As FieldDefs.genmTaxProcFl, _
-                                     ByVal PI_TaxHsuFl As FieldDefs.genmTaxHsuFl, _
+                                     ByVal PI_TaxProcFl As FKDef.genmTaxProcFl, _
+                                     ByVal PI_TaxHsuFl As FKDef.genmTaxHsuFl, _
                                      ByVal PI_Zeirit As Integer, _
                                      ByRef PO_Zeioff As Decimal, _
                                      ByRef PO_Zei As Decimal, _
@@ -1495,11 +1495,11 @@ Module OrderImport
             ' DenUti treats KIN as tax-inclusive, the three Soto values add tax on top, and
             ' anything else is tax-free with ZEIOFF = KIN.
             Select Case PI_TaxProcFl
-                Case FieldDefs.genmTaxProcFl.DenUti
+                Case FKDef.genmTaxProcFl.DenUti
                     '-- 内税
                     Call COM07_CalcZeiOff(PI_Kin, PI_Zeirit, Com07_Zeikbn.Uti, PI_TaxHsuFl, decZeiOff, decZei)
 
-                Case FieldDefs.genmTaxProcFl.SeiqSoto, FieldDefs.genmTaxProcFl.DenSoto, FieldDefs.genmTaxProcFl.DenMeisaiSoto
+                Case FKDef.genmTaxProcFl.SeiqSoto, FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
                     '-- 外税
                     Call COM07_CalcZeiOff(PI_Kin, PI_Zeirit, Com07_Zeikbn.Soto, PI_TaxHsuFl, decZeiOff, decZei)
 
@@ -1562,8 +1562,8 @@ Module OrderImport
     ''' <remarks>
     ''' </remarks>
     Private Function GetLastSirTnk(ByVal PI_HinCd As String, _
-                                    ByVal PI_TaxProcFl As FieldDefs.genmTaxProcFl, ByVal PI_Zeirit As Integer, _
-                                    ByVal PI_TankaFl As FieldDefs.genmTankaFl, ByVal PI_GenkaKjnYmd As String, _
+                                    ByVal PI_TaxProcFl As FKDef.genmTaxProcFl, ByVal PI_Zeirit As Integer, _
+                                    ByVal PI_TankaFl As FKDef.genmTankaFl, ByVal PI_GenkaKjnYmd As String, _
                                     ByRef PO_LastSirTnk As Decimal, ByRef PO_ErrMsg As String) As Integer
 
         GetLastSirTnk = -255
@@ -1601,7 +1601,7 @@ Module OrderImport
             ssql += "WHERE "
             ssql += " SB.HIN_CD = '" & Trim(PI_HinCd).Replace("'", "''") & "' AND "
             ssql += " SB.TANKA_FL = " & CInt(PI_TankaFl) & " AND "
-            ssql += " DN.TANKA_UPD_FL <> " & 0 & " AND "
+            ssql += " DN.TANKA_UPD_FL <> " & FKDef.genmTankaUpdFlKbn.NoTnkUpd & " AND "
 
             '-- 原価試算基準日付が指定されている場合
             If Trim(PI_GenkaKjnYmd) <> "" Then
@@ -1631,7 +1631,7 @@ Module OrderImport
             decSirTnk = ds_WorkSir.Tables(0).Rows(0)("TANKA_ZEIOFF")
 
             '-- 一括計上時は消費税込みの単価にする
-            If PI_TaxProcFl = FieldDefs.genmTaxProcFl.DenUti Then
+            If PI_TaxProcFl = FKDef.genmTaxProcFl.DenUti Then
                 ' Example: 1,000 at rate 10 gives 1,100. The "/" yields a Double, so the product
                 ' passes through Double before going back to Decimal, and no rounding is applied
                 ' here.
@@ -1674,8 +1674,8 @@ Module OrderImport
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function CalcSoukoAvgTnk(ByVal PI_SoukoCd As String, ByVal PI_HinCd As String, _
-                                      ByVal PI_TankaFl As FieldDefs.genmTankaFl, ByVal PI_IriSur As Decimal, _
-                                      ByVal PI_TaxProcFl As FieldDefs.genmTaxProcFl, ByVal PI_Zeirit As Integer, _
+                                      ByVal PI_TankaFl As FKDef.genmTankaFl, ByVal PI_IriSur As Decimal, _
+                                      ByVal PI_TaxProcFl As FKDef.genmTaxProcFl, ByVal PI_Zeirit As Integer, _
                                       ByVal PI_GenkaKjnYmd As String, _
                                       ByRef PO_SoukoAvgTnk As Decimal, ByRef PO_ErrMsg As String) As Integer
 
@@ -1683,7 +1683,7 @@ Module OrderImport
         Dim gtypFK11ZaikoM As FK11.gtypFK11ZaikoM = New FK11.gtypFK11ZaikoM
         Dim gtypFK11RuikeiSum As FK11.gtypFK11RuikeiSum = New FK11.gtypFK11RuikeiSum
 
-        Dim typZaikoYouhi As FieldDefs.genmZaikoYouhi
+        Dim typZaikoYouhi As FKDef.genmZaikoYouhi
 
         Dim decSoukoHeihka As Decimal = 0
 
@@ -1725,7 +1725,7 @@ Module OrderImport
                         ' Average = (opening amount + cumulative ZEIOFF) / (opening qty +
                         ' cumulative qty). Example: 10 units for 1,000 plus 5 units for 650 gives
                         ' 1,650 / 15 = 110. A zero quantity gives 0.
-                        Case FieldDefs.genmTankaFl.parSur
+                        Case FKDef.genmTankaFl.parSur
                             '-- 総平均単価
                             If (gtypFK11ZaikoM.ST_KAZN_SUR + gtypFK11RuikeiSum.SUR) = 0 Then
                                 decSoukoHeihka = 0
@@ -1739,7 +1739,7 @@ Module OrderImport
 
 
                     '-- 一括計上の場合は、消費税を求めて加算（必要かどうかは使われてみないと分からないが取り敢えず）
-                    If PI_TaxProcFl = FieldDefs.genmTaxProcFl.DenUti Then
+                    If PI_TaxProcFl = FKDef.genmTaxProcFl.DenUti Then
                         ' The tax gross-up comes before rounding to gKetaTANKA_SYOSU_CALC decimals
                         ' and before multiplying by PI_IriSur.
                         decSoukoHeihka = decSoukoHeihka * (1 + (PI_Zeirit / 100))
@@ -1749,7 +1749,7 @@ Module OrderImport
                     decSoukoHeihka = COM07_RoundDecimal(decSoukoHeihka, gKetaTANKA_SYOSU_CALC, Com07_RoundKbn.UpDown, False)
 
                     '-- ケース単位の場合は入数増し
-                    If PI_TankaFl = FieldDefs.genmTankaFl.parCase Then
+                    If PI_TankaFl = FKDef.genmTankaFl.parCase Then
                         decSoukoHeihka = decSoukoHeihka * PI_IriSur
                     End If
 
@@ -1788,7 +1788,7 @@ Module OrderImport
     ''' <remarks></remarks>
     Public Function AutoCalc_Genka(ByVal PI_Sur As Decimal, _
                                    ByVal PI_GenTanka As Decimal, _
-                                   ByVal PI_KngHsuFl As FieldDefs.genmKngHsuFl, _
+                                   ByVal PI_KngHsuFl As FKDef.genmKngHsuFl, _
                                    ByRef PO_Genka As Decimal, _
                                    ByRef PO_ErrMsg As String) As Integer
 
@@ -1878,7 +1878,7 @@ Module OrderImport
     ''' <param name="PO_ErrMsg"></param>
     ''' <returns>0:正常終了 0以外 異常終了</returns>
     ''' <remarks></remarks>
-    Private Function DeleteCartList(ByRef PI_frmSyori As ProgressForm, _
+    Private Function DeleteCartList(ByRef PI_frmSyori As FRM_COM09_001, _
                                     ByRef PO_ErrMsg As String) As Integer
 
         Dim iRet As Integer

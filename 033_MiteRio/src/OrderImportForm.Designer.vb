@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class OrderImportForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -565,7 +565,7 @@ Partial Class OrderImportForm
         Me.txtTokskCdTo.orgNeedKeyDownSansyo = True
         Me.txtTokskCdTo.orgNeedValidCheck = True
         Me.txtTokskCdTo.orgNeedZaikoYou = False
-        Me.txtTokskCdTo.orgSiyoFlg = SiyoKbnCodes.FK02Siyokbn.SiyoAll
+        Me.txtTokskCdTo.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCdTo.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.GcShortcut1.SetShortcuts(Me.txtTokskCdTo, New GrapeCity.Win.Editors.ShortcutCollection(New System.Windows.Forms.Keys() {System.Windows.Forms.Keys.Enter, System.Windows.Forms.Keys.LButton Or System.Windows.Forms.Keys.MButton Or System.Windows.Forms.Keys.Back Or System.Windows.Forms.Keys.Shift}, New Object() {Me.GcShortcut1, Me.GcShortcut1}, New String() {"NextControl", "PreviousControl"}))
         Me.txtTokskCdTo.Size = New System.Drawing.Size(129, 19)
@@ -592,7 +592,7 @@ Partial Class OrderImportForm
         Me.txtTokskCdFrom.orgNeedKeyDownSansyo = True
         Me.txtTokskCdFrom.orgNeedValidCheck = True
         Me.txtTokskCdFrom.orgNeedZaikoYou = False
-        Me.txtTokskCdFrom.orgSiyoFlg = SiyoKbnCodes.FK02Siyokbn.SiyoAll
+        Me.txtTokskCdFrom.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCdFrom.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.GcShortcut1.SetShortcuts(Me.txtTokskCdFrom, New GrapeCity.Win.Editors.ShortcutCollection(New System.Windows.Forms.Keys() {System.Windows.Forms.Keys.Enter, System.Windows.Forms.Keys.LButton Or System.Windows.Forms.Keys.MButton Or System.Windows.Forms.Keys.Back Or System.Windows.Forms.Keys.Shift}, New Object() {Me.GcShortcut1, Me.GcShortcut1}, New String() {"NextControl", "PreviousControl"}))
         Me.txtTokskCdFrom.Size = New System.Drawing.Size(129, 19)

@@ -50,8 +50,7 @@ Public Class OrderImportForm
         TaniJur                 '23:単位重量
         ''' <summary>
         ''' This value is 24 and is used as ColumnCount, so it is not a grid column itself.
-        ''' Inserting a member before it grows the grid and shifts every later index, including
-        ''' the hard-coded 6 and 20 in ShowData.
+        ''' Inserting a member before it grows the grid and shifts every later index.
         ''' </summary>
         SpdHideFldLstIdx        '24:非表示FLD用List index
     End Enum
@@ -114,7 +113,7 @@ Public Class OrderImportForm
             Me.txtMitNoAimai.Text = ""
 
             ' The order service is created once per form, on the main connection.
-            MDL_F90_Main.g_clsJyu = New OrderService(AppContext.gcnnMain)
+            MDL_F90_Main.g_clsJyu = New CLS_D06_Jyu(FK01.gcnnMain)
 
         Catch ex
             stkTrace = New Diagnostics.StackTrace().GetFrame(0)
@@ -139,19 +138,19 @@ Public Class OrderImportForm
 
         Try
             'クラス共通部初期化
-            If AppContext.FK01_UpdateActivePG(AppContext.gstrPgID,
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID,
                                              Me.Handle, strMsg) < 0 Then
                 Exit Sub
             End If
 
-            Call CustomControlHelper.SetShortcuts(Me, GcShortcut1,
+            Call CtlDef.SetShortcuts(Me, GcShortcut1,
                                    {"txtItiranNum",
                                     "txtItiranDate",
                                     "cboItiranCombo"}, True)
 
             'INIファイル（ユーザ別）の読込
             'FORMのStatus(SCREENサイズ)
-            If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", strPrevWinSize) = 0 And strPrevWinSize <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strPrevWinSize) = 0 And strPrevWinSize <> "" Then
                 ' CStr of the enum gives its numeric text, for example Maximized is "2". A
                 ' maximized form restores only its state, not its size or position.
                 If strPrevWinSize = CStr(FormWindowState.Maximized) Then
@@ -160,18 +159,18 @@ Public Class OrderImportForm
                     '復帰時、保存時と同じサイズにする。
 
                     'SCREENサイズ以外（SCREENサイズは「Form自身のプロパティ：WindowState」より設定）
-                    If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strPrevWinSize) = 0 And strPrevWinSize <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strPrevWinSize) = 0 And strPrevWinSize <> "" Then
                         ' A non-numeric saved value makes CInt throw, and the catch below
                         ' switches the screen to InitErr.
                         Me.Width = CInt(strPrevWinSize)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strPrevWinSize) = 0 And strPrevWinSize <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strPrevWinSize) = 0 And strPrevWinSize <> "" Then
                         Me.Height = CInt(strPrevWinSize)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", strPrevWinSize) = 0 And strPrevWinSize <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strPrevWinSize) = 0 And strPrevWinSize <> "" Then
                         Me.Top = CInt(strPrevWinSize)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strPrevWinSize) = 0 And strPrevWinSize <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strPrevWinSize) = 0 And strPrevWinSize <> "" Then
                         Me.Left = CInt(strPrevWinSize)
                     End If
                 End If
@@ -213,23 +212,23 @@ Public Class OrderImportForm
                 Exit Sub
             End If
         End If
-        AppContext.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
         '状態の保存
         'INIファイル（ユーザ別）の更新
-        IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
         'SCREENサイズ以外（SCREENサイズは上記より）
-        IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-        IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
-        IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-        IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
     End Sub
 
 #If True Then 'Ctrl＆V／Ctrl']などが押せてしまう対策
     Private Sub OrderImportForm_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         'コンボボックスのキー操作によるフォーム移動が発生するのを防ぐため
         'ドロップダウン表示中の場合処理を行わない
-        If CustomControlHelper.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then
             Exit Sub
         End If
         '処理中（Form使用不可）の場合処理を行わない
@@ -281,7 +280,7 @@ Public Class OrderImportForm
             '範囲選択を無効に設定
             spdMain.SelectionBlockOptions = SelectionBlockOptions.None
 
-            '#1032(Cell参照方式の設定)
+            'Cell参照方式の設定
             spdMain.ActiveSheet.ReferenceStyle = ReferenceStyle.R1C1
 
             '選択モードの設定
@@ -299,21 +298,21 @@ Public Class OrderImportForm
             End If
 
             '数量セル名前付きスタイル
-            If SpdComm.AddNamedStyle_Currency(Me.spdMain, C_STYLENAME_SUR, AppContext.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0,
+            If SpdComm.AddNamedStyle_Currency(Me.spdMain, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0,
                                               True, strMsg, True, True, True, CellHorizontalAlignment.Right,
                                               CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then
                 Exit Try
             End If
 
             '重量セル名前付きスタイル
-            If SpdComm.AddNamedStyle_Currency(Me.spdMain, C_STYLENAME_JUR, AppContext.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0,
+            If SpdComm.AddNamedStyle_Currency(Me.spdMain, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0,
                                               True, strMsg, True, True, True, CellHorizontalAlignment.Right,
                                               CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then
                 Exit Try
             End If
 
             '単価セル名前付きスタイル
-            If SpdComm.AddNamedStyle_Currency(Me.spdMain, C_STYLENAME_TANKA, AppContext.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0,
+            If SpdComm.AddNamedStyle_Currency(Me.spdMain, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0,
                                               True, strMsg, True, True, True, CellHorizontalAlignment.Right,
                                               CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then
                 Exit Try
@@ -682,7 +681,6 @@ Public Class OrderImportForm
             'エディタの表示
             m_curEditor.BringToFront()
 
-            '#915
             m_curEditor.Show()
 
             Me.ActiveControl = m_curEditor
@@ -744,7 +742,6 @@ Public Class OrderImportForm
         End If
 
         '入力エディタの設定
-        '#915
         Select Case m_curCol
             Case enmCol.Syori
                 ' The combo opens only on a white Processing cell, and ShowData greys that
@@ -848,7 +845,7 @@ Public Class OrderImportForm
                     End If
                 ElseIf TypeOf m_curEditor Is GcDateTime Then
                     If Replace(Trim(.Cells(m_curRow, m_curCol).Text), "/", "") <> Trim(m_curEditor.Text) Then
-                        .Cells(m_curRow, m_curCol).Text = DateFormatHelper.Com06_DayFmt(Trim(m_curEditor.Text))
+                        .Cells(m_curRow, m_curCol).Text = Com06.Com06_DayFmt(Trim(m_curEditor.Text))
                     End If
                 Else
                     If Trim(.Cells(m_curRow, m_curCol).Text) <> Trim(m_curEditor.Text) Then
@@ -952,7 +949,7 @@ Public Class OrderImportForm
 
         Try
             '［ドロップダウン表示中なら移動しない］
-            If CustomControlHelper.GetCustomControlIsDroppedDown(sender) = True Then
+            If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then
                 Exit Try
             End If
             Select Case e.KeyCode
@@ -1240,18 +1237,18 @@ Public Class OrderImportForm
             spdMain.ActiveSheet.RowCount = 0
 
             ' Bar 0 is advanced by GetItiranData and bar 1 by ShowData, each through CountUp.
-            MDL_F90_Main.m_frmSyori = New ProgressForm(Me, True, {"データ取得中", "データ表示中"})
+            MDL_F90_Main.m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
             MDL_F90_Main.m_frmSyori.SetBarValue(1, 0, 0)
 
             'ログ
-            AppContext.FK01_WriteOpeLog("検索",
+            FK01.FK01_WriteOpeLog("検索",
                              "得意先コード: " & Me.txtTokskCdFrom.Text & " ～ " & Me.txtTokskCdTo.Text &
                              ", 発注日: " & Me.txtHtuYmdFrom.Text & " ～ " & Me.txtHtuYmdTo.Text)
 
             'データ検索
             If GetItiranData() < 0 Then
                 '失敗
-                AppContext.FK01_FncToTopGamen(Me.Handle, strMsg)
+                FK01.FK01_FncToTopGamen(Me.Handle, strMsg)
                 MDL_F90_Main.m_frmSyori.Close()
                 MDL_F90_Main.m_frmSyori = Nothing
                 Exit Try
@@ -1286,7 +1283,7 @@ Public Class OrderImportForm
             End If
 
             'メインスレッドを操作可にする
-            AppContext.FK01_FncToTopGamen(Me.Handle, strMsg)
+            FK01.FK01_FncToTopGamen(Me.Handle, strMsg)
             MDL_F90_Main.m_frmSyori.Close()
             MDL_F90_Main.m_frmSyori = Nothing
             Me.Enabled = True
@@ -1363,12 +1360,12 @@ Public Class OrderImportForm
 
                     For i As Integer = 0 To m_ds.Tables(0).Rows.Count - 1
                         '行インデックス
-                        .Cells(i, 0).Value = CType(m_ds.Tables(0).Rows(i)("ROW_NO"), Integer)
+                        .Cells(i, enmCol.row_No).Value = CType(m_ds.Tables(0).Rows(i)("ROW_NO"), Integer)
                         '処理区分
-                        .Cells(i, 1).Value = CType(m_ds.Tables(0).Rows(i)("SYORI_FL"), Integer)
+                        .Cells(i, enmCol.SyoriFL).Value = CType(m_ds.Tables(0).Rows(i)("SYORI_FL"), Integer)
                         ' Every row starts with the import label, while the code in SyoriFL
                         ' comes from the data. SubF5Syori reads the code, not this text.
-                        .Cells(i, 2).Text = "取込"                                          '処理
+                        .Cells(i, enmCol.Syori).Text = "取込"                                          '処理
                         .Cells(i, enmCol.TokskCd).Text = CStr(m_ds.Tables(0).Rows(i)("TOKSK_CD"))   '得意先コード
                         .Cells(i, enmCol.TokskRm).Text = CStr(m_ds.Tables(0).Rows(i)("TOKSK_RM"))   '得意先名
                         If CStr(m_ds.Tables(0).Rows(i)("MIT_YMD")).Trim <> "" Then
@@ -1405,9 +1402,9 @@ Public Class OrderImportForm
                             .Cells(i, enmCol.KibouNouki).Text = CStr(m_ds.Tables(0).Rows(i)("KIBOU_NOUKI_YMD"))                   '希望納期
                         End If
 
-                        '#843 リードタイムから回答納期を計算する（リードタイムの加算基準日＝発注日）
-                        Dim tmpDate As Date = CDate(.Cells(i, 6).Text)
-                        tmpDate = tmpDate.AddDays(CInt(.Cells(i, 20).Value))
+                        'リードタイムから回答納期を計算する（リードタイムの加算基準日＝発注日）
+                        Dim tmpDate As Date = CDate(.Cells(i, enmCol.HtuYmd).Text)
+                        tmpDate = tmpDate.AddDays(CInt(.Cells(i, enmCol.LeadTime).Value))
                         .Cells(i, enmCol.KaitoNouki).Text = tmpDate.ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture)             '回答納期
 
                         .Cells(i, enmCol.TaniJur).Value = CStr(m_ds.Tables(0).Rows(i)("TANI_JUR")) '単位重量
@@ -1417,17 +1414,17 @@ Public Class OrderImportForm
                         SpdHideFld.Tok_SEQSK_CD = CStr(m_ds.Tables(0).Rows(i)("Tok_SEQSK_CD")).Trim
                         SpdHideFld.Tok_TOKSK_NM1 = CStr(m_ds.Tables(0).Rows(i)("Tok_TOKSK_NM1"))
                         SpdHideFld.Tok_TOKSK_NM2 = CStr(m_ds.Tables(0).Rows(i)("Tok_TOKSK_NM2"))
-                        SpdHideFld.Tok_GENKAKE_FL = CType(m_ds.Tables(0).Rows(i)("Tok_GENKAKE_FL"), FieldDefs.genmGenKakeFl)
-                        SpdHideFld.Tok_TAX_PROC_FL = CType(m_ds.Tables(0).Rows(i)("Tok_TAX_PROC_FL"), FieldDefs.genmTaxProcFl)
-                        SpdHideFld.Tok_KNG_HSU_FL = CType(m_ds.Tables(0).Rows(i)("Tok_KNG_HSU_FL"), FieldDefs.genmKngHsuFl)
-                        SpdHideFld.Tok_TAX_HSU_FL = CType(m_ds.Tables(0).Rows(i)("Tok_TAX_HSU_FL"), FieldDefs.genmTaxHsuFl)
+                        SpdHideFld.Tok_GENKAKE_FL = CType(m_ds.Tables(0).Rows(i)("Tok_GENKAKE_FL"), FKDef.genmGenKakeFl)
+                        SpdHideFld.Tok_TAX_PROC_FL = CType(m_ds.Tables(0).Rows(i)("Tok_TAX_PROC_FL"), FKDef.genmTaxProcFl)
+                        SpdHideFld.Tok_KNG_HSU_FL = CType(m_ds.Tables(0).Rows(i)("Tok_KNG_HSU_FL"), FKDef.genmKngHsuFl)
+                        SpdHideFld.Tok_TAX_HSU_FL = CType(m_ds.Tables(0).Rows(i)("Tok_TAX_HSU_FL"), FKDef.genmTaxHsuFl)
                         SpdHideFld.Tok_BUKA_CD = CStr(m_ds.Tables(0).Rows(i)("Tok_BUKA_CD")).Trim
                         SpdHideFld.Tok_JIGYOU_CD = CStr(m_ds.Tables(0).Rows(i)("Tok_JIGYOU_CD")).Trim
-                        SpdHideFld.Hin_ZAIKO_YOUHI = CType(m_ds.Tables(0).Rows(i)("Hin_ZAIKO_YOUHI"), FieldDefs.genmZaikoYouhi)
+                        SpdHideFld.Hin_ZAIKO_YOUHI = CType(m_ds.Tables(0).Rows(i)("Hin_ZAIKO_YOUHI"), FKDef.genmZaikoYouhi)
                         SpdHideFld.Hin_SOUKO_CD = CStr(m_ds.Tables(0).Rows(i)("Hin_SOUKO_CD")).Trim
                         SpdHideFld.Hin_HIN_SYU_CD_JYU = CStr(m_ds.Tables(0).Rows(i)("Hin_HIN_SYU_CD_JYU")).Trim
                         SpdHideFld.Hin_KAZEI_URICD = CStr(m_ds.Tables(0).Rows(i)("Hin_KAZEI_URICD")).Trim
-                        SpdHideFld.Hin_GENKA_HOU = CType(m_ds.Tables(0).Rows(i)("Hin_GENKA_HOU"), FieldDefs.genmGenkaHou)
+                        SpdHideFld.Hin_GENKA_HOU = CType(m_ds.Tables(0).Rows(i)("Hin_GENKA_HOU"), FKDef.genmGenkaHou)
                         SpdHideFld.Hin_HGEN_TNK_NUKI = CDec(m_ds.Tables(0).Rows(i)("Hin_HGEN_TNK_NUKI"))
                         SpdHideFld.NOUNYU_NM1 = CStr(m_ds.Tables(0).Rows(i)("NOUNYU_NM1"))
                         SpdHideFld.NOUNYU_NM2 = CStr(m_ds.Tables(0).Rows(i)("NOUNYU_NM2"))
@@ -1442,7 +1439,7 @@ Public Class OrderImportForm
                             Exit Try
                         End If
 
-                        '#1124 同一発注書単位
+                        '同一発注書単位
                         If CStr(m_ds.Tables(0).Rows(i)("TOKSK_CD")) = strBTokskCd And
                             CStr(m_ds.Tables(0).Rows(i)("MIT_YMD")) = strBMitYmd And
                             CStr(m_ds.Tables(0).Rows(i)("HTU_YMD")) = strBHtuYmd And
@@ -1469,8 +1466,6 @@ Public Class OrderImportForm
                         strBMitYmd = CStr(m_ds.Tables(0).Rows(i)("MIT_YMD"))
                         strBHtuYmd = CStr(m_ds.Tables(0).Rows(i)("HTU_YMD"))
                         strBMitNo = CStr(m_ds.Tables(0).Rows(i)("MIT_NO"))
-
-                        Dim test As String = .Cells(i, enmCol.KaitoNouki).Text
 
                         MDL_F90_Main.m_frmSyori.CountUp(1)
                         Application.DoEvents()
@@ -1513,8 +1508,8 @@ Public Class OrderImportForm
             ' ImportQuery.m_Joken, so they must be set before GetCartList.
             ImportQuery.m_Joken.TokskCdFrom = Trim(txtTokskCdFrom.Text)
             ImportQuery.m_Joken.TokskCdTo = Trim(txtTokskCdTo.Text)
-            ImportQuery.m_Joken.HtuYmdFrom = DateFormatHelper.Com06_99toDD(Trim(txtHtuYmdFrom.Text))
-            ImportQuery.m_Joken.HtuYmdTo = DateFormatHelper.Com06_99toDD(Trim(txtHtuYmdTo.Text))
+            ImportQuery.m_Joken.HtuYmdFrom = Com06.Com06_99toDD(Trim(txtHtuYmdFrom.Text))
+            ImportQuery.m_Joken.HtuYmdTo = Com06.Com06_99toDD(Trim(txtHtuYmdTo.Text))
             ImportQuery.m_Joken.MitNoAimam = Trim(txtMitNoAimai.Text)
 
             MDL_F90_Main.m_frmSyori.SetBarValue(2, 0, 0)
@@ -1571,7 +1566,7 @@ Public Class OrderImportForm
 
         Try
             '実行結果
-            '    ProgressForm.CancelClicked == True  中止ボタン押下
+            '    FRM_COM09_001.CancelClicked == True  中止ボタン押下
             '    戻り値 < 0                          更新実行エラー
 
             'エディタ非表示
@@ -1589,7 +1584,7 @@ Public Class OrderImportForm
             MDL_F90_Main.m_ds_ImpJyu = m_ds.Clone
 
             '2.データ収集（スプレッド⇒テーブル転写）
-            MDL_F90_Main.m_frmSyori = New ProgressForm(Me, True,
+            MDL_F90_Main.m_frmSyori = New FRM_COM09_001(Me, True,
                                            {"一覧データ読込中", "読込データ加工中", "受注データ登録中", "カートリスト更新中"})
             With Me.spdMain.ActiveSheet
                 For idx As Integer = 0 To .RowCount - 1
@@ -1668,13 +1663,13 @@ Public Class OrderImportForm
                 Exit Sub
             End If
 
-            AppContext.FK01_WriteOpeLog("インポート", "1行目の得意先コード: " & CStr(MDL_F90_Main.m_ds_ImpJyu.Tables(0).Rows(0)("TOKSK_CD")))
+            FK01.FK01_WriteOpeLog("インポート", "1行目の得意先コード: " & CStr(MDL_F90_Main.m_ds_ImpJyu.Tables(0).Rows(0)("TOKSK_CD")))
 
             '4.エラーログのフルパス作成
             Try
                 ' The log file name carries a 14-digit timestamp down to the second, so two
                 ' imports started in the same second get the same path.
-                IniFileHelper.Com05_PathBuild(AppContext.gstrMyLogDirNm, "BtoB受注インポートエラー_" & Format(Now(), "yyyyMMddHHmmss") & ".txt", m_sErrLogFullPath)
+                Com05.Com05_PathBuild(FK01.gstrMyLogDirNm, "BtoB受注インポートエラー_" & Format(Now(), "yyyyMMddHHmmss") & ".txt", m_sErrLogFullPath)
             Catch ex2 As Exception
                 Dim stk2Trace As Diagnostics.StackFrame = New Diagnostics.StackTrace().GetFrame(0)
                 m_TorikomiResult.ErrMsg = "エラーログのファイルのフルパスの作成に失敗しました。" & vbCrLf & vbCrLf & ex2.Message & vbCrLf & vbCrLf & stk2Trace.GetMethod().ReflectedType.ToString & vbCrLf & stk2Trace.GetMethod().Name
@@ -1827,7 +1822,7 @@ Public Class OrderImportForm
             '   「Focus」＆「注意事項」＆「エラー箇所」の有無は
             '   確実に処理する
             '--------------------------------------------------------------
-            AppContext.FK01_FncToTopGamen(Me.Handle, "")
+            FK01.FK01_FncToTopGamen(Me.Handle, "")
             MyBase.Show()
             Me.Enabled = True
 
@@ -1887,7 +1882,7 @@ Public Class OrderImportForm
         Dim strMsg As String = ""
         Dim stkTrace As Diagnostics.StackFrame
         Dim ex As Exception
-        Dim slctList As List(Of MasterDefs.gtypValList) = Nothing
+        Dim slctList As List(Of MstDef.gtypValList) = Nothing
         Dim idx As Integer
 
         Try
@@ -1912,7 +1907,7 @@ Public Class OrderImportForm
 
             ' The combo is preselected from the action code in the column to the left of
             ' Processing.
-            ComboHelper.FK04_GetComboSelectIndex(CObj(cboItiranCombo), spdMain.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
+            FK04.FK04_GetComboSelectIndex(CObj(cboItiranCombo), spdMain.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
 
         Catch ex
             stkTrace = New Diagnostics.StackTrace().GetFrame(0)
@@ -1934,7 +1929,7 @@ Public Class OrderImportForm
 
             ' wk is used without New, so it is a value type. Each Add stores a separate copy,
             ' which makes reusing it for every item possible.
-            Dim wk As MasterDefs.gtypValList
+            Dim wk As MstDef.gtypValList
             wk.value = CStr(FK18.FK18Sakuseisyori.Fix)
             wk.nm = "取込"
             .Add(wk)
@@ -1954,7 +1949,7 @@ Public Class OrderImportForm
 
     End Sub
 
-    Private Sub SetComboItem(ByRef PI_List As List(Of MasterDefs.gtypValList),
+    Private Sub SetComboItem(ByRef PI_List As List(Of MstDef.gtypValList),
                            ByRef PO_Cbo As Ctl_GcColorCombo)
 
         PO_Cbo.Items.Clear()
