@@ -227,12 +227,12 @@ Public Class FRM_LZ62_001
         m_Joken.JokenNm = strNm
 
         Dim intRtn As Integer = -255
-        If gcnnMain.BeginTrans() <> DbDefinitions.Com01Err.Ok Then
+        If gcnnMain.BeginTrans() <> Com01Def.Com01Err.Ok Then
             strMsg = "トランザクションを開始できませんでした。"
         Else
             intRtn = SaveUserJoken(strNm, m_Joken, strMsg)
             If intRtn = 0 Then
-                If gcnnMain.Commit() <> DbDefinitions.Com01Err.Ok Then
+                If gcnnMain.Commit() <> Com01Def.Com01Err.Ok Then
                     intRtn = -255
                     strMsg = "運用設定マスタの更新に失敗しました。"
                 End If

@@ -58,8 +58,8 @@ Module MDL_LZ62_Main
     Dim m_mutex As System.Threading.Mutex     '多重起動抑止
 
     ''' <summary>
-    ''' One settings record; SetItem fills it from separate values, CopyItem from an AppGlobals
-    ''' record.
+    ''' One settings record; SetItem fills it from separate values, CopyItem from an
+    ''' FK01.gtypUnyoInfo record.
     ''' </summary>
     Public Structure typKinouInfo
 
@@ -107,7 +107,7 @@ Module MDL_LZ62_Main
 
         End Sub
 
-        Public Sub CopyItem(ByRef PI_Unyo As AppGlobals.gtypUnyoInfo)
+        Public Sub CopyItem(ByRef PI_Unyo As FK01.gtypUnyoInfo)
             TAN_CD = PI_Unyo.TAN_CD
             PGID = PI_Unyo.PGID
             KEY_NM = PI_Unyo.KEY_NM
@@ -160,7 +160,7 @@ Module MDL_LZ62_Main
                 Application.EnableVisualStyles()
                 Application.SetCompatibleTextRenderingDefault(False)
 
-                AppGlobals.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
 
                 If FK01_Initialize(True, strMSG) <> 0 Then
                     ' Return still runs Finally, so a message left in strMSG is shown and the

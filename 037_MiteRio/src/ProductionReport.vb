@@ -52,7 +52,7 @@ Module ProductionReport
             strSQL.AppendLine(" H.SOUKO_CD AS KANSEI_SOUKO_CD, ")
             strSQL.AppendLine(" H.SUR AS KANSEI_SUR, H.TANKA AS UKE_TANKA, H.KIN AS UKE_KIN,")
             strSQL.AppendLine(" H.PRD_STATE,")
-            strSQL.AppendLine(" CASE H.PRD_STATE WHEN " & 0 & " THEN '未着手' WHEN " & 1 & " THEN '生産中' WHEN " & 2 & " THEN '完了' ELSE '' END AS PRD_STATE_NM,")
+            strSQL.AppendLine(" CASE H.PRD_STATE WHEN " & FKDef.genmPrdState.Mi & " THEN '未着手' WHEN " & FKDef.genmPrdState.Start & " THEN '生産中' WHEN " & FKDef.genmPrdState.Finish & " THEN '完了' ELSE '' END AS PRD_STATE_NM,")
             strSQL.AppendLine(" H.MEMO, ")
             strSQL.AppendLine(" B.LINE_NO, B.HIN_CD, B.HIN_NM1, B.KIKAKU, ")
             strSQL.AppendLine(" B.SOUKO_CD, B.KOUSEI_SUR, B.SUR, B.TANI_NM, B.HIN_SYU_CD, ")
@@ -217,7 +217,7 @@ Module ProductionReport
             Else
                 strSQL.AppendLine(", B.LINE_NO ASC ")
             End If
-            If CType(gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, ""), DbDefinitions.Com01Err) < 0 Then
+            If gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "") < 0 Then
                 PO_ErrMsg = "生産データの読み込みに失敗しました"
                 GoTo exit_Renamed
             End If
@@ -337,9 +337,9 @@ exit_Renamed:
             ' Example with 未着手 and 完了 on: "(H.PRD_STATE = 0  OR H.PRD_STATE = 2) AND".
             If Not (.PrdStateMi And .PrdStateStart And .PrdStateEnd) Then
                 Dim strWork As New List(Of String)
-                If .PrdStateMi Then strWork.Add("H.PRD_STATE = " & 0)
-                If .PrdStateStart Then strWork.Add("H.PRD_STATE = " & 1)
-                If .PrdStateEnd Then strWork.Add("H.PRD_STATE = " & 2)
+                If .PrdStateMi Then strWork.Add("H.PRD_STATE = " & FKDef.genmPrdState.Mi)
+                If .PrdStateStart Then strWork.Add("H.PRD_STATE = " & FKDef.genmPrdState.Start)
+                If .PrdStateEnd Then strWork.Add("H.PRD_STATE = " & FKDef.genmPrdState.Finish)
                 If strWork.Count = 1 Then
                     strSQL.AppendLine(strWork(0) & " AND ")
                 Else
@@ -775,7 +775,7 @@ exit_Renamed:
             PO_ErrMsg = ""
             ' Reads the grouped totals and adds subtotal rows. Returns 0 on success, -255 on error
             ' or cancel.
-            If CType(gcnnMain.ExecuteAdapter(MakeGokeiSQL(), PO_ds, ""), DbDefinitions.Com01Err) < 0 Then
+            If gcnnMain.ExecuteAdapter(MakeGokeiSQL(), PO_ds, "") < 0 Then
                 PO_ErrMsg = "生産データの読み込みに失敗しました"
                 GoTo exit_Renamed
             End If
@@ -833,7 +833,7 @@ exit_Renamed:
                 Case "状況"
                     ' Any state other than 1 or 2 is labelled 未着手 here, whereas the detail query
                     ' labels it ''.
-                    strColNm_Key = "(CASE H.PRD_STATE WHEN " & 1 & " THEN '生産中'  WHEN  " & 2 & " THEN '完了'  ELSE '未着手' END)"
+                    strColNm_Key = "(CASE H.PRD_STATE WHEN " & FKDef.genmPrdState.Start & " THEN '生産中'  WHEN  " & FKDef.genmPrdState.Finish & " THEN '完了'  ELSE '未着手' END)"
                     strColNm_KeyRm = ""
                 Case "完成予定日"
                     strColNm_Key = "H.YOTEI_YMD"
@@ -1076,7 +1076,7 @@ exit_Renamed:
         SaveUserJoken = -255
         Dim ptnCd As Integer
         Dim strSQL As New StringBuilder()
-        Dim ecode As DbDefinitions.Com01Err
+        Dim ecode As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
 
         Dim lstKey As List(Of String) = New List(Of String)()
@@ -1346,7 +1346,7 @@ exit_Renamed:
                 ecode = gcnnMain.RunSql(strSQL.ToString, intCount)
                 ' Any result other than exactly one updated row falls through to an insert, so a
                 ' key saved for the first time is created here.
-                If ecode = DbDefinitions.Com01Err.Ok And Not (intCount = 1) Then
+                If ecode = Com01Def.Com01Err.Ok And Not (intCount = 1) Then
                     '該当なしの場合は追加
                     strSQL.Length = 0
                     strSQL.AppendLine("INSERT INTO C15_UNYO ")
@@ -1932,7 +1932,7 @@ exit_Renamed:
 
                         ' The office filter defaults to the login office only when that option is
                         ' configured.
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
                         ' Each statement adds one cell to each row, so Hyoji_1 and Hyoji_2 keep
                         ' the same length, which GetData's trim relies on.
                         .AddHyoji(1, MakeCellDef("伝票No")) : .AddHyoji(2, MakeCellDef("伝票日付"))
@@ -1955,7 +1955,7 @@ exit_Renamed:
                         .LineCount = 2
                         .PrdStateMi = False : .PrdStateStart = False : .PrdStateEnd = True
 
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
                         .AddHyoji(1, MakeCellDef("完成品ｺｰﾄﾞ")) : .AddHyoji(2, MakeCellDef("状況"))
                         .AddHyoji(1, MakeCellDef("完成品名")) : .AddHyoji(2, MakeCellDef("完成品規格"))
                         .AddHyoji(1, MakeCellDef("担当者名")) : .AddHyoji(2, MakeCellDef("生産数量"))
@@ -1976,7 +1976,7 @@ exit_Renamed:
                         .LineCount = 2
                         .PrdStateMi = False : .PrdStateStart = False : .PrdStateEnd = True
 
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
                         .AddHyoji(1, MakeCellDef("部品ｺｰﾄﾞ")) : .AddHyoji(2, MakeCellDef("状況"))
                         .AddHyoji(1, MakeCellDef("部品名")) : .AddHyoji(2, MakeCellDef("部品型番・規格"))
                         .AddHyoji(1, MakeCellDef("担当者名")) : .AddHyoji(2, MakeCellDef("所要数量"))
@@ -1996,7 +1996,7 @@ exit_Renamed:
                         .LineCount = 1
                         .PrdStateMi = False : .PrdStateStart = False : .PrdStateEnd = True
 
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
                         .AddHyoji(1, MakeCellDef("伝票No"))
                         .AddHyoji(1, MakeCellDef("伝票日付"))
                         .AddHyoji(1, MakeCellDef("完成品ｺｰﾄﾞ"))
@@ -2020,7 +2020,7 @@ exit_Renamed:
                         .PrdStateMi = False : .PrdStateStart = False : .PrdStateEnd = True
 
 
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
                         .AddHyoji(1, MakeCellDef("完成品ｺｰﾄﾞ"))
                         .AddHyoji(1, MakeCellDef("完成品名"))
                         .AddHyoji(1, MakeCellDef("完成品規格"))
@@ -2044,7 +2044,7 @@ exit_Renamed:
                         .LineCount = 1
                         .PrdStateMi = False : .PrdStateStart = False : .PrdStateEnd = True
 
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
                         .AddHyoji(1, MakeCellDef("部品ｺｰﾄﾞ"))
                         .AddHyoji(1, MakeCellDef("部品名"))
                         .AddHyoji(1, MakeCellDef("部品型番・規格"))
@@ -2066,7 +2066,7 @@ exit_Renamed:
                         .DesignSheetNm = "生産合計表"
                         .Key(1) = "完成品" : .Key(2) = "完成日" : .Key(3) = ""
                         .PrdStateMi = False : .PrdStateStart = False : .PrdStateEnd = True
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
                         .SyukeiGokei = True
                         ' Total presets add no display cells; the summary works from the sort keys
                         ' alone. In Kansei mode body columns are not joined, so this preset's keys
@@ -2081,7 +2081,7 @@ exit_Renamed:
                         .DesignSheetNm = "生産合計表"
                         .Key(1) = "部品" : .Key(2) = "開始日" : .Key(3) = ""
                         .PrdStateMi = False : .PrdStateStart = False : .PrdStateEnd = True
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
                         .SyukeiGokei = True
                         ' The parts total sums body quantity and amount per part.
                         .GokeiType = enmGokeiType.Buhin
@@ -2237,7 +2237,7 @@ exit_Renamed:
                 strSQL.AppendLine(" , B.LINE_NO ASC")
             End If
 
-            If CType(gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, ""), DbDefinitions.Com01Err) < 0 Then
+            If gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "") < 0 Then
                 PO_ErrMsg = "生産データの読み込みに失敗しました"
                 GoTo exit_Renamed
             End If
@@ -2262,14 +2262,14 @@ exit_Renamed:
         Try
             PO_ErrMsg = ""
             PO_JokenNo = 0
-            Dim ecode As DbDefinitions.Com01Err = gcnnMain.ExecuteAdapter(
+            Dim ecode As Com01Def.Com01Err = gcnnMain.ExecuteAdapter(
                 "SELECT UNYO_KEY FROM C15_UNYO WHERE KAISYA_CD = @P1 AND PG_ID = @P2 AND TAN_CD = '' AND UNYO_VAL = @P3 ORDER BY UNYO_KEY",
                 ds, "", gstrKaiCd, C_PG_ID, PI_JokenNm)
             If ecode < 0 Then
                 PO_ErrMsg = "運用設定マスタの読み込みに失敗しました。"
                 GoTo exit_Renamed
             End If
-            If ecode = DbDefinitions.Com01Err.Ok Then
+            If ecode = Com01Def.Com01Err.Ok Then
                 For Each dr As DataRow In ds.Tables(0).Rows
                     Dim m As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(CStr(dr("UNYO_KEY")), "^Joken([0-9]+)_JokenNm$")
                     If m.Success Then
@@ -2298,10 +2298,10 @@ exit_Renamed:
         Try
             PO_ErrMsg = ""
             PO_JokenNo = 0
-            Dim ecode As DbDefinitions.Com01Err = ReadUserJoken("Joken", ds, PO_ErrMsg)
+            Dim ecode As Com01Def.Com01Err = ReadUserJoken("Joken", ds, PO_ErrMsg)
             If ecode < 0 Then GoTo exit_Renamed
             Dim lstUsed As New List(Of Integer)
-            If ecode = DbDefinitions.Com01Err.Ok Then
+            If ecode = Com01Def.Com01Err.Ok Then
                 For Each dr As DataRow In ds.Tables(0).Rows
                     Dim m As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(CStr(dr("UNYO_KEY")), "^Joken([0-9]+)_JokenNm$")
                     If m.Success Then lstUsed.Add(CInt(m.Groups(1).Value))
@@ -2332,7 +2332,7 @@ exit_Renamed:
         Try
             PO_ErrMsg = ""
             ' LIKE では "_" が任意の 1 文字になり "Joken1_" が "Joken10_..." にも当たるので、先頭の文字で比べる。
-            Dim ecode As DbDefinitions.Com01Err = gcnnMain.ExecuteAdapter(
+            Dim ecode As Com01Def.Com01Err = gcnnMain.ExecuteAdapter(
                 "SELECT UNYO_KEY, KEY_NM, UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @P1 AND PG_ID = @P2 AND TAN_CD = '' AND LEFT(UNYO_KEY, @P3) = @P4 ORDER BY UNYO_KEY",
                 PO_ds, "", gstrKaiCd, C_PG_ID, PI_KeyPre.Length, PI_KeyPre)
             If ecode < 0 Then
