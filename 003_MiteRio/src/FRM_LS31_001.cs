@@ -270,11 +270,9 @@ namespace MiteRio
             }
             catch (Exception ex)
             {
-                System.Exception excep = ex;
-
                 StackFrame methodInfo = new StackTrace().GetFrame(0);
 
-                PO_ErrMsg = excep.Message + "\r\n\r\n" + methodInfo.GetMethod().ReflectedType.ToString()
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + methodInfo.GetMethod().ReflectedType.ToString()
                     + "\r\n" + methodInfo.GetMethod().Name;
             }
 
@@ -333,11 +331,9 @@ namespace MiteRio
             }
             catch (Exception ex)
             {
-                System.Exception excep = ex;
-
                 StackFrame methodInfo = new StackTrace().GetFrame(0);
 
-                PO_ErrMsg = excep.Message + "\r\n\r\n" + methodInfo.GetMethod().ReflectedType.ToString()
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + methodInfo.GetMethod().ReflectedType.ToString()
                     + "\r\n" + methodInfo.GetMethod().Name;
             }
 
@@ -375,7 +371,7 @@ namespace MiteRio
                 {
                     if (PI_Kei == true)
                     {
-                        cbsTop = new FarPoint.Win.ComplexBorderSide((FarPoint.Win.ComplexBorderSideStyle)13);
+                        cbsTop = new FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.DoubleLine);
                     }
                     else
                     {
@@ -385,21 +381,21 @@ namespace MiteRio
 
                 if (PI_LineLeft == true)
                 {
-                    cbsLeft = new FarPoint.Win.ComplexBorderSide((FarPoint.Win.ComplexBorderSideStyle)6);
+                    cbsLeft = new FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.ThinLine);
                 }
                 if (PI_LineRight == true)
                 {
-                    cbsRight = new FarPoint.Win.ComplexBorderSide((FarPoint.Win.ComplexBorderSideStyle)6);
+                    cbsRight = new FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.ThinLine);
                 }
                 if (PI_LineBottom == true)
                 {
                     if (PI_Kei == true)
                     {
-                        cbsBottom = new FarPoint.Win.ComplexBorderSide((FarPoint.Win.ComplexBorderSideStyle)13);
+                        cbsBottom = new FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.DoubleLine);
                     }
                     else
                     {
-                        cbsBottom = new FarPoint.Win.ComplexBorderSide((FarPoint.Win.ComplexBorderSideStyle)6);
+                        cbsBottom = new FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.ThinLine);
                     }
                 }
 
@@ -415,11 +411,9 @@ namespace MiteRio
             }
             catch (Exception ex)
             {
-                System.Exception excep = ex;
-
                 StackFrame methodInfo = new StackTrace().GetFrame(0);
 
-                strMsg = excep.Message + "\r\n\r\n" + methodInfo.GetMethod().ReflectedType.ToString()
+                strMsg = ex.Message + "\r\n\r\n" + methodInfo.GetMethod().ReflectedType.ToString()
                     + "\r\n" + methodInfo.GetMethod().Name;
             }
             finally

@@ -86,7 +86,7 @@ Public Class FRM_D51_001
             Me.Cursor = Cursors.Default
         End Try
         If nRet <> 0 Then
-            MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, If(nRet = 15, MessageBoxIcon.Information, MessageBoxIcon.Exclamation))
+            MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, If(nRet = Com01Def.Com01Err.Inv, MessageBoxIcon.Information, MessageBoxIcon.Exclamation))
         End If
         SyoriBtnChg(SyoriBtnIdxCom.F5, If(nRet = 0, SyoriBtnState.CanUse, SyoriBtnState.OutOfUse))
     End Sub
@@ -161,7 +161,7 @@ Public Class FRM_D51_001
         Dim ComErr As Com01Def.Com01Err = gcnnMain.ExecuteAdapter(MakeSqlRead(), ds, "")
         If ComErr = Com01Def.Com01Err.Inv Then
             PO_ErrMsg = "該当するデータはありませんでした"
-            Return 15
+            Return Com01Def.Com01Err.Inv
         ElseIf ComErr <> Com01Def.Com01Err.Suc Then
             PO_ErrMsg = "在庫データの読み込みに失敗しました"
             Return -255

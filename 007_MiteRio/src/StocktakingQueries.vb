@@ -103,9 +103,9 @@ Module StocktakingQueries
         ' Every filter line ends with AND because the company condition is always appended last
         ' and closes the WHERE clause. A new optional filter must follow the same pattern.
         sbSql.AppendLine(" SHM.SOUKO_CD = '" & ToSqlText(m_Joken.SoukoCd) & "' AND ")
-        sbSql.AppendLine(" HN.SIYO_KBN = " & 1 & " AND ")                  '使用区分
+        sbSql.AppendLine(" HN.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND ")                  '使用区分
 
-        sbSql.AppendLine(" HN.ZAIKO_YOUHI = " & 1 & " AND ")               '在庫要否区分
+        sbSql.AppendLine(" HN.ZAIKO_YOUHI = " & genmZaikoYouhi.Need & " AND ")               '在庫要否区分
 
         If m_Joken.HinBnrCd <> "" Then
             sbSql.AppendLine(" HN.HIN_BNR_CD1 = '" & ToSqlText(m_Joken.HinBnrCd) & "' AND ")
@@ -174,7 +174,7 @@ Module StocktakingQueries
             '当該品コード、単価入力区分、単価更新区分のデータのみとする
             sbSQL.AppendLine(" SB.TANKA_FL = " & CInt(PI_TankaFl) & " AND ")
             ' Only slips whose slip category allows unit price updates count as a purchase price.
-            sbSQL.AppendLine(" DN.TANKA_UPD_FL <> " & 0 & " AND ")      '単価更新区分
+            sbSQL.AppendLine(" DN.TANKA_UPD_FL <> " & genmTankaUpdFlKbn.NoTnkUpd & " AND ")      '単価更新区分
             ' A blank cost base date means no date limit; otherwise purchases up to and including
             ' that date are considered.
             If Trim(PI_GenkaKjnYmd) <> "" Then

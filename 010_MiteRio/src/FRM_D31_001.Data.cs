@@ -72,8 +72,8 @@ namespace MiteRio
             s.NM1 = PI_Mst.NM1 ?? "";
             s.NM2 = PI_Mst.NM2 ?? "";
             s.SIHSK_CD = PI_Mst.SIHSK_CD ?? "";
-            s.GENKAKE_FL = (FKDef.genmGenKakeFl)PI_Mst.GENKAKE_FL;
-            s.TAX_PROC_FL = (FKDef.genmTaxProcFl)PI_Mst.TAX_PROC_FL;
+            s.GENKAKE_FL = PI_Mst.GENKAKE_FL;
+            s.TAX_PROC_FL = PI_Mst.TAX_PROC_FL;
             s.TAX_HSU_FL = (FKDef.genmTaxHsuFl)PI_Mst.TAX_HSU_FL;
             s.KNG_HSU_FL = (FKDef.genmKngHsuFl)PI_Mst.KNG_HSU_FL;
             s.SIME_TYPE = (FKDef.genmSimeType)PI_Mst.SIME_TYPE;

@@ -86,7 +86,7 @@ namespace MiteRio
                     if (result_GetDenpyoLst == 0)
                     {
                         // 仕入先の使用区分が[使用しない]に設定されている場合はエラー
-                        if (m_Sirsk.SIYO_KBN == 0)
+                        if (m_Sirsk.SIYO_KBN == MstDef.defSiyoKbn.Off)
                         {
                             PO_ErrMsg = "指定されたデータは、仕入先の使用区分が「使用する」に設定されていないため、新規伝票を作成できません。" + Constants.vbCrLf + "仕入先登録で使用区分の設定を変更して下さい。";
                             PO_FocusCtl = txtSirskCd;
@@ -101,7 +101,7 @@ namespace MiteRio
                         // *** 都度支払の場合は、税処理区分は支払時外税を選択出来ない ***
                         if (m_Sirsk.SIME_TYPE == FKDef.genmSimeType.Tudo)
                         {
-                            if (m_Target.TAX_PROC_FL == 0)
+                            if (m_Target.TAX_PROC_FL == FKDef.genmTaxProcFl.SeiqSoto)
                             {
                                 PO_FocusCtl = cboTaxProcFl;
                                 PO_ErrMsg = "指定された仕入先は締切形式が都度支払のため、税処理区分を支払時外税にすることはできません。";
@@ -110,7 +110,7 @@ namespace MiteRio
                         }
 
                         // 税処理区分が支払時外税の場合で、掛現金区分が現金の場合は掛に補正
-                        if (m_Target.TAX_PROC_FL == 0)
+                        if (m_Target.TAX_PROC_FL == FKDef.genmTaxProcFl.SeiqSoto)
                         {
                             if (m_Sirsk.GENKAKE_FL == FKDef.genmGenKakeFl.Cash)
                             {
@@ -227,7 +227,7 @@ namespace MiteRio
                     if (result_GetDenpyoLst == 0)
                     {
                         // 仕入先の使用区分が[使用しない]に設定されている場合はエラー
-                        if (m_Sirsk.SIYO_KBN == 0)
+                        if (m_Sirsk.SIYO_KBN == MstDef.defSiyoKbn.Off)
                         {
                             PO_ErrMsg = "指定されたデータは、仕入先の使用区分が「使用する」に設定されていないため、新規伝票を作成できません。" + Constants.vbCrLf + "仕入先登録で使用区分の設定を変更して下さい。";
                             PO_FocusCtl = txtHtuNo;
@@ -242,7 +242,7 @@ namespace MiteRio
                         // *** 都度支払の場合は、税処理区分は支払時外税を選択出来ない ***
                         if (m_Sirsk.SIME_TYPE == FKDef.genmSimeType.Tudo)
                         {
-                            if (m_Target.TAX_PROC_FL == 0)
+                            if (m_Target.TAX_PROC_FL == FKDef.genmTaxProcFl.SeiqSoto)
                             {
                                 PO_FocusCtl = cboTaxProcFl;
                                 PO_ErrMsg = "指定された仕入先は締切形式が都度支払のため、税処理区分を支払時外税にすることはできません。";
@@ -252,7 +252,7 @@ namespace MiteRio
 
                         // データ設定
                         // 税処理区分が[支払時外税]の場合、掛現金区分が現金の発注伝票であれば掛に変更する。
-                        if (m_Target.TAX_PROC_FL == 0)
+                        if (m_Target.TAX_PROC_FL == FKDef.genmTaxProcFl.SeiqSoto)
                         {
                             if (TgtHtu.GENKAKE_FL == FKDef.genmGenKakeFl.Cash)
                             {

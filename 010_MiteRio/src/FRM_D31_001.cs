@@ -528,9 +528,8 @@ namespace MiteRio
             {
                 // An exception returns -255 along with the exception message and this method's
                 // type and name.
-                string ErrMsg = exp.Message;
                 var st = new StackTrace().GetFrame(0);
-                PO_ErrMsg = ErrMsg + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+                PO_ErrMsg = exp.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
             }
 
             return FUNCTION_RETURN;
@@ -650,9 +649,8 @@ namespace MiteRio
             }
             catch (Exception exp)
             {
-                string ErrMsg = exp.Message;
                 var st = new StackTrace().GetFrame(0);
-                PO_ErrMsg = ErrMsg + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+                PO_ErrMsg = exp.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
             }
 
             return FUNCTION_RETURN;
@@ -790,9 +788,8 @@ namespace MiteRio
             }
             catch (Exception exp)
             {
-                string ErrMsg = exp.Message;
                 var st = new StackTrace().GetFrame(0);
-                PO_ErrMsg = ErrMsg + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+                PO_ErrMsg = exp.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
             }
 
             return FUNCTION_RETURN;
@@ -803,10 +800,8 @@ namespace MiteRio
         /// </summary>
         private void SetRadGenkakeFl(FKDef.genmGenKakeFl PI_GenkakeFl)
         {
-            FKDef.genmGenKakeFl argGenkakeFl_Selected = PI_GenkakeFl;
-
             // Any value other than Cash or Mae selects the credit button.
-            switch (argGenkakeFl_Selected)
+            switch (PI_GenkakeFl)
             {
                 case FKDef.genmGenKakeFl.Cash:
                     {

@@ -187,9 +187,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception ex2 = ex;
                 StackFrame objStackFrm = new StackTrace().GetFrame(0);
-                PO_ErrMsg = ex2.Message + "\r\n\r\n" + objStackFrm.GetMethod().ReflectedType.ToString()
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + objStackFrm.GetMethod().ReflectedType.ToString()
                     + "\r\n" + objStackFrm.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
@@ -358,9 +357,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                var ex2 = ex;
                 var objStackFrm = new StackTrace().GetFrame(0);
-                PO_ErrMsg = ex2.Message + "\r\n\r\n" + objStackFrm.GetMethod().ReflectedType.ToString() + "\r\n" + objStackFrm.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + objStackFrm.GetMethod().ReflectedType.ToString() + "\r\n" + objStackFrm.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             return functionReturnValue;
@@ -474,9 +472,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                var ex2 = ex;
                 var objStackFrm = new StackTrace().GetFrame(0);
-                PO_ErrMsg = ex2.Message + "\r\n\r\n" + objStackFrm.GetMethod().ReflectedType.ToString() + "\r\n" + objStackFrm.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + objStackFrm.GetMethod().ReflectedType.ToString() + "\r\n" + objStackFrm.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             return functionReturnValue;
@@ -558,9 +555,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                var ex2 = ex;
                 var objStackFrm = new StackTrace().GetFrame(0);
-                PO_ErrMsg = ex2.Message + "\r\n\r\n" + objStackFrm.GetMethod().ReflectedType.ToString() + "\r\n" + objStackFrm.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + objStackFrm.GetMethod().ReflectedType.ToString() + "\r\n" + objStackFrm.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
 
@@ -615,9 +611,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                var ex2 = ex;
                 var objStackFrm = new StackTrace().GetFrame(0);
-                msg = ex2.Message + "\r\n\r\n" + objStackFrm.GetMethod().ReflectedType.ToString()
+                msg = ex.Message + "\r\n\r\n" + objStackFrm.GetMethod().ReflectedType.ToString()
                                           + "\r\n" + objStackFrm.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
@@ -633,7 +628,6 @@ namespace MiteRio
                     catch (Exception ex)
                     {
                         ProjectData.SetProjectError(ex);
-                        var ex3 = ex;
                         ProjectData.ClearProjectError();
                     }
                 }
