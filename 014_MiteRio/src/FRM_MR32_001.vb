@@ -751,7 +751,7 @@ Public Class FRM_MR32_001
             lblCounter.Text = String.Format("{0,3}", m_rowIdx + 1) & "/" & String.Format("{0,3}", m_dtMain.Rows.Count)
 
             '最終更新者と最終更新時刻
-            If CType(MRows("LOG_FL"), Integer) = 1 Then  '区分 1:変更
+            If CType(MRows("LOG_FL"), Integer) = MstDef.defLogFl.UpdBefore Then  '区分 1:変更
                 lblInpman.Text = SRows("INP_NM").ToString
                 ' The invariant culture keeps the "/" and ":" separators fixed regardless of the
                 ' user's regional settings.

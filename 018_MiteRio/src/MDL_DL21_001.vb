@@ -297,7 +297,7 @@ Module MDL_DL21_001
 
         With m_Joken
             '必ず必要な条件式
-            m_JokenSql.AppendLine(" SK.GAIKOKU_FL = " & CStr(0) & " AND ") '仕入先：外国以外
+            m_JokenSql.AppendLine(" SK.GAIKOKU_FL = " & CStr(genmGaikokuFl.Kokunai) & " AND ") '仕入先：外国以外
             m_JokenSql.AppendLine(" B.DENKU_CD <> 091 AND ")
 
             ' A fixed document number replaces every other filter, including Tyohyo and HakkoKbn.
@@ -307,18 +307,18 @@ Module MDL_DL21_001
                 '見積依頼書発行No指定起動
                 m_JokenSql.AppendLine(" H.HDATA_NO = '" & .HDataNo.Replace("'", "''") & "' AND ")
                 m_JokenSql.AppendLine(" (")
-                m_JokenSql.AppendLine(" ( H.HTU_STATE = " & CStr(2) & " AND ")
-                m_JokenSql.AppendLine("   H.APPROVAL_FL= " & CStr(4) & ") OR  ")
-                m_JokenSql.AppendLine(" ( H.HTU_STATE = " & CStr(1) & ") ")
+                m_JokenSql.AppendLine(" ( H.HTU_STATE = " & CStr(genmHtuState.Hattyu) & " AND ")
+                m_JokenSql.AppendLine("   H.APPROVAL_FL= " & CStr(genmApprovalFl.EndApprove) & ") OR  ")
+                m_JokenSql.AppendLine(" ( H.HTU_STATE = " & CStr(genmHtuState.Pooling) & ") ")
                 m_JokenSql.AppendLine(" ) AND ")
             Else
                 ' Purchase orders need approval 4. Quotation requests also accept approval 0.
                 If .Tyohyo = enmTyohyo.Chyumon Then
                     '帳票選択：発注書
-                    m_JokenSql.AppendLine(" H.APPROVAL_FL= " & CStr(4) & " AND ")
+                    m_JokenSql.AppendLine(" H.APPROVAL_FL= " & CStr(genmApprovalFl.EndApprove) & " AND ")
                 Else
                     '帳票選択：見積依頼書
-                    m_JokenSql.AppendLine(" H.APPROVAL_FL　In (" & CStr(4) & "," & CStr(0) & ") AND ")
+                    m_JokenSql.AppendLine(" H.APPROVAL_FL　In (" & CStr(genmApprovalFl.EndApprove) & "," & CStr(genmApprovalFl.Save) & ") AND ")
                 End If
 
                 '発行区分
@@ -330,32 +330,32 @@ Module MDL_DL21_001
                     Case enmHakkoKbn.Yet
                         If .Tyohyo = enmTyohyo.Chyumon Then
                             '未 & 発注書の時
-                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CStr(2) & " AND ")
+                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CStr(genmHtuState.Hattyu) & " AND ")
                             m_JokenSql.AppendLine(" H.DENHA_FL = '0' AND ")
                         Else
                             '未 & 見積依頼書の時
-                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CStr(1) & " AND ")
+                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CStr(genmHtuState.Pooling) & " AND ")
                             m_JokenSql.AppendLine(" H.CHECK_FL = '0' AND ")
                         End If
 
                     Case enmHakkoKbn.Already
                         If .Tyohyo = enmTyohyo.Chyumon Then
                             '発行済 & 発注書の時
-                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CStr(2) & " AND ")
+                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CStr(genmHtuState.Hattyu) & " AND ")
                             m_JokenSql.AppendLine(" H.DENHA_FL = '1' AND ")
                         Else
                             '発行済 & 見積依頼書の時
-                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CStr(1) & " AND ")
+                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CStr(genmHtuState.Pooling) & " AND ")
                             m_JokenSql.AppendLine(" H.CHECK_FL = '1' AND ")
                         End If
 
                     Case Else '全て
                         If .Tyohyo = enmTyohyo.Chyumon Then
                             '全て & 発注書の時
-                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CStr(2) & " AND ")
+                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CStr(genmHtuState.Hattyu) & " AND ")
                         Else
                             '全て & 見積依頼書の時
-                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CStr(1) & " AND ")
+                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CStr(genmHtuState.Pooling) & " AND ")
                         End If
 
                 End Select

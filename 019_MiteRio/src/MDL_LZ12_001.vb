@@ -509,7 +509,7 @@ Module MDL_LZ12_001
       "DN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
     SQL.AppendLine("WHERE")
-    SQL.AppendLine(" H.PRD_STATE = " & 2 & " AND ")
+    SQL.AppendLine(" H.PRD_STATE = " & FKDef.genmPrdState.Finish & " AND ")
 
     SQL.AppendLine(" (H.END_YMD BETWEEN '" & SqlStr(m_Joken.KikanFr) & "' AND '" & SqlStr(m_Joken.KikanTo) & "') AND")
 
@@ -621,7 +621,7 @@ Module MDL_LZ12_001
 
     ' Parts used are dated by START_YMD and taken from PRD_STATE 1 upward, so they can be listed
     ' before the finished goods they go into.
-    SQL.AppendLine(" H.PRD_STATE >= " & 1 & " AND ")
+    SQL.AppendLine(" H.PRD_STATE >= " & FKDef.genmPrdState.Start & " AND ")
 
     SQL.AppendLine(" (H.START_YMD BETWEEN '" & SqlStr(m_Joken.KikanFr) & "' AND '" & SqlStr(m_Joken.KikanTo) & "') AND")
 
@@ -1056,7 +1056,7 @@ Module MDL_LZ12_001
     If PI_GetTo = False Then
       ' Any non-zero setting uses INOUT_YMD here, while the detail queries test only for the
       ' delivery-date value.
-      If FK01.gunyZAIKO_KJN = 0 Then
+      If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.DenYmd Then
         'デフォルトの在庫管理日付は伝票日付
         SQL.AppendLine("RUI.DEN_YMD > ZAN.ST_KAZN_YMD AND ")
         SQL.AppendLine("RUI.DEN_YMD < '" & SqlStr(m_Joken.KikanFr) & "' AND ")
@@ -1067,7 +1067,7 @@ Module MDL_LZ12_001
       SQL.AppendLine("RUI.SOUKO_CD = ZAN.SOUKO_CD AND ")
       SQL.AppendLine("RUI.HIN_CD = ZAN.HIN_CD AND ")
     Else
-      If FK01.gunyZAIKO_KJN = 0 Then
+      If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.DenYmd Then
         'デフォルトの在庫管理日付は伝票日付
         SQL.AppendLine("RUI.DEN_YMD > ZAN.ST_KAZN_YMD AND ")
         SQL.AppendLine("RUI.DEN_YMD <= '" & SqlStr(m_Joken.KikanTo) & "' AND ")

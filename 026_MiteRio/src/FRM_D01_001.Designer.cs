@@ -25,7 +25,7 @@ namespace MiteRio
                 {
                     pnlHdLine_6.Visible = true;
                     pnlHdLine_10.Visible = true;
-                    spd1_Main.Columns[m_SpdInfo.Fld[16].Retu].Visible = true;
+                    spd1_Main.Columns[m_SpdInfo.Fld[(int)GS.SPR.SprFld_D01.txtGaiTanka].Retu].Visible = true;
                     txtNounyuNm1.ImeMode = ImeMode.Off;
                     txtNounyuNm2.ImeMode = ImeMode.Off;
                     txtAdr1.ImeMode = ImeMode.Off;
@@ -60,7 +60,7 @@ namespace MiteRio
                     {
                         pnlHdLine_10.Visible = true;
                     }
-                    spd1_Main.Columns[m_SpdInfo.Fld[16].Retu].Visible = !(cboTuka.SelectedIndex == m_nTukaIdx_Jpy);
+                    spd1_Main.Columns[m_SpdInfo.Fld[(int)GS.SPR.SprFld_D01.txtGaiTanka].Retu].Visible = !(cboTuka.SelectedIndex == m_nTukaIdx_Jpy);
                     txtNounyuNm1.ImeMode = ImeMode.Hiragana;
                     txtNounyuNm2.ImeMode = ImeMode.Hiragana;
                     txtAdr1.ImeMode = ImeMode.Hiragana;

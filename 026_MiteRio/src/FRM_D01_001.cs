@@ -449,7 +449,7 @@ namespace MiteRio
         private void SubModeAdd_1()
 		{
 			string _ProcName = "";
-            string _CtrlName = "";
+            string _DenNo = "";
             Control _Ctrl = null;
 
             try
@@ -465,19 +465,19 @@ namespace MiteRio
 
                 if (m_Saiban.SAIBANHOU == FKDef.genmSaibanHou.Nyuryoku)
                 {
-                    _CtrlName = "";
+                    _DenNo = "";
                     _Ctrl = txtMitNo;
                 }
                 else
                 {
                     // Under automatic numbering, the next slip number is shown as text in the
                     // quote number field.
-                    _CtrlName = Conversions.ToString(m_Saiban.DEN_NO);
+                    _DenNo = Conversions.ToString(m_Saiban.DEN_NO);
                     _Ctrl = txtTokskCd;
                 }
 
                 m_Target.Initialize();
-                txtMitNo.Text = _CtrlName;
+                txtMitNo.Text = _DenNo;
                 // Modified is reset after the Text assignment, so the programmatic fill is not
                 // treated as a user edit.
                 txtMitNo.Modified = false;

@@ -2170,7 +2170,7 @@ Public Class FRM_D06_005
 
             ' Resetting the row count to 0 and back to 4 discards the previous cell values and
             ' states. The four rows match C_SPD_ROWCOUNT.
-            Me.spd1_Main.RowCount = 4
+            Me.spd1_Main.RowCount = C_SPD_ROWCOUNT
 
             '(2)空行として初期表示するスプレッドセルの状態設定
             With Me.m_SpdInfo

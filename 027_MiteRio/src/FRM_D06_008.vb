@@ -606,7 +606,7 @@ Public Class FRM_D06_008
             If chkFail.Checked = True Then
                 ' State 0 is the value ShowData labels 失注. The checkbox is read only here, so
                 ' changing it takes effect on the next search (F1 or the search button).
-                s &= "  HHD.HTU_STATE <> " & CType(0, String) & " AND" & vbCrLf
+                s &= "  HHD.HTU_STATE <> " & CType(FKDef.genmHtuState.Sicyu, String) & " AND" & vbCrLf
             End If
 
             ' JDATA_NO is inserted unquoted as a number. The company code has its quotes doubled,

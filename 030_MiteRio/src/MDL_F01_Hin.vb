@@ -228,10 +228,9 @@ Module MDL_F01_Hin
             tranStart = True            'コミットまたはロールバックの実行が必要
 
             'インポートデータチェック＋更新(インポート項目IDの記述行の次の行からスタート)
-            Dim k As Integer = PI_IdLineNo
             ' Rows run from index PI_IdLineNo to the last line. Messages add 1, so they report
             ' 1-based file line numbers.
-            For i As Integer = k To lRecords.Length - 1
+            For i As Integer = PI_IdLineNo To lRecords.Length - 1
 
                 '-----------------------------------------------------------------------------------
                 'チェック
@@ -1664,7 +1663,7 @@ Module MDL_F01_Hin
                         End If
 
                         '範囲チェック
-                        If CInt(myVal) < 0 Or CDec(CInt(myVal)) > 9999999D Then
+                        If CInt(myVal) < 0 Or CInt(myVal) > 9999999D Then
                             PO_ErrMsg = itemName & "が範囲外です(指定可能範囲　0～" & 9999999D & ")" & "     値 = " & myVal
                             Exit Function
                         End If

@@ -526,9 +526,9 @@ Module MDL_F01_Toksk
                     End If
                 End If
 
-                Select Case CInt(m_arrID(cnt))
+                Select Case m_arrID(cnt)
                     Case MyId.TOKSK_CD  '得意先TOKSK_CD 
-                        strMsg = CStr("得意先コード") & " (" & cnt + 1 & "列目) "
+                        strMsg = "得意先コード" & " (" & cnt + 1 & "列目) "
                         If wkInpStr = "" Then
                             PO_ErrMsg = strMsg & "が指定されていません"
                             Exit Try
@@ -1769,9 +1769,9 @@ Module MDL_F01_Toksk
 
                     Case MyId.SIYO_KBN '使用区分
                         ' Only the two enum values, as text, are accepted.
-                        If wkInpStr <> CStr(CInt(genmSiyoKbn.Zennsippai)) _
-                            And wkInpStr <> CStr(CInt(genmSiyoKbn.gftusiyou)) Then
-                            PO_ErrMsg = "使用区分" & " (" & cnt + 1 & "列目) に " & CStr(CInt(genmSiyoKbn.Zennsippai)) & "," & CStr(CInt(genmSiyoKbn.gftusiyou)) & " 以外の値が指定されています"
+                        If wkInpStr <> CStr(CInt(genmSiyoKbn.SiyoNotUse)) _
+                            And wkInpStr <> CStr(CInt(genmSiyoKbn.SiyoUse)) Then
+                            PO_ErrMsg = "使用区分" & " (" & cnt + 1 & "列目) に " & CStr(CInt(genmSiyoKbn.SiyoNotUse)) & "," & CStr(CInt(genmSiyoKbn.SiyoUse)) & " 以外の値が指定されています"
                             Exit Try
                         End If
 
@@ -1976,7 +1976,7 @@ Module MDL_F01_Toksk
             ' are not added, so TOKSK_CD is never offered here.
             For i As Integer = 0 To CInt(MyId.ListEnd) - 1
                 itmList = New ListViewItem
-                Select Case CInt(i)
+                Select Case i
                     Case MyId.TOKSK_CD
 
                     Case MyId.TOKSK_KM
