@@ -84,11 +84,11 @@ Partial Public Class FRM_FK28_MEISAICOPY
     ''' <summary>
     ''' One data object per source slip type: estimate, order, sale, purchase order and purchase.
     ''' </summary>
-    Private _mitClass As EstimateData
-    Private _jyuClass As OrderData
+    Private _mitClass As CLS_D01_Mit
+    Private _jyuClass As CLS_D06_Jyu
     Private m_clsUri As CLS_D11_Uri
-    Private _htuClass As PurchaseOrderData
-    Private _sirClass As PurchaseData
+    Private _htuClass As CLS_D21_Htu
+    Private _sirClass As CLS_D31_Sir
 
     Private m_Target As typTarget
 

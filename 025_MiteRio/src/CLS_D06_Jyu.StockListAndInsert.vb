@@ -20,7 +20,7 @@ Partial Public Class CLS_D06_Jyu
                               ByRef PO_DataList As List(Of gtypJyuZaiko), ByRef PO_WariSurTotal As Decimal, ByRef PO_ErrMsg As String) As Integer
 
         Dim RtnCode As Integer = -255
-        Dim Compri As Com01Def.Com01Err
+        Dim Com01_Err As Com01Def.Com01Err
 
         Dim commandSql As New StringBuilder
         Dim ds As DataSet = Nothing
@@ -72,12 +72,12 @@ Partial Public Class CLS_D06_Jyu
 
 
             ds = New DataSet
-            Compri = m_Com01.ExecuteAdapter(commandSql.ToString, ds, "")
+            Com01_Err = m_Com01.ExecuteAdapter(commandSql.ToString, ds, "")
 
-            If Compri <> 0 Then
+            If Com01_Err <> 0 Then
                 ' Com01Err.Inv is reported as 15 (no data), with the list cleared and the total 0;
                 ' every other nonzero result is a failure with -255.
-                If Compri = Com01Def.Com01Err.Inv Then
+                If Com01_Err = Com01Def.Com01Err.Inv Then
                     RtnCode = 15 ' データが存在しません。
                     Exit Try
                 End If

@@ -41,7 +41,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
                 If IsNumeric(sWK) Then
                     lWKState = CInt(sWK)
                     If lWKState = FormWindowState.Minimized Then
-                        FocusHelper.COM09_LocateForm(Me, FocusHelper.Com09_PosH.Right, FocusHelper.Com09_PosV.Top)
+                        Com09.COM09_LocateForm(Me, Com09.Com09_PosH.Right, Com09.Com09_PosV.Top)
                     ElseIf lWKState = FormWindowState.Maximized Then
                         Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
                     Else
@@ -67,11 +67,11 @@ Partial Public Class FRM_FK28_MEISAICOPY
                         End If
                     End If
                 Else
-                    FocusHelper.COM09_LocateForm(Me, FocusHelper.Com09_PosH.Right, FocusHelper.Com09_PosV.Top)
+                    Com09.COM09_LocateForm(Me, Com09.Com09_PosH.Right, Com09.Com09_PosV.Top)
                 End If
             Else
                 ' With no saved state at all, the form falls back to the top-right placement.
-                FocusHelper.COM09_LocateForm(Me, FocusHelper.Com09_PosH.Right, FocusHelper.Com09_PosV.Top)
+                Com09.COM09_LocateForm(Me, Com09.Com09_PosH.Right, Com09.Com09_PosV.Top)
             End If
 
             lblTorisk_Title.Visible = False
@@ -294,8 +294,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
                     ' ----------------------------------------------------------
                     Call FK03Mit.EndSansyo() '参照画面が表示されていれば閉じる
                     Dim myFrm As Form = Me
-                    Dim myState As FK03Mit.genmFK03MitStateBit = FK03Mit.genmFK03MitStateBit.Any
-                    Select Case FK03Mit.ShowSansyo(myFrm, objList, myState, FK03Mit.genmFK03InitialCond_JyuRelayFl.Any, False, False, FK03Mit.genmFK03MitInitialCond_LogData.OutOfUse, FK03Mit.genmFK03MitApprovalStateBit.Any)
+                    Select Case FK03Mit.ShowSansyo(myFrm, objList, FK03Mit.genmFK03MitStateBit.Any, FK03Mit.genmFK03InitialCond_JyuRelayFl.Any, False, False, FK03Mit.genmFK03MitInitialCond_LogData.OutOfUse, FK03Mit.genmFK03MitApprovalStateBit.Any)
                         ' Only a return of 0 means a document was picked. Any other result leaves
                         ' the box and m_Target unchanged. Only the first returned item is used.
                         Case 0

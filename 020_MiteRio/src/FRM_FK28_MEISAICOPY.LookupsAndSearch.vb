@@ -742,7 +742,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
         Try
             ' Result starts as the error value and becomes 0 only after the chosen loader
             ' succeeds. Any early Exit Try or exception therefore reports failure.
-            e.Result = CommonDefinitions.Com01Err.Err
+            e.Result = Com01Def.Com01Err.Err
             ' This runs on the worker thread, so errors are stored in m_sBgErrMsg instead of being
             ' shown in a MessageBox here.
             m_sBgErrMsg = ""
@@ -776,7 +776,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
 
             ' Result is an Object. A boxed Integer 0 means success, and any other value means
             ' failure.
-            e.Result = CInt(0)
+            e.Result = 0
 
         Catch ex As Exception
             With (New StackTrace).GetFrame(0)

@@ -42,7 +42,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
 
             '消費税行まで取得（消費税行よりあとは対象外）。原単価・原価は売上側で単価・金額から取る
             For Each bd As CLS_D21_Htu.gtypHtuBd In clsSet.Bd
-                If bd.LINE_NO < ConfigSettings.gunyTAX_LAST_LINE_NO Then
+                If bd.LINE_NO < FK01.gunyTAX_LAST_LINE_NO Then
                     Dim typBd As New gtypFK28CopyBd
                     typBd.Initialize()
                     typBd.DenkuType = ReturnDenkuType(bd.DENKU_CD)
@@ -81,7 +81,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
 
             '消費税行まで取得（消費税行よりあとは対象外）。原単価・原価は売上側で単価・金額から取る
             For Each bd As CLS_D31_Sir.gtypSirBd In clsSet.Bd
-                If bd.LINE_NO < ConfigSettings.gunyTAX_LAST_LINE_NO Then
+                If bd.LINE_NO < FK01.gunyTAX_LAST_LINE_NO Then
                     Dim typBd As New gtypFK28CopyBd
                     typBd.Initialize()
                     typBd.DenkuType = ReturnDenkuType(bd.DENKU_CD)

@@ -94,7 +94,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
                     ' read-only or empty. Shift+Enter moves backward.
                     If Not e.Handled Then
                         e.Handled = True
-                        Call FocusHelper.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
+                        Call Com09.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
                     End If
 
                 Case Keys.Space, Keys.F4
@@ -226,7 +226,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
                 For l_i As Integer = l_obj.FirstColumn To l_obj.LastColumn
                     With .Columns.Item(l_i)
                         If .Visible = True Then
-                            If .Width < 5 Then .Width = 5
+                            If .Width < C_DISPCOL_WIDTH_MIN Then .Width = C_DISPCOL_WIDTH_MIN
                         End If
                     End With
                 Next l_i
@@ -306,7 +306,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
             If intRet2 <> Pub.RtnCode.NORMAL_END Then GoTo SpdMakeNamedStyle_Exit
 
             ' Amounts: 0 decimals, ±99,999,999,999. The integer style below allows ±999,999,999.
-            ' Quantity and unit price take their decimals from ConfigSettings. Both
+            ' Quantity and unit price take their decimals from FK01. Both
             ' foreign-currency styles use a fixed 4 decimals.
             intRet2 = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_KIN, 0, -99999999999.0, 99999999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes)
             If intRet2 <> Pub.RtnCode.NORMAL_END Then GoTo SpdMakeNamedStyle_Exit
@@ -314,10 +314,10 @@ Partial Public Class FRM_FK28_MEISAICOPY
             intRet2 = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_INTEGER, 0, -999999999.0, 999999999.0, False, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes)
             If intRet2 <> Pub.RtnCode.NORMAL_END Then GoTo SpdMakeNamedStyle_Exit
 
-            intRet2 = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_SUR, ConfigSettings.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes)
+            intRet2 = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes)
             If intRet2 <> Pub.RtnCode.NORMAL_END Then GoTo SpdMakeNamedStyle_Exit
 
-            intRet2 = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_TANKA, ConfigSettings.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes)
+            intRet2 = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes)
             If intRet2 <> Pub.RtnCode.NORMAL_END Then GoTo SpdMakeNamedStyle_Exit
 
             intRet2 = SpdComm.AddNamedStyle_Currency(DetailSpread, C_STYLENAME_GAI_TANKA, 4, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes)
@@ -386,22 +386,22 @@ SpdSetStyle_Exit:
     Private Sub SetNrmCtlProperty()
 
         With txtMitNo
-            .Format = ConfigSettings.gusrEditerCharSet_DenNo.Format
-            .ImeMode = ConfigSettings.gusrEditerCharSet_DenNo.ImeMode
+            .Format = FK01.gusrEditerCharSet_DenNo.Format
+            .ImeMode = FK01.gusrEditerCharSet_DenNo.ImeMode
             ' Nine characters for every number box set here. txtUriNo and txtSirNo keep their
             ' designer settings.
             .MaxLength = 9            '全角9文字
         End With
 
         With OrderNoBox
-            .Format = ConfigSettings.gusrEditerCharSet_DenNo.Format
-            .ImeMode = ConfigSettings.gusrEditerCharSet_DenNo.ImeMode
+            .Format = FK01.gusrEditerCharSet_DenNo.Format
+            .ImeMode = FK01.gusrEditerCharSet_DenNo.ImeMode
             .MaxLength = 9            '全角9文字
         End With
 
         With txtHtuNo
-            .Format = ConfigSettings.gusrEditerCharSet_DenNo.Format
-            .ImeMode = ConfigSettings.gusrEditerCharSet_DenNo.ImeMode
+            .Format = FK01.gusrEditerCharSet_DenNo.Format
+            .ImeMode = FK01.gusrEditerCharSet_DenNo.ImeMode
             .MaxLength = 9            '全角9文字
         End With
 
@@ -457,18 +457,18 @@ SpdSetStyle_Exit:
             Call PL_ControlNames.Add(txtMitNo.Name)
             ' Each listed box gets its own shortcuts. The names collected here are then passed to
             ' the form-wide call below.
-            Call ControlDefaults.SetShortcuts_Control(txtMitNo, GcShortcut1, Nothing, False)
+            Call CtlDef.SetShortcuts_Control(txtMitNo, GcShortcut1, Nothing, False)
             Call PL_ControlNames.Add(OrderNoBox.Name)
-            Call ControlDefaults.SetShortcuts_Control(OrderNoBox, GcShortcut1, Nothing, False)
+            Call CtlDef.SetShortcuts_Control(OrderNoBox, GcShortcut1, Nothing, False)
             Call PL_ControlNames.Add(txtUriNo.Name)
-            Call ControlDefaults.SetShortcuts_Control(txtUriNo, GcShortcut1, Nothing, False)
+            Call CtlDef.SetShortcuts_Control(txtUriNo, GcShortcut1, Nothing, False)
             Call PL_ControlNames.Add(txtHtuNo.Name)
-            Call ControlDefaults.SetShortcuts_Control(txtHtuNo, GcShortcut1, Nothing, False)
+            Call CtlDef.SetShortcuts_Control(txtHtuNo, GcShortcut1, Nothing, False)
             Call PL_ControlNames.Add(txtSirNo.Name)
-            Call ControlDefaults.SetShortcuts_Control(txtSirNo, GcShortcut1, Nothing, False)
+            Call CtlDef.SetShortcuts_Control(txtSirNo, GcShortcut1, Nothing, False)
 
             ' Runs after all per-control calls, using the full list of names.
-            Call ControlDefaults.SetShortcuts(Me, GcShortcut1, PL_ControlNames.ToArray, True)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, PL_ControlNames.ToArray, True)
 
             intRtn = Pub.RtnCode.NORMAL_END
         Catch ex As Exception
@@ -501,14 +501,14 @@ SetShortcutsAll_Exit:
                         ' A stored value that is missing, non-numeric or below 5 leaves the
                         ' designer width. The key uses the colIdx name, or the bare digits when
                         ' colIdx has no name for that value, e.g. ColWidth_7.
-                        If Com05.Com05_IniGet(ConfigSettings.gstrMyPgIniFullPath, Me.Name, "ColWidth_" & CType(intIdx, colIdx).ToString() _
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidth_" & CType(intIdx, colIdx).ToString() _
                                         , strValue) = 0 Then
 
                             If IsNumeric(strValue) = True Then
                                 ' CInt rounds half to even, so a stored "80.5" restores as 80. A
                                 ' numeric string too large for Integer throws, and the Catch below
                                 ' shows it as a message.
-                                If CInt(strValue) >= 5 Then
+                                If CInt(strValue) >= C_DISPCOL_WIDTH_MIN Then
                                     .Width = CInt(strValue)
                                 End If
                             End If
@@ -543,7 +543,7 @@ SetShortcutsAll_Exit:
         For intIdx = 0 To 10
             ' The range 0 To 10 and the key format must match RestoreColWidth, or saved widths are
             ' never read back. There is no Try here, so any exception reaches the caller.
-            Call Com05.Com05_IniSet(ConfigSettings.gstrMyPgIniFullPath, Me.Name, "ColWidth_" & CType(intIdx, colIdx).ToString() _
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidth_" & CType(intIdx, colIdx).ToString() _
                                         , CStr(spd1_Main.Columns(intIdx).Width))
         Next
 
@@ -602,9 +602,9 @@ SetShortcutsAll_Exit:
         Dim intRtn As Integer = Pub.RtnCode.PROGRAM_ERROR
         Dim strErrInf As String = ""
 
-        Dim CH_Styles As New LookupDialog.gtypFK05ColStyles
-        Dim PL_Data As New System.Collections.Generic.List(Of LookupDialog.gtypFK05Data)
-        Dim CH_Data As New LookupDialog.gtypFK05Data
+        Dim CH_Styles As New FK05.gtypFK05ColStyles
+        Dim PL_Data As New System.Collections.Generic.List(Of FK05.gtypFK05Data)
+        Dim CH_Data As New FK05.gtypFK05Data
 
 
         Try
@@ -691,15 +691,15 @@ SetShortcutsAll_Exit:
                         ' Only an eight-character value gets slashes inserted. Any other length
                         ' passes through unchanged.
                         If .Fld_2.Length = 8 Then    'ソート対応
-                            .Fld_2 = DateUtil.ToYMDFormat(.Fld_2, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD)
+                            .Fld_2 = Com06.ToYMDFormat(.Fld_2, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                         End If
                         ' A state outside these three cases leaves Fld_3 as Initialize set it.
                         Select Case PI_DataLst(intIdx).MIT_STATE        '状況
-                            Case CommonDefinitions2.genmMitState.Mitumori
+                            Case FKDef.genmMitState.Mitumori
                                 .Fld_3 = "見積"
-                            Case CommonDefinitions2.genmMitState.Sittyu
+                            Case FKDef.genmMitState.Sittyu
                                 .Fld_3 = "失注"
-                            Case CommonDefinitions2.genmMitState.KariMitumori
+                            Case FKDef.genmMitState.KariMitumori
                                 .Fld_3 = "仮見積"
                         End Select
                         .Fld_4 = PI_DataLst(intIdx).KENMEI              '件名
@@ -714,7 +714,7 @@ SetShortcutsAll_Exit:
             End With
 
             ' A cancelled or failed lookup leaves intRtn at PROGRAM_ERROR.
-            If LookupDialog.ShowSansyo(Me, "見積No", CH_Styles, PL_Data, PO_SelIdx) = Pub.RtnCode.NORMAL_END Then
+            If FK05.ShowSansyo(Me, "見積No", CH_Styles, PL_Data, PO_SelIdx) = Pub.RtnCode.NORMAL_END Then
 
                 intRtn = Pub.RtnCode.NORMAL_END
 

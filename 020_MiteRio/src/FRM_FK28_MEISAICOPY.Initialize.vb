@@ -92,13 +92,13 @@ Partial Public Class FRM_FK28_MEISAICOPY
             If SetShortcutsAll(PO_ErrMsg) <> C_OK Then Exit Try
 
 
-            ' All five data objects share ConfigSettings.gcnnMain; if an earlier step fails they
+            ' All five data objects share FK01.gcnnMain; if an earlier step fails they
             ' stay Nothing.
-            _mitClass = New EstimateData(ConfigSettings.gcnnMain)
-            _jyuClass = New OrderData(ConfigSettings.gcnnMain)
-            m_clsUri = New CLS_D11_Uri(ConfigSettings.gcnnMain)
-            _htuClass = New PurchaseOrderData(ConfigSettings.gcnnMain)
-            _sirClass = New PurchaseData(ConfigSettings.gcnnMain)
+            _mitClass = New CLS_D01_Mit(FK01.gcnnMain)
+            _jyuClass = New CLS_D06_Jyu(FK01.gcnnMain)
+            m_clsUri = New CLS_D11_Uri(FK01.gcnnMain)
+            _htuClass = New CLS_D21_Htu(FK01.gcnnMain)
+            _sirClass = New CLS_D31_Sir(FK01.gcnnMain)
 
             '条件エリアの初期化・DropDown設定
             InitJoken()

@@ -337,7 +337,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
             For lngCnt = 0 To clsSet.Bd.Count - 1
 
                 '消費税行まで取得（消費税行よりあとは対象外）
-                If clsSet.Bd(lngCnt).LINE_NO < ConfigSettings.gunyTAX_LAST_LINE_NO Then
+                If clsSet.Bd(lngCnt).LINE_NO < FK01.gunyTAX_LAST_LINE_NO Then
                     '2018/11/19 以下の伝票はコピー対象外
                     If clsSet.Bd(lngCnt).DENKU_CD = "CA1" _
                         OrElse clsSet.Bd(lngCnt).DENKU_CD = "CA2" _
@@ -345,7 +345,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
                         OrElse clsSet.Bd(lngCnt).DENKU_CD = "CA4" Then
 
                     Else
-                        ' Only lines numbered below ConfigSettings.gunyTAX_LAST_LINE_NO are kept,
+                        ' Only lines numbered below FK01.gunyTAX_LAST_LINE_NO are kept,
                         ' and the tax line itself is excluded. Class codes CA1 to CA4 are also
                         ' skipped for estimates.
                         Dim typBd As New gtypFK28CopyBd
@@ -443,7 +443,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
             For lngCnt = 0 To clsSet.Bd.Count - 1
 
                 '消費税行まで取得（消費税行よりあとは対象外）
-                If clsSet.Bd(lngCnt).LINE_NO < ConfigSettings.gunyTAX_LAST_LINE_NO Then
+                If clsSet.Bd(lngCnt).LINE_NO < FK01.gunyTAX_LAST_LINE_NO Then
 
                     ' For orders, every line below the tax line number is kept. Unlike estimates
                     ' and sales, no class codes are excluded.
@@ -535,7 +535,7 @@ Partial Public Class FRM_FK28_MEISAICOPY
             For lngCnt = 0 To clsSet.Bd.Count - 1
 
                 '消費税行まで取得（消費税行よりあとは対象外）
-                If clsSet.Bd(lngCnt).LINE_NO < ConfigSettings.gunyTAX_LAST_LINE_NO Then
+                If clsSet.Bd(lngCnt).LINE_NO < FK01.gunyTAX_LAST_LINE_NO Then
 
                     '2018/11/13 消費税外税対応
                     If clsSet.Bd(lngCnt).DENKU_CD = "511" _
