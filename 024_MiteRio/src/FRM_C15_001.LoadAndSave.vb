@@ -600,7 +600,7 @@ Partial Public Class FRM_C15_001
             End If
 
             'ログ保持月数のチェック
-            If Trim(txtOpelogSaveMo.Text).Trim <> CStr(DirectCast(txtOpelogSaveMo, Control).Tag).Trim Then
+            If Trim(txtOpelogSaveMo.Text).Trim <> CStr(txtOpelogSaveMo.Tag).Trim Then
                 lstUNYO_KEY.Add("LOGSAVE_MONTH")
                 lstUNYO_VAL.Add(txtOpelogSaveMo.Text)
                 ' This log entry is written before KousinUnyoDB runs, so it exists whether or not
