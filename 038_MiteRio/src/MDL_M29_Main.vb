@@ -29,11 +29,11 @@ Module MDL_M29_Main
     '-------------------------------------------------------------------+
 
     ''' <summary>'事業マスタの排他制御クラス</summary>
-    Public m_clsJg As OfficeData
+    Public m_clsJg As CLS_M20_Jigyou
     Public m_clsBk As CLS_M28_Buka
     Public m_clsTn As CLS_M29_Tanto
 
-    Public m_listSiyoKbn As New List(Of MasterDefinitions.gtypValList) '使用区分リスト
+    Public m_listSiyoKbn As New List(Of MstDef.gtypValList) '使用区分リスト
 
     '弥生仕訳帳連携対応 弥生権限保持用変数 ADD BEGIN
     ''' <summary>'弥生仕訳帳連携処理へのアクセス権限</summary>
@@ -96,7 +96,7 @@ Module MDL_M29_Main
                 Windows.Forms.Application.SetCompatibleTextRenderingDefault(False)
 
                 '自プログラムのプログラムIDをセット
-                AppColors.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
 
                 '初期処理
                 If FK01_Initialize(True, strErr) <> 0 Then

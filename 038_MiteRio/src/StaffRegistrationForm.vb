@@ -1,4 +1,4 @@
-Imports AppDefinitions
+Imports MiteRio.FKDef
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread.Model
@@ -6,7 +6,7 @@ Imports FarPoint.Win
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class StaffRegistrationForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     Private Const C_STYLENAME_DELCHK As String = "styDelChk"
     Private Const C_STYLENAME_TEXT As String = "styText"
@@ -18,7 +18,7 @@ Partial Public Class StaffRegistrationForm
     Private Const C_APPROVAL_COMBO_NOTSET As String = "承認設定しない"
     Private Const C_APPROVAL_COMBO_CHANGE As String = "変更、確認"
 
-    Private m_jgData As List(Of OfficeData.gtypJigyou)
+    Private m_jgData As List(Of CLS_M20_Jigyou.gtypJigyou)
     Private m_bkData As List(Of CLS_M28_Buka.gtypBuka)
     Private m_tnData As List(Of CLS_M29_Tanto.gtypTanto)
     Private m_curSht As SheetKind
@@ -146,12 +146,12 @@ Partial Public Class StaffRegistrationForm
             If SetSpdDefine() <> 0 Then Exit Try
 
             'クラスインスタンス生成
-            m_clsJg = New OfficeData(gcnnMain)
+            m_clsJg = New CLS_M20_Jigyou(gcnnMain)
             m_clsBk = New CLS_M28_Buka(gcnnMain)
             m_clsTn = New CLS_M29_Tanto(gcnnMain)
 
             '一覧表示データオープン
-            m_jgData = New List(Of OfficeData.gtypJigyou)
+            m_jgData = New List(Of CLS_M20_Jigyou.gtypJigyou)
             m_bkData = New List(Of CLS_M28_Buka.gtypBuka)
             m_tnData = New List(Of CLS_M29_Tanto.gtypTanto)
 

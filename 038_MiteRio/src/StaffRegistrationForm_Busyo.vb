@@ -4,7 +4,7 @@ Imports FarPoint.Win
 Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors
 Partial Public Class StaffRegistrationForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     ' スタイル名定数.
     '　※スタイルはデザイン時にSpreadに定義済
@@ -167,7 +167,7 @@ Partial Public Class StaffRegistrationForm
 
 
                     .Cells(i, 23).Value = m_tnData(i).SIYO_KBN
-                    .Cells(i, 24).Text = MasterDefinitions.GetValListNm(MDL_M29_Main.m_listSiyoKbn, m_tnData(i).SIYO_KBN)
+                    .Cells(i, 24).Text = MstDef.GetValListNm(MDL_M29_Main.m_listSiyoKbn, m_tnData(i).SIYO_KBN)
 
 
                     '見積
@@ -327,9 +327,9 @@ Partial Public Class StaffRegistrationForm
                 ' other user can edit columns 9 and 22 only on the row whose code (column 4)
                 ' matches their own, and these cells are skipped on other rows. This must run
                 ' after SetSpdCellLockTanto, or that call could reset the state.
-                If AppColors.gstrInpMan.Trim <> "9999" Then
+                If FK01.gstrInpMan.Trim <> "9999" Then
                     For intIndex As Integer = 0 To Me.spdMaster.ActiveSheet.RowCount - 1
-                        If AppColors.gstrInpMan.Trim <> .Cells(intIndex, 4).Text.Trim Then
+                        If FK01.gstrInpMan.Trim <> .Cells(intIndex, 4).Text.Trim Then
                             SpdComm.SetCellState(Me.spdMaster.ActiveSheet, intIndex, 9, intIndex, 9, SpdComm.genmCellState.UnEditable_Skip)
                             SpdComm.SetCellState(Me.spdMaster.ActiveSheet, intIndex, 22, intIndex, 22, SpdComm.genmCellState.UnEditable_Skip)
                         End If

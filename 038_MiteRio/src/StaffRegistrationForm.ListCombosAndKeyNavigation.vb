@@ -2,7 +2,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 
 Partial Public Class StaffRegistrationForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "定数"
 #End Region
@@ -123,7 +123,7 @@ Partial Public Class StaffRegistrationForm
             cboItiranCombo.Items.Clear()
 
             Dim i As Integer = 0
-            Dim vlist As List(Of MasterDefinitions.gtypValList) = Nothing
+            Dim vlist As List(Of MstDef.gtypValList) = Nothing
 
             Select Case m_curCol
                 Case 3 '事業名
@@ -144,7 +144,7 @@ Partial Public Class StaffRegistrationForm
             End If
 
             ' Preselects from the text in the column to the left; for column 3 that is column 2.
-            Call ComboLoader.FK04_GetComboSelectIndex(cboItiranCombo, spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
+            Call FK04.FK04_GetComboSelectIndex(cboItiranCombo, spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -176,64 +176,64 @@ Partial Public Class StaffRegistrationForm
             cboItiranCombo.Items.Clear()
 
             Dim i As Integer = 0
-            Dim vlist As List(Of MasterDefinitions.gtypValList) = Nothing
+            Dim vlist As List(Of MstDef.gtypValList) = Nothing
 
-            Dim cnt As Integer = 0
-            Dim cnt2 As Integer = 0
+            Dim approverCount As Integer = 0
+            Dim proxyCount As Integer = 0
             Dim strMsg As String = ""
             Select Case m_curCol
                 Case 11 '承認設定項目(見積)
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_NOTSET, "0")
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_CHANGE, "1")
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 33).Text <> "" Then cnt += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 37).Text <> "" Then cnt += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 34).Text <> "" Then cnt2 += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 38).Text <> "" Then cnt2 += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 33).Text <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 37).Text <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 34).Text <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 38).Text <> "" Then proxyCount += 1
                     ' With no approver, the summary item is not added even if proxy cells are
                     ' filled, so only values 0 and 1 can be preselected. Exit Select skips just
                     ' the summary; the preselection below still runs.
-                    If cnt = 0 Then Exit Select
-                    strMsg = "承認者：" & cnt & "名　代理承認者：" & cnt2 & "名"
+                    If approverCount = 0 Then Exit Select
+                    strMsg = "承認者：" & approverCount & "名　代理承認者：" & proxyCount & "名"
                     cboItiranCombo.AddList(strMsg, "2")
                 Case 13 '承認設定項目(受注)
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_NOTSET, "0")
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_CHANGE, "1")
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 43).Text <> "" Then cnt += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 47).Text <> "" Then cnt += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 44).Text <> "" Then cnt2 += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 48).Text <> "" Then cnt2 += 1
-                    If cnt = 0 Then Exit Select
-                    strMsg = "承認者：" & cnt & "名　代理承認者：" & cnt2 & "名"
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 43).Text <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 47).Text <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 44).Text <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 48).Text <> "" Then proxyCount += 1
+                    If approverCount = 0 Then Exit Select
+                    strMsg = "承認者：" & approverCount & "名　代理承認者：" & proxyCount & "名"
                     cboItiranCombo.AddList(strMsg, "2")
                 Case 15 '承認設定項目(売上)
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_NOTSET, "0")
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_CHANGE, "1")
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 53).Text <> "" Then cnt += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 57).Text <> "" Then cnt += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 54).Text <> "" Then cnt2 += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 58).Text <> "" Then cnt2 += 1
-                    If cnt = 0 Then Exit Select
-                    strMsg = "承認者：" & cnt & "名　代理承認者：" & cnt2 & "名"
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 53).Text <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 57).Text <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 54).Text <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 58).Text <> "" Then proxyCount += 1
+                    If approverCount = 0 Then Exit Select
+                    strMsg = "承認者：" & approverCount & "名　代理承認者：" & proxyCount & "名"
                     cboItiranCombo.AddList(strMsg, "2")
                 Case 17 '承認設定項目(発注)
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_NOTSET, "0")
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_CHANGE, "1")
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 63).Text <> "" Then cnt += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 67).Text <> "" Then cnt += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 64).Text <> "" Then cnt2 += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 68).Text <> "" Then cnt2 += 1
-                    If cnt = 0 Then Exit Select
-                    strMsg = "承認者：" & cnt & "名　代理承認者：" & cnt2 & "名"
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 63).Text <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 67).Text <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 64).Text <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 68).Text <> "" Then proxyCount += 1
+                    If approverCount = 0 Then Exit Select
+                    strMsg = "承認者：" & approverCount & "名　代理承認者：" & proxyCount & "名"
                     cboItiranCombo.AddList(strMsg, "2")
                 Case 19 '承認設定項目(仕入)
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_NOTSET, "0")
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_CHANGE, "1")
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 73).Text <> "" Then cnt += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 77).Text <> "" Then cnt += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 74).Text <> "" Then cnt2 += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 78).Text <> "" Then cnt2 += 1
-                    If cnt = 0 Then Exit Select
-                    strMsg = "承認者：" & cnt & "名　代理承認者：" & cnt2 & "名"
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 73).Text <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 77).Text <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 74).Text <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 78).Text <> "" Then proxyCount += 1
+                    If approverCount = 0 Then Exit Select
+                    strMsg = "承認者：" & approverCount & "名　代理承認者：" & proxyCount & "名"
                     cboItiranCombo.AddList(strMsg, "2")
                 Case 24 '使用区分
                     ' The usage entries come from MDL_M29_Main.m_listSiyoKbn and are added by the
@@ -253,7 +253,7 @@ Partial Public Class StaffRegistrationForm
             ' Preselects from the column to the left of the edited one. The approval combo on
             ' column 11 takes its current value from column 10, and the usage combo on column 24
             ' takes it from column 23.
-            Call ComboLoader.FK04_GetComboSelectIndex(cboItiranCombo, spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
+            Call FK04.FK04_GetComboSelectIndex(cboItiranCombo, spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -383,8 +383,8 @@ Partial Public Class StaffRegistrationForm
                         ' Left leaves the text box only when the caret is at the start with
                         ' nothing selected; otherwise it still moves the caret inside the text.
                         If TypeOf (sender) Is GrapeCity.Win.Editors.GcTextBox Then
-                            Dim objffk As GrapeCity.Win.Editors.GcTextBox = sender
-                            If objffk.SelectionStart <> 0 Or objffk.SelectionLength <> 0 Then
+                            Dim objTxt As GrapeCity.Win.Editors.GcTextBox = sender
+                            If objTxt.SelectionStart <> 0 Or objTxt.SelectionLength <> 0 Then
                                 Exit Try
                             End If
                         End If
@@ -424,10 +424,10 @@ Partial Public Class StaffRegistrationForm
 
 
                         If TypeOf (sender) Is GrapeCity.Win.Editors.GcTextBox Then
-                            Dim objffk As GrapeCity.Win.Editors.GcTextBox = sender
+                            Dim objTxt As GrapeCity.Win.Editors.GcTextBox = sender
                             ' Right leaves only when the caret is after the last character with
                             ' nothing selected. For text "ABC" the caret must be at 3.
-                            If objffk.SelectionStart <> objffk.Text.Length Or objffk.SelectionLength <> 0 Then
+                            If objTxt.SelectionStart <> objTxt.Text.Length Or objTxt.SelectionLength <> 0 Then
                                 Exit Try
                             End If
                         End If
@@ -463,15 +463,15 @@ Partial Public Class StaffRegistrationForm
                         End If
 
                         If TypeOf (sender) Is GrapeCity.Win.Editors.GcTextBox Then
-                            Dim objffk As GrapeCity.Win.Editors.GcTextBox = sender
-                            If objffk.SelectionStart = 0 And objffk.SelectionLength = 0 Then
+                            Dim objTxt As GrapeCity.Win.Editors.GcTextBox = sender
+                            If objTxt.SelectionStart = 0 And objTxt.SelectionLength = 0 Then
                                 '継続
                             Else
                                 Exit Try
                             End If
                         ElseIf TypeOf (sender) Is GrapeCity.Win.Editors.GcNumber Then
-                            Dim objffk As GrapeCity.Win.Editors.GcNumber = sender
-                            If objffk.SelectionStart <> 0 Or objffk.SelectionLength <> 0 Then
+                            Dim objNum As GrapeCity.Win.Editors.GcNumber = sender
+                            If objNum.SelectionStart <> 0 Or objNum.SelectionLength <> 0 Then
                                 Exit Try
                             End If
                         End If
@@ -502,15 +502,15 @@ Partial Public Class StaffRegistrationForm
 
 
                         If TypeOf (sender) Is GrapeCity.Win.Editors.GcTextBox Then
-                            Dim objffk As GrapeCity.Win.Editors.GcTextBox = sender
-                            If objffk.SelectionStart = objffk.Text.Length And objffk.SelectionLength = 0 Then
+                            Dim objTxt As GrapeCity.Win.Editors.GcTextBox = sender
+                            If objTxt.SelectionStart = objTxt.Text.Length And objTxt.SelectionLength = 0 Then
                                 '継続
                             Else
                                 Exit Try
                             End If
                         ElseIf TypeOf (sender) Is GrapeCity.Win.Editors.GcNumber Then
-                            Dim objffk As GrapeCity.Win.Editors.GcNumber = sender
-                            If objffk.SelectionStart <> objffk.Text.Length Or objffk.SelectionLength <> 0 Then
+                            Dim objNum As GrapeCity.Win.Editors.GcNumber = sender
+                            If objNum.SelectionStart <> objNum.Text.Length Or objNum.SelectionLength <> 0 Then
                                 Exit Try
                             End If
                         End If

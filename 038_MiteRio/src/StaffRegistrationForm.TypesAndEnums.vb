@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports GrapeCity.Win.Editors
 
 Partial Public Class StaffRegistrationForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     Public Structure hjoCheck
         Public Code As String

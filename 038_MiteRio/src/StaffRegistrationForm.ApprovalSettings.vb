@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class StaffRegistrationForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' PI_Col picks the document type, and each type owns ten adjacent grid columns starting at 29

@@ -3,7 +3,7 @@ Option Strict On
 Imports MiteRio.MDL_M29_Main
 Imports FarPoint.Win.Spread.CellType
 Partial Public Class StaffRegistrationForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '************************************************************************************************
     '機能      :F6キー押下処理
@@ -205,7 +205,7 @@ Partial Public Class StaffRegistrationForm
         Dim PositionRow As Integer = -1
         Dim PositionCol As Integer = -1
 
-        Dim typ As New OfficeData.gtypJigyou
+        Dim typ As New CLS_M20_Jigyou.gtypJigyou
         Dim RowIdx As Integer
         Dim Err As Boolean
         Dim Wrn As Boolean

@@ -3,14 +3,14 @@ Option Explicit On
 Option Infer Off
 
 Imports System.ComponentModel
-Imports AppColors
+Imports MiteRio.FK01
 Imports MiteRio.MDL_M29_Main
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Imports MiteRio.SpdComm
 
 Partial Public Class StaffRegistrationForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     ''↓スパンコマンド方式による追加↓====================================================================================
     ''↑スパンコマンド方式による追加↑====================================================================================

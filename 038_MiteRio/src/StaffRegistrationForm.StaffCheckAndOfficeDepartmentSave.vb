@@ -4,7 +4,7 @@ Imports FarPoint.Win
 Imports GrapeCity.Win.Editors
 
 Partial Public Class StaffRegistrationForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '***  エラーチェック
     ''' <summary>
@@ -52,7 +52,7 @@ Partial Public Class StaffRegistrationForm
                                 GoTo STP_END
                             Else
                                 '削除ｺｰﾄﾞ重複チェック 2018/03/27 別のユーザーが登録している可能性
-                                Select Case MDL_M29_Main.m_clsTn.GetOneTanto(spdMaster.ActiveSheet.Cells(i, m_cdCol).Text, tTn, strErr, MasterDefinitions.defFindSiyoKbn.All)
+                                Select Case MDL_M29_Main.m_clsTn.GetOneTanto(spdMaster.ActiveSheet.Cells(i, m_cdCol).Text, tTn, strErr, MstDef.defFindSiyoKbn.All)
                                     ' A negative result is a lookup failure. No cell is marked,
                                     ' and strErr keeps whatever the lookup left in it.
                                     Case Is < 0        '例外エラー
@@ -239,11 +239,11 @@ STP_END:
         Dim strErr As String = ""
         Dim i As Integer
 
-        Dim t_Jigyou As List(Of OfficeData.gtypJigyou)
-        Dim tJg As OfficeData.gtypJigyou
+        Dim t_Jigyou As List(Of CLS_M20_Jigyou.gtypJigyou)
+        Dim tJg As CLS_M20_Jigyou.gtypJigyou
 
-        t_Jigyou = New List(Of OfficeData.gtypJigyou)
-        tJg = New OfficeData.gtypJigyou
+        t_Jigyou = New List(Of CLS_M20_Jigyou.gtypJigyou)
+        tJg = New CLS_M20_Jigyou.gtypJigyou
 
         KousinJigyou = -255
 
@@ -261,21 +261,21 @@ STP_END:
                         If CBool(.Cells(i, m_delCol).Value()) Then
                             '削除 （削除中は何もしない）
                         Else
-                            tJg.KousinSiji = MasterDefinitions.defKousin.Add
+                            tJg.KousinSiji = MstDef.defKousin.Add
                         End If
                     ElseIf CBool(.Cells(i, m_delCol).Value()) Then      '削除
-                        tJg.KousinSiji = MasterDefinitions.defKousin.Del
+                        tJg.KousinSiji = MstDef.defKousin.Del
                     ElseIf CInt(.Cells(i, m_chgCol).Value) = 1 Then       '更新
-                        tJg.KousinSiji = MasterDefinitions.defKousin.Upd
+                        tJg.KousinSiji = MstDef.defKousin.Upd
                     End If
 
-                    If tJg.KousinSiji = 0 Then
+                    If tJg.KousinSiji = MstDef.defKousin.None Then
                         '更新対象ではない
                     Else
                         ' A delete carries only the code. Its other fields stay as Initialize left
                         ' them, so the delete log shows whatever NM holds then.
                         tJg.CD = .Cells(i, 2).Text                          '事業所ｺｰﾄﾞ
-                        If tJg.KousinSiji = MasterDefinitions.defKousin.Add Or tJg.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                        If tJg.KousinSiji = MstDef.defKousin.Add Or tJg.KousinSiji = MstDef.defKousin.Upd Then
                             tJg.NM = .Cells(i, 3).Text                      '事業所名
                             tJg.RM = .Cells(i, 4).Text                      '事業所略名
                             tJg.PRINT_MOJI1 = .Cells(i, 5).Text             '印刷用文字1
@@ -287,7 +287,7 @@ STP_END:
                             tJg.INPMAN = gstrInpMan                             '更新者
                             ' Only updates carry the counter from column 13. Adds leave it as
                             ' Initialize set it.
-                            If tJg.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                            If tJg.KousinSiji = MstDef.defKousin.Upd Then
                                 tJg.CNTER = CInt(.Cells(i, 13).Value)           'カウンタ
                             End If
                         End If
@@ -300,7 +300,7 @@ STP_END:
             If JigyouWriteList(t_Jigyou, strErr) < 0 Then GoTo STP_END
 
             ' The division combo is reloaded only after a successful write.
-            Call ComboLoader.FK04_SetCombo_Jigyou(False, strErr, DivisionCombo)
+            Call FK04.FK04_SetCombo_Jigyou(False, strErr, DivisionCombo)
 
             KousinJigyou = RTN_OK
 STP_END:
@@ -323,9 +323,9 @@ STP_END:
     ''' <param name="PO_ErrMsg">  (OUTPUT) エラーメッセージ</param>
     ''' <returns>  0=OK, 0以外=NG</returns>
     ''' <remarks></remarks>
-    Private Function JigyouWriteList(ByRef PI_WriteData As List(Of OfficeData.gtypJigyou), ByRef PO_ErrMsg As String) As Integer
+    Private Function JigyouWriteList(ByRef PI_WriteData As List(Of CLS_M20_Jigyou.gtypJigyou), ByRef PO_ErrMsg As String) As Integer
         Dim i As Integer
-        Dim tJg As OfficeData.gtypJigyou
+        Dim tJg As CLS_M20_Jigyou.gtypJigyou
         Dim iRtn As Integer
         Dim bTrans As Boolean
         JigyouWriteList = -255
@@ -355,23 +355,23 @@ STP_END:
                 tJg = PI_WriteData(i)
                 ' Any other KousinSiji value is passed over without a write.
                 Select Case tJg.KousinSiji
-                    Case MasterDefinitions.defKousin.Del
+                    Case MstDef.defKousin.Del
                         ' The operation log is written before the database call. An entry
                         ' therefore remains even when that call fails and the whole batch is
                         ' rolled back.
-                        AppColors.FK01_WriteOpeLog("登録", "削除, 事業所：" & tJg.CD & " " & tJg.NM)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 事業所：" & tJg.CD & " " & tJg.NM)
                         iRtn = MDL_M29_Main.m_clsJg.FncDelete(tJg.CD, False, PO_ErrMsg)
                         If iRtn <> RTN_OK Then
                             GoTo STP_END
                         End If
-                    Case MasterDefinitions.defKousin.Add
-                        AppColors.FK01_WriteOpeLog("登録", "追加, 事業所：" & tJg.CD & " " & tJg.NM)
+                    Case MstDef.defKousin.Add
+                        FK01.FK01_WriteOpeLog("登録", "追加, 事業所：" & tJg.CD & " " & tJg.NM)
                         iRtn = MDL_M29_Main.m_clsJg.FncInsert(tJg, False, PO_ErrMsg)
                         If iRtn <> RTN_OK Then
                             GoTo STP_END
                         End If
-                    Case MasterDefinitions.defKousin.Upd
-                        AppColors.FK01_WriteOpeLog("登録", "更新, 事業所：" & tJg.CD & " " & tJg.NM)
+                    Case MstDef.defKousin.Upd
+                        FK01.FK01_WriteOpeLog("登録", "更新, 事業所：" & tJg.CD & " " & tJg.NM)
                         iRtn = MDL_M29_Main.m_clsJg.FncUpdate(tJg, False, PO_ErrMsg)
                         If iRtn <> RTN_OK Then
                             GoTo STP_END
@@ -426,21 +426,21 @@ STP_END:
                         If CBool(.Cells(i, m_delCol).Value()) Then
                             '削除 （削除中は何もしない）
                         Else
-                            tBk.KousinSiji = MasterDefinitions.defKousin.Add
+                            tBk.KousinSiji = MstDef.defKousin.Add
                         End If
                     ElseIf CBool(.Cells(i, m_delCol).Value()) Then      '削除
-                        tBk.KousinSiji = MasterDefinitions.defKousin.Del
+                        tBk.KousinSiji = MstDef.defKousin.Del
                     ElseIf CInt(.Cells(i, m_chgCol).Value) = 1 Then       '更新
-                        tBk.KousinSiji = MasterDefinitions.defKousin.Upd
+                        tBk.KousinSiji = MstDef.defKousin.Upd
                     End If
 
-                    If tBk.KousinSiji = 0 Then
+                    If tBk.KousinSiji = MstDef.defKousin.None Then
                         '更新対象ではない
                     Else
                         ' The key comes from column 4, while the office code comes from column 2.
                         ' Deletes carry only the key.
                         tBk.CD = .Cells(i, 4).Text                          '部課ｺｰﾄﾞ
-                        If tBk.KousinSiji = MasterDefinitions.defKousin.Add Or tBk.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                        If tBk.KousinSiji = MstDef.defKousin.Add Or tBk.KousinSiji = MstDef.defKousin.Upd Then
                             tBk.NM = .Cells(i, 5).Text                          '部課名
                             tBk.RM = .Cells(i, 6).Text                          '部課略名
                             tBk.JIGYOU_CD = .Cells(i, 2).Text                   '事業所コード
@@ -450,7 +450,7 @@ STP_END:
                             tBk.TRK_YMD = ""                                    '登録日付
                             tBk.MNT_YMD = ""                                    '更新日付
                             tBk.INPMAN = gstrInpMan                             '更新者
-                            If tBk.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                            If tBk.KousinSiji = MstDef.defKousin.Upd Then
                                 tBk.CNTER = CInt(.Cells(i, 13).Value)           'カウンタ
                             End If
                         End If
@@ -510,22 +510,22 @@ STP_END:
             For i = 0 To PI_WriteData.Count - 1
                 tBk = PI_WriteData(i)
                 Select Case tBk.KousinSiji
-                    Case MasterDefinitions.defKousin.Del
+                    Case MstDef.defKousin.Del
                         ' The log entry is written before the call, so it remains even if the
                         ' batch is rolled back.
-                        AppColors.FK01_WriteOpeLog("登録", "削除, 部課：" & tBk.CD & " " & tBk.NM)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 部課：" & tBk.CD & " " & tBk.NM)
                         iRtn = MDL_M29_Main.m_clsBk.FncDelete(tBk.CD, False, PO_ErrMsg)
                         If iRtn <> RTN_OK Then
                             GoTo STP_END
                         End If
-                    Case MasterDefinitions.defKousin.Add
-                        AppColors.FK01_WriteOpeLog("登録", "追加, 部課：" & tBk.CD & " " & tBk.NM)
+                    Case MstDef.defKousin.Add
+                        FK01.FK01_WriteOpeLog("登録", "追加, 部課：" & tBk.CD & " " & tBk.NM)
                         iRtn = MDL_M29_Main.m_clsBk.FncInsert(tBk, False, PO_ErrMsg)
                         If iRtn <> RTN_OK Then
                             GoTo STP_END
                         End If
-                    Case MasterDefinitions.defKousin.Upd
-                        AppColors.FK01_WriteOpeLog("登録", "更新, 部課：" & tBk.CD & " " & tBk.NM)
+                    Case MstDef.defKousin.Upd
+                        FK01.FK01_WriteOpeLog("登録", "更新, 部課：" & tBk.CD & " " & tBk.NM)
                         iRtn = MDL_M29_Main.m_clsBk.FncUpdate(tBk, False, PO_ErrMsg)
                         If iRtn <> RTN_OK Then
                             GoTo STP_END

@@ -3,7 +3,7 @@ Option Explicit On
 Imports FarPoint.Win.Spread
 
 Partial Public Class StaffRegistrationForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "【変数定義】"
 #End Region
@@ -29,25 +29,25 @@ Partial Public Class StaffRegistrationForm
                     ' On a new row, the delete flag means nothing is written. Otherwise the row
                     ' becomes an add.
                     If Not CBool(Sht.Cells(Row, m_delCol).Value) Then
-                        typTanto.KousinSiji = MasterDefinitions.defKousin.Add   '追加
+                        typTanto.KousinSiji = MstDef.defKousin.Add   '追加
                     End If
                 Else
                     ' On a tracked row, delete wins over the change flag. A row with neither flag
                     ' produces no entry.
                     If CBool(Sht.Cells(Row, m_delCol).Value) Then
-                        typTanto.KousinSiji = MasterDefinitions.defKousin.Del   '削除
+                        typTanto.KousinSiji = MstDef.defKousin.Del   '削除
                     ElseIf CInt(Sht.Cells(Row, m_chgCol).Value) = 1 Then
-                        typTanto.KousinSiji = MasterDefinitions.defKousin.Upd   '更新
+                        typTanto.KousinSiji = MstDef.defKousin.Upd   '更新
                     End If
                 End If
 
-                If typTanto.KousinSiji <> MasterDefinitions.defKousin.None Then
+                If typTanto.KousinSiji <> MstDef.defKousin.None Then
                     '旧コード
                     typTanto.CD = Sht.Cells(Row, 4).Text
 
                     ' Deletes carry only the code from column 4. Every other field keeps the value
                     ' Initialize gave it.
-                    If (typTanto.KousinSiji = MasterDefinitions.defKousin.Add) Or (typTanto.KousinSiji = MasterDefinitions.defKousin.Upd) Then
+                    If (typTanto.KousinSiji = MstDef.defKousin.Add) Or (typTanto.KousinSiji = MstDef.defKousin.Upd) Then
                         '新コード
                         typTanto.NM = Sht.Cells(Row, 5).Text                    '担当者
                         typTanto.RM = Sht.Cells(Row, 6).Text                    'ログインID
@@ -133,7 +133,7 @@ Partial Public Class StaffRegistrationForm
                         typTanto.TRK_YMD = ""
                         typTanto.MNT_YMD = ""
                         typTanto.INPMAN = gstrInpMan
-                        If typTanto.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                        If typTanto.KousinSiji = MstDef.defKousin.Upd Then
                             ' Only updates take the counter from column 28. Adds keep the value
                             ' Initialize set.
                             typTanto.CNTER = CInt(Sht.Cells(Row, 28).Value)            'カウンタ
@@ -200,15 +200,15 @@ Partial Public Class StaffRegistrationForm
                 ' Each operation log entry is written before its database call, so a row whose
                 ' write fails is still logged.
                 Select Case typTanto.KousinSiji
-                    Case MasterDefinitions.defKousin.Del  '削除
+                    Case MstDef.defKousin.Del  '削除
                         'オペレーションログ
                         FK01_WriteOpeLog("登録", "削除, 担当者：" & typTanto.CD & " " & typTanto.NM)
                         If MDL_M29_Main.m_clsTn.FncDelete(typTanto.CD, False, PO_ErrMsg) <> 0 Then Exit Try
-                    Case MasterDefinitions.defKousin.Add  '追加
+                    Case MstDef.defKousin.Add  '追加
                         'オペレーションログ
                         FK01_WriteOpeLog("登録", "追加, 担当者：" & typTanto.CD & " " & typTanto.NM)
                         If MDL_M29_Main.m_clsTn.FncInsert(typTanto, False, PO_ErrMsg) <> 0 Then Exit Try
-                    Case MasterDefinitions.defKousin.Upd  '更新
+                    Case MstDef.defKousin.Upd  '更新
                         'オペレーションログ
                         FK01_WriteOpeLog("登録", "更新, 担当者：" & typTanto.CD & " " & typTanto.NM)
                         If MDL_M29_Main.m_clsTn.FncUpdate(typTanto, False, PO_ErrMsg) <> 0 Then Exit Try
@@ -381,8 +381,7 @@ Partial Public Class StaffRegistrationForm
             If CInt(e.Result) = -255 Then
                 '異常終了
                 Call SubChangeMode(MyMode.InitErr)
-                Dim ptr As IntPtr = Me.Handle
-                Call FK01_FncToTopGamenEx(ptr, strErrMsg)
+                Call FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
                 Return
             End If
 
@@ -415,14 +414,14 @@ Partial Public Class StaffRegistrationForm
     End Sub
 
     Private Sub MakeSentakuList()
-        Dim lstTmp As List(Of MasterDefinitions.gtypValList)
+        Dim lstTmp As List(Of MstDef.gtypValList)
 
         ' lstTmp is the shared list itself, not a copy. Clear empties m_listSiyoKbn for every
         ' holder, and repeated calls never duplicate entries. Index 0 holds "1" (使用する) and index 1
         ' holds "0".
         lstTmp = MDL_M29_Main.m_listSiyoKbn
         lstTmp.Clear()
-        Dim typTmp As MasterDefinitions.gtypValList
+        Dim typTmp As MstDef.gtypValList
 
         '使用区分
         typTmp.value = CStr(1)

@@ -3,7 +3,7 @@ Option Explicit On
 Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 Partial Public Class StaffRegistrationForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "定数"
 
@@ -156,7 +156,7 @@ Partial Public Class StaffRegistrationForm
 
             Case 9
                 '担当者パスワード
-                If AppColors.gstrInpMan.Trim = "9999" Or AppColors.gstrInpMan.Trim = spdMaster.ActiveSheet.Cells(m_curRow, 4).Text.Trim Then
+                If FK01.gstrInpMan.Trim = "9999" Or FK01.gstrInpMan.Trim = spdMaster.ActiveSheet.Cells(m_curRow, 4).Text.Trim Then
                     m_curEditor = txtItiranTanPass
                 End If
 
@@ -352,7 +352,7 @@ Partial Public Class StaffRegistrationForm
                     .Cells(m_curRow, m_chgCol).Value = "1"
 
                     '色替え対象セットはエディタを隠す時点で行う
-                    .RowHeader.Rows(m_curRow).BackColor = AppColors.gcolorChangeRow
+                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
                     '最終行
                     If m_curRow = .RowCount - 1 Then
 
@@ -410,7 +410,7 @@ ExitPath:
                     SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, m_delCol + 1, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, m_delCol + 1, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
                     '色替え対象セットはエディタを隠す時点で行う
-                    .RowHeader.Rows(m_curRow).BackColor = AppColors.gcolorChangeRow
+                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
                 ElseIf m_curSht = SheetKind.Division Then
                     '色替え対象セットはエディタを隠す時点で行う
 
@@ -425,7 +425,7 @@ ExitPath:
                     ' This uses the same rule as in SetEditorTanto. Rows belonging to other users
                     ' get their password columns 9 and 22 locked, unless the logged-in user is
                     ' "9999".
-                    If Not AppColors.gstrInpMan.Trim = "9999" AndAlso Not AppColors.gstrInpMan.Trim = .Cells(PI_Row, 4).Text.Trim Then
+                    If Not FK01.gstrInpMan.Trim = "9999" AndAlso Not FK01.gstrInpMan.Trim = .Cells(PI_Row, 4).Text.Trim Then
                         SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 9, PI_Row, 9, SpdComm.genmCellState.UnEditable_Skip)
                         SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 22, PI_Row, 22, SpdComm.genmCellState.UnEditable_Skip)
                     End If
@@ -579,9 +579,7 @@ ExitPath:
                 Dim initCode As String = 1
                 .Cells(TargetRow, 23).Text = initCode  '初期画面　休暇状況
 
-                Dim keyName As String
-                keyName = MasterDefinitions.GetValListNm(m_listSiyoKbn, initCode)
-                .Cells(TargetRow, 24).Text = keyName
+                .Cells(TargetRow, 24).Text = MstDef.GetValListNm(m_listSiyoKbn, initCode)
 
                 .Cells(TargetRow, 28).Text = "0"
 
