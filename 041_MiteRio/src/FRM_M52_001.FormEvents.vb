@@ -372,15 +372,11 @@ Partial Friend Class FRM_M52_001
     ''' --------------------------------------------------------------------------------
     Private Sub FRM_M52_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
-        Dim bytKeyCode As Keys
-
         ' While a dropdown is open, keys are left to that control.
         If Not GetCustomControlIsDroppedDown(Me.ActiveControl) _
               AndAlso Me.Enabled Then
 
-            bytKeyCode = e.KeyCode
-
-            Select Case bytKeyCode
+            Select Case e.KeyCode
                 Case Keys.Enter
                     '押下されたキーがEnterの場合
 

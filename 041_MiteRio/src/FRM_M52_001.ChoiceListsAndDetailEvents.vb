@@ -49,8 +49,7 @@ Partial Class FRM_M52_001
             Call Ani_ProgressRev1.EndDsp()
 
             If strErrMsg <> "" Then
-                Dim Dmmy As DialogResult
-                Dmmy = MessageBox.Show(strErrMsg, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strErrMsg, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
     End Sub
@@ -479,12 +478,11 @@ Partial Class FRM_M52_001
 
     Private Sub btnSoukoTouroku_Click(sender As Object, e As EventArgs) Handles btnSoukoTouroku.Click
         Dim ErrMsg As String = ""                       '関数戻り＝エラーメッセージ
-        Dim DummyDialogNize As DialogResult             '画面閉じた際の処理選択（未使用）
 
         Try
             Dim DialogKobetu As New FRM_FK19            '個別画面モードのインスタンス生成
             ' ShowDialog blocks until the warehouse registration screen closes.
-            DummyDialogNize = DialogKobetu.ShowDialog(Me)  '個別画面表示（モーダル）※閉じる指示が来るまで次の行へは進まない
+            DialogKobetu.ShowDialog(Me)  '個別画面表示（モーダル）※閉じる指示が来るまで次の行へは進まない
             ' A form shown with ShowDialog is not disposed when it closes, so it is disposed here.
             DialogKobetu.Dispose()                        '個別画面モードのインスタンス破棄
         Catch ex As Exception
@@ -493,8 +491,7 @@ Partial Class FRM_M52_001
             ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
             If ErrMsg <> "" Then
-                Dim Dmmy As DialogResult
-                Dmmy = MessageBox.Show(ErrMsg, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(ErrMsg, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
     End Sub
@@ -505,8 +502,7 @@ Partial Class FRM_M52_001
     '       倉庫コードF4入力機能
     '------------------------------------------------------------------------------
     Private Sub txtSoukoCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtSoukoCd.KeyDown
-        ' Key code 13 is Enter.
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             ' A selected item must exist here; its Tag is read without a check.
             If CInt(cboZaikoYouhi.SelectedItem.Tag) = genmZaikoYouhi.Need Then
                 If txtSoukoCd.Text <> "" Then
@@ -689,8 +685,7 @@ Partial Class FRM_M52_001
             '処理終了
             '後処理
             If ErrMsg <> "" Then
-                Dim Dmmy As DialogResult
-                Dmmy = MessageBox.Show(ErrMsg, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(ErrMsg, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 ' On any failure the path is cleared and the error image is shown centred. This
                 ' leaves nothing that could be saved as a valid image path.
                 txtGazoPath.Text = ""                           'ファイル名をクリア
@@ -761,8 +756,7 @@ Partial Class FRM_M52_001
         Finally
             '後処理
             If ErrMsg <> "" Then
-                Dim Dmmy As DialogResult
-                Dmmy = MessageBox.Show(ErrMsg, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(ErrMsg, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 txtGazoPath.Text = ""                           'ファイル名をクリア
                 ActiveControl = txtGazoPath
                 picHinGazo.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
@@ -790,8 +784,7 @@ Partial Class FRM_M52_001
         Finally
             '後処理
             If ErrMsg <> "" Then
-                Dim Dmmy As DialogResult
-                Dmmy = MessageBox.Show(ErrMsg, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(ErrMsg, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 

@@ -571,15 +571,15 @@ Partial Friend Class FRM_M52_001
                 .Cells(i, 13).Text = MstDef.GetValListNm(MDL_M52_Main.m_listZaikoYouhi, val)
 
                 ' Currency defaults to "JPY".
-                val = CType("JPY", String) '通貨
+                val = "JPY" '通貨
                 .Cells(i, 28).Text = val
                 ' Both check box columns start unchecked.
                 .Cells(i, 29).Value = False
                 .Cells(i, 33).Value = False
-                val = CType(FK01.gunyKAZEI_URI_CD, String)
+                val = FK01.gunyKAZEI_URI_CD
                 .Cells(i, 37).Text = val
                 .Cells(i, 38).Text = MstDef.GetValListNm(MDL_M52_Main.m_listKazeiUri, val)
-                val = CType(FK01.gunyKAZEI_SIR_CD, String)
+                val = FK01.gunyKAZEI_SIR_CD
                 .Cells(i, 39).Text = val
                 .Cells(i, 40).Text = MstDef.GetValListNm(MDL_M52_Main.m_listKazeiSir, val)
                 val = CType(0, String)

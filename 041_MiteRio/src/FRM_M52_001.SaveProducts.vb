@@ -53,7 +53,7 @@ Partial Class FRM_M52_001
                             ' A row with no instruction is skipped. That covers an unsaved row
                             ' marked for deletion, which is dropped without touching the database,
                             ' and a keyed row that is neither deleted nor marked changed.
-                            If typHin.KousinSiji <> 0 Then
+                            If typHin.KousinSiji <> defKousin.None Then
 
                                 '// 更新値セット
                                 typHin.CD = .Cells(intRow, 3).Text
