@@ -1,5 +1,5 @@
 Partial Public Class SalesInputForm
-    Inherits CommonEntryForm
+    Inherits FRM_COM01_001
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
@@ -1134,7 +1134,7 @@ Partial Public Class SalesInputForm
         Me.txtTikuCd.orgNeedKeyDownSansyo = True
         Me.txtTikuCd.orgNeedValidCheck = True
         Me.txtTikuCd.orgNeedZaikoYou = False
-        Me.txtTikuCd.orgSiyoFlg = ConsigneeTypes.FK02Siyokbn.SiyoOn
+        Me.txtTikuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtTikuCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tiku
         Me.txtTikuCd.Size = New System.Drawing.Size(75, 19)
         Me.txtTikuCd.TabIndex = 2
@@ -1785,7 +1785,7 @@ Partial Public Class SalesInputForm
         Me.lblApprovalFl_Nm.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
         Me.lblApprovalFl_Nm.Name = "lblApprovalFl_Nm"
         Me.lblApprovalFl_Nm.Size = New System.Drawing.Size(77, 13)
-        Me.lblApprovalFl_Nm.TabIndex = C_HD_PANEL_HEIGHT
+        Me.lblApprovalFl_Nm.TabIndex = 21
         Me.lblApprovalFl_Nm.Text = "ＫＫＫＫＱ"
         Me.lblApprovalFl_Nm.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '

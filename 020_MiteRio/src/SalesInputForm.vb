@@ -8,7 +8,7 @@ Imports MiteRio.SpdComm2.Excel
 ''' </summary>
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class SalesInputForm
-    Inherits CommonEntryForm
+    Inherits FRM_COM01_001
 
     Private components As System.ComponentModel.IContainer
 
@@ -136,13 +136,13 @@ Partial Public Class SalesInputForm
     Private m_clsUri As CLS_D11_Uri
 
     '(参照用）受渡クラス
-    Private _orderRecord As OrderData
+    Private _orderRecord As CLS_D06_Jyu
 
     '(参照用）得意先クラス
     Private m_clsToksk As CLS_M32_Toksk
 
     '(参照用）回収クラス
-    Private m_clsKaisyu As CollectionMethod
+    Private m_clsKaisyu As CLS_M23_Kaisyu
 
     '変更前、変更後のヘッダー部分構造体
     Private m_UriOld As CLS_D11_Uri.gtypUriHd
@@ -162,29 +162,29 @@ Partial Public Class SalesInputForm
     ''' </summary>
     Private m_Seqsk As CLS_M32_Toksk.gtypToksk
     '消費税率情報配列
-    Private m_KazeiAll() As TaxRateModule.TaxRate
+    Private m_KazeiAll() As MDL_FK14.TaxRate
     '通貨配列
     '採番情報構造体
-    Private m_Saiban As ConfigSettings.typSaiban
+    Private m_Saiban As FK01.typSaiban
     '社員情報構造体
-    Private m_Tanto As SummarySearch.gtypTanto_Rec
+    Private m_Tanto As FK02.gtypTanto_Rec
     '売上伝票区分データ
-    Private m_DenkuUri() As SlipPriceLookup.gtypFK07Denku
+    Private m_DenkuUri() As FK07.gtypFK07Denku
     Private m_nInitDenkuIdx As Integer
     '売上伝票品種データ(売上伝票品種マスタ)
-    Private m_Hinsyu() As SlipPriceLookup.gtypFK07Hinsyu
+    Private m_Hinsyu() As FK07.gtypFK07Hinsyu
     '売上伝票単位データ
-    Private m_Tani() As SlipPriceLookup.gtypFK07Tani
+    Private m_Tani() As FK07.gtypFK07Tani
     '売上伝票消費税データ(売上伝票消費税マスタ)
-    Private m_KazeiUri() As SlipPriceLookup.gtypFK07Kazei
+    Private m_KazeiUri() As FK07.gtypFK07Kazei
 
     Private m_MeisaiInput_JLineNo As typMeiJLineNoInput
     '売上明細行登録時の商品コード(検索して選択した時)
-    Private m_MeisaiInput_Hin As SummarySearch.gtypHin_Rec
+    Private m_MeisaiInput_Hin As FK02.gtypHin_Rec
     '売上明細行登録時の倉庫コード(検索して選択した時)
-    Private m_MeisaiInput_Souko As StockLocationSelect.gtypFK13SelData
+    Private m_MeisaiInput_Souko As FK13.gtypFK13SelData
     '売上明細行登録時の仕入先コード(検索して選択した時)
-    Private m_MeisaiInput_Sirsk As SummarySearch.gtypSirsk_Rec
+    Private m_MeisaiInput_Sirsk As FK02.gtypSirsk_Rec
 
     '変更前保持用
     Private m_PreVal As typPreVal
@@ -224,14 +224,14 @@ Partial Public Class SalesInputForm
 #End Region
 
 #Region "クラス事前処理で使用する構造体"
-    Private m_SimeYmdChkArgs As ConfigSettings.gtypSimeYmdChkArgs
+    Private m_SimeYmdChkArgs As FK01.gtypSimeYmdChkArgs
 #End Region
 
 #Region "F06OrF07で使用"
 #End Region
 
 #Region "F08で使用"
-    Private m_FK08UriTnkArg As SalesPriceDialog.gtypFK08UriTnkArg
+    Private m_FK08UriTnkArg As FK08.gtypFK08UriTnkArg
 #End Region
 
     ''' <summary>現在入力されているデータと在庫の保持数量を比較して在庫不足警告を行った結果を保持する構造体</summary>

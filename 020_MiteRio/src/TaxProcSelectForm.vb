@@ -10,7 +10,7 @@ Public Class TaxProcSelectForm
     Friend WithEvents btnOk As New Button With {.Text = "OK"}
     Friend btnCancel As New Button With {.Text = "キャンセル", .DialogResult = DialogResult.Cancel}
 
-    Public Sub New(ByVal PI_TaxProcFl As FkDefinitions.genmTaxProcFl)
+    Public Sub New(ByVal PI_TaxProcFl As FKDef.genmTaxProcFl)
         MyBase.New()
         Me.Text = "消費税"
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
@@ -24,7 +24,7 @@ Public Class TaxProcSelectForm
 
         dgvZei.Columns.Add("KAZEI_RM", "税区分")
         dgvZei.Columns.Add("ZEIRIT", "税率(%)")
-        dgvZei.Columns.Add("KIN", If(PI_TaxProcFl = FkDefinitions.genmTaxProcFl.DenUti, "税込金額", "税抜金額"))
+        dgvZei.Columns.Add("KIN", If(PI_TaxProcFl = FKDef.genmTaxProcFl.DenUti, "税込金額", "税抜金額"))
         dgvZei.Columns.Add("IKKATUZEI", "消費税")
         For Each c As DataGridViewColumn In dgvZei.Columns
             c.ReadOnly = (c.Name <> "IKKATUZEI")
