@@ -91,7 +91,7 @@ namespace MiteRio
             Assert.That(Convert.ToInt32(Val("SELECT NYUUKA_FL FROM D22_HTU_BD WHERE KAISYA_CD = @P1 AND HDATA_NO = 31")), Is.EqualTo(2));
         }
 
-        /// <summary>Started by D11 after a sale (売上 71, 2024/06/10) or with its purchase order, as SalesInputForm.50.vb passes them.</summary>
+        /// <summary>Started by D11 after a sale (売上 71, 2024/06/10) or with its purchase order, as SalesInputForm.BackgroundSave.vb passes them.</summary>
         private FRM_D31_001 NewDoujiForm(params string[] PI_Args)
         {
             var d = new DateTime(2024, 6, 10);
