@@ -14,7 +14,7 @@ Imports GrapeCity.Win.ColorText
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
     'スタイルシート名
 

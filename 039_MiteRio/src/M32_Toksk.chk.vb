@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win
 Imports GrapeCity.Win.Editors
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
     Private Sub txtItiranMstCd_SansyoSelected(ByRef sender As Object, ByVal Cd As String) Handles txtItiranMstCd.SansyoSelected
 
@@ -74,7 +74,7 @@ Partial Public Class CustomerMasterForm
                 End If
             End If
 
-            ScreenHelper.FK01_WriteOpeLog("一覧表示", "事業所コード: " & Me.cboItiranJigyou.Text)
+            FK01.FK01_WriteOpeLog("一覧表示", "事業所コード: " & Me.cboItiranJigyou.Text)
 
             HideEditor(True)
             Me.lblSetumei.Text = ""
@@ -152,7 +152,7 @@ Partial Public Class CustomerMasterForm
                 '現在指定がある検索項目を全部あてはめよう
 
                 '指定状態初期化
-                .SiyoKbn = MasterDefs.defFindSiyoKbn.All
+                .SiyoKbn = MstDef.defFindSiyoKbn.All
 
                 ' Each closing type adds its own power of two onto the value left by Initialize,
                 ' so the sum names the whole set of boxes; monthly plus per-transaction gives 1 +
@@ -272,7 +272,7 @@ Partial Public Class CustomerMasterForm
                 SubChangeMode(MyMode.InitErr)
 
                 FrmHandle = Me.Handle
-                ScreenHelper.FK01_FncToTopGamenEx(FrmHandle, ErrMsg)
+                FK01.FK01_FncToTopGamenEx(FrmHandle, ErrMsg)
 
                 Exit Try
             End If
@@ -521,7 +521,7 @@ Partial Public Class CustomerMasterForm
 
             ' The deposit group list is cleared and refilled on every load.
             Me.cboItiranNyukinGrpKbn.Items.Clear()
-            Call ComboHelper.FK04_SetCombo_NyukinGrp(True, ErrMsg, Me.cboItiranNyukinGrpKbn)
+            Call FK04.FK04_SetCombo_NyukinGrp(True, ErrMsg, Me.cboItiranNyukinGrpKbn)
             '空行を作る  (一覧表示時には一番最後に一行空き行を準備する)
             If SpdAddRow() < 0 Then
                 Exit Try

@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
 #Region "コントロールのフォーカス制御"
     ''' <summary>

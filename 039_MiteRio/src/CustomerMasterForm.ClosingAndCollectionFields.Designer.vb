@@ -1,5 +1,5 @@
 Partial Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents Label33 As System.Windows.Forms.Label
     Friend WithEvents radSimeTuki As Ctl_ColorRadio

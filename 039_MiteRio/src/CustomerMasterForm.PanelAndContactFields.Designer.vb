@@ -1,5 +1,5 @@
 Partial Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents pnlItiran As System.Windows.Forms.Panel
     Friend WithEvents pnlKobetu As System.Windows.Forms.Panel

@@ -1,5 +1,5 @@
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' 個別エリアのコントロールを初期化する
@@ -16,7 +16,7 @@ Partial Public Class CustomerMasterForm
             '変更モード
             '-------------------------
             lblMode.Text = "新規"                                      '変更モード
-            lblMode.BackColor = ScreenHelper.gcolorModeNew                  '変更モード背景色
+            lblMode.BackColor = FK01.gcolorModeNew                  '変更モード背景色
             ' The mode label is set to new mode but kept hidden.
             lblMode.Visible = False
 
@@ -43,13 +43,13 @@ Partial Public Class CustomerMasterForm
             '------------------------------
             '個別
             '------------------------------
-            cboSiyoKbn.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listSiyoKbn, 1)
+            cboSiyoKbn.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listSiyoKbn, 1)
 
             '事業所名
-            If ScreenHelper.gunyKNSK_INIT_JIGYOU = FieldDefs.genmKnskInitJigyou.LoginJigyou Then
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 ' This runs only under the LoginJigyou setting. Otherwise cboJigyou keeps its
                 ' current selection.
-                ComboHelper.FK04_GetComboSelectIndex(cboJigyou, ScreenHelper.gstrInpJigyou, True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(cboJigyou, FK01.gstrInpJigyou, True, 0, 0)
             End If
 
             'Rmk取引先商号名
@@ -71,7 +71,7 @@ Partial Public Class CustomerMasterForm
             lblTanRm.Text = ""                                    '初期値
 
             '法人区分
-            cboTokskSyubetu.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTokskSyubetu, 0)
+            cboTokskSyubetu.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listTokskSyubetu, 0)
 
             '地区
             lblTikuRm.Text = ""                                    '初期値
@@ -87,7 +87,7 @@ Partial Public Class CustomerMasterForm
             ' The list is cleared before refilling so repeated initialisation does not duplicate
             ' entries.
             cboNyukinGrpKbn.Items.Clear()
-            Call ComboHelper.FK04_SetCombo_NyukinGrp(True, strMsg, cboNyukinGrpKbn)
+            Call FK04.FK04_SetCombo_NyukinGrp(True, strMsg, cboNyukinGrpKbn)
             ' After the refill, no group is selected by default.
             cboNyukinGrpKbn.Text = ""
             cboNyukinGrpKbn.SelectedIndex = -1
@@ -105,32 +105,32 @@ Partial Public Class CustomerMasterForm
             Call radSimeTuki_CheckedChanged(radSimeTuki, Nothing)
 
             '消費税処理区分
-            Select Case ScreenHelper.gunyZEI_KEISAN
+            Select Case FK01.gunyZEI_KEISAN
                 ' The tax default follows the system-wide calculation setting, and any unlisted
                 ' setting falls back to 0.
-                Case FieldDefs.genmZeiKeisan.DenpyoUti
-                    cboTaxProcFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 2)
-                Case FieldDefs.genmZeiKeisan.DenpyoSoto
-                    cboTaxProcFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 1)
-                Case FieldDefs.genmZeiKeisan.DenMeisaiSoto
-                    cboTaxProcFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 3)
-                Case FieldDefs.genmZeiKeisan.Nasi
-                    cboTaxProcFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 9)
+                Case FKDef.genmZeiKeisan.DenpyoUti
+                    cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 2)
+                Case FKDef.genmZeiKeisan.DenpyoSoto
+                    cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 1)
+                Case FKDef.genmZeiKeisan.DenMeisaiSoto
+                    cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 3)
+                Case FKDef.genmZeiKeisan.Nasi
+                    cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 9)
                 Case Else
-                    cboTaxProcFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 0)
+                    cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 0)
             End Select
 
             '未収印字フラグ
-            cboMitPrnFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listMitPrnFl, 1)
+            cboMitPrnFl.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listMitPrnFl, 1)
 
             '入金印字フラグ
-            cboNhnPrnFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listNhnPrnFl, 1)
+            cboNhnPrnFl.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listNhnPrnFl, 1)
 
             '請求書印字フラグ
-            cboSekPrnFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listSekPrnFl, 1)
+            cboSekPrnFl.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listSekPrnFl, 1)
 
             '明細書印字フラグ
-            cboGaiJyuPrnFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listGaiJyuPrnFl, 1)
+            cboGaiJyuPrnFl.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listGaiJyuPrnFl, 1)
 
             '変換レート
             txtTkaKakeRate.Value = 100
@@ -156,14 +156,14 @@ Partial Public Class CustomerMasterForm
             lblCnter.Text = "0回"
 
             '会計ソフト利用の場合、表示
-            If ScreenHelper.gunyKAIKEI_SOFT = 0 Then
+            If FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.None Then
                 ' These blocks only hide controls and never set Visible back to True, so a hidden
                 ' area stays hidden on later calls.
                 pnlKobetu_Kaikei.Visible = False
             End If
 
             '外貨利用が行われている
-            If ScreenHelper.gunyGAIKOKU_RIYO = 0 Then
+            If FK01.gunyGAIKOKU_RIYO = FKDef.genmGaikokuRiyo.None Then
                 '外貨利用なし
                 lblGaikoku_Title.Visible = False
                 ' Without foreign-currency use, the currency panel, currency code and extra
@@ -193,7 +193,7 @@ Partial Public Class CustomerMasterForm
             radJidoKozaSyu_Futu.Checked = True
 
             '不要項目があれば非表示
-            If ScreenHelper.gunyFB_HIKI_NYUKIN_OPTION = 0 Then
+            If FK01.gunyFB_HIKI_NYUKIN_OPTION = FKDef.genmFB_HikiNyuOP.None Then
                 ' Without the transfer option, the requester name and the transfer panel are
                 ' hidden.
                 lblTitle_IraininNm.Visible = False

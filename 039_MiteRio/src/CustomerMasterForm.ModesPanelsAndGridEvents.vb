@@ -1,5 +1,5 @@
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
 #Region "メンバー変数"
 
@@ -256,13 +256,13 @@ Partial Public Class CustomerMasterForm
                     pnlKobetu.Visible = False
                     pnl1.Visible = False
 
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F5, EntryFormBase.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F6, EntryFormBase.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F7, EntryFormBase.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F8, EntryFormBase.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F9, EntryFormBase.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F10, EntryFormBase.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F11, EntryFormBase.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.OutOfUse)
 
                 Case MyMode.ItiranInit  '一覧初期化後2
                     ' btnF8 switches views, so its caption names the other view; KobetuInit sets
@@ -277,20 +277,20 @@ Partial Public Class CustomerMasterForm
 
                     ' In the list, F6 and F8 are always usable, F10 needs the view right and F11
                     ' the add right. F5, F7 and F9 stay out of use until ItiranChanged.
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F5, EntryFormBase.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F6, EntryFormBase.SyoriBtnState.CanUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F7, EntryFormBase.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F8, EntryFormBase.SyoriBtnState.CanUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F9, EntryFormBase.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.CanUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, FRM_COM01_001.SyoriBtnState.CanUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.OutOfUse)
                     If m_kengenHyj Then
-                        SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F10, EntryFormBase.SyoriBtnState.CanUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.CanUse)
                     Else
-                        SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F10, EntryFormBase.SyoriBtnState.OutOfUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
                     End If
                     If m_kengenAdd Then
-                        SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F11, EntryFormBase.SyoriBtnState.CanUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.CanUse)
                     Else
-                        SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F11, EntryFormBase.SyoriBtnState.OutOfUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.OutOfUse)
                     End If
 
                 Case MyMode.ItiranChanged  '一覧変更3
@@ -299,9 +299,9 @@ Partial Public Class CustomerMasterForm
                     ' it. Any one of the add, edit or delete rights enables F5.
                     If btnF5.Enabled = False Then
                         If m_kengenAdd = True Or m_kengenEdt = True Or m_kengenDel = True Then
-                            SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F5, EntryFormBase.SyoriBtnState.CanUse)
+                            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.CanUse)
                         Else
-                            SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F5, EntryFormBase.SyoriBtnState.OutOfUse)
+                            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.OutOfUse)
                         End If
 
                     End If
@@ -309,60 +309,60 @@ Partial Public Class CustomerMasterForm
                 Case MyMode.KobetuInit  '個別初期化後4
                     btnF8.Text = "一覧表示"
 
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F5, EntryFormBase.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F6, EntryFormBase.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F7, EntryFormBase.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F8, EntryFormBase.SyoriBtnState.CanUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F9, EntryFormBase.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, FRM_COM01_001.SyoriBtnState.CanUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.OutOfUse)
                     If m_kengenHyj Then
-                        SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F10, EntryFormBase.SyoriBtnState.CanUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.CanUse)
                     Else
-                        SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F10, EntryFormBase.SyoriBtnState.OutOfUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
                     End If
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F11, EntryFormBase.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.OutOfUse)
 
                 Case MyMode.KobetuAdd  '個別追加5
 
                     ' F5 in add mode requires the add right.
                     If m_kengenAdd Then
-                        SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F5, EntryFormBase.SyoriBtnState.CanUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.CanUse)
                     Else
-                        SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F5, EntryFormBase.SyoriBtnState.OutOfUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.OutOfUse)
                     End If
 
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F6, EntryFormBase.SyoriBtnState.CanUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F7, EntryFormBase.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F8, EntryFormBase.SyoriBtnState.CanUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F9, EntryFormBase.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.CanUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, FRM_COM01_001.SyoriBtnState.CanUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.OutOfUse)
                     If m_kengenHyj Then
-                        SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F10, EntryFormBase.SyoriBtnState.CanUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.CanUse)
                     Else
-                        SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F10, EntryFormBase.SyoriBtnState.OutOfUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
                     End If
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F11, EntryFormBase.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.OutOfUse)
 
                 Case MyMode.KobetuEdit  '個別編集6
 
                     ' F5 starts out of use in edit mode and is turned on by KobetuEditChanged. F9
                     ' needs the delete right.
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F5, EntryFormBase.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F6, EntryFormBase.SyoriBtnState.CanUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F7, EntryFormBase.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F8, EntryFormBase.SyoriBtnState.CanUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.CanUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, FRM_COM01_001.SyoriBtnState.CanUse)
                     If m_kengenDel Then
-                        SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F9, EntryFormBase.SyoriBtnState.CanUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.CanUse)
                     Else
-                        SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F9, EntryFormBase.SyoriBtnState.OutOfUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.OutOfUse)
                     End If
                     If m_kengenHyj Then
-                        SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F10, EntryFormBase.SyoriBtnState.CanUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.CanUse)
                     Else
-                        SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F10, EntryFormBase.SyoriBtnState.OutOfUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
                     End If
                     If m_kengenAdd Then
-                        SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F11, EntryFormBase.SyoriBtnState.CanUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.CanUse)
                     Else
-                        SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F11, EntryFormBase.SyoriBtnState.OutOfUse)
+                        SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.OutOfUse)
                     End If
 
                 Case MyMode.KobetuEditChanged  '個別編集データ変更7
@@ -371,7 +371,7 @@ Partial Public Class CustomerMasterForm
                     ' than set out of use.
                     If btnF5.Enabled = False Then
                         If m_kengenEdt Then
-                            SyoriBtnChg(EntryFormBase.SyoriBtnIdxCom.F5, EntryFormBase.SyoriBtnState.CanUse)
+                            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.CanUse)
                         End If
                     End If
 
@@ -608,7 +608,7 @@ Partial Public Class CustomerMasterForm
             ' its row header. Other button cells go through SetLineBackColor instead.
             If .ActiveColumnIndex = 73 Then
                 .Cells(Me.spdMaster.ActiveSheet.ActiveRowIndex, m_chgCol).Value = "1"
-                .RowHeader.Rows(m_curRow).BackColor = ScreenHelper.gcolorChangeRow
+                .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
             Else
                 '行背景色設定
                 SetLineBackColor(e.Row)

@@ -8,7 +8,7 @@ Imports GrapeCity.Win.Editors.Fields
 
 
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
 #Region "構造体"
     ''' <summary>

@@ -1,5 +1,5 @@
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' デザイナ サポートに必要なメソッドです。このメソッドの内容を

@@ -1,5 +1,5 @@
 Partial Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtChuketKaisyuCd As Ctl_GcCdBox
     Friend WithEvents btnYoteiKakunin As Button

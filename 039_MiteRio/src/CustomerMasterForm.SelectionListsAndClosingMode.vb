@@ -1,12 +1,12 @@
 Imports GrapeCity.Win.Editors
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' 選択リスト設定
     ''' </summary>
     Private Sub MakeSentakuList()
-        Dim regCb As MasterDefs.gtypValList = New MasterDefs.gtypValList
+        Dim regCb As MstDef.gtypValList = New MstDef.gtypValList
 
         '国内海外区分
         With m_listGaikokuFl
@@ -132,7 +132,7 @@ Partial Public Class CustomerMasterForm
     ''' <summary>
     ''' Combo設定
     ''' </summary>
-    Private Sub SetComboItem(ByRef PI_List As List(Of MasterDefs.gtypValList), ByRef PO_Cbo As Ctl_GcColorCombo)
+    Private Sub SetComboItem(ByRef PI_List As List(Of MstDef.gtypValList), ByRef PO_Cbo As Ctl_GcColorCombo)
         Dim i As Integer
         ' The combo is cleared before filling, so calling this again does not duplicate items.
         ' Items keep the list's order, not value order.

@@ -1,5 +1,5 @@
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です。
 
@@ -83,7 +83,7 @@ Partial Public Class CustomerMasterForm
                 ' Putting "1" in the change column marks the row as modified. The coloured row
                 ' header makes that visible.
                 spdMaster_Sheets0.Cells(m_curRow, m_chgCol).Value = "1"    '処理区分：修正
-                spdMaster_Sheets0.RowHeader.Rows(m_curRow).BackColor = ScreenHelper.gcolorChangeRow
+                spdMaster_Sheets0.RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
 
                 'モード変更
                 SubChangeMode(MyMode.ItiranChanged)

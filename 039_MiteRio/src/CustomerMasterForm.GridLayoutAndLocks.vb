@@ -5,7 +5,7 @@ Imports System.Collections.Generic
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 
@@ -139,7 +139,7 @@ Partial Public Class CustomerMasterForm
                     ' Columns 15 and 16 are hidden here before their labels are set. The later
                     ' blocks set only Label and Width, so they stay hidden. Column 95 uses the
                     ' same flag but is hidden separately after its label.
-                    If ScreenHelper.gunyGAIKOKU_RIYO = EarthEnum.emKGAIKOKU_RIYO.Not_Use Then
+                    If FK01.gunyGAIKOKU_RIYO = FKDef.emKGAIKOKU_RIYO.Not_Use Then
                         '国内/海外
                         .Columns(9).Visible = False
 
@@ -432,7 +432,7 @@ Partial Public Class CustomerMasterForm
                         .Width = 135
                     End With
 
-                    If ScreenHelper.gunyGAIKOKU_RIYO = EarthEnum.emKGAIKOKU_RIYO.Not_Use Then
+                    If FK01.gunyGAIKOKU_RIYO = FKDef.emKGAIKOKU_RIYO.Not_Use Then
                         '海外文書(受注)
                         .Columns(95).Visible = False
                     End If
@@ -544,7 +544,7 @@ Partial Public Class CustomerMasterForm
 
                     ' Columns 74 and 80 are already hidden above, so this list skips them. It only
                     ' hides columns and never re-shows them.
-                    If ScreenHelper.gunyFB_HIKI_NYUKIN_OPTION = EarthEnum.emFBSettingsOption.Not_Use Then
+                    If FK01.gunyFB_HIKI_NYUKIN_OPTION = FKDef.emFBSettingsOption.Not_Use Then
                         .Columns(72).Visible = False '振込依頼人名
                         .Columns(73).Visible = False
                         .Columns(75).Visible = False '口座指定区分

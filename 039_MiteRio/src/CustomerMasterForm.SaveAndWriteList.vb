@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 
 
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 #Region "独自関数"
 #Region "登録（結合更新）"
     ''' <summary>
@@ -39,7 +39,7 @@ Partial Public Class CustomerMasterForm
                                 ' inserted nor deleted.
                                 If CBool(.Cells(i, m_delCol).Value) = False Then 'チェックされてない
                                     '登録オブジェクトにセット
-                                    typToksk.KousinSiji = MasterDefs.defKousin.Add 'データ追加
+                                    typToksk.KousinSiji = MstDef.defKousin.Add 'データ追加
                                 End If
                             Else 'データ変更の場合
                                 ' For a stored row the delete box wins over the change flag. A row
@@ -47,10 +47,10 @@ Partial Public Class CustomerMasterForm
                                 If CBool(.Cells(i, m_delCol).Value) = True Then 'チェックされている
                                     'データ削除
                                     '登録オブジェクトにセット
-                                    typToksk.KousinSiji = MasterDefs.defKousin.Del
+                                    typToksk.KousinSiji = MstDef.defKousin.Del
                                 ElseIf CInt(.Cells(i, m_chgCol).Value) = 1 Then  'データ更新
                                     '登録オブジェクトにセット
-                                    typToksk.KousinSiji = MasterDefs.defKousin.Upd
+                                    typToksk.KousinSiji = MstDef.defKousin.Upd
                                 End If
                             End If
 
@@ -60,15 +60,15 @@ Partial Public Class CustomerMasterForm
                                 typToksk.CD = .Cells(i, ColNo_Itiran.CD).Text
                                 ' A deletion carries only CD. All other columns, including CNTER
                                 ' and INPMAN, are filled only for additions and updates.
-                                If typToksk.KousinSiji = MasterDefs.defKousin.Add _
-                                    Or typToksk.KousinSiji = MasterDefs.defKousin.Upd Then
+                                If typToksk.KousinSiji = MstDef.defKousin.Add _
+                                    Or typToksk.KousinSiji = MstDef.defKousin.Upd Then
                                     '主キー以外
                                     typToksk.NM1 = .Cells(i, ColNo_Itiran.NM1).Text
                                     typToksk.NM2 = .Cells(i, ColNo_Itiran.NM2).Text
                                     typToksk.KEISYO_NM = .Cells(i, ColNo_Itiran.KEISYO_NM).Text
                                     typToksk.RM = .Cells(i, ColNo_Itiran.RM).Text
                                     typToksk.KM = .Cells(i, ColNo_Itiran.KM).Text
-                                    typToksk.GAIKOKU_FL = CType(.Cells(i, ColNo_Itiran.GAIKOKU_FL).Value, FieldDefs.genmGaikokuFl)
+                                    typToksk.GAIKOKU_FL = CType(.Cells(i, ColNo_Itiran.GAIKOKU_FL).Value, FKDef.genmGaikokuFl)
                                     typToksk.TUKA_CD = .Cells(i, ColNo_Itiran.TUKA_CD).Text
                                     typToksk.POST_NO = .Cells(i, ColNo_Itiran.POST_NO).Text
                                     typToksk.ADR1 = .Cells(i, ColNo_Itiran.ADR1).Text
@@ -82,7 +82,7 @@ Partial Public Class CustomerMasterForm
                                     typToksk.BIKOU = .Cells(i, ColNo_Itiran.BIKOU).Text
                                     typToksk.BIKOU2 = .Cells(i, ColNo_Itiran.BIKOU2).Text
                                     typToksk.BIKOU3 = .Cells(i, ColNo_Itiran.BIKOU3).Text
-                                    typToksk.SIYO_KBN = CType(.Cells(i, ColNo_Itiran.SIYO_KBN).Value, FieldDefs.genmSiyoKbn)
+                                    typToksk.SIYO_KBN = CType(.Cells(i, ColNo_Itiran.SIYO_KBN).Value, FKDef.genmSiyoKbn)
                                     typToksk.TOKSK_KBN1 = .Cells(i, ColNo_Itiran.TOKSK_KBN1).Text
                                     typToksk.TOKSK_KBN2 = .Cells(i, ColNo_Itiran.TOKSK_KBN2).Text
                                     typToksk.TOKSK_KBN3 = .Cells(i, ColNo_Itiran.TOKSK_KBN3).Text
@@ -95,12 +95,12 @@ Partial Public Class CustomerMasterForm
                                     typToksk.TOKSK_BNR_CD4 = .Cells(i, ColNo_Itiran.TOKSK_BNR_CD4).Text
                                     typToksk.TOKSK_BNR_CD5 = .Cells(i, ColNo_Itiran.TOKSK_BNR_CD5).Text
                                     typToksk.EIG_TNT_CD = .Cells(i, ColNo_Itiran.EIG_TNT_CD).Text
-                                    typToksk.TOKSK_SYUBETU = CType(.Cells(i, ColNo_Itiran.TOKSK_SYUBETU).Value, FieldDefs.genmTokskSyubetu)
+                                    typToksk.TOKSK_SYUBETU = CType(.Cells(i, ColNo_Itiran.TOKSK_SYUBETU).Value, FKDef.genmTokskSyubetu)
                                     typToksk.TIKU_CD = .Cells(i, ColNo_Itiran.TIKU_CD).Text
-                                    typToksk.OYA_FL = CType(.Cells(i, ColNo_Itiran.OYA_FL).Value, FieldDefs.genmOyaFl)
+                                    typToksk.OYA_FL = CType(.Cells(i, ColNo_Itiran.OYA_FL).Value, FKDef.genmOyaFl)
                                     typToksk.SEQSK_CD = .Cells(i, ColNo_Itiran.SEQSK_CD).Text
                                     typToksk.NYUKIN_GRP_KBN = .Cells(i, ColNo_Itiran.NYUKIN_GRP_KBN).Text
-                                    typToksk.SIME_TYPE = CType(.Cells(i, ColNo_Itiran.SIME_TYPE).Value, FieldDefs.genmSimeType)
+                                    typToksk.SIME_TYPE = CType(.Cells(i, ColNo_Itiran.SIME_TYPE).Value, FKDef.genmSimeType)
                                     typToksk.KAISYU_CD_TUDO = .Cells(i, ColNo_Itiran.KAISYU_CD_TUDO).Text
                                     ' CInt, CDec and CType turn an empty (Nothing) cell value into
                                     ' 0. A cell holding non-numeric text throws
@@ -122,20 +122,20 @@ Partial Public Class CustomerMasterForm
                                     typToksk.YSN_T_GAK = CDec(.Cells(i, ColNo_Itiran.YSN_T_GAK).Value)
                                     typToksk.YSN_R_DAY = Replace(.Cells(i, ColNo_Itiran.YSN_R_DAY).Text, "/", "")
                                     typToksk.YSN_R_GAK = CDec(.Cells(i, ColNo_Itiran.YSN_R_GAK).Value)
-                                    typToksk.TAX_PROC_FL = CType(.Cells(i, ColNo_Itiran.TAX_PROC_FL).Value, FieldDefs.genmTaxProcFl)
-                                    typToksk.GENKAKE_FL = CType(.Cells(i, ColNo_Itiran.GENKAKE_FL).Value, FieldDefs.genmGenKakeFl)
-                                    typToksk.TAX_HSU_FL = CType(.Cells(i, ColNo_Itiran.TAX_HSU_FL).Value, FieldDefs.genmTaxHsuFl)
-                                    typToksk.KNG_HSU_FL = CType(.Cells(i, ColNo_Itiran.KNG_HSU_FL).Value, FieldDefs.genmKngHsuFl)
-                                    typToksk.TKA_SYURUI = CType(.Cells(i, ColNo_Itiran.TKA_SYURUI).Value, FieldDefs.genmTokskTkaSyurui)
+                                    typToksk.TAX_PROC_FL = CType(.Cells(i, ColNo_Itiran.TAX_PROC_FL).Value, FKDef.genmTaxProcFl)
+                                    typToksk.GENKAKE_FL = CType(.Cells(i, ColNo_Itiran.GENKAKE_FL).Value, FKDef.genmGenKakeFl)
+                                    typToksk.TAX_HSU_FL = CType(.Cells(i, ColNo_Itiran.TAX_HSU_FL).Value, FKDef.genmTaxHsuFl)
+                                    typToksk.KNG_HSU_FL = CType(.Cells(i, ColNo_Itiran.KNG_HSU_FL).Value, FKDef.genmKngHsuFl)
+                                    typToksk.TKA_SYURUI = CType(.Cells(i, ColNo_Itiran.TKA_SYURUI).Value, FKDef.genmTokskTkaSyurui)
                                     typToksk.TKA_KAKE_RATE = CInt(.Cells(i, ColNo_Itiran.TKA_KAKE_RATE).Value)
                                     typToksk.GOTANTOU = .Cells(i, ColNo_Itiran.GOTANTOU).Text
-                                    typToksk.MIT_PRN_FL = CType(.Cells(i, ColNo_Itiran.MIT_PRN_FL).Value, FieldDefs.genmMitPrnFl)
-                                    typToksk.NHN_PRN_FL = CType(.Cells(i, ColNo_Itiran.NHN_PRN_FL).Value, FieldDefs.genmNhnPrnFl)
-                                    typToksk.SEK_PRN_FL = CType(.Cells(i, ColNo_Itiran.SEK_PRN_FL).Value, FieldDefs.genmSekPrnFl)
-                                    typToksk.GAI_JYU_PRN_FL = CType(.Cells(i, ColNo_Itiran.GAI_JYU_PRN_FL).Value, FieldDefs.genmGaiJyuPrnFl)
+                                    typToksk.MIT_PRN_FL = CType(.Cells(i, ColNo_Itiran.MIT_PRN_FL).Value, FKDef.genmMitPrnFl)
+                                    typToksk.NHN_PRN_FL = CType(.Cells(i, ColNo_Itiran.NHN_PRN_FL).Value, FKDef.genmNhnPrnFl)
+                                    typToksk.SEK_PRN_FL = CType(.Cells(i, ColNo_Itiran.SEK_PRN_FL).Value, FKDef.genmSekPrnFl)
+                                    typToksk.GAI_JYU_PRN_FL = CType(.Cells(i, ColNo_Itiran.GAI_JYU_PRN_FL).Value, FKDef.genmGaiJyuPrnFl)
                                     typToksk.UNSOU_CD = .Cells(i, ColNo_Itiran.UNSOU_CD).Text
                                     typToksk.SOUFU_CD = .Cells(i, ColNo_Itiran.SOUFU_CD).Text
-                                    typToksk.TESUURYO_FL = CType(.Cells(i, ColNo_Itiran.TESUURYO_FL).Value, FieldDefs.genmTesuuryoFl)
+                                    typToksk.TESUURYO_FL = CType(.Cells(i, ColNo_Itiran.TESUURYO_FL).Value, FKDef.genmTesuuryoFl)
                                     typToksk.TEGATA_SITE = CInt(.Cells(i, ColNo_Itiran.TEGATA_SITE).Value)
                                     typToksk.KOZA_CD = .Cells(i, ColNo_Itiran.KOZA_CD).Text
                                     typToksk.SOUSAI_SIRSK_CD = .Cells(i, ColNo_Itiran.SOUSAI_SIRSK_CD).Text
@@ -148,7 +148,7 @@ Partial Public Class CustomerMasterForm
                                     typToksk.JIDO_BANK_NM = .Cells(i, ColNo_Itiran.JIDO_BANK_NM).Text
                                     typToksk.JIDO_SITEN_CD = .Cells(i, ColNo_Itiran.JIDO_SITEN_CD).Text
                                     typToksk.JIDO_SITEN_NM = .Cells(i, ColNo_Itiran.JIDO_SITEN_NM).Text
-                                    typToksk.JIDO_KOZA_SYU = CType(.Cells(i, ColNo_Itiran.JIDO_KOZA_SYU).Value, FieldDefs.genmKozaSyu)
+                                    typToksk.JIDO_KOZA_SYU = CType(.Cells(i, ColNo_Itiran.JIDO_KOZA_SYU).Value, FKDef.genmKozaSyu)
                                     typToksk.JIDO_KOZA_NO = .Cells(i, ColNo_Itiran.JIDO_KOZA_NO).Text
                                     typToksk.JIDO_MEIGI = .Cells(i, ColNo_Itiran.JIDO_MEIGI).Text
                                     typToksk.YAYOI_HJO = .Cells(i, ColNo_Itiran.YAYOI_HJO).Text
@@ -167,15 +167,15 @@ Partial Public Class CustomerMasterForm
                                 ' database write. A log entry therefore exists even when
                                 ' TokskWriteList later fails and rolls back.
                                 Select Case typToksk.KousinSiji
-                                    Case MasterDefs.defKousin.Del
+                                    Case MstDef.defKousin.Del
                                         FK01_WriteOpeLog("登録", "削除, " & _
                                                                "事業所コード：" & typToksk.JIGYOU_CD & ", " & _
                                                                "得意先コード:" & typToksk.CD)
-                                    Case MasterDefs.defKousin.Upd
+                                    Case MstDef.defKousin.Upd
                                         FK01_WriteOpeLog("登録", "更新, " & _
                                                                "事業所コード：" & typToksk.JIGYOU_CD & ", " & _
                                                                "得意先コード:" & typToksk.CD)
-                                    Case MasterDefs.defKousin.Add
+                                    Case MstDef.defKousin.Add
                                         FK01_WriteOpeLog("登録", "追加, " & _
                                                                "事業所コード：" & typToksk.JIGYOU_CD & ", " & _
                                                                "得意先コード:" & typToksk.CD)
@@ -196,9 +196,9 @@ Partial Public Class CustomerMasterForm
                     If lblMode.Text = "新規" Then
                         ' Any label text other than "新規" is taken as an update. The detail form
                         ' never produces a deletion.
-                        typToksk.KousinSiji = MasterDefs.defKousin.Add
+                        typToksk.KousinSiji = MstDef.defKousin.Add
                     Else
-                        typToksk.KousinSiji = MasterDefs.defKousin.Upd
+                        typToksk.KousinSiji = MstDef.defKousin.Upd
                     End If
 
                     '主キー情報セット
@@ -211,9 +211,9 @@ Partial Public Class CustomerMasterForm
                     typToksk.RM = Trim(txtRm.Text)
                     typToksk.KM = Trim(KanaName.Text)
                     If radGaikoku_Yes.Checked = True Then
-                        typToksk.GAIKOKU_FL = FieldDefs.genmGaikokuFl.Soto
+                        typToksk.GAIKOKU_FL = FKDef.genmGaikokuFl.Soto
                     Else
-                        typToksk.GAIKOKU_FL = FieldDefs.genmGaikokuFl.Uti
+                        typToksk.GAIKOKU_FL = FKDef.genmGaikokuFl.Uti
                     End If
                     typToksk.TUKA_CD = txtTukaCd.Text
                     typToksk.POST_NO = Trim(txtPostNo.Text)
@@ -231,7 +231,7 @@ Partial Public Class CustomerMasterForm
                     ' If no item is selected, SelectedItem is Nothing and reading Tag throws. The
                     ' Catch then shows the message and the save returns -255. The same holds for
                     ' the other combo Tag reads below.
-                    typToksk.SIYO_KBN = CType(cboSiyoKbn.SelectedItem.Tag, FieldDefs.genmSiyoKbn)
+                    typToksk.SIYO_KBN = CType(cboSiyoKbn.SelectedItem.Tag, FKDef.genmSiyoKbn)
                     typToksk.TOKSK_KBN1 = Trim(txtTokskKbn1.Text)
                     typToksk.TOKSK_KBN2 = Trim(txtTokskKbn2.Text)
                     typToksk.TOKSK_KBN3 = Trim(txtTokskKbn3.Text)
@@ -244,22 +244,22 @@ Partial Public Class CustomerMasterForm
                     typToksk.TOKSK_BNR_CD4 = txtTokskBnrCd4.Text
                     typToksk.TOKSK_BNR_CD5 = txtTokskBnrCd5.Text
                     typToksk.EIG_TNT_CD = txtEigTntCd.Text
-                    typToksk.TOKSK_SYUBETU = CType(cboTokskSyubetu.SelectedItem.Tag, FieldDefs.genmTokskSyubetu)
+                    typToksk.TOKSK_SYUBETU = CType(cboTokskSyubetu.SelectedItem.Tag, FKDef.genmTokskSyubetu)
                     typToksk.TIKU_CD = txtTikuCd.Text
                     If ParentAccountCheck.Checked Then
-                        typToksk.OYA_FL = FieldDefs.genmOyaFl.Oya
+                        typToksk.OYA_FL = FKDef.genmOyaFl.Oya
                     Else
-                        typToksk.OYA_FL = FieldDefs.genmOyaFl.Ko
+                        typToksk.OYA_FL = FKDef.genmOyaFl.Ko
                     End If
                     typToksk.SEQSK_CD = BillingCustomerCodeBox.Text
                     typToksk.NYUKIN_GRP_KBN = cboNyukinGrpKbn.Text.Trim()
 
                     If radSimeTuki.Checked = True Then
-                        typToksk.SIME_TYPE = FieldDefs.genmSimeType.Tuki
+                        typToksk.SIME_TYPE = FKDef.genmSimeType.Tuki
                     ElseIf radSimeSyu.Checked Then
-                        typToksk.SIME_TYPE = FieldDefs.genmSimeType.Syu
+                        typToksk.SIME_TYPE = FKDef.genmSimeType.Syu
                     Else
-                        typToksk.SIME_TYPE = FieldDefs.genmSimeType.Tudo
+                        typToksk.SIME_TYPE = FKDef.genmSimeType.Tudo
                     End If
                     typToksk.KAISYU_CD_TUDO = PerInvoiceCollectionCodeBox.Text
                     ' CInt of the combo text throws on empty or non-numeric text, so each
@@ -280,21 +280,21 @@ Partial Public Class CustomerMasterForm
                     typToksk.YSN_T_GAK = CDec(txtYsn_t_gak.Value)
                     typToksk.YSN_R_DAY = Trim(txtYsn_r_day.Text)
                     typToksk.YSN_R_GAK = CDec(txtYsn_r_gak.Value)
-                    typToksk.TAX_PROC_FL = CType(cboTaxProcFl.SelectedItem.Tag, FieldDefs.genmTaxProcFl)
-                    typToksk.GENKAKE_FL = CType(cboGenkakeFl.SelectedItem.Tag, FieldDefs.genmGenKakeFl)
-                    typToksk.TAX_HSU_FL = CType(cboTaxHsuFl.SelectedItem.Tag, FieldDefs.genmTaxHsuFl)
-                    typToksk.KNG_HSU_FL = CType(cboKngHsuFl.SelectedItem.Tag, FieldDefs.genmKngHsuFl)
-                    typToksk.TKA_SYURUI = CType(cboTkaSyurui.SelectedItem.Tag, FieldDefs.genmTokskTkaSyurui)
+                    typToksk.TAX_PROC_FL = CType(cboTaxProcFl.SelectedItem.Tag, FKDef.genmTaxProcFl)
+                    typToksk.GENKAKE_FL = CType(cboGenkakeFl.SelectedItem.Tag, FKDef.genmGenKakeFl)
+                    typToksk.TAX_HSU_FL = CType(cboTaxHsuFl.SelectedItem.Tag, FKDef.genmTaxHsuFl)
+                    typToksk.KNG_HSU_FL = CType(cboKngHsuFl.SelectedItem.Tag, FKDef.genmKngHsuFl)
+                    typToksk.TKA_SYURUI = CType(cboTkaSyurui.SelectedItem.Tag, FKDef.genmTokskTkaSyurui)
                     typToksk.TKA_KAKE_RATE = CInt(txtTkaKakeRate.Value)
                     typToksk.GOTANTOU = Trim(txtGotantou.Text)
 
-                    typToksk.MIT_PRN_FL = CType(cboMitPrnFl.SelectedItem.Tag, FieldDefs.genmMitPrnFl)
-                    typToksk.NHN_PRN_FL = CType(cboNhnPrnFl.SelectedItem.Tag, FieldDefs.genmNhnPrnFl)
-                    typToksk.SEK_PRN_FL = CType(cboSekPrnFl.SelectedItem.Tag, FieldDefs.genmSekPrnFl)
-                    typToksk.GAI_JYU_PRN_FL = CType(cboGaiJyuPrnFl.SelectedItem.Tag, FieldDefs.genmGaiJyuPrnFl)
+                    typToksk.MIT_PRN_FL = CType(cboMitPrnFl.SelectedItem.Tag, FKDef.genmMitPrnFl)
+                    typToksk.NHN_PRN_FL = CType(cboNhnPrnFl.SelectedItem.Tag, FKDef.genmNhnPrnFl)
+                    typToksk.SEK_PRN_FL = CType(cboSekPrnFl.SelectedItem.Tag, FKDef.genmSekPrnFl)
+                    typToksk.GAI_JYU_PRN_FL = CType(cboGaiJyuPrnFl.SelectedItem.Tag, FKDef.genmGaiJyuPrnFl)
                     typToksk.UNSOU_CD = txtUnsouCd.Text
                     typToksk.SOUFU_CD = txtSoufuCd.Text
-                    typToksk.TESUURYO_FL = CType(cboTesuuryoFl.SelectedItem.Tag, FieldDefs.genmTesuuryoFl)
+                    typToksk.TESUURYO_FL = CType(cboTesuuryoFl.SelectedItem.Tag, FKDef.genmTesuuryoFl)
                     typToksk.TEGATA_SITE = CInt(txtTegataSite.Value)
                     typToksk.KOZA_CD = BankAccountCodeBox.Text
                     typToksk.SOUSAI_SIRSK_CD = txtSousaiSirskCd.Text
@@ -311,7 +311,7 @@ Partial Public Class CustomerMasterForm
                     typToksk.JIDO_BANK_NM = txtJidoBankNm.Text
                     typToksk.JIDO_SITEN_CD = txtJidoSitenCd.Text
                     typToksk.JIDO_SITEN_NM = txtJidoSitenNm.Text
-                    typToksk.JIDO_KOZA_SYU = If(radJidoKozaSyu_Futu.Checked = True, FieldDefs.genmKozaSyu.Futu, FieldDefs.genmKozaSyu.Touza)
+                    typToksk.JIDO_KOZA_SYU = If(radJidoKozaSyu_Futu.Checked = True, FKDef.genmKozaSyu.Futu, FKDef.genmKozaSyu.Touza)
                     typToksk.JIDO_KOZA_NO = txtJidoKozaNo.Text
                     typToksk.JIDO_MEIGI = txtJidoMeigi.Text
 
@@ -329,11 +329,11 @@ Partial Public Class CustomerMasterForm
                     typToksk.CNTER = CInt(Replace(lblCnter.Text, "回", ""))
 
                     Select Case typToksk.KousinSiji
-                        Case MasterDefs.defKousin.Upd
+                        Case MstDef.defKousin.Upd
                             ' The detail path logs under different headings and without JIGYOU_CD.
                             ' It has no delete case because this path never deletes.
                             FK01_WriteOpeLog("修正", "得意先コード: " & typToksk.CD)
-                        Case MasterDefs.defKousin.Add
+                        Case MstDef.defKousin.Add
                             FK01_WriteOpeLog("追加", "得意先コード: " & typToksk.CD)
                     End Select
 
@@ -414,15 +414,15 @@ EndSub:
                     '更新処理（データ保存）
                     '============================================
                     Select Case typWrite.KousinSiji
-                        Case MasterDefs.defKousin.Del '削除の場合
+                        Case MstDef.defKousin.Del '削除の場合
                             Ret = m_clsToksk.FncDelete(typWrite.CD, False, PO_ErrMsg)
                             ' The called method fills PO_ErrMsg. Leaving here keeps the result at
                             ' -255, which triggers the rollback.
                             If Ret <> 0 Then Exit Function
-                        Case MasterDefs.defKousin.Add '追加の場合
+                        Case MstDef.defKousin.Add '追加の場合
                             Ret = m_clsToksk.FncInsert(typWrite, False, PO_ErrMsg)
                             If Ret <> 0 Then Exit Function
-                        Case MasterDefs.defKousin.Upd '変更の場合
+                        Case MstDef.defKousin.Upd '変更の場合
                             Ret = m_clsToksk.FncUpdate(typWrite, False, PO_ErrMsg)
                             If Ret <> 0 Then Exit Function
 

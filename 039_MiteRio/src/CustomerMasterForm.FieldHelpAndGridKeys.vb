@@ -3,7 +3,7 @@ Imports System.Math
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
 
     ''' <summary>
@@ -349,7 +349,7 @@ Partial Public Class CustomerMasterForm
         Dim WW_ErrMsg As String = ""
         Dim WW_Cnt As Integer
 
-        Dim WW_VALUE1 As List(Of MasterDefs.gtypValList) = Nothing
+        Dim WW_VALUE1 As List(Of MstDef.gtypValList) = Nothing
 
 
         Try
@@ -440,7 +440,7 @@ Partial Public Class CustomerMasterForm
             End If
 
             'コンボのIndexをセット
-            ComboHelper.FK04_GetComboSelectIndex((cboItiranCombo), spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
+            FK04.FK04_GetComboSelectIndex((cboItiranCombo), spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
 
 
         Catch ex As Exception

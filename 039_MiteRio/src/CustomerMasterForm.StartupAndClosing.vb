@@ -3,7 +3,7 @@ Imports GrapeCity.Win.CalendarControl
 
 Partial Public Class CustomerMasterForm
 
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
     Private m_SpdMouseDownFlg As Boolean = False          'マウスボタンフラグ
 
@@ -23,7 +23,7 @@ Partial Public Class CustomerMasterForm
 
         ' This receives the result of both FK01_GetKengen calls below. Each check reads it right
         ' after its own call.
-        Dim curCol As Integer
+        Dim kyokaKbn As Integer
 
         Try
 
@@ -215,8 +215,8 @@ Partial Public Class CustomerMasterForm
             m_canUseUnsou = False
             ' A result above zero keeps the shipping-destination fields. Otherwise they are hidden
             ' and m_canUseUnsou stays False.
-            FK01_GetKengen("M35", "9999", curCol, strMsg)
-            If curCol > 0 Then
+            FK01_GetKengen("M35", "9999", kyokaKbn, strMsg)
+            If kyokaKbn > 0 Then
                 m_canUseUnsou = True
             Else
                 lblUnsou.Visible = False
@@ -226,8 +226,8 @@ Partial Public Class CustomerMasterForm
 
             '送付先を使うかどうか
             m_canUseSoufu = False
-            FK01_GetKengen("M36", "9999", curCol, strMsg)
-            If curCol > 0 Then
+            FK01_GetKengen("M36", "9999", kyokaKbn, strMsg)
+            If kyokaKbn > 0 Then
                 m_canUseSoufu = True
             Else
                 lblSoufu.Visible = False

@@ -5,7 +5,7 @@ Imports MiteRio.MDL_M32_Main
 Imports MiteRio.CLS_M32_Toksk
 
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
 #Region "スプレッドカラム"
 #End Region
@@ -32,7 +32,7 @@ Partial Public Class CustomerMasterForm
         Dim blnDel As Boolean
 
         Dim strCdList As New List(Of String)
-        Dim clsToksk As New CLS_M32_Toksk(ScreenHelper.gcnnMain)
+        Dim clsToksk As New CLS_M32_Toksk(FK01.gcnnMain)
 
         Dim hjoList As New List(Of hjoCheck)
 
@@ -76,7 +76,7 @@ Partial Public Class CustomerMasterForm
                                     Exit Try
                                 Else
                                     '既に登録されている得意先か？
-                                    FncRtn = clsToksk.GetOneToksk(.Cells(ReadRowCnt, m_cdCol).Text, strMsg, MasterDefs.defFindSiyoKbn.All)
+                                    FncRtn = clsToksk.GetOneToksk(.Cells(ReadRowCnt, m_cdCol).Text, strMsg, MstDef.defFindSiyoKbn.All)
                                     ' A negative result is a lookup failure. The message from
                                     ' GetOneToksk is shown and the cursor does not move.
                                     If FncRtn < 0 Then
@@ -527,7 +527,7 @@ Partial Public Class CustomerMasterForm
                                     ' If the lookup returns 0 with an empty list, Item(0) throws.
                                     ' The Catch block then shows the exception text, and the
                                     ' cursor does not move.
-                                    If kaiList.Item(0).KAISYU_SYU_FL_1 <> FieldDefs.genmKaisyuSyuFl.Koufuri Then
+                                    If kaiList.Item(0).KAISYU_SYU_FL_1 <> FKDef.genmKaisyuSyuFl.Koufuri Then
                                         strMsg = "口座振替をする得意先の場合、回収種別が「口振」の回収方法コードを指定してください"
                                         intErrRow = ReadRowCnt
                                         intErrCol = 41

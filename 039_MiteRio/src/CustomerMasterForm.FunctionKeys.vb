@@ -2,7 +2,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
     '対象モード
 
@@ -134,7 +134,7 @@ Partial Public Class CustomerMasterForm
                     ' the detail view opens empty instead of reading a missing row.
                     If Me.spdMaster.ActiveSheet.RowCount > m_curRow And m_curRow >= 0 Then
                         'すでに対象のレコード行が存在する
-                        ScreenHelper.FK01_WriteOpeLog(
+                        FK01.FK01_WriteOpeLog(
                             "個別表示", "得意先コード: " & SpdComm.GetCellValue_String(spdMaster.ActiveSheet, m_curRow, 2))
                         ShowKobetuPanel(SpdComm.GetCellValue_String(spdMaster.ActiveSheet, m_curRow, 2))
                     Else
@@ -184,7 +184,7 @@ Partial Public Class CustomerMasterForm
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            ScreenHelper.FK01_WriteOpeLog("削除", "得意先コード: " & txtCd.Text)
+            FK01.FK01_WriteOpeLog("削除", "得意先コード: " & txtCd.Text)
             ' On a negative result strErrInf holds the error text, which the Finally shows.
             If MDL_M32_Main.m_clsToksk.FncDelete(txtCd.Text, True, strErrInf) < 0 Then
                 Exit Sub
@@ -266,7 +266,7 @@ Partial Public Class CustomerMasterForm
                         End If
 
                         '行色変え
-                        .RowHeader.Rows(toRow).BackColor = ScreenHelper.gcolorChangeRow
+                        .RowHeader.Rows(toRow).BackColor = FK01.gcolorChangeRow
 
                         ' Activating a far column with Top/Left first scrolls the row to the top
                         ' and the grid fully left; re-activating column 1 with Nearest then moves
@@ -299,7 +299,7 @@ Partial Public Class CustomerMasterForm
                     End If
 
                     lblMode.Text = "新規"
-                    lblMode.BackColor = ScreenHelper.gcolorModeNew
+                    lblMode.BackColor = FK01.gcolorModeNew
                     ' The copy keeps the other shown fields but takes the code entered in the
                     ' dialog, and clears the maintenance date, input person and counter of the
                     ' source customer.

@@ -1,5 +1,5 @@
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>親依存項目の読込み時処理</summary>
     ''' <param name="PI_OyaCd">(I )親コード</param>
@@ -17,7 +17,7 @@ Partial Public Class CustomerMasterForm
             Dim clsToksk As New CLS_M32_Toksk(gcnnMain)
             ' A non-zero return leaves intRetCd at -255 and keeps whatever message GetOneToksk
             ' put in PO_ErrMsg. The Finally block still re-enables the form.
-            If clsToksk.GetOneToksk(PI_OyaCd, PO_ErrMsg, MasterDefs.defFindSiyoKbn.All) <> 0 Then
+            If clsToksk.GetOneToksk(PI_OyaCd, PO_ErrMsg, MstDef.defFindSiyoKbn.All) <> 0 Then
                 Exit Try
             End If
 
@@ -33,7 +33,7 @@ Partial Public Class CustomerMasterForm
                         ' Closing type 0 is monthly, Syu is weekly, and every other value is
                         ' per-invoice. Only the per-invoice branch copies the per-invoice
                         ' collection code; the other two leave that box as it was.
-                        Case 0
+                        Case genmSimeType.Tuki
                             radSimeTuki.Checked = True
                         Case genmSimeType.Syu
                             radSimeSyu.Checked = True
@@ -87,7 +87,7 @@ Partial Public Class CustomerMasterForm
                     txtJidoSitenCd.Text = .JIDO_SITEN_CD.Trim
                     txtJidoSitenNm.Text = .JIDO_SITEN_NM.Trim
                     ''自動振込口座
-                    radJidoKozaSyu_Futu.Checked = (.JIDO_KOZA_SYU = AccountType.Futu)
+                    radJidoKozaSyu_Futu.Checked = (.JIDO_KOZA_SYU = FKDef.genmKozaSyu.Futu)
                     txtJidoKozaNo.Text = .JIDO_KOZA_NO.Trim
                     txtJidoMeigi.Text = .JIDO_MEIGI.Trim
                 End With

@@ -7,7 +7,7 @@ Imports VBReport8
 Imports System.ComponentModel
 
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Loads the entered customer code. A new code switches the screen to add mode and an existing
@@ -53,7 +53,7 @@ Partial Public Class CustomerMasterForm
 
             'DBから読出し
             '-----------------------------------------------
-            lngRet = m_clsToksk.GetOneToksk(txtCd.Text, strErr, MasterDefs.defFindSiyoKbn.All)
+            lngRet = m_clsToksk.GetOneToksk(txtCd.Text, strErr, MstDef.defFindSiyoKbn.All)
             If lngRet < 0 Then Exit Sub
 
             ' 15 takes the new-record path. Any other non-negative result is treated as a loaded
@@ -106,7 +106,7 @@ Partial Public Class CustomerMasterForm
 
                 pnlKobetuBody.Visible = True
                 lblMode.Text = "修正"
-                lblMode.BackColor = ScreenHelper.gcolorModeEdt
+                lblMode.BackColor = FK01.gcolorModeEdt
                 lblMode.Visible = True
 
                 With m_clsToksk.myData
@@ -121,7 +121,7 @@ Partial Public Class CustomerMasterForm
                     txtRm.Text = Trim(.RM)
                     KanaName.Text = Trim(.KM)
                     txtTukaCd.Text = Trim(.TUKA_CD)
-                    If .GAIKOKU_FL = FieldDefs.genmGaikokuFl.Soto Then
+                    If .GAIKOKU_FL = FKDef.genmGaikokuFl.Soto Then
                         radGaikoku_Yes.Checked = True
                         ' radGaikoku_No.Checked = True raises no CheckedChanged when it is already
                         ' checked, so the handler is called directly to apply the currency lock.
@@ -144,13 +144,13 @@ Partial Public Class CustomerMasterForm
                     txtBikou.Text = Trim(.BIKOU)
                     txtBikou2.Text = Trim(.BIKOU2)
                     txtBikou3.Text = Trim(.BIKOU3)
-                    ComboHelper.FK04_GetComboSelectIndex(cboSiyoKbn, .SIYO_KBN, True, 0, 0)
+                    FK04.FK04_GetComboSelectIndex(cboSiyoKbn, .SIYO_KBN, True, 0, 0)
                     txtTokskKbn1.Text = Trim(.TOKSK_KBN1)
                     txtTokskKbn2.Text = Trim(.TOKSK_KBN2)
                     txtTokskKbn3.Text = Trim(.TOKSK_KBN3)
                     txtTokskKbn4.Text = Trim(.TOKSK_KBN4)
                     txtTokskKbn5.Text = Trim(.TOKSK_KBN5)
-                    ComboHelper.FK04_GetComboSelectIndex(cboJigyou, .JIGYOU_CD, True, 0, 0)
+                    FK04.FK04_GetComboSelectIndex(cboJigyou, .JIGYOU_CD, True, 0, 0)
 
                     txtTokskBnrCd1.Text = Trim(.TOKSK_BNR_CD1)
                     lblTokskBnrNm1.Text = Trim(.TOKSK_BNR_NM1)
@@ -171,7 +171,7 @@ Partial Public Class CustomerMasterForm
                     cboTokskSyubetu.SelectedIndex = .TOKSK_SYUBETU
                     txtTikuCd.Text = Trim(.TIKU_CD)
                     lblTikuRm.Text = Trim(.TIKU_NM)
-                    If .OYA_FL = FieldDefs.genmOyaFl.Oya Then
+                    If .OYA_FL = FKDef.genmOyaFl.Oya Then
                         ParentAccountCheck.Checked = True
                     Else
                         ParentAccountCheck.Checked = False
@@ -186,7 +186,7 @@ Partial Public Class CustomerMasterForm
                     ' per-invoice closing.
                     If .SIME_TYPE = 0 Then
                         radSimeTuki.Checked = True
-                    ElseIf .SIME_TYPE = FieldDefs.genmSimeType.Syu Then
+                    ElseIf .SIME_TYPE = FKDef.genmSimeType.Syu Then
                         radSimeSyu.Checked = True
                     Else
                         radSimeTudo.Checked = True
@@ -194,26 +194,26 @@ Partial Public Class CustomerMasterForm
 
                     PerInvoiceCollectionCodeBox.Text = .KAISYU_CD_TUDO
                     PerInvoiceCollectionCodeBox.m_Rm = .KAISYU_NM_TUDO
-                    ComboHelper.FK04_GetComboSelectIndex(cboSimeYmd1, .SIME_YMD1, True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboSimeYmd1, .SIME_YMD1, True, 0, 1)
                     txtKaisyuCd1.Text = .KAISYU_CD1
                     txtKaisyuCd1.m_Rm = .KAISYU_NM1
-                    ComboHelper.FK04_GetComboSelectIndex(cboSimeYmd2, .SIME_YMD2, True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboSimeYmd2, .SIME_YMD2, True, 0, 1)
                     txtKaisyuCd2.Text = .KAISYU_CD2
                     txtKaisyuCd2.m_Rm = .KAISYU_NM2
-                    ComboHelper.FK04_GetComboSelectIndex(cboSimeYmd3, .SIME_YMD3, True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboSimeYmd3, .SIME_YMD3, True, 0, 1)
                     txtKaisyuCd3.Text = .KAISYU_CD3
                     txtKaisyuCd3.m_Rm = .KAISYU_NM3
 
                     ' CHUKET_MD holds month and day as four characters, e.g. "0331" gives "03" for
                     ' the month and "31" for the day. The same split applies to HONKET_MD.
-                    ComboHelper.FK04_GetComboSelectIndex(cboChuketM, Strings.Left(.CHUKET_MD, 2), True, 0, 1)
-                    ComboHelper.FK04_GetComboSelectIndex(cboChuketD, Strings.Right(.CHUKET_MD, 2), True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboChuketM, Strings.Left(.CHUKET_MD, 2), True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboChuketD, Strings.Right(.CHUKET_MD, 2), True, 0, 1)
                     txtChuketKaisyuCd.Text = .CHUKET_KAISYU_CD
                     txtChuketKaisyuCd.m_Rm = .CHUKET_KAISYU_NM
 
                     '本決算コンボボックスセット
-                    ComboHelper.FK04_GetComboSelectIndex(cboHonketM, Strings.Left(.HONKET_MD, 2), True, 0, 1)
-                    ComboHelper.FK04_GetComboSelectIndex(cboHonketD, Strings.Right(.HONKET_MD, 2), True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboHonketM, Strings.Left(.HONKET_MD, 2), True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboHonketD, Strings.Right(.HONKET_MD, 2), True, 0, 1)
                     txtHonketKaisyuCd.Text = .HONKET_KAISYU_CD
                     txtHonketKaisyuCd.m_Rm = .HONKET_KAISYU_NM
 
@@ -228,26 +228,26 @@ Partial Public Class CustomerMasterForm
                     lblSeiqKakutei.Text = CreateSeiqKakuteiString(.SEIQ_KAKUTEI_YMD)
 
                     '消費税計算区分
-                    ComboHelper.FK04_GetComboSelectIndex(cboTaxProcFl, .TAX_PROC_FL, True, 0, 0)
-                    ComboHelper.FK04_GetComboSelectIndex(cboGenkakeFl, .GENKAKE_FL, True, 0, 0)
-                    ComboHelper.FK04_GetComboSelectIndex(cboTaxHsuFl, .TAX_HSU_FL, True, 0, 0)
-                    ComboHelper.FK04_GetComboSelectIndex(cboKngHsuFl, .KNG_HSU_FL, True, 0, 0)
-                    ComboHelper.FK04_GetComboSelectIndex(cboTkaSyurui, .TKA_SYURUI, True, 0, 0)
+                    FK04.FK04_GetComboSelectIndex(cboTaxProcFl, .TAX_PROC_FL, True, 0, 0)
+                    FK04.FK04_GetComboSelectIndex(cboGenkakeFl, .GENKAKE_FL, True, 0, 0)
+                    FK04.FK04_GetComboSelectIndex(cboTaxHsuFl, .TAX_HSU_FL, True, 0, 0)
+                    FK04.FK04_GetComboSelectIndex(cboKngHsuFl, .KNG_HSU_FL, True, 0, 0)
+                    FK04.FK04_GetComboSelectIndex(cboTkaSyurui, .TKA_SYURUI, True, 0, 0)
                     txtTkaKakeRate.Value = .TKA_KAKE_RATE
                     '御担当
                     txtGotantou.Text = Trim(.GOTANTOU)
 
                     '見積書印刷区分
-                    ComboHelper.FK04_GetComboSelectIndex(cboMitPrnFl, .MIT_PRN_FL, True, 0, 0)
+                    FK04.FK04_GetComboSelectIndex(cboMitPrnFl, .MIT_PRN_FL, True, 0, 0)
 
                     '納品書印刷区分
-                    ComboHelper.FK04_GetComboSelectIndex(cboNhnPrnFl, .NHN_PRN_FL, True, 0, 0)
+                    FK04.FK04_GetComboSelectIndex(cboNhnPrnFl, .NHN_PRN_FL, True, 0, 0)
 
                     '請求書印刷区分
-                    ComboHelper.FK04_GetComboSelectIndex(cboSekPrnFl, .SEK_PRN_FL, True, 0, 0)
+                    FK04.FK04_GetComboSelectIndex(cboSekPrnFl, .SEK_PRN_FL, True, 0, 0)
 
                     '外部注文書印刷フラグ
-                    ComboHelper.FK04_GetComboSelectIndex(cboGaiJyuPrnFl, .GAI_JYU_PRN_FL, True, 0, 0)
+                    FK04.FK04_GetComboSelectIndex(cboGaiJyuPrnFl, .GAI_JYU_PRN_FL, True, 0, 0)
 
                     '運送コード
                     txtUnsouCd.Text = Trim(.UNSOU_CD)
@@ -258,7 +258,7 @@ Partial Public Class CustomerMasterForm
                     lblSoufuRm.Text = Trim(.SOUFU_RM)
 
                     '手数料区分
-                    ComboHelper.FK04_GetComboSelectIndex(cboTesuuryoFl, .TESUURYO_FL, True, 0, 0)
+                    FK04.FK04_GetComboSelectIndex(cboTesuuryoFl, .TESUURYO_FL, True, 0, 0)
 
                     '手形サイト
                     txtTegataSite.Value = .TEGATA_SITE
@@ -295,7 +295,7 @@ Partial Public Class CustomerMasterForm
                     '支店名
                     txtJidoSitenNm.Text = Trim(.JIDO_SITEN_NM)
                     '預金種目
-                    If .JIDO_KOZA_SYU = FieldDefs.genmKozaSyu.Futu Then
+                    If .JIDO_KOZA_SYU = FKDef.genmKozaSyu.Futu Then
                         radJidoKozaSyu_Futu.Checked = True
                     Else
                         radJidoKozaSyu_Toza.Checked = True
@@ -437,7 +437,7 @@ Partial Public Class CustomerMasterForm
         End If
 
         ' The schedule is looked up by the billing customer code, not by the customer code.
-        Dim yf As New BillingTargetForm(True, BillingCustomerCodeBox.Text, True)
+        Dim yf As New FRM_FK17(True, BillingCustomerCodeBox.Text, True)
         yf.ShowDialog(Me)
         ' A form shown with ShowDialog is not disposed on close, so it is disposed here.
         yf.Dispose()
@@ -565,8 +565,8 @@ Partial Public Class CustomerMasterForm
             ' -255 returns to the top screen. Any other result stays on this screen and redisplays
             ' the current panel.
             If CInt(e.Result) = -255 Then
-                ScreenHelper.FK01_FncToTopGamenEx(Me.Handle, strErr)
-            ElseIf m_curTaisyo = 0 Then
+                FK01.FK01_FncToTopGamenEx(Me.Handle, strErr)
+            ElseIf m_curTaisyo = enmTaisyo.Itiran Then
                 Call ShowItiranPanel(False)
             Else
                 Call ShowKobetuPanel("")

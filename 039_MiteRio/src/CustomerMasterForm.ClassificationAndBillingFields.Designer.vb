@@ -1,5 +1,5 @@
 Partial Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents lblCurrentName As Label
     Friend WithEvents btnUrl As Button

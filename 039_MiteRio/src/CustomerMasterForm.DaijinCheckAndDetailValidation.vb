@@ -1,7 +1,7 @@
 Imports FarPoint.Win
 
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
     'ふくろうBtoBオプション使用会社の場合はふくろうBtoBオプションの得意先をキープしておくリスト
 
@@ -108,7 +108,7 @@ Partial Public Class CustomerMasterForm
     Private Function FncErrCheckKobetu() As Integer
         Dim wkMsg As String = ""
         Dim sResult As Integer
-        Dim clsCdMst As New CLS_M32_Toksk(ScreenHelper.gcnnMain)
+        Dim clsCdMst As New CLS_M32_Toksk(FK01.gcnnMain)
         Dim wkToksk As String
         Dim btobInfo As New BtoBSiyoChechk
 
@@ -120,7 +120,7 @@ Partial Public Class CustomerMasterForm
 
                 '得意先コードチェック
                 '重複確認
-                sResult = clsCdMst.GetOneToksk(txtCd.Text, wkMsg, MasterDefs.defFindSiyoKbn.All)
+                sResult = clsCdMst.GetOneToksk(txtCd.Text, wkMsg, MstDef.defFindSiyoKbn.All)
                 ' A result of 0 means a customer with this code exists in any usage class.
                 ' Negative results end with the message the callee set.
                 If sResult < 0 Then
@@ -151,7 +151,7 @@ Partial Public Class CustomerMasterForm
             ElseIf lblMode.Text = "修正" Then
 
                 '得意先の中親チェック
-                If ParentAccountCheck.Checked = False And m_clsToksk.myData.OYA_FL = FieldDefs.genmOyaFl.Oya Then
+                If ParentAccountCheck.Checked = False And m_clsToksk.myData.OYA_FL = FKDef.genmOyaFl.Oya Then
                     'ｺｰﾄﾞと請求先が一致する得意先があれば、それは重複が必須なのでチェックしない
                     wkToksk = ""
                     ' This runs only when the billing-party flag is being removed from a
@@ -248,7 +248,7 @@ Partial Public Class CustomerMasterForm
 
                 ' Overseas customers only get a warning here: answering Yes continues with the
                 ' current tax and closing settings.
-                If radSimeTudo.Checked = False OrElse CInt(cboTaxProcFl.SelectedItem.Tag) <> FieldDefs.taxProcFl.ZeiKeisanNasi Then
+                If radSimeTudo.Checked = False OrElse CInt(cboTaxProcFl.SelectedItem.Tag) <> FKDef.taxProcFl.ZeiKeisanNasi Then
                     If MessageBox.Show("この得意先は海外の設定ですが「税処理区分＝税計算なし」「締切形式＝都度」になっていません。よろしいですか？" _
                                         , "得意先登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.No Then
                         ' Focus goes to the closing-type radio first. The tax combo gets focus
@@ -269,7 +269,7 @@ Partial Public Class CustomerMasterForm
             End If
 
             '締切形式が「都度」の場合は税処理区分に「請求時外税」は選択できない
-            If radSimeTudo.Checked = True And CInt(cboTaxProcFl.SelectedItem.Tag) = FieldDefs.taxProcFl.SeikyuJiGazei Then
+            If radSimeTudo.Checked = True And CInt(cboTaxProcFl.SelectedItem.Tag) = FKDef.taxProcFl.SeikyuJiGazei Then
                 wkMsg = "都度請求の場合、税処理区分で請求時外税は選択できません"
 
                 Me.ActiveControl = cboTaxProcFl
@@ -280,8 +280,8 @@ Partial Public Class CustomerMasterForm
             '現掛区分が現金の場合は、税処理区分は一括かつ、締形式が都度以外は指定不可
             '画面の現掛区分選択コンボは現金選択できなくしているので本来下記エラーは発生しないが
             'プログラムで勝手に変更しないように的にチェック追加
-            If CInt(cboTaxProcFl.SelectedItem.Tag) = FieldDefs.taxProcFl.SeikyuJiGazei And _
-                CInt(cboGenkakeFl.SelectedItem.Tag) = FieldDefs.genkakeFl.Genkin Then
+            If CInt(cboTaxProcFl.SelectedItem.Tag) = FKDef.taxProcFl.SeikyuJiGazei And _
+                CInt(cboGenkakeFl.SelectedItem.Tag) = FKDef.genkakeFl.Genkin Then
                 wkMsg = "税処理区分が請求時一括の場合、現掛区分に現金は設定できません"
 
                 Me.ActiveControl = cboGenkakeFl
@@ -563,7 +563,7 @@ Partial Public Class CustomerMasterForm
                                 ' Reached only when exactly one row came back, since more than
                                 ' one exits above. Only the first collection type of that row
                                 ' must be 口振.
-                                If DataList.Item(0).KAISYU_SYU_FL_1 <> FieldDefs.genmKaisyuSyuFl.Koufuri Then
+                                If DataList.Item(0).KAISYU_SYU_FL_1 <> FKDef.genmKaisyuSyuFl.Koufuri Then
                                     wkMsg = "振替依頼する得意先の場合、回収種別が「口振」の回収方法コードを指定してください"
                                     Me.ActiveControl = ctrl
                                     Exit Function

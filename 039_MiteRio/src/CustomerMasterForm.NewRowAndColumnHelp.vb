@@ -4,7 +4,7 @@ Imports GrapeCity.Win.Editors
 Imports GrapeCity.Win.Editors.Fields
 
 Partial Public Class CustomerMasterForm
-    Inherits EntryFormBase
+    Inherits FRM_COM01_001
 
 #Region "メンバー定数宣言"
 
@@ -42,7 +42,7 @@ Partial Public Class CustomerMasterForm
                     .Cells(PI_Row, 2, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
 
                     ' 選択行の背景色変更
-                    .RowHeader.Rows(m_curRow).BackColor = ScreenHelper.gcolorChangeRow '選択行
+                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow '選択行
                 Else
                     'イベント時のセルが使用可能か取得
                     If SetSpdCellLock(PI_Row, PI_Row, L_STR_EMSG) < 0 Then Exit Sub
@@ -110,7 +110,7 @@ Partial Public Class CustomerMasterForm
                 ' name from GetValListNm in the next. Change both together so they stay
                 ' consistent.
                 .Cells(L_INT_ROW, 8).Text = L_STR_FORMAT                                        '国内/海外
-                .Cells(L_INT_ROW, 9).Text = MasterDefs.GetValListNm(m_listGaikokuFl, L_STR_FORMAT)   '国内/海外
+                .Cells(L_INT_ROW, 9).Text = MstDef.GetValListNm(m_listGaikokuFl, L_STR_FORMAT)   '国内/海外
                 .Cells(L_INT_ROW, 10).Text = "JPY"                                      '通貨コード
                 '事業所
                 If cboItiranJigyou.SelectedItem.Text = "" Then  '全て
@@ -123,11 +123,11 @@ Partial Public Class CustomerMasterForm
                 End If
                 L_STR_FORMAT = CStr(0)                                                  '得意先種別
                 .Cells(L_INT_ROW, 65).Text = L_STR_FORMAT
-                .Cells(L_INT_ROW, 66).Text = MasterDefs.GetValListNm(m_listTokskSyubetu, L_STR_FORMAT)
+                .Cells(L_INT_ROW, 66).Text = MstDef.GetValListNm(m_listTokskSyubetu, L_STR_FORMAT)
 
                 L_STR_FORMAT = CStr(1)
                 .Cells(L_INT_ROW, 36).Text = L_STR_FORMAT
-                .Cells(L_INT_ROW, 37).Text = MasterDefs.GetValListNm(m_listSeqSiyoKbn, L_STR_FORMAT)
+                .Cells(L_INT_ROW, 37).Text = MstDef.GetValListNm(m_listSeqSiyoKbn, L_STR_FORMAT)
 
                 .Cells(L_INT_ROW, 40).Text = 0
                 .Cells(L_INT_ROW, 44).Text = "99"
@@ -147,64 +147,64 @@ Partial Public Class CustomerMasterForm
                 .Cells(L_INT_ROW, 62).Value = 0             '与信臨時限度額
 
                 ' The default tax handling follows the system-wide setting
-                ' ScreenHelper.gunyZEI_KEISAN: DenpyoUti gives 2, DenpyoSoto 1, DenMeisaiSoto 3,
+                ' FK01.gunyZEI_KEISAN: DenpyoUti gives 2, DenpyoSoto 1, DenMeisaiSoto 3,
                 ' Nasi 9, and any other value 0.
-                Select Case ScreenHelper.gunyZEI_KEISAN
-                    Case FieldDefs.genmZeiKeisan.DenpyoUti
+                Select Case FK01.gunyZEI_KEISAN
+                    Case FKDef.genmZeiKeisan.DenpyoUti
                         L_STR_FORMAT = CStr(2)
-                    Case FieldDefs.genmZeiKeisan.DenpyoSoto
+                    Case FKDef.genmZeiKeisan.DenpyoSoto
                         L_STR_FORMAT = CStr(1)
-                    Case FieldDefs.genmZeiKeisan.DenMeisaiSoto
+                    Case FKDef.genmZeiKeisan.DenMeisaiSoto
                         L_STR_FORMAT = CStr(3)
-                    Case FieldDefs.genmZeiKeisan.Nasi
+                    Case FKDef.genmZeiKeisan.Nasi
                         L_STR_FORMAT = CStr(9)
                     Case Else
                         L_STR_FORMAT = CStr(0)
                 End Select
 
                 .Cells(L_INT_ROW, 28).Text = L_STR_FORMAT                                         '税処理区分
-                .Cells(L_INT_ROW, 29).Text = MasterDefs.GetValListNm(m_listTaxProcFl, L_STR_FORMAT)
+                .Cells(L_INT_ROW, 29).Text = MstDef.GetValListNm(m_listTaxProcFl, L_STR_FORMAT)
 
                 L_STR_FORMAT = CStr(1)                     '現金掛区分
                 .Cells(L_INT_ROW, 30).Text = L_STR_FORMAT
-                .Cells(L_INT_ROW, 31).Text = MasterDefs.GetValListNm(m_listGenkakeFl, L_STR_FORMAT)
+                .Cells(L_INT_ROW, 31).Text = MstDef.GetValListNm(m_listGenkakeFl, L_STR_FORMAT)
 
                 L_STR_FORMAT = CStr(0)         '税端数区分
                 .Cells(L_INT_ROW, 32).Text = L_STR_FORMAT
-                .Cells(L_INT_ROW, 33).Text = MasterDefs.GetValListNm(m_listTaxHsuFl, L_STR_FORMAT)
+                .Cells(L_INT_ROW, 33).Text = MstDef.GetValListNm(m_listTaxHsuFl, L_STR_FORMAT)
 
                 L_STR_FORMAT = CStr(0)      '金額端数区分
                 .Cells(L_INT_ROW, 34).Text = L_STR_FORMAT
-                .Cells(L_INT_ROW, 35).Text = MasterDefs.GetValListNm(m_listKngHsuFl, L_STR_FORMAT)
+                .Cells(L_INT_ROW, 35).Text = MstDef.GetValListNm(m_listKngHsuFl, L_STR_FORMAT)
 
                 L_STR_FORMAT = CStr(0)                             '単価種類
                 .Cells(L_INT_ROW, 96).Text = L_STR_FORMAT
-                .Cells(L_INT_ROW, 97).Text = MasterDefs.GetValListNm(m_listTkaSyurui, L_STR_FORMAT)
+                .Cells(L_INT_ROW, 97).Text = MstDef.GetValListNm(m_listTkaSyurui, L_STR_FORMAT)
 
                 ' A rate of 100 is the default for the adopted unit price.
                 .Cells(L_INT_ROW, 98).Value = 100          '単価掛率
 
                 L_STR_FORMAT = CStr(1)     '見積書印刷
                 .Cells(L_INT_ROW, 90).Text = L_STR_FORMAT
-                .Cells(L_INT_ROW, 91).Text = MasterDefs.GetValListNm(m_listMitPrnFl, L_STR_FORMAT)
+                .Cells(L_INT_ROW, 91).Text = MstDef.GetValListNm(m_listMitPrnFl, L_STR_FORMAT)
                 L_STR_FORMAT = CStr(1)     '納品書印刷
                 .Cells(L_INT_ROW, 92).Text = L_STR_FORMAT
-                .Cells(L_INT_ROW, 93).Text = MasterDefs.GetValListNm(m_listNhnPrnFl, L_STR_FORMAT)
+                .Cells(L_INT_ROW, 93).Text = MstDef.GetValListNm(m_listNhnPrnFl, L_STR_FORMAT)
                 L_STR_FORMAT = CStr(1)     '請求書印刷
                 .Cells(L_INT_ROW, 63).Text = L_STR_FORMAT
-                .Cells(L_INT_ROW, 64).Text = MasterDefs.GetValListNm(m_listSekPrnFl, L_STR_FORMAT)
+                .Cells(L_INT_ROW, 64).Text = MstDef.GetValListNm(m_listSekPrnFl, L_STR_FORMAT)
                 L_STR_FORMAT = CStr(1)     '海外文書印刷
                 .Cells(L_INT_ROW, 94).Text = L_STR_FORMAT
-                .Cells(L_INT_ROW, 95).Text = MasterDefs.GetValListNm(m_listGaiJyuPrnFl, L_STR_FORMAT)
+                .Cells(L_INT_ROW, 95).Text = MstDef.GetValListNm(m_listGaiJyuPrnFl, L_STR_FORMAT)
 
                 L_STR_FORMAT = CStr(0)   '手数料負担区分
                 .Cells(L_INT_ROW, 67).Text = L_STR_FORMAT
-                .Cells(L_INT_ROW, 68).Text = MasterDefs.GetValListNm(m_listTesuuryoFl, L_STR_FORMAT)
+                .Cells(L_INT_ROW, 68).Text = MstDef.GetValListNm(m_listTesuuryoFl, L_STR_FORMAT)
                 .Cells(L_INT_ROW, 69).Value = 0                  '手形ｻｲﾄ
 
                 L_STR_FORMAT = CStr(1)                            '使用区分
                 .Cells(L_INT_ROW, 120).Text = L_STR_FORMAT
-                .Cells(L_INT_ROW, 121).Text = MasterDefs.GetValListNm(m_listSiyoKbn, L_STR_FORMAT)
+                .Cells(L_INT_ROW, 121).Text = MstDef.GetValListNm(m_listSiyoKbn, L_STR_FORMAT)
 
                 ' The auto-debit flag starts off, while the source-account and account-type
                 ' defaults below are filled in anyway.
@@ -214,11 +214,11 @@ Partial Public Class CustomerMasterForm
                 ' Columns 74 and 80 receive their codes through Value, where the other code
                 ' columns use Text.
                 .Cells(L_INT_ROW, 74).Value = L_STR_FORMAT
-                .Cells(L_INT_ROW, 75).Text = MasterDefs.GetValListNm(m_listJidoHikiKozaFl, L_STR_FORMAT)
+                .Cells(L_INT_ROW, 75).Text = MstDef.GetValListNm(m_listJidoHikiKozaFl, L_STR_FORMAT)
 
                 L_STR_FORMAT = CStr(1)              '引落口座種別
                 .Cells(L_INT_ROW, 80).Value = L_STR_FORMAT
-                .Cells(L_INT_ROW, 81).Text = MasterDefs.GetValListNm(m_listJidoKozaSyu, L_STR_FORMAT)
+                .Cells(L_INT_ROW, 81).Text = MstDef.GetValListNm(m_listJidoKozaSyu, L_STR_FORMAT)
 
                 '最終請求締切日
                 .Cells(L_INT_ROW, 122).Text = CreateSeiqSimString("", 0)
