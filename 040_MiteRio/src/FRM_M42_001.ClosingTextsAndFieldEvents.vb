@@ -316,7 +316,7 @@ Partial Public Class FRM_M42_001
             Case Else
 
                 ' Every key, Enter included, is passed to FncItiranKeyDown.
-                FncItiranKeyDown(CType(sender, Object), CType(e, System.Windows.Forms.KeyEventArgs))
+                FncItiranKeyDown(sender, e)
 
         End Select
     End Sub

@@ -94,7 +94,7 @@ Partial Public Class FRM_M42_001
                 .Columns(11).Visible = False 'ST1ADQ (UB表示の制御のためだけに存在)
 
                 'グローバル表示制御
-                If gunyGAIKOKU_RIYO = 0 Then
+                If gunyGAIKOKU_RIYO = FKDef.genmGaikokuRiyo.None Then
                     ' With foreign currency off, columns 9, 10, 15 and 16 are hidden. Setting
                     ' Label and Width on 15 and 16 further down does not change Visible, so they
                     ' stay hidden.

@@ -649,7 +649,7 @@ Partial Public Class FRM_M42_001
         Me.lblSousaiTokskRm.Text = ""
 
         '会計ソフト
-        If FK01.gunyKAIKEI_SOFT = 0 Then
+        If FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.None Then
             ' This only hides the panel; a non-zero setting leaves its visibility unchanged.
             Me.pnlKobetu_Kaikei.Visible = False
         End If
@@ -678,7 +678,7 @@ Partial Public Class FRM_M42_001
         Me.lblCnter.Text = "0回"
 
         '外国利用
-        If FK01.gunyGAIKOKU_RIYO = 0 Then
+        If FK01.gunyGAIKOKU_RIYO = FKDef.genmGaikokuRiyo.None Then
             Me.lblGaikoku_Title.Visible = False
             Me.pnlGaikoku.Visible = False
             Me.lblTukaCd_Title.Visible = False
