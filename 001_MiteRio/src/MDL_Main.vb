@@ -175,8 +175,8 @@ Partial Module YayoiJournalExport
         Dim lngReturn As Integer = -255
 
         Try
-            ' Every value is placed between double quotes as is, so a value holding a double quote
-            ' or line break splits the field when the file is read.
+            ' Every value is placed between double quotes. In the summary and memo, double quotes
+            ' are doubled and line breaks become spaces, so each stays within one field.
             PO_OneLine = ""
             PO_ErrMsg = ""
 
@@ -238,7 +238,7 @@ Partial Module YayoiJournalExport
             PO_OneLine = PO_OneLine & ",""" & PI_SiwakeRec.KASI_ZEI & """"
 
             'Col17：摘要
-            PO_OneLine = PO_OneLine & ",""" & PI_SiwakeRec.Summary & """"
+            PO_OneLine = PO_OneLine & ",""" & ToCsvField(PI_SiwakeRec.Summary) & """"
 
             'Col18：管理番号
             PO_OneLine = PO_OneLine & ",""" & PI_SiwakeRec.BANGOU & """"
@@ -253,7 +253,7 @@ Partial Module YayoiJournalExport
             PO_OneLine = PO_OneLine & ",""" & PI_SiwakeRec.SEISEIMOTO & """"
 
             'Col22:仕訳メモ
-            PO_OneLine = PO_OneLine & ",""" & PI_SiwakeRec.MEMO & """"
+            PO_OneLine = PO_OneLine & ",""" & ToCsvField(PI_SiwakeRec.MEMO) & """"
 
             'Col23:付箋1
             PO_OneLine = PO_OneLine & ",""" & PI_SiwakeRec.FUSEN1 & """"
@@ -274,6 +274,14 @@ Partial Module YayoiJournalExport
         End Try
 
         Return lngReturn
+    End Function
+
+    ''' <summary>
+    ''' 引用符で囲む項目値の二重引用符を重ね、改行を空白に置き換える
+    ''' </summary>
+    Private Function ToCsvField(ByVal PI_Value As String) As String
+        If PI_Value Is Nothing Then Return ""
+        Return PI_Value.Replace("""", """""").Replace(vbCrLf, " ").Replace(vbCr, " ").Replace(vbLf, " ")
     End Function
 
     ''' <summary>
