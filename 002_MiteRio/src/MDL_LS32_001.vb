@@ -1006,6 +1006,7 @@ Module MDL_LS32_001
             ' and both balances are zero.
             P_Str_sql.AppendLine("DELETE FROM WLS32_MAESHA_2 ")
             P_Str_sql.AppendLine("WHERE ")
+            P_Str_sql.AppendLine(" TANID = '" & gstrTanmatu & "' AND KAISYA_CD = '" & gstrKaiCd & "' AND ")
 
             P_Str_sql.AppendLine(" SIRSK_CD IN ( ")
             P_Str_sql.AppendLine(" SELECT WK.SIRSK_CD FROM ")
