@@ -164,8 +164,8 @@ Partial Public Class ProductProfitLossForm
                         .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = gstrHIN_BNR5 & "ｺｰﾄﾞ"
                         .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = gstrHIN_BNR5 & "名"
                     Case ReportKind.Banner6
-                        .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = gstrHIN_BNR5 & "ｺｰﾄﾞ"
-                        .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = gstrHIN_BNR5 & "名"
+                        .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = gstrHIN_BNR6 & "ｺｰﾄﾞ"
+                        .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = gstrHIN_BNR6 & "名"
                     ' Only the product report writes the product range, so other kinds leave that
                     ' template cell as it is.
                     Case ReportKind.Product
