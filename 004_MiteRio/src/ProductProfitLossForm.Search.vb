@@ -32,7 +32,7 @@ Partial Public Class ProductProfitLossForm
             '前月の末日を取得
             Dim dateTmp As Date
             dateTmp = Com06_ToDate(Com06_99toDD(txtKikanFr.Text), DATESTR_TYPE.YMD)
-            dateTmp = DateAdd(DateInterval.Day, -1, Com06_ToDate(txtKikanFr.Text, DATESTR_TYPE.YMD))
+            dateTmp = DateAdd(DateInterval.Day, -1, dateTmp)
             ' The invariant culture keeps the yyyy/MM/dd text in the Gregorian calendar whatever the
             ' user's regional settings are. For example, a period starting on the 1st of a month
             ' gives the last day of the previous month.
