@@ -494,8 +494,8 @@ Partial Public Class ProductProfitLossForm
                     ReportMain.Cell("**ｺｰﾄﾞﾀｲﾄﾙ", 0, 0).Value = gstrHIN_BNR5 & "ｺｰﾄﾞ"
                     ReportMain.Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ", 0, 0).Value = gstrHIN_BNR5 & "名"
                 Case ProductProfitSql.ReportKind.Banner6
-                    ReportMain.Cell("**ｺｰﾄﾞﾀｲﾄﾙ", 0, 0).Value = gstrHIN_BNR5 & "ｺｰﾄﾞ"
-                    ReportMain.Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ", 0, 0).Value = gstrHIN_BNR5 & "名"
+                    ReportMain.Cell("**ｺｰﾄﾞﾀｲﾄﾙ", 0, 0).Value = gstrHIN_BNR6 & "ｺｰﾄﾞ"
+                    ReportMain.Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ", 0, 0).Value = gstrHIN_BNR6 & "名"
                 Case ProductProfitSql.ReportKind.Product
                     ReportMain.Cell("**ｺｰﾄﾞﾀｲﾄﾙ", 0, 0).Value = "商品ｺｰﾄﾞ"
                     ReportMain.Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ", 0, 0).Value = "商品略名"
