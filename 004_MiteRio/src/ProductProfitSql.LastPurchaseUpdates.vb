@@ -337,7 +337,7 @@ Partial Module ProductProfitSql
             SQLStr.AppendLine(" M52.HIN_CD = WLZ21_SONEKI.HIN_CD AND")
             SQLStr.AppendLine(" WLZ21_SONEKI.KAISYA_CD = '" & EscapeSqlText(CompanyCode) & "')")
             SQLStr.AppendLine(" WHERE")
-            SQLStr.AppendLine(" WLZ21_SONEKI.TANID = '" & EscapeSqlText(gstrTanmatu) & "' ")
+            SQLStr.AppendLine(" WLZ21_SONEKI.TANID = '" & EscapeSqlText(gstrTanmatu) & "' AND WLZ21_SONEKI.KAISYA_CD = '" & EscapeSqlText(CompanyCode) & "' ")
 
             '商品損益ワーク更新
             If gcnnMain.RunSql(SQLStr.ToString, 0) <> 0 Then
