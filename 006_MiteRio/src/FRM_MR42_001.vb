@@ -629,7 +629,7 @@ Public Class FRM_MR42_001
                 ' The Sub table row whose CNTER equals this row's NEW_CNTER holds the values after
                 ' the change. NEW_CNTER must be numeric, because CInt on a null value throws and
                 ' the message box shows the error. With no matching row, drowSub stays Nothing,
-                ' and the "after" column keeps the text and colours of the previously shown row.
+                ' and the "after" column is shown blank.
                 rowsSub = Me.m_dtSub.Select("CNTER = " & CStr(CInt(drowMain("NEW_CNTER"))))
 
                 If rowsSub.Length > 0 Then
@@ -696,6 +696,10 @@ Public Class FRM_MR42_001
                         Me.spd1_Sheet1.Cells(i, enmCol.AftVal).BackColor = Color.White
                         Me.spd1_Sheet1.Cells(i, enmCol.AftVal).ForeColor = Color.Black
                     End If
+                Else
+                    Me.spd1_Sheet1.Cells(i, enmCol.AftVal).Text = ""
+                    Me.spd1_Sheet1.Cells(i, enmCol.AftVal).BackColor = Color.White
+                    Me.spd1_Sheet1.Cells(i, enmCol.AftVal).ForeColor = Color.Black
                 End If
 
                 If Not drowOld Is Nothing Then
