@@ -462,16 +462,18 @@ Partial Public Class FRM_DL18_001
                     frmTmpPreview = New FRM_COM01_Preview(m_nowDocNm, gstrMyTmpDirNm & "\" & m_nowDocNm, arrInsatuKbn(intLP2))
 
                     ' The document is looked up by m_nowDocNm, which is set before PrintData runs.
-                    frmTmpPreview.SetDocument(XlsxReport1.GetDocument(m_nowDocNm))
+                    Try
+                        frmTmpPreview.SetDocument(XlsxReport1.GetDocument(m_nowDocNm))
 
-                    If chkPreview.Checked Then
-                        frmTmpPreview.ShowDialog(Me)
-                    Else
-                        frmTmpPreview.PrintDirect()
-                    End If
-
-                    frmTmpPreview.Dispose()
-                    frmTmpPreview = Nothing
+                        If chkPreview.Checked Then
+                            frmTmpPreview.ShowDialog(Me)
+                        Else
+                            frmTmpPreview.PrintDirect()
+                        End If
+                    Finally
+                        frmTmpPreview.Dispose()
+                        frmTmpPreview = Nothing
+                    End Try
 
                     ' SEIQ_FL is updated only after the original pass returns, whether it was
                     ' previewed or printed directly. With the original turned off, it is never
