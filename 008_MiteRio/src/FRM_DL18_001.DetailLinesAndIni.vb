@@ -335,7 +335,7 @@ Partial Public Class FRM_DL18_001
                     .Cell("**今回御買上額", 0, iRow).Attr.Format = "#,##0"
                     .Cell("**今回御買上額", 0, iRow).Value = PI_dr(i)("URI_KIN")
                     '一括請求判定
-                    If CInt(m_drSeqsk("TAX_PROC_FL")) = 2 Then
+                    If CInt(PI_dr(i)("TAX_PROC_FL")) = 2 Then
                         .Cell("**消費税", 0, iRow).Value = "(" & Com06.ToCurrency(PI_dr(i)("IKKATUZEI")) & ")"
                     Else
                         .Cell("**消費税", 0, iRow).Attr.Format = "#,##0"
