@@ -1201,6 +1201,8 @@ ErrExit:
             w_SqlSt.Length = 0
             w_SqlSt.AppendLine("DELETE FROM WLU32_MAEURI_2 ")
             w_SqlSt.AppendLine("WHERE ")
+            w_SqlSt.AppendLine(" TANID = '" & FK01.gstrTanmatu & "' AND ")
+            w_SqlSt.AppendLine(" KAISYA_CD ='" & FK01.gstrKaiCd & "' AND ")
             w_SqlSt.AppendLine(" TOKSK_CD IN ( ")
             w_SqlSt.AppendLine(" SELECT WK.TOKSK_CD FROM ")
             w_SqlSt.AppendLine(" WLU32_MAEURI_2 AS WK ")
