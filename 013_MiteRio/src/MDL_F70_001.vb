@@ -911,7 +911,7 @@ Module MDL_F70_001
 				'旧コードチェック
 				wkChk = FK02_Search_Chokuso("", m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll, "")
 				If wkChk = 0 Then
-					wkTanNm = gusrFK02_Chokuso.CHOKUSO_NM1.Trim & " " & gusrFK02_Chokuso.CHOKUSO_NM1.Trim
+					wkTanNm = gusrFK02_Chokuso.CHOKUSO_NM1.Trim & " " & gusrFK02_Chokuso.CHOKUSO_NM2.Trim
 				ElseIf wkChk = 15 Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
