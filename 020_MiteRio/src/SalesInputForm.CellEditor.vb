@@ -520,6 +520,8 @@ Partial Public Class SalesInputForm
                 With DirectCast(m_curEditor, Ctl_GcColorText)
                     If .SideButtons.Count > 0 AndAlso .SideButtons(0).Visible <> ButtonVisibility.NotShown Then
                         .DropDown.AllowDrop = True
+                    Else
+                        .DropDown.AllowDrop = False
                     End If
                 End With
             End If
