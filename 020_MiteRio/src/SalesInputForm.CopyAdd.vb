@@ -52,12 +52,12 @@ Partial Public Class SalesInputForm
 
             ' 1)採番
             nRet = FK01.FK01_GetSaiban(False, "5", _
-                                m_UriOld.DEN_YMD, _
+                                MDL_Main.g_CopySetting.New_DEN_YMD, _
                                 m_Saiban.SAIBANHOU, _
                                 m_Saiban.DATA_NO, m_Saiban.DEN_NO, _
                                 sMsg, _
                                 m_Saiban.MIN_NO, m_Saiban.MAX_NO)
-            ' The number is taken against the old slip's date, before the new date is applied
+            ' The number is taken against the new slip's date, which is applied to the slip
             ' below.
             If nRet <> 0 Then
                 Exit Sub
