@@ -631,9 +631,9 @@ Partial Public Class SalesInputForm
                         .Visible = True
                     End With
                     With txtZeiSum
-                        ' In this method the exclusive tax total is left editable, and its side
+                        ' In this method the exclusive tax total is read-only, and its side
                         ' button is not touched.
-                        .ReadOnly = False
+                        .ReadOnly = True
                         .Visible = True
                     End With
                 Else
