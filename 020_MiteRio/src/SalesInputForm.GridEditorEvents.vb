@@ -385,6 +385,7 @@ Partial Public Class SalesInputForm
                                                     & "再度、受注明細検索画面で検索し、選択し直してください。"
                                         End If
                                         MessageBox.Show(sGetMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                        sGetMsg = ""
 
                                     End If
                                 Else
