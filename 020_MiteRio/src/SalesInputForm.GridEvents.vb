@@ -215,7 +215,7 @@ Partial Public Class SalesInputForm
                                     unitPrice = Math.Abs(unitPrice) * m_DenkuUri(denkuIdx).TANKA_FUGO
                                     ' The cell is written only when the picked price differs, so
                                     ' picking the current price does not count as an edit.
-                                    If txtEditorNum.Value.Value <> unitPrice Then
+                                    If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> unitPrice Then
                                         With txtEditorNum
                                             .Value = unitPrice
                                             .Modified = True
