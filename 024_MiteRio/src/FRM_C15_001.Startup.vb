@@ -54,7 +54,7 @@ Partial Public Class FRM_C15_001
                 If strValue = CStr(FormWindowState.Maximized) Then
                     '最大化
                     Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
-                ElseIf strValue <> CStr(FormWindowState.Normal) Then
+                ElseIf strValue = CStr(FormWindowState.Normal) Then
                     If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strValue) = 0 And strValue <> "" Then
                         ' CInt throws on a non-numeric value, which sends control to the Catch,
                         ' shows the message and aborts the form.
