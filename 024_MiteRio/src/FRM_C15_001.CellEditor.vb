@@ -149,8 +149,9 @@ Partial Public Class FRM_C15_001
             ' The cells are written while the editor still holds its value, before it is hidden.
             CellUpdateFromEditor()
 
-            ' Focus leaves the editor before Hide so it is not left on a hidden control.
-            Me.ActiveControl = spdMain
+            ' When the spread is to take focus, focus leaves the editor before Hide so it is not
+            ' left on a hidden control.
+            If PI_SpdFocus = True Then Me.ActiveControl = spdMain
             m_curEditor.Hide()
             If PI_SpdFocus = True Then
                 Me.ActiveControl = spdMain
@@ -191,10 +192,11 @@ Partial Public Class FRM_C15_001
                     'Combo
                     Dim Itiran As Editors.GcComboBox
                     Itiran = DirectCast(m_curEditor, Editors.GcComboBox)
-                    .Cells(m_curRow, 3).Text = Trim(m_curEditor.Text)
                     ' If nothing is selected, SelectedItem is Nothing and the Catch reports the
-                    ' error in a message box.
-                    .Cells(m_curRow, 4).Text = CType(Itiran.SelectedItem.Tag, String)
+                    ' error in a message box before either column is written.
+                    Dim sTag As String = CType(Itiran.SelectedItem.Tag, String)
+                    .Cells(m_curRow, 3).Text = Trim(m_curEditor.Text)
+                    .Cells(m_curRow, 4).Text = sTag
                 ElseIf TypeOf m_curEditor Is Editors.GcDateTime Then
                     '日付項目
                     .Cells(m_curRow, 3).Text = Com06_DayFmt(Trim(m_curEditor.Text))
