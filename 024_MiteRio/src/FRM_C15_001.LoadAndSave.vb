@@ -494,7 +494,7 @@ Partial Public Class FRM_C15_001
 
             Dim intRtnCd As Integer = -255
             ' The result is replaced by KousinUnyo's return code, which is either 0 or -255.
-            intRtnCd = KousinUnyo(strMSG)
+            intRtnCd = CInt(Me.Invoke(New Func(Of Integer)(Function() KousinUnyo(strMSG))))
             e.Result = intRtnCd
 
         Catch ex As Exception
