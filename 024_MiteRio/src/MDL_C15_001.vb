@@ -370,9 +370,8 @@ Module MDL_C15_001
 
                         'メニュー非表示
                         For i As Integer = 0 To arrSoft.Length - 1
-                            ' An empty company code widens only the lock to every company's
-                            ' row for this program; the update in Update_C12_PROGRAM still
-                            ' filters on the current company, so only this company's menus
+                            ' An empty company code widens the lock and the update to every
+                            ' company's row for this program, so every company's menus
                             ' change.
                             If Update_C12_PROGRAM("", arrSoft(i), 0, PO_ErrMsg) < 0 Then Exit Try
                         Next
@@ -447,7 +446,8 @@ Module MDL_C15_001
     ''' <returns>0=成功、0以外=失敗</returns>
     Public Function Update_C12_PROGRAM(PI_kaisyaCd As String, PI_Pgid As String, ByRef PI_SiyoKbn As Integer, ByRef PO_ErrMsg As String) As Integer
 
-        ' Locks and updates SIYO_KBN for one program of the current company. No transaction is
+        ' Locks and updates SIYO_KBN for one program of the given company, or of every company
+        ' when the code is blank. No transaction is
         ' opened here, so the lock lasts as long as the caller's transaction.
         Dim strSql As String '汎用SQL文
 
@@ -497,8 +497,10 @@ Module MDL_C15_001
             strSql &= " INPMAN = '" & EscSql(gstrInpMan) & "', "
             strSql &= " CNTER = CNTER+1 "
             strSql &= "WHERE "
-            strSql &= " PG_ID = '" & EscSql(PI_Pgid) & "' AND " 'm_pgid
-            strSql &= " KAISYA_CD = '" & EscSql(gstrKaiCd) & "' "
+            strSql &= " PG_ID = '" & EscSql(PI_Pgid) & "' " 'm_pgid
+            If Not PI_kaisyaCd.Trim = "" Then
+                strSql &= " AND KAISYA_CD = '" & EscSql(PI_kaisyaCd.Trim) & "' "
+            End If
 
             ' Only a negative result fails. A PG_ID with no row for this company still returns
             ' success.

@@ -230,7 +230,7 @@ Public Class SettingsTests
             Assert.That({Unyo(C_KAI, "KAIKEI_SOFT"), Unyo("0001", "KAIKEI_SOFT")}, [Is].EqualTo({"3", "3"}), "a company-wide setting")
             Assert.That({SiyoKbn("C12_PROGRAM", "PG_ID", "C81"), SiyoKbn("C12_PROGRAM", "PG_ID", "F21"), SiyoKbn("C12_PROGRAM", "PG_ID", "C83"),
                          SiyoKbn("C12_PROGRAM", "PG_ID", "F23"), SiyoKbn("C12_PROGRAM", "PG_ID", "C84")}, [Is].EqualTo({"0", "0", "1", "1", "0"}))
-            Assert.That(Scalar("SELECT SIYO_KBN FROM C12_PROGRAM WHERE KAISYA_CD = '0001' AND PG_ID = 'F21'"), [Is].EqualTo("1"), "programs switch in this company only")
+            Assert.That(Scalar("SELECT SIYO_KBN FROM C12_PROGRAM WHERE KAISYA_CD = '0001' AND PG_ID = 'F21'"), [Is].EqualTo("0"), "programs switch in every company")
             Assert.That(OpeLog(), [Is].EqualTo({"更新|会計ソフト: 奉行i"}))
             Assert.That(Ctl(Of Panel)(f, "pnlDefault").Visible, [Is].True, "reloaded on the first page")
             Assert.That(cbo.SelectedItem.Text, [Is].EqualTo("奉行i"))
