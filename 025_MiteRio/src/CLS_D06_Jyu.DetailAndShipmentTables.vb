@@ -277,6 +277,7 @@ Partial Public Class CLS_D06_Jyu
             SQL += " NOUKI_YMD = '" & Com06.Com06_ForSql(PI_BdStruct.NOUKI_YMD, False) & "', " '納期
             SQL += " GAI_TANKA = " & PI_BdStruct.GAI_TANKA & ", "                            '外貨単価
             SQL += " GAI_KIN = " & PI_BdStruct.GAI_KIN & ", "                                '外貨金額
+            SQL += " BIKOU = '" & Com06.Com06_ForSql(PI_BdStruct.BIKOU, False) & "', "       '備考
             SQL += " B_MIT_NO = '" & Com06.Com06_ForSql(PI_BdStruct.B_MIT_NO, False) & "', "                     '貴社発注書No
             SQL += " B_RECORD_NO = '" & Com06.Com06_ForSql(PI_BdStruct.B_RECORD_NO, False) & "', "               '貴社項目№(行No)
             SQL += " B_KIBOU_NOUKI_YMD = '" & Com06.Com06_ForSql(PI_BdStruct.B_KIBOU_NOUKI_YMD, False) & "', "   '希望納期
