@@ -721,7 +721,7 @@ Partial Public Class CLS_D06_Jyu
             SQL.AppendLine(" M53.SOUKO_CD = '" & Replace(PI_SoukoCd, "'", "''") & "' AND ")
             SQL.AppendLine(" M53.HIN_CD = '" & Replace(PI_HinCd, "'", "''") & "' AND ")
             '会社コードは関連データに際する検索キー
-            SQL.AppendLine(" M53.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
+            SQL.AppendLine(" M53.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' ")
 
             '------------------------------------------
             ' SELECT文の実行
