@@ -129,6 +129,7 @@ Partial Public Class CLS_D06_Jyu
             ' HINDO and CNTER are raised in one statement, so both change together or neither
             ' does.
             sbSQL &= " HINDO = (HINDO + 1), "
+            sbSQL &= " MNT_YMD = '" & Replace(PI_MntYmd, "'", "''") & "', "
             sbSQL &= " CNTER = (CNTER + 1) "
             sbSQL &= "WHERE "
             sbSQL &= " NOUNYU_CD = '" & Replace(PI_NounyuCd, "'", "''") & "' AND "
