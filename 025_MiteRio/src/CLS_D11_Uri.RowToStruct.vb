@@ -186,7 +186,7 @@ Partial Public Class CLS_D11_Uri
 
       Dim WW_Rows() As DataRow
 
-      ' PO_Struct.DATA_NO and JDATA_NO are read here, so SetToStructHd must already have filled
+      ' PO_Struct.DATA_NO is read here, so SetToStructHd must already have filled
       ' the header before any line is added. The filter is built by joining the numbers into text,
       ' and only the first matching row is used.
       WW_Rows = PI_DataSet.Tables("Sum_Syukka").Select("DATA_NO = " & PO_Struct.DATA_NO & " AND MEI_SEQ = " & .MEI_SEQ)
@@ -213,12 +213,12 @@ Partial Public Class CLS_D11_Uri
         .UriRelaySirMeiCnt = CInt(WW_Rows(0)("UriRelaySirMeiCnt"))
       End If
 
-      WW_Rows = PI_DataSet.Tables("Sum_JyuRelay_HtuBd").Select("JDATA_NO = " & PO_Struct.JDATA_NO & " AND JMEI_SEQ = " & .JMEI_SEQ)
+      WW_Rows = PI_DataSet.Tables("Sum_JyuRelay_HtuBd").Select("JDATA_NO = " & .JDATA_NO & " AND JMEI_SEQ = " & .JMEI_SEQ)
       If WW_Rows.Length > 0 Then
         .JyuRelayHtuMeiCnt = CInt(WW_Rows(0)("JyuRelayHtuMeiCnt"))
       End If
 
-      WW_Rows = PI_DataSet.Tables("Sum_JyuRelay_SirBd").Select("JDATA_NO = " & PO_Struct.JDATA_NO & " AND JMEI_SEQ = " & .JMEI_SEQ)
+      WW_Rows = PI_DataSet.Tables("Sum_JyuRelay_SirBd").Select("JDATA_NO = " & .JDATA_NO & " AND JMEI_SEQ = " & .JMEI_SEQ)
       If WW_Rows.Length > 0 Then
         .JyuRelaySirMeiCnt = CInt(WW_Rows(0)("JyuRelaySirMeiCnt"))
       End If
@@ -227,7 +227,7 @@ Partial Public Class CLS_D11_Uri
       ' The supplier is looked up first from the order-relay purchase for the order line. Only
       ' when that finds no row does it fall back to the purchase linked to this sales line. If
       ' neither finds a row, SIRSK_CD and SIRSK_RM keep their Initialize values.
-      WW_Rows = PI_DataSet.Tables("Sum_MinHtu").Select("JDATA_NO = " & PO_Struct.JDATA_NO & " AND JMEI_SEQ = " & .JMEI_SEQ)
+      WW_Rows = PI_DataSet.Tables("Sum_MinHtu").Select("JDATA_NO = " & .JDATA_NO & " AND JMEI_SEQ = " & .JMEI_SEQ)
       If WW_Rows.Length > 0 Then
         .SIRSK_CD = CStr(WW_Rows(0)("Htu_SIRSK_CD")).Trim
         .SIRSK_RM = CStr(WW_Rows(0)("Htu_SIRSK_RM")).Trim
