@@ -477,10 +477,12 @@ Partial Public Class CLS_D11_Uri
             '   R31_SOUKO_HIN再作成
             '************************************************
             Dim goukei As Decimal = 0
-            ' The warehouse summary gets the total of ZEIOFF over every entry in Bd. For lines of
-            ' 1000 and 250 it receives 1250.
+            ' The warehouse summary gets the total of ZEIOFF over every entry in Bd not marked for
+            ' deletion. For lines of 1000 and 250 it receives 1250.
             For i = 0 To PI_HdStruct.Bd.Count - 1
-                goukei += PI_HdStruct.Bd(i).ZEIOFF
+                If PI_HdStruct.Bd(i).KousinSiji <> enmKouSiji.Del Then
+                    goukei += PI_HdStruct.Bd(i).ZEIOFF
+                End If
             Next
             IntRet = Insert_R31_SOUKO_HIN(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PI_HdStruct.TAN_CD, goukei, PI_MntYmd, PI_HdStruct, PO_ErrMsg)
             If IntRet <> C_OK Then
