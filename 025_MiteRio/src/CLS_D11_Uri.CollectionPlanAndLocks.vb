@@ -307,7 +307,7 @@ Partial Public Class CLS_D11_Uri
                             If Not (strSeiqKakuteiYmd = "" OrElse strSeiqKakuteiYmd < strDenSimeYmd) Then
                                 Lock_M32_TOKSK = -200
                                 PO_ErrMsg = CStr(dsLock.Tables(0).Rows(0)("TOKSK_RM")).Trim & " [" & PI_TokskCd & "]　は " _
-                                                    & Com06_DayFmt(strDenSimeYmd) & " で請求確定済みです。" & vbCrLf _
+                                                    & Com06_DayFmt(strSeiqKakuteiYmd) & " で請求確定済みです。" & vbCrLf _
                                                     & "請求締切日が " & Com06_DayFmt(strDenSimeYmd) _
                                                     & " の伝票は登録できません"
                                 Exit Try
@@ -444,7 +444,7 @@ Partial Public Class CLS_D11_Uri
             SQL_TXT &= "WHERE "
             SQL_TXT &= " JSR.JDATA_NO = " & PI_JDataNo & " AND"
             SQL_TXT &= " JSR.JMEI_SEQ = " & PI_JMeiSeq & " AND"
-            SQL_TXT &= " JSR.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
+            SQL_TXT &= " JSR.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' "
 
             dsJSR = New DataSet
             errdata = FK01.gcnnMain.ExecuteAdapter(SQL_TXT, dsJSR, "")
