@@ -1115,7 +1115,7 @@ Public Class CLS_M20_Jigyou
                         strTableNm = "仕入先支払累計"
                     Case 21
                         strTable = "R24_SIRSHAMAE"
-                        strTableNm = "得意先売上入金累計"
+                        strTableNm = "仕入先前払累計"
                 End Select
 
                 strSQL = ""
