@@ -606,6 +606,7 @@ Public Class CLS_M29_Tanto
             '----------------------------------------------------------------
             m_Joken.Cd1 = PI_Cd
             m_Joken.Cd2 = PI_Cd
+            m_Joken.SiyoKbn = PI_SiyoKbn
 
             '----------------------------------------------------------------
             '   データ取得
@@ -663,6 +664,7 @@ Public Class CLS_M29_Tanto
                               ByRef PO_ErrMsg As String) As Integer
         Dim udtAdp As Com01Def.Com01Err
         Dim strSQL As String
+        Dim blnTran As Boolean = False                          'True=Tran開始中
         Const THIS_METHOD_NAME As String = "FncInsert"
 
         Dim intRtn As Integer = -255
@@ -678,6 +680,7 @@ Public Class CLS_M29_Tanto
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
+                blnTran = True
             End If
             '----------------------------------------------------------------
             '   SQL文作成
@@ -860,6 +863,13 @@ Public Class CLS_M29_Tanto
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf _
                 & udtStack.GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf _
                 & udtStack.GetFrame(0).GetMethod.Name
+        Finally
+            If intRtn <> 0 Then
+                If PI_CanCommit = True And blnTran = True Then
+                    m_Com01.RollBack()
+                    blnTran = False
+                End If
+            End If
         End Try
 
         Return intRtn
