@@ -546,7 +546,7 @@ Public Module FK08
                          , PI_CaseSur As Decimal _
                          , ByRef PO_UriTnk As Decimal _
                          , ByRef PO_SourceTable As FK08GetUriTnk_SorceTable _
-                         , Optional ByVal PI_KakerituYouhi As FKDef.genmKakerituYouhi = FKDef.genmKakerituYouhi.Need _
+                         , Optional ByVal PI_KakerituYouhi As FKDef.genmKakerituYouhi = CType(-1, FKDef.genmKakerituYouhi) _
                          ) As Integer
         ' Lookup order is M56 with the delivery code, M56 with a blank code, M54, then the
         ' product master. The first non-zero hit wins. Returns 0 on success and -255 on error.
@@ -589,7 +589,7 @@ Public Module FK08
             End If
 
             '掛率要否の判定
-            If IsNothing(PI_KakerituYouhi) Then
+            If CInt(PI_KakerituYouhi) = -1 Then
                 '掛率要否引数がない場合は商品マスタ掛率要否を優先する
                 lngRtnHin = FK02.FK02_Search_Hin(PI_HinCd, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0)
 
@@ -1531,7 +1531,7 @@ Public Module FK08
                          , PI_HinCd As String _
                          , PI_TankaFl As FKDef.genmTankaFl _
                          , ByRef PO_SirTnk As Decimal _
-                         , Optional ByVal PI_KakerituYouhi As FKDef.genmKakerituYouhi = Nothing _
+                         , Optional ByVal PI_KakerituYouhi As FKDef.genmKakerituYouhi = CType(-1, FKDef.genmKakerituYouhi) _
                          ) As Integer
 
         ' Lookup order is the M55 supplier table, then the product master. Return codes and
@@ -1556,7 +1556,7 @@ Public Module FK08
             End If
 
             '掛率要否の判定
-            If IsNothing(PI_KakerituYouhi) Then
+            If CInt(PI_KakerituYouhi) = -1 Then
                 '掛率要否引数がない場合は商品マスタ掛率要否を優先する
                 lngRtnHin = FK02.FK02_Search_Hin(PI_HinCd, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0)
 
