@@ -374,11 +374,13 @@ Public Class FRM_D06_008
 
             ' Process.Start returns Nothing when no new process is started. A missing file throws
             ' and is caught below.
-            If Process.Start(exePath, sParam) Is Nothing Then
+            Dim oProc As Process = Process.Start(exePath, sParam)
+            If oProc Is Nothing Then
 
                 sMsgErr = "プログラムの起動に失敗しました。" & vbCrLf & sMsgErr
                 Exit Try
             End If
+            oProc.Dispose()
 
             ' Polls every 100 ms until the launched program has registered a nonzero window handle
             ' for this terminal. A return of 15 means it has not registered yet. After 51 such
