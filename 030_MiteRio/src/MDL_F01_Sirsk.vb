@@ -540,7 +540,7 @@ Module MDL_F01_Sirsk
                     If wkstrItem.Substring(0, 1) = """" Then
                         wkstrItem = wkstrItem.Substring(1)
                     End If
-                    If wkstrItem.Substring(wkstrItem.Length - 1, 1) = """" Then
+                    If wkstrItem <> "" AndAlso wkstrItem.Substring(wkstrItem.Length - 1, 1) = """" Then
                         wkstrItem = wkstrItem.Substring(0, wkstrItem.Length - 1)
                     End If
                 End If
@@ -1329,7 +1329,7 @@ Module MDL_F01_Sirsk
                     Case MyId.FB_BANK_CD        'FB取引銀行番号
                         ' IsNumeric rejects blank, so this column needs a value when selected.
                         ' Length is checked before padding.
-                        If IsNumeric(wkstrItem) = False Then
+                        If IsNumeric(wkstrItem) = False OrElse System.Text.RegularExpressions.Regex.IsMatch(wkstrItem, "\A[0-9]+\z") = False Then
                             PO_ErrMsg = "FB取引銀行番号 (" & CStr(i + 1) & "列目) に数字以外の値が指定されています     値 = " & wkstrItem
                             Exit Try
                         End If
@@ -1354,7 +1354,7 @@ Module MDL_F01_Sirsk
                         PO_Struct.FB_BANK_KN = wkstrItem
                         '--------------------------------------------------------------------------
                     Case MyId.FB_SITEN_CD       'FB銀行支店番号
-                        If IsNumeric(wkstrItem) = False Then
+                        If IsNumeric(wkstrItem) = False OrElse System.Text.RegularExpressions.Regex.IsMatch(wkstrItem, "\A[0-9]+\z") = False Then
                             PO_ErrMsg = "FB銀行支店番号 (" & CStr(i + 1) & "列目) に数字以外の値が指定されています     値 = " & wkstrItem
                             Exit Try
                         End If
@@ -1379,7 +1379,7 @@ Module MDL_F01_Sirsk
                         PO_Struct.FB_SITEN_KN = wkstrItem
                         '--------------------------------------------------------------------------
                     Case MyId.FB_KOZA_NO        'FB口座番号
-                        If IsNumeric(wkstrItem) = False Then
+                        If IsNumeric(wkstrItem) = False OrElse System.Text.RegularExpressions.Regex.IsMatch(wkstrItem, "\A[0-9]+\z") = False Then
                             PO_ErrMsg = "FB口座番号 (" & CStr(i + 1) & "列目) に数字以外の値が指定されています     値 = " & wkstrItem
                             Exit Try
                         End If
