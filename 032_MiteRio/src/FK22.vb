@@ -578,6 +578,9 @@ PROC_EXIT:
         Dim udtJur As Decimal = Nothing
 
         Try
+            'オーバーフロー警告メッセージ要(ReturnWarningmessage)の場合は、警告メッセージ表示する
+            If PO_ErrMsg = "エラー表示する" Then blnErrMsgDis = True
+
             PO_ErrMsg = ""
 
             ' The result is rounded to gKetaJUR_SYOSU_CALC decimals and limited to ±9,999,999. As
@@ -637,6 +640,9 @@ PROC_EXIT:
         Dim udtKin As Decimal = Nothing
 
         Try
+            'オーバーフロー警告メッセージ要(ReturnWarningmessage)の場合は、警告メッセージ表示する
+            If PO_ErrMsg = "エラー表示する" Then blnErrMsgDis = True
+
             PO_ErrMsg = ""
 
             ' The result is rounded to whole units using the screen's amount rounding setting,
@@ -695,6 +701,9 @@ PROC_EXIT:
         Dim blnErrMsgDis As Boolean = False
 
         Try
+            'オーバーフロー警告メッセージ要(ReturnWarningmessage)の場合は、警告メッセージ表示する
+            If PO_ErrMsg = "エラー表示する" Then blnErrMsgDis = True
+
             PO_ErrMsg = ""
 
             '行の数量を計算する
