@@ -101,6 +101,7 @@ Partial Public Class FRM_F81_001
 
             'スプレッドの初期化
             If SetSpdDefine() <> 0 Then
+                Me.DialogResult = Windows.Forms.DialogResult.Abort
                 Exit Sub
             End If
 
