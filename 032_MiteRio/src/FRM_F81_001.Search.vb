@@ -238,7 +238,7 @@ Partial Public Class FRM_F81_001
                                 enm = genmApprovalFl.EndApprove
                             End If
                         Else
-                            If CStr(wkRow.Item("END_APPROVER_MAIN")).Trim() = m_Joken.ApproverCd Or CStr(wkRow.Item("END_APPROVER_SUB")).Trim() = m_Joken.ApproverCd Or (CStr(wkRow.Item("END_APPROVER_MAIN")).Trim() = m_Joken.ApproverCd Or CStr(wkRow.Item("END_APPROVER_SUB")).Trim() = m_Joken.ApproverCd) Then
+                            If CStr(wkRow.Item("END_APPROVER_MAIN")).Trim() = m_Joken.ApproverCd Or CStr(wkRow.Item("END_APPROVER_SUB")).Trim() = m_Joken.ApproverCd Or (CStr(wkRow.Item("FIRST_APPROVER_MAIN")).Trim() = m_Joken.ApproverCd Or CStr(wkRow.Item("FIRST_APPROVER_SUB")).Trim() = m_Joken.ApproverCd) Then
                                 enm = genmApprovalFl.EndApprove
                             End If
                         End If
@@ -275,7 +275,7 @@ Partial Public Class FRM_F81_001
 
                     SpdComm.SetCellValue_String(spd1_Main, intRowIdx, enmCol.No, 0, False)
                     SpdComm.SetCellValue_String(spd1_Main, intRowIdx, enmCol.Print, "", False)
-                    If enmCol.ApprovalNm.ToString() = "承認" Or enmCol.ApprovalNm.ToString() = "差戻" Then '２）改定（２）申請中、差戻作業の時、宛先の確認にチェックを入れるようにデフォルト設定(2020/5/25)
+                    If spd1_Main.Cells(intRowIdx, enmCol.ApprovalNm).Text = "承認" Or spd1_Main.Cells(intRowIdx, enmCol.ApprovalNm).Text = "差戻" Then '２）改定（２）申請中、差戻作業の時、宛先の確認にチェックを入れるようにデフォルト設定(2020/5/25)
                         spd1.ActiveSheet.Cells(intRowIdx, enmCol.MailAtesaki).Locked = False
                         SpdComm.SetCellValue_String(spd1_Main, intRowIdx, enmCol.MailAtesaki, "宛先 無", False)
                     Else
