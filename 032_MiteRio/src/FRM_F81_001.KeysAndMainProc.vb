@@ -713,10 +713,12 @@ Partial Public Class FRM_F81_001
                         ' Jyu and Haita are both treated as a clash with another update.
                         Case Com01Def.Com01Err.Jyu, Com01Def.Com01Err.Haita '競合
                             m_JikkouResult.Result = enmJikkouResult.Warikomi
+                            Exit Function
                         Case Com01Def.Com01Err.Nml '正常
                             m_JikkouResult.Result = enmJikkouResult.Ok
                         Case Else '異常
                             m_JikkouResult.Result = enmJikkouResult.Err
+                            Exit Function
                     End Select
 
                 End If
