@@ -105,8 +105,10 @@ Partial Public Class FRM_F81_001
                     ' the screen for these the same as for Ok.
                     If intProcRet = -150 OrElse intProcRet = -100 Then
                         m_JikkouResult.Result = enmJikkouResult.Warikomi
+                        Exit Try
                     ElseIf intProcRet <> 0 Then
                         m_JikkouResult.Result = enmJikkouResult.Err
+                        Exit Try
                     Else
                         m_JikkouResult.Result = enmJikkouResult.Ok
                     End If
@@ -298,6 +300,7 @@ Partial Public Class FRM_F81_001
                         m_JikkouResult.Result = enmJikkouResult.Warikomi
                     ElseIf intProcRet <> 0 Then
                         m_JikkouResult.Result = enmJikkouResult.Err
+                        Exit Try
                     Else
                         m_JikkouResult.Result = enmJikkouResult.Ok
                     End If
@@ -415,6 +418,7 @@ Partial Public Class FRM_F81_001
                         m_JikkouResult.Result = enmJikkouResult.Warikomi
                     ElseIf intProcRet <> 0 Then
                         m_JikkouResult.Result = enmJikkouResult.Err
+                        Exit Try
                     Else
                         m_JikkouResult.Result = enmJikkouResult.Ok
                     End If
@@ -605,6 +609,7 @@ Partial Public Class FRM_F81_001
                         m_JikkouResult.Result = enmJikkouResult.Warikomi
                     ElseIf intProcRet <> 0 Then
                         m_JikkouResult.Result = enmJikkouResult.Err
+                        Exit Try
                     Else
                         m_JikkouResult.Result = enmJikkouResult.Ok
                     End If
