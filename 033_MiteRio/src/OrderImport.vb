@@ -323,6 +323,9 @@ Module OrderImport
             ' Cart rows change inside the same transaction as the orders, so a failure here rolls
             ' back the inserted orders too.
             If iRet <> 0 Then
+                If iRet = 100 Then
+                    DataImportJyu = 100
+                End If
                 Exit Try
             End If
 
@@ -576,6 +579,8 @@ Module OrderImport
                 If iRet = -100 Then
                     PO_ErrMsg = "登録されている販売年度情報の最古の決算期より古い日付を" & vbCrLf & _
                                 "受注日に入力することはできません。"
+                Else
+                    PO_ErrMsg = "決算期の取得に失敗しました。"
                 End If
                 If iRet <> 0 Then
                     AddToImpErrLst(m_ImpErrLst, PI_ImpData("ROW_NO"), PO_ErrMsg)
@@ -867,7 +872,14 @@ Module OrderImport
             PO_BdStruct.B_RECORD_NO = PO_ImpData("RECORD_NO").ToString
 
             '-- 得意先納期
-            PO_BdStruct.B_KIBOU_NOUKI_YMD = PO_ImpData("KIBOU_NOUKI_YMD").ToString.Replace("/", "").Substring(0, 8)
+            Dim strKibouNouki As String = PO_ImpData("KIBOU_NOUKI_YMD").ToString.Replace("/", "")
+            If strKibouNouki.Length >= 8 Then
+                PO_BdStruct.B_KIBOU_NOUKI_YMD = strKibouNouki.Substring(0, 8)
+            ElseIf strKibouNouki <> "" Then
+                PO_ErrMsg = "得意先納期が正しく設定されていません"
+                AddToImpErrLst(m_ImpErrLst, PO_ImpData("ROW_NO"), PO_ErrMsg)
+                bln_ControlError = True
+            End If
 
             '-- 発注日
             PO_BdStruct.B_MIT_YMD = PO_ImpData("MIT_YMD").ToString.Replace("/", "")
