@@ -266,6 +266,7 @@ Partial Public Class FRM_LZ11_001
                 sErrMsg = "プログラムの起動に失敗しました。" & vbNewLine & sErrMsg
                 Exit Sub
             End If
+            pc.Dispose()
 
             ' Waits in 100 ms steps until the ledger has registered a window handle. After 51 "not
             ' yet" answers (about 5 seconds) it gives up without a message.
@@ -282,6 +283,7 @@ Partial Public Class FRM_LZ11_001
                     End If
                 Else
                     'エラーの場合は復帰（復帰前にエラーメッセージ出力）
+                    sErrMsg = ""
                     Exit Sub
                 End If
             Loop
