@@ -250,7 +250,10 @@ PrintData_err:
                     .Cell("**商品コードタイトル", 0, 0).Value = "倉庫コード"        '縦ヘッダ情報出力
                     .Cell("**商品名タイトル", 0, 0).Value = "倉庫略名"        '縦ヘッダ情報出力
                 Else
-                    .Cell("**商品コードタイトル", 0, 0).Value = "商品コード"        '縦ヘッダ情報出力
+                    Select Case m_Joken.HinJun
+                        Case HinNarabi.Cd : .Cell("**商品コードタイトル", 0, 0).Value = "商品コード"        '縦ヘッダ情報出力
+                        Case Else : .Cell("**商品コードタイトル", 0, 0).Value = "商品カナ"        '縦ヘッダ情報出力
+                    End Select
                     .Cell("**商品名タイトル", 0, 0).Value = "商品名"        '縦ヘッダ情報出力
                 End If
 
