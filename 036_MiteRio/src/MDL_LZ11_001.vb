@@ -2773,7 +2773,7 @@ Module MDL_LZ11_001
             strSQL.AppendLine(" HIN_CD = '" & PI_HinCd & "', ")
             strSQL.AppendLine(" HIN_NM = '" & Com06_ForSql(PI_HinNm, False) & "' ")
             strSQL.AppendLine("WHERE")
-            strSQL.AppendLine(" A.HIN_CD LIKE '" & Left(PI_HinCd, CInt(m_Joken.Keta)) & "%' AND ")
+            strSQL.AppendLine(" HIN_CD LIKE '" & Left(PI_HinCd, CInt(m_Joken.Keta)) & "%' AND ")
             strSQL.AppendLine(" TANID = '" & gstrTanmatu & "' AND KAISYA_CD = '" & gstrKaiCd & "'")
 
             If gcnnMain.RunSql(strSQL.ToString, 0) <> 0 Then
