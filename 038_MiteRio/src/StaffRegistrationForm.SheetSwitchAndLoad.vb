@@ -209,6 +209,7 @@ Partial Public Class StaffRegistrationForm
                 apCancel = True
                 If apCancel = True Then
                     If MessageBox.Show("入力内容は登録されていません。破棄してもよろしいですか？", "担当者登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
+                        m_bnrRad(CInt(m_curSht)).Checked = True
                         ShowEditor(spdMaster.ActiveSheet.ActiveRowIndex, spdMaster.ActiveSheet.ActiveColumnIndex)
                         Exit Sub
                     End If
