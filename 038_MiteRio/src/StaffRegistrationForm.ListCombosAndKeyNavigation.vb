@@ -56,17 +56,17 @@ Partial Public Class StaffRegistrationForm
                 lblSetumei.Text = "【登録担当者】このデータを登録した担当者のコードです"
             Case 28
                 lblSetumei.Text = "【更新回数】更新された回数です"
-            ' Help text uses the even columns 10 to 18, while the approval combo cases in
-            ' SetItiranCboListTanto use the odd columns 11 to 19.
-            Case 10
+            ' Help text uses the odd columns 11 to 19, matching the approval combo cases in
+            ' SetItiranCboListTanto.
+            Case 11
                 lblSetumei.Text = "【見積承認設定】承認者を設定します。設定する場合はリストの「変更、確認」を選択してください"
-            Case 12
+            Case 13
                 lblSetumei.Text = "【受注承認設定】承認者を設定します。設定する場合はリストの「変更、確認」を選択してください"
-            Case 14
+            Case 15
                 lblSetumei.Text = "【売上承認設定】承認者を設定します。設定する場合はリストの「変更、確認」を選択してください"
-            Case 16
+            Case 17
                 lblSetumei.Text = "【発注承認設定】承認者を設定します。設定する場合はリストの「変更、確認」を選択してください"
-            Case 18
+            Case 19
                 lblSetumei.Text = "【仕入承認設定】承認者を設定します。設定する場合はリストの「変更、確認」を選択してください"
 
             Case Else
