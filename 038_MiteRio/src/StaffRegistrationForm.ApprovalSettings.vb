@@ -94,14 +94,18 @@ Partial Public Class StaffRegistrationForm
 
             If usrFrm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 with spdMaster.ActiveSheet
-                    ' After the dialog closes, the row is found again by the staff code in column
-                    ' 4 instead of reusing m_curRow. The first matching row wins.
+                    ' After the dialog closes, m_curRow is reused while it still holds the staff
+                    ' code. Otherwise the row is found again by the staff code in column 4, and
+                    ' the first matching row wins.
+                    i = m_curRow
+                    If .Cells(m_curRow, 4).Text() <> usrFrm.m_ApprovalInfo.TanCd Then
                     For intLoop As Integer = 0 To .RowCount - 1
                         If .Cells(intLoop, 4).Text() = usrFrm.m_ApprovalInfo.TanCd Then
                             i = intLoop
                             Exit For
                         End If
                     Next
+                    End If
                     ' The write-back must use the same ten columns that were read for this PI_Col.
                     ' Flags and amounts go through Value, and approver names go through Text, in
                     ' the same order as the read.
