@@ -220,10 +220,10 @@ Partial Public Class StaffRegistrationForm
                         .Cells(i, 12).Value = 0
                         .Cells(i, 13).Text = C_APPROVAL_COMBO_NOTSET
                     Else
-                        If Not m_tnData(i).JYU_FIRST_APPROVER_MAIN = "" Then wintCount1 += 1
-                        If Not m_tnData(i).JYU_END_APPROVER_MAIN = "" Then wintCount1 += 1
-                        If Not m_tnData(i).JYU_FIRST_APPROVER_SUB = "" Then wintCount2 += 1
-                        If Not m_tnData(i).JYU_END_APPROVER_SUB = "" Then wintCount2 += 1
+                        If Not m_tnData(i).JYU_FIRST_APPROVER_MAIN.Trim = "" Then wintCount1 += 1
+                        If Not m_tnData(i).JYU_END_APPROVER_MAIN.Trim = "" Then wintCount1 += 1
+                        If Not m_tnData(i).JYU_FIRST_APPROVER_SUB.Trim = "" Then wintCount2 += 1
+                        If Not m_tnData(i).JYU_END_APPROVER_SUB.Trim = "" Then wintCount2 += 1
 
                         .Cells(i, 12).Value = 2
                         .Cells(i, 13).Text = "承認者：" & wintCount1 & "名　代理承認者：" & wintCount2 & "名"
@@ -248,10 +248,10 @@ Partial Public Class StaffRegistrationForm
                         .Cells(i, 14).Value = 0
                         .Cells(i, 15).Text = C_APPROVAL_COMBO_NOTSET
                     Else
-                        If Not m_tnData(i).URI_FIRST_APPROVER_MAIN = "" Then wintCount1 += 1
-                        If Not m_tnData(i).URI_END_APPROVER_MAIN = "" Then wintCount1 += 1
-                        If Not m_tnData(i).URI_FIRST_APPROVER_SUB = "" Then wintCount2 += 1
-                        If Not m_tnData(i).URI_END_APPROVER_SUB = "" Then wintCount2 += 1
+                        If Not m_tnData(i).URI_FIRST_APPROVER_MAIN.Trim = "" Then wintCount1 += 1
+                        If Not m_tnData(i).URI_END_APPROVER_MAIN.Trim = "" Then wintCount1 += 1
+                        If Not m_tnData(i).URI_FIRST_APPROVER_SUB.Trim = "" Then wintCount2 += 1
+                        If Not m_tnData(i).URI_END_APPROVER_SUB.Trim = "" Then wintCount2 += 1
 
                         .Cells(i, 14).Value = 2
                         .Cells(i, 15).Text = "承認者：" & wintCount1 & "名　代理承認者：" & wintCount2 & "名"
@@ -276,10 +276,10 @@ Partial Public Class StaffRegistrationForm
                         .Cells(i, 16).Value = 0
                         .Cells(i, 17).Text = C_APPROVAL_COMBO_NOTSET
                     Else
-                        If Not m_tnData(i).HTU_FIRST_APPROVER_MAIN = "" Then wintCount1 += 1
-                        If Not m_tnData(i).HTU_END_APPROVER_MAIN = "" Then wintCount1 += 1
-                        If Not m_tnData(i).HTU_FIRST_APPROVER_SUB = "" Then wintCount2 += 1
-                        If Not m_tnData(i).HTU_END_APPROVER_SUB = "" Then wintCount2 += 1
+                        If Not m_tnData(i).HTU_FIRST_APPROVER_MAIN.Trim = "" Then wintCount1 += 1
+                        If Not m_tnData(i).HTU_END_APPROVER_MAIN.Trim = "" Then wintCount1 += 1
+                        If Not m_tnData(i).HTU_FIRST_APPROVER_SUB.Trim = "" Then wintCount2 += 1
+                        If Not m_tnData(i).HTU_END_APPROVER_SUB.Trim = "" Then wintCount2 += 1
 
                         .Cells(i, 16).Value = 2
                         .Cells(i, 17).Text = "承認者：" & wintCount1 & "名　代理承認者：" & wintCount2 & "名"
@@ -304,10 +304,10 @@ Partial Public Class StaffRegistrationForm
                         .Cells(i, 18).Value = 0
                         .Cells(i, 19).Text = C_APPROVAL_COMBO_NOTSET
                     Else
-                        If Not m_tnData(i).SIR_FIRST_APPROVER_MAIN = "" Then wintCount1 += 1
-                        If Not m_tnData(i).SIR_END_APPROVER_MAIN = "" Then wintCount1 += 1
-                        If Not m_tnData(i).SIR_FIRST_APPROVER_SUB = "" Then wintCount2 += 1
-                        If Not m_tnData(i).SIR_END_APPROVER_SUB = "" Then wintCount2 += 1
+                        If Not m_tnData(i).SIR_FIRST_APPROVER_MAIN.Trim = "" Then wintCount1 += 1
+                        If Not m_tnData(i).SIR_END_APPROVER_MAIN.Trim = "" Then wintCount1 += 1
+                        If Not m_tnData(i).SIR_FIRST_APPROVER_SUB.Trim = "" Then wintCount2 += 1
+                        If Not m_tnData(i).SIR_END_APPROVER_SUB.Trim = "" Then wintCount2 += 1
 
                         .Cells(i, 18).Value = 2
                         .Cells(i, 19).Text = "承認者：" & wintCount1 & "名　代理承認者：" & wintCount2 & "名"
