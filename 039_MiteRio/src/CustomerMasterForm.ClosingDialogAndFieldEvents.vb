@@ -73,7 +73,7 @@ Partial Public Class CustomerMasterForm
                 '締め処理の表示を更新
                 Me.cboItiranCombo.Items.RemoveAt(0)
                 Me.cboItiranCombo.Items.Insert(0, New GrapeCity.Win.Editors.ListItem(New GrapeCity.Win.Editors.SubItem(Me.CreateSimeTypeString(Me.m_curRow), "", ContentAlignment.MiddleLeft, False, True)))
-                Me.cboItiranCombo.Items(Me.cboItiranCombo.Items.Count - 1).Tag = "0"
+                Me.cboItiranCombo.Items(0).Tag = "0"
                 Me.cboItiranCombo.SelectedIndex = 0
 
                 ' Column 41 gets the summary only after SelectedIndex is set to 0, because it
