@@ -864,11 +864,11 @@ Partial Class CustomerMasterForm
         LIt_cboChuketD25.SubItems.AddRange(New GrapeCity.Win.Editors.SubItem() {SIt_cboChuketD25})
         SIt_cboChuketD26.Value = "25"
         LIt_cboChuketD26.SubItems.AddRange(New GrapeCity.Win.Editors.SubItem() {SIt_cboChuketD26})
-        SIt_cboChuketD27.Value = "25"
+        SIt_cboChuketD27.Value = "26"
         LIt_cboChuketD27.SubItems.AddRange(New GrapeCity.Win.Editors.SubItem() {SIt_cboChuketD27})
-        SIt_cboChuketD28.Value = "26"
+        SIt_cboChuketD28.Value = "27"
         LIt_cboChuketD28.SubItems.AddRange(New GrapeCity.Win.Editors.SubItem() {SIt_cboChuketD28})
-        SIt_cboChuketD29.Value = "27"
+        SIt_cboChuketD29.Value = "28"
         LIt_cboChuketD29.SubItems.AddRange(New GrapeCity.Win.Editors.SubItem() {SIt_cboChuketD29})
         SIt_cboChuketD30.Value = "99"
         LIt_cboChuketD30.SubItems.AddRange(New GrapeCity.Win.Editors.SubItem() {SIt_cboChuketD30})
