@@ -212,7 +212,7 @@ Partial Public Class CustomerMasterForm
                     .JigyouCd = CStr(Me.cboItiranJigyou.SelectedItem.Tag)
                 End If
 
-                Me.txtJoken.Text = Trim(Me.txtJoken.Text)
+                Me.Invoke(New MethodInvoker(Sub() Me.txtJoken.Text = Trim(Me.txtJoken.Text)))
                 If Me.txtJoken.Text <> "" Then
                     ' Only one text mode applies: code, then kana key; any other radio state falls
                     ' to the name search.
@@ -281,6 +281,10 @@ Partial Public Class CustomerMasterForm
 
                 '一覧表示クリア
                 .RowCount = m_tokskData.Count
+
+                'BtoBコードクリア
+                m_BtoBCheckList.Clear()
+
                 ' With zero matches the ranges below would end at row -1, so styling, filling and
                 ' locking are skipped; the blank entry row is still added further down.
                 If .RowCount <> 0 Then
@@ -302,9 +306,6 @@ Partial Public Class CustomerMasterForm
                     .Cells(0, COL_ITR_JIDO_HIKI_YOUHI, .RowCount - 1, COL_ITR_JIDO_HIKI_YOUHI).StyleName = C_STYLENAME_DELCHK
 
                     Dim i As Integer
-
-                    'BtoBコードクリア
-                    m_BtoBCheckList.Clear()
 
                     For i = 0 To m_tokskData.Count - 1
 
