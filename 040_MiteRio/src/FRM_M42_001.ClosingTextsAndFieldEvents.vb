@@ -211,7 +211,7 @@ Partial Public Class FRM_M42_001
                         New GrapeCity.Win.Editors.SubItem(CreateSimeTypeString(m_curRow), "", ContentAlignment.MiddleLeft, False, True)))
                     '{2018/07/03 add end}
 
-                    cboItiranCombo.Items(cboItiranCombo.Items.Count - 1).Tag = "0"
+                    cboItiranCombo.Items(0).Tag = "0"
                     ' Item 0 must be selected before the next line, because column 32 is filled
                     ' from cboItiranCombo.Text, which shows the new summary only once it is
                     ' selected.
