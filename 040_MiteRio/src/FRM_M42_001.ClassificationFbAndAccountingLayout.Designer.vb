@@ -526,7 +526,7 @@ Partial Class FRM_M42_001
         Me.txtFbKozaNo.HighlightText = True
         Me.txtFbKozaNo.ImeMode = System.Windows.Forms.ImeMode.Disable
         Me.txtFbKozaNo.Location = New System.Drawing.Point(131, 112)
-        Me.txtFbKozaNo.MaxLength = 4
+        Me.txtFbKozaNo.MaxLength = 7
         Me.txtFbKozaNo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
         Me.txtFbKozaNo.Name = "txtFbKozaNo"
         Me.txtFbKozaNo.Size = New System.Drawing.Size(63, 19)
