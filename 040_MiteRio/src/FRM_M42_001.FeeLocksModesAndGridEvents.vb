@@ -255,7 +255,11 @@ Partial Public Class FRM_M42_001
                     Else
                         SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse)
                     End If
-                    SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.CanUse)
+                    If m_kengenHyj = True Then
+                        SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.CanUse)
+                    Else
+                        SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
+                    End If
                     If m_kengenAdd = True Then
                         SyoriBtnChg(SyoriBtnIdxCom.F11, SyoriBtnState.CanUse)
                     Else
