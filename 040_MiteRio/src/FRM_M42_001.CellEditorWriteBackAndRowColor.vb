@@ -595,7 +595,7 @@ Partial Public Class FRM_M42_001
                 cur_sheet.Cells(PI_Row, 2, PI_Row, cur_sheet.ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
 
                 ' 変更有りの場合
-                cur_sheet.RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow  '行色を変更
+                cur_sheet.RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow  '行色を変更
             Else
                 ' LOCKをセット
                 If SetSpdCellLock(PI_Row, PI_Row, msgBuf) < 0 Then Exit Sub   '通常行の色つけ
