@@ -1037,7 +1037,7 @@ Partial Public Class FRM_M42_001
         Me.txtFindSirskBnrCd3.orgNeedValidCheck = False
         Me.txtFindSirskBnrCd3.orgNeedZaikoYou = False
         Me.txtFindSirskBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
-        Me.txtFindSirskBnrCd3.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.TokskBnr4
+        Me.txtFindSirskBnrCd3.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.SirskBnr3
         Me.txtFindSirskBnrCd3.Size = New System.Drawing.Size(53, 19)
         Me.txtFindSirskBnrCd3.TabIndex = 8
         Me.txtFindSirskBnrCd3.Text = "1234"
