@@ -86,16 +86,20 @@ Partial Public Class FRM_M42_001
 
                 ' The trimmed term is written back so the box shows exactly what was searched. An
                 ' empty term sets none of the three Like conditions.
-                txtJoken.Text = Trim(txtJoken.Text)
-                If txtJoken.Text <> "" Then
+                Dim strJoken As String = ""
+                Me.Invoke(New MethodInvoker(Sub()
+                                                txtJoken.Text = Trim(txtJoken.Text)
+                                                strJoken = txtJoken.Text
+                                            End Sub))
+                If strJoken <> "" Then
                     ' Only one field receives the term: the code when radSearchCd is checked, Km
                     ' when radSearchKm is, otherwise the name.
                     If radSearchCd.Checked = True Then
-                        .Cd_Like = txtJoken.Text
+                        .Cd_Like = strJoken
                     ElseIf radSearchKm.Checked = True Then
-                        .Km_Like = txtJoken.Text
+                        .Km_Like = strJoken
                     Else
-                        .Nm_Like = txtJoken.Text
+                        .Nm_Like = strJoken
                     End If
                 End If
 
@@ -394,9 +398,9 @@ Partial Public Class FRM_M42_001
 
             HideEditor(True)
 
-            Me.Enabled = True
-            Me.Cursor = Cursors.Default
-            Ani_ProgressRev1.EndDsp()
+            Me.Enabled = False
+            Me.Cursor = Cursors.WaitCursor
+            Ani_ProgressRev1.StartDsp()
 
             ' Validation follows the view in use. Any other value of m_curTaisyo skips validation
             ' and starts the update directly.
