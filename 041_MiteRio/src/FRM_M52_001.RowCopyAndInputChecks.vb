@@ -201,7 +201,7 @@ Partial Friend Class FRM_M52_001
                                 End If
                                 'セル内の重複チェック
                                 For i As Integer = 0 To lstCd.Count - 1
-                                    If lstCd(i).Trim.ToLower = .Cells(intRow, m_cdCol).Text.ToLower Then
+                                    If lstCd(i).Trim.ToLower = .Cells(intRow, m_cdCol).Text.Trim.ToLower Then
                                         strMsg = "指定されたｺｰﾄﾞの前に同じｺｰﾄﾞが指定されています。" & vbCrLf _
                                                & "同じｺｰﾄﾞで登録する事は出来ません。"
                                         intErrRow = intRow
