@@ -57,6 +57,7 @@ Partial Class FRM_M52_001
 
                                 '// 更新値セット
                                 typHin.CD = .Cells(intRow, 3).Text
+                                typHin.JIGYOU_CD = .Cells(intRow, 9).Text      '// 事業所コード
 
                                 ' Column numbers are fixed sheet positions and are not in field
                                 ' order (SIYO_KBN comes from column 102). Moving a grid column
