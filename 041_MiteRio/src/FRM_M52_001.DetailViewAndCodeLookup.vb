@@ -398,10 +398,13 @@ Partial Class FRM_M52_001
                                 picHinGazo.LoadAsync(Trim(txtGazoPath.Text))
                             Else
                                 ' Image.FromStream needs its stream kept open for as long as the
-                                ' image is used.
-                                Dim fileIO As New System.IO.FileStream(Trim(txtGazoPath.Text), _
+                                ' image is used, so a copy is shown and the file is released.
+                                Using fileIO As New System.IO.FileStream(Trim(txtGazoPath.Text), _
                                          System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                                picHinGazo.Image = System.Drawing.Image.FromStream(fileIO)
+                                    Using imgFile As System.Drawing.Image = System.Drawing.Image.FromStream(fileIO)
+                                        picHinGazo.Image = New System.Drawing.Bitmap(imgFile)
+                                    End Using
+                                End Using
                             End If
                         End If
                     Catch exWEB As System.Net.WebException
@@ -414,6 +417,11 @@ Partial Class FRM_M52_001
                         picHinGazo.SizeMode = PictureBoxSizeMode.CenterImage
                         picHinGazo.Image = picHinGazo.ErrorImage
                     Catch exNF As System.IO.FileNotFoundException
+                        picHinGazo.Image = Nothing
+                        Me.ActiveControl = txtGazoPath
+                        picHinGazo.SizeMode = PictureBoxSizeMode.CenterImage
+                        picHinGazo.Image = picHinGazo.ErrorImage
+                    Catch exIMG As Exception
                         picHinGazo.Image = Nothing
                         Me.ActiveControl = txtGazoPath
                         picHinGazo.SizeMode = PictureBoxSizeMode.CenterImage
