@@ -661,13 +661,16 @@ Partial Class FRM_M52_001
                 txtGazoPath.Text = strFolder & "\" & strFilen
 
                 '選択されたファイルのフルパス
-                Dim fs As New System.IO.FileStream(
+                Using fs As New System.IO.FileStream(
                     txtGazoPath.Text,
                     System.IO.FileMode.Open,
                     System.IO.FileAccess.Read)
-                ' The stream stays open because an Image created by FromStream needs its stream
-                ' for the image's lifetime.
-                picHinGazo.Image = System.Drawing.Image.FromStream(fs)
+                    ' An Image created by FromStream needs its stream for the image's lifetime,
+                    ' so a copy is shown and the stream is closed.
+                    Using img As System.Drawing.Image = System.Drawing.Image.FromStream(fs)
+                        picHinGazo.Image = New System.Drawing.Bitmap(img)
+                    End Using
+                End Using
 
                 'ユーザー操作による変更
                 Call SubChangeMode(MyMode.KobetuEditChanged)
@@ -712,11 +715,14 @@ Partial Class FRM_M52_001
                     ' LoadAsync returns before the download finishes.
                     picHinGazo.LoadAsync(txtGazoPath.Text)
                 Else
-                    Dim fs As New System.IO.FileStream(
+                    Using fs As New System.IO.FileStream(
                     txtGazoPath.Text,
                     System.IO.FileMode.Open,
                     System.IO.FileAccess.Read)
-                    picHinGazo.Image = System.Drawing.Image.FromStream(fs)
+                        Using img As System.Drawing.Image = System.Drawing.Image.FromStream(fs)
+                            picHinGazo.Image = New System.Drawing.Bitmap(img)
+                        End Using
+                    End Using
                 End If
 
                 'ユーザー操作による変更
