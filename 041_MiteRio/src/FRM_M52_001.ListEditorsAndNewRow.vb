@@ -482,7 +482,7 @@ Partial Friend Class FRM_M52_001
                     'ロックの場合
                     SpdComm.SetCellState(Me.spdMaster.ActiveSheet, PI_Row, 3, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, 3, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
-                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = FK01.gcolorChangeRow
                 Else
                     ' Unchecked rows get their normal per-cell locks back. On a negative return,
                     ' Exit Sub still passes through Finally, which shows strMSG if it is not
