@@ -151,6 +151,8 @@ Partial Friend Class FRM_M52_001
                 ShowSetumei(0, 34)
             Case "txtYayoiKariHjo"
                 ShowSetumei(0, 35)
+            Case "txtDaijinKariHjo"
+                ShowSetumei(0, 36)
             Case "cboKazeiUricd"
                 ShowSetumei(0, 38)
             Case "cboKazeiSircd"
