@@ -420,6 +420,7 @@ Partial Friend Class FRM_M52_001
         Try
             e.Result = -255
 
+            Me.Invoke(New System.Windows.Forms.MethodInvoker(Sub()
             With MDL_M52_Main.m_clsHin.m_Joken
                 .Initialize()
 
@@ -481,6 +482,7 @@ Partial Friend Class FRM_M52_001
                 End If
 
             End With
+                                                             End Sub))
 
             If MDL_M52_Main.m_clsHin.GetHin(m_hinData, ErrMsg) < 0 Then
                 Exit Try
