@@ -400,9 +400,13 @@ Public Module MDL_Menu_001
                 End Select
             Loop
 
-            ' blnTrans is cleared right after Commit, so the Finally block rolls back only after
-            ' an earlier exit.
-            gcnnMain.Commit()
+            ' blnTrans is cleared only after a good Commit, so the Finally block rolls back after
+            ' an earlier exit or a failed commit.
+            enErr = gcnnMain.Commit()
+            If enErr Then
+                PO_ErrMsg = "トランザクションの確定に失敗しました。"
+                Exit Try
+            End If
             blnTrans = False
 
             intRtn = 0
@@ -541,7 +545,11 @@ Public Module MDL_Menu_001
                 End Select
             Loop
 
-            gcnnMain.Commit()
+            enErr = gcnnMain.Commit()
+            If enErr Then
+                PO_ErrMsg = "トランザクションの確定に失敗しました。"
+                Exit Try
+            End If
             blnTrans = False
 
             intRtn = 0
