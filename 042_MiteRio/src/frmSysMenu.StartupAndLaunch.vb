@@ -250,14 +250,14 @@ Partial Public Class frmSysMenu
             'PGマスタデータ取得
             If ReadC12_PROGRAM(PO_ErrMsg) < 0 Then Exit Try
 
-            ' The result of SetSyoriBtn_Saiki is not checked here. Each call begins by clearing
-            ' PO_ErrMsg, so a message left by one page is overwritten by the next call.
+            ' Each call begins by clearing PO_ErrMsg, so setup stops at the first page that
+            ' fails, keeping its message.
             For Each cntr In tabMenu.TabPages
-                SetSyoriBtn_Saiki(cntr, PO_ErrMsg)
+                If SetSyoriBtn_Saiki(cntr, PO_ErrMsg) < 0 Then Exit Try
             Next
 
             For Each cntr In TabTyouhyou.TabPages
-                SetSyoriBtn_Saiki(cntr, PO_ErrMsg)
+                If SetSyoriBtn_Saiki(cntr, PO_ErrMsg) < 0 Then Exit Try
             Next
 
             ' Report menu items are not Controls. Each one is copied into a throwaway Control
@@ -279,7 +279,7 @@ Partial Public Class frmSysMenu
                      .Text = ToolItem.DropDownItems(i).Text
                     }
                     pn.Controls.Add(con)
-                    SetSyoriBtn_Saiki(pn, PO_ErrMsg)
+                    If SetSyoriBtn_Saiki(pn, PO_ErrMsg) < 0 Then Exit Try
                     ToolItem.DropDownItems(i).Visible = con.Visible
                     ToolItem.DropDownItems(i).Enabled = con.Enabled
                 Next
@@ -343,7 +343,7 @@ Partial Public Class frmSysMenu
 
                 If TypeOf PI_conteiner.Controls(i) Is Panel OrElse TypeOf PI_conteiner.Controls(i) Is GroupBox Then
                     '再帰処理
-                    SetSyoriBtn_Saiki(PI_conteiner.Controls(i), PO_ErrMsg)
+                    If SetSyoriBtn_Saiki(PI_conteiner.Controls(i), PO_ErrMsg) < 0 Then Exit Try
                     Continue For
                 End If
 
@@ -795,11 +795,9 @@ Partial Public Class frmSysMenu
 
             If nRet = 15 Then
                 MessageBox.Show("表示中の画面があります。" & vbCr & vbLf & "メインメニュー終了の前に終了してください。", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                ' If bringing the screen forward fails, Exit Try skips the cancel, so the menu
-                ' closes even though a screen is still shown.
-                If FK01_FncToTopGamen(intPnlID, strErrMsg) < 0 Then
-                    Exit Try
-                End If
+                ' If bringing the screen forward fails, its message is shown in Finally, and the
+                ' close is still cancelled.
+                Call FK01_FncToTopGamen(intPnlID, strErrMsg)
                 nRet = 7
             End If
 
