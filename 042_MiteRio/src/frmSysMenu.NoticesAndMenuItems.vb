@@ -209,7 +209,7 @@ exitsubsyori:
             Next
             For i As Integer = 0 To TabTyouhyou.TabCount - 1
 
-                If CStr(btn.Tag) = CStr(tabMenu.TabPages(i).Tag) Then
+                If CStr(btn.Tag) = CStr(TabTyouhyou.TabPages(i).Tag) Then
                     subtab = i
                 End If
 
