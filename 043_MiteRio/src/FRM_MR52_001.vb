@@ -675,9 +675,9 @@ PROC_EXIT:
             ' Each number is right-aligned to width 3, e.g. record 5 of 12 shows "  5/ 12". Counts
             ' above 999 widen the text.
             Me.lblCounter.Text = String.Format("{0,3}", m_rowIdx + 1) & "/" & String.Format("{0,3}", m_dtMain.Rows.Count)
-            ' For updates, the editor and time come from the Sub row, i.e. the change itself, not
-            ' the state before it.
-            If CType(drMain("LOG_FL"), Integer) = MstDef.defLogFl.UpdBefore Then
+            ' For updates with a Sub row, the editor and time come from that row, i.e. the change
+            ' itself, not the state before it.
+            If CType(drMain("LOG_FL"), Integer) = MstDef.defLogFl.UpdBefore AndAlso drSub IsNot Nothing Then
                 Me.lblInpman.Text = drSub("INP_NM").ToString
                 ' Invariant format keeps "/" and ":" whatever the user's culture separators are.
                 Me.txtUpdTime.Text = CDate(drSub("MNT_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
