@@ -104,8 +104,8 @@ Partial Public Class ProductProfitLossForm
                         .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR5 + "ｺｰﾄﾞ"
                         .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR5 + "名"
                     Case ProductProfitSql.ReportKind.Banner6
-                        .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR5 + "ｺｰﾄﾞ"
-                        .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR5 + "名"
+                        .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR6 + "ｺｰﾄﾞ"
+                        .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = FK01.gstrHIN_BNR6 + "名"
                     Case ProductProfitSql.ReportKind.Product
                         .Cell("**ｺｰﾄﾞﾀｲﾄﾙ").Value = "商品ｺｰﾄﾞ"
                         .Cell("**ｺｰﾄﾞ略名ﾀｲﾄﾙ").Value = "商品略名"
