@@ -30,16 +30,14 @@ Partial Module ProductProfitSql
             m_strSQL.AppendLine(" UPDATE WLZ21_SONEKI")
             m_strSQL.AppendLine(" SET")
             m_strSQL.AppendLine(" ZEN_ZAN_KIN_IDOU")
-            ' There is no outer WHERE, so every row of WLZ21_SONEKI is assigned. Where the
-            ' subquery finds no movement row, ISNULL stores 0.
+            ' Only this terminal's and company's rows are assigned. Where the subquery finds no
+            ' movement row, ISNULL stores 0.
             m_strSQL.AppendLine(" =ISNULL((")
             m_strSQL.AppendLine(" SELECT")
             m_strSQL.AppendLine(" SUM (R31.ZEIOFF) AS ZEIOFF")
             m_strSQL.AppendLine(" FROM")
             m_strSQL.AppendLine(" R31_SOUKO_HIN AS R31")
             m_strSQL.AppendLine(" WHERE")
-            ' The terminal filter sits inside the subquery, so only this terminal's rows can pick
-            ' up a sum. All other rows fall to the ISNULL default.
             m_strSQL.AppendLine(" WLZ21_SONEKI.TANID = '" & FncSqlStr(FK01.gstrTanmatu) & "' AND")
             m_strSQL.AppendLine(" R31.KAISYA_CD ='" & FncSqlStr(FK01.CompanyCode) & "' AND")
             m_strSQL.AppendLine(" R31.KAISYA_CD = WLZ21_SONEKI.KAISYA_CD AND")
@@ -62,6 +60,7 @@ Partial Module ProductProfitSql
             ' Product and warehouse are already fixed by the correlation, so this grouping yields
             ' at most one row. That keeps the scalar subquery valid.
             m_strSQL.AppendLine(" GROUP BY R31.KAISYA_CD,R31.HIN_CD),0)")
+            m_strSQL.AppendLine(" WHERE WLZ21_SONEKI.TANID = '" & FncSqlStr(FK01.gstrTanmatu) & "' AND WLZ21_SONEKI.KAISYA_CD = '" & FncSqlStr(FK01.CompanyCode) & "'")
 
             ' A True result from RunSql is handled as failure.
             If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
@@ -128,6 +127,7 @@ Bye_King:
             End If
 
             m_strSQL.AppendLine(" GROUP BY R31.KAISYA_CD,R31.HIN_CD),0)")
+            m_strSQL.AppendLine(" WHERE WLZ21_SONEKI.TANID = '" & FncSqlStr(FK01.gstrTanmatu) & "' AND WLZ21_SONEKI.KAISYA_CD = '" & FncSqlStr(FK01.CompanyCode) & "'")
 
             If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
                 PO_ErrMsg = "商品損益ワーク残高数量(計算用)の更新に失敗しました。"
@@ -189,6 +189,7 @@ Bye_King:
             End If
 
             m_strSQL.AppendLine(" GROUP BY R31.KAISYA_CD,R31.HIN_CD),0)")
+            m_strSQL.AppendLine(" WHERE WLZ21_SONEKI.TANID = '" & FncSqlStr(FK01.gstrTanmatu) & "' AND WLZ21_SONEKI.KAISYA_CD = '" & FncSqlStr(FK01.CompanyCode) & "'")
 
             If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
                 PO_ErrMsg = "商品損益ワーク残高金額(計算用)の更新に失敗しました。"
