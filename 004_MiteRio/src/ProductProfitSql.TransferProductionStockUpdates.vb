@@ -486,8 +486,7 @@ ExitFunction:
 
             wSql.AppendLine(" SET")
             wSql.AppendLine(" TANA_HOU_NM")
-            ' The company test sits inside the subquery, so this terminal's rows for another
-            ' company get NULL. A row whose item has no M52 match also gets NULL. 'なし' is only
+            ' A row whose item has no M52 match gets NULL. 'なし' is only
             ' given to a TANA_HOU code not listed below.
             wSql.AppendLine(" =(")
             wSql.AppendLine(" SELECT")
@@ -511,13 +510,13 @@ ExitFunction:
                 wSql.AppendLine(" M52.HIN_CD = WLZ21_SONEKI.HIN_CD AND")
                 wSql.AppendLine(" WLZ21_SONEKI.KAISYA_CD = '" & FncSqlStr(CompanyCode) & "')")
                 wSql.AppendLine(" WHERE")
-                wSql.AppendLine(" WLZ21_SONEKI.TANID = '" & FncSqlStr(gstrTanmatu) & "' ")
+                wSql.AppendLine(" WLZ21_SONEKI.TANID = '" & FncSqlStr(gstrTanmatu) & "' AND WLZ21_SONEKI.KAISYA_CD = '" & FncSqlStr(CompanyCode) & "' ")
             Else
                 wSql.AppendLine(" M52.KAISYA_CD = WLZ21_SONEKI_2.KAISYA_CD AND")
                 wSql.AppendLine(" M52.HIN_CD = WLZ21_SONEKI_2.HIN_CD AND")
                 wSql.AppendLine(" WLZ21_SONEKI_2.KAISYA_CD = '" & FncSqlStr(CompanyCode) & "')")
                 wSql.AppendLine(" WHERE")
-                wSql.AppendLine(" WLZ21_SONEKI_2.TANID = '" & FncSqlStr(gstrTanmatu) & "' ")
+                wSql.AppendLine(" WLZ21_SONEKI_2.TANID = '" & FncSqlStr(gstrTanmatu) & "' AND WLZ21_SONEKI_2.KAISYA_CD = '" & FncSqlStr(CompanyCode) & "' ")
             End If
 
             iRet = gcnnMain.RunSql(wSql.ToString, 0)
