@@ -572,7 +572,7 @@ Partial Module ProductProfitSql
             ' Grouping by company and product still gives a single value, because both are fixed
             ' by the correlation above.
             StrSQL.AppendLine(" GROUP BY R31.KAISYA_CD,R31.HIN_CD),0)")
-            StrSQL.AppendLine(" WHERE WLZ21_SONEKI.TANID = '" & gstrTanmatu & "'")
+            StrSQL.AppendLine(" WHERE WLZ21_SONEKI.TANID = '" & gstrTanmatu & "' AND WLZ21_SONEKI.KAISYA_CD = '" & CompanyCode & "'")
 
             '前月残高数量計算用対象データを更新
             If gcnnMain.RunSql(StrSQL.ToString, 0) <> 0 Then
