@@ -251,7 +251,7 @@ Partial Public Class SalesInputForm
                                 If FK08.ShowUriTnkBox(Me, m_FK08UriTnkArg, _currencyList(CurrencyCombo.SelectedIndex).TANKA_KETA, txtNounyuCd.Text, itemCd, FKDef.genmTankaFl.parSur, qty, caseQty, unitPriceTuka) = 0 Then
                                     ' Same sign rule as the unit price in field 17.
                                     unitPriceTuka = Math.Abs(unitPriceTuka) * m_DenkuUri(denkuIdx).TANKA_FUGO
-                                    If txtEditorNum.Value.Value <> unitPriceTuka Then
+                                    If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> unitPriceTuka Then
                                         With txtEditorNum
                                             .Value = unitPriceTuka
                                             .Modified = True
@@ -279,7 +279,7 @@ Partial Public Class SalesInputForm
                         End With
                         If FK18Uri.ShowSansyo(Me, m_Toksk.CD.Trim(), itemCd, unitPrice) = 0 Then
                             unitPrice = Math.Abs(unitPrice) * m_DenkuUri(denkuIdx).TANKA_FUGO
-                            If txtEditorNum.Value.Value <> unitPrice Then
+                            If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> unitPrice Then
                                 With txtEditorNum
                                     .Value = unitPrice
                                     .Modified = True
