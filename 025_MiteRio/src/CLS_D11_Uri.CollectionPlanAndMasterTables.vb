@@ -371,7 +371,7 @@ Partial Public Class CLS_D11_Uri
                                         ByRef PO_ErrMsg As String) As Integer
         ' Returns 0 when the query succeeds and 15 when ExecuteAdapter reports Inv. Any other
         ' outcome keeps -255 with a message. The fetched rows are never read, so only the return
-        ' code carries the result. The company is matched on gstrKaiCd.
+        ' code carries the result. The company is matched on PI_KaisyaCd.
         Dim RtnCode As Integer = -255
 
         Dim rc As Com01Def.Com01Err
@@ -389,7 +389,7 @@ Partial Public Class CLS_D11_Uri
             strSQL.AppendLine("WHERE ")
             strSQL.AppendLine(" M53.SOUKO_CD = '" & Com06_ForSql(PI_SoukoCd, False) & "' AND ")   'SOUKO_CD（前ゼロ必要）
             strSQL.AppendLine(" M53.HIN_CD = '" & Com06_ForSql(PI_HinCd, False) & "' AND ")       'HIN_CD
-            strSQL.AppendLine(" M53.KAISYA_CD = '" & Com06_ForSql(gstrKaiCd, False) & "' ")       'KAISYA_CD
+            strSQL.AppendLine(" M53.KAISYA_CD = '" & Com06_ForSql(PI_KaisyaCd, False) & "' ")       'KAISYA_CD
 
             ds = New DataSet
             ' This read goes through gcnnMain, while the writes in this part use m_Com01.RunSql.

@@ -110,7 +110,7 @@ Partial Public Class CLS_D11_Uri
     End Function
     ''' <summary>
     ''' Rewrites the quantities, amount and change stamps of the link row for one sales line. The
-    ''' row is found by URI_DATA_NO, MEI_SEQ and FK01.gstrKaiCd.
+    ''' row is found by URI_DATA_NO, MEI_SEQ and PI_KaisyaCd.
     ''' </summary>
     Private Function Update_D08_JYU_SYUKKA(ByVal PI_KaisyaCd As String _
                                            , ByVal PI_UriDataNo As Integer _
@@ -143,7 +143,7 @@ Partial Public Class CLS_D11_Uri
             strSQL = strSQL & "WHERE "
             strSQL = strSQL & " URI_DATA_NO = " & PI_UriDataNo & " AND "
             strSQL = strSQL & " MEI_SEQ = " & PI_UriMeiSeq & " AND "
-            strSQL = strSQL & " KAISYA_CD = '" & Com06_ForSql(FK01.gstrKaiCd, False) & "' "
+            strSQL = strSQL & " KAISYA_CD = '" & Com06_ForSql(PI_KaisyaCd, False) & "' "
             ' intRecCount receives the count checked below, where zero means no row matched.
             Select Case m_Com01.RunSql(strSQL, intRecCount)
                 Case Com01Def.Com01Err.LockErr
