@@ -675,9 +675,9 @@ Partial Public Class CLS_D11_Uri
 
             '受注データNoのみのクエリパラメータを生成する
             For i As Integer = 0 To PI_dt.Rows.Count - 1
-                ' The cell is converted to String. A DBNull here throws and is reported through
-                ' the Catch below.
-                Dim JDATA_NO As String = PI_dt.Rows(i)("JDATA_NO")
+                ' The line's order number when lines are read, else the header's. The cell is
+                ' converted to String. A DBNull here throws and is reported through the Catch below.
+                Dim JDATA_NO As String = PI_dt.Rows(i)(If(PI_dt.Columns.Contains("Bd_JDATA_NO"), "Bd_JDATA_NO", "JDATA_NO"))
                 ' The comparison is on the text "0". Lines with no order are left out of the
                 ' order-number list.
                 If JDATA_NO <> "0" Then
