@@ -679,7 +679,7 @@ Module MDL_F01_Hin
                         myVal = myVal.Substring(1)
                     End If
 
-                    If myVal.Substring(myVal.Length - 1, 1) = """" Then
+                    If myVal <> "" AndAlso myVal.Substring(myVal.Length - 1, 1) = """" Then
                         myVal = myVal.Substring(0, myVal.Length - 1)
                     End If
                 End If

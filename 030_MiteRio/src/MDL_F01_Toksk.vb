@@ -521,7 +521,7 @@ Module MDL_F01_Toksk
                     If wkInpStr.Substring(0, 1) = """" Then
                         wkInpStr = wkInpStr.Substring(1)
                     End If
-                    If wkInpStr.Substring(wkInpStr.Length - 1, 1) = """" Then
+                    If wkInpStr <> "" AndAlso wkInpStr.Substring(wkInpStr.Length - 1, 1) = """" Then
                         wkInpStr = wkInpStr.Substring(0, wkInpStr.Length - 1)
                     End If
                 End If
