@@ -438,6 +438,21 @@ Public Class StaffMasterTests
     End Sub
 
     <Test>
+    Public Sub ApprovalSetting_OnANewRowWithoutCode_GoesToThatRow()
+        Using dlg As New ModalCatcher, f = Open()
+            Dim r As Integer = Sheet(f).RowCount - 1
+            Edit(f, r, 2, "B2")
+            Edit(f, r + 1, 2, "B2")
+            OnDialog(Of ApproverSettingsForm)(Sub(d)
+                                                   Ctl(Of Ctl_GcCdBox)(d, "txtEndApproverMain").Text = "0001"
+                                                   Ctl(Of RadioButton)(d, "btnOK").PerformClick()
+                                               End Sub)
+            PickApproval(f, r + 1, 15, 1)
+            Assert.That({Sheet(f).Cells(r, 57).Text, Sheet(f).Cells(r + 1, 57).Text}, [Is].EqualTo({"", "0001"}), "the second new row, not the first")
+        End Using
+    End Sub
+
+    <Test>
     Public Sub ApprovalCopy_EditsAnotherStaffsSettings_NotOneOfTheApprovers()
         Using dlg As New ModalCatcher, f = Open()
             OnDialog(Of ApproverSettingsForm)(Sub(d)
