@@ -90,6 +90,8 @@ Partial Class CustomerMasterForm
         Dim SubItem66 As GrapeCity.Win.Editors.SubItem = New GrapeCity.Win.Editors.SubItem()
         Dim ListItem56 As GrapeCity.Win.Editors.ListItem = New GrapeCity.Win.Editors.ListItem()
         Dim SubItem67 As GrapeCity.Win.Editors.SubItem = New GrapeCity.Win.Editors.SubItem()
+        Dim ListItem57 As GrapeCity.Win.Editors.ListItem = New GrapeCity.Win.Editors.ListItem()
+        Dim SubItem68 As GrapeCity.Win.Editors.SubItem = New GrapeCity.Win.Editors.SubItem()
         Me.cboHonketM.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.cboHonketM.ImeMode = System.Windows.Forms.ImeMode.Disable
         SubItem23.Value = ""
@@ -249,9 +251,11 @@ Partial Class CustomerMasterForm
         ListItem54.SubItems.AddRange(New GrapeCity.Win.Editors.SubItem() {SubItem65})
         SubItem66.Value = "27"
         ListItem55.SubItems.AddRange(New GrapeCity.Win.Editors.SubItem() {SubItem66})
+        SubItem68.Value = "28"
+        ListItem57.SubItems.AddRange(New GrapeCity.Win.Editors.SubItem() {SubItem68})
         SubItem67.Value = "99"
         ListItem56.SubItems.AddRange(New GrapeCity.Win.Editors.SubItem() {SubItem67})
-        Me.cboHonketD.Items.AddRange(New GrapeCity.Win.Editors.ListItem() {ListItem28, ListItem29, ListItem30, ListItem31, ListItem32, ListItem33, ListItem34, ListItem35, ListItem36, ListItem37, ListItem38, ListItem39, ListItem40, ListItem41, ListItem42, ListItem43, ListItem44, ListItem45, ListItem46, ListItem47, ListItem48, ListItem49, ListItem50, ListItem51, ListItem52, ListItem53, ListItem54, ListItem55, ListItem56})
+        Me.cboHonketD.Items.AddRange(New GrapeCity.Win.Editors.ListItem() {ListItem28, ListItem29, ListItem30, ListItem31, ListItem32, ListItem33, ListItem34, ListItem35, ListItem36, ListItem37, ListItem38, ListItem39, ListItem40, ListItem41, ListItem42, ListItem43, ListItem44, ListItem45, ListItem46, ListItem47, ListItem48, ListItem49, ListItem50, ListItem51, ListItem52, ListItem53, ListItem54, ListItem55, ListItem57, ListItem56})
         Me.cboHonketD.ListHeaderPane.Visible = False
         Me.cboHonketD.Location = New System.Drawing.Point(343, 126)
         Me.cboHonketD.Name = "cboHonketD"
