@@ -298,6 +298,7 @@ Partial Public Class FRM_F81_001
 
                     If intProcRet = -150 OrElse intProcRet = -100 Then
                         m_JikkouResult.Result = enmJikkouResult.Warikomi
+                        Exit Try
                     ElseIf intProcRet <> 0 Then
                         m_JikkouResult.Result = enmJikkouResult.Err
                         Exit Try
@@ -416,6 +417,7 @@ Partial Public Class FRM_F81_001
 
                     If intProcRet = -150 OrElse intProcRet = -100 Then
                         m_JikkouResult.Result = enmJikkouResult.Warikomi
+                        Exit Try
                     ElseIf intProcRet <> 0 Then
                         m_JikkouResult.Result = enmJikkouResult.Err
                         Exit Try
@@ -607,6 +609,7 @@ Partial Public Class FRM_F81_001
 
                     If intProcRet = -150 OrElse intProcRet = -100 Then
                         m_JikkouResult.Result = enmJikkouResult.Warikomi
+                        Exit Try
                     ElseIf intProcRet <> 0 Then
                         m_JikkouResult.Result = enmJikkouResult.Err
                         Exit Try
