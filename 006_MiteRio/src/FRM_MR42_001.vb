@@ -722,7 +722,7 @@ Public Class FRM_MR42_001
             Me.lblCounter.Text = String.Format("{0,3}", Me.m_rowIdx + 1) & "/" & String.Format("{0,3}", Me.m_dtMain.Rows.Count)
 
             ''登録の場合変更前・変更後ともの入力者名を表示する
-            If CInt(drowMain("LOG_FL")) = MstDef.defLogFl.UpdBefore Then
+            If CInt(drowMain("LOG_FL")) = MstDef.defLogFl.UpdBefore AndAlso drowSub IsNot Nothing Then
                 Me.lblInpman.Text = drowSub("INP_NM").ToString
                 ' InvariantInfo keeps the "/" and ":" separators fixed regardless of the user's
                 ' culture settings.
