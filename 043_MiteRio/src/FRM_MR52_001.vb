@@ -576,8 +576,7 @@ PROC_EXIT:
             ' These branches test the label text set just above, so changing those strings changes
             ' the logic.
             If Me.lblLogFl.Text = "変更" Then
-                ' No matching Sub row leaves drSub as Nothing, and the after column is then not
-                ' refilled.
+                ' No matching Sub row leaves drSub as Nothing, and the after column is then blank.
                 Dim drsSel() As DataRow = m_dtSub.Select("CNTER = " & CInt(drMain("NEW_CNTER")))
                 If drsSel.Length > 0 Then
                     drSub = drsSel(0)
@@ -627,8 +626,8 @@ PROC_EXIT:
                         spd1_Sheet1.Cells(i, 2).Text = drMain(strArr).ToString
                 End Select
 
-                ' drSub is only set for updates. For new and delete records the after column is
-                ' hidden, so its old text and colours stay but are not seen.
+                ' drSub is only set for updates. Without it the after column is blanked; for new
+                ' and delete records it is hidden anyway.
                 If drSub Is Nothing = False Then
                     '変更レコードの生成処理
                     Select Case strArr
@@ -651,6 +650,10 @@ PROC_EXIT:
                         spd1_Sheet1.Cells(i, 3).BackColor = Color.White
                         spd1_Sheet1.Cells(i, 3).ForeColor = Color.Black
                     End If
+                Else
+                    spd1_Sheet1.Cells(i, 3).Text = ""
+                    spd1_Sheet1.Cells(i, 3).BackColor = Color.White
+                    spd1_Sheet1.Cells(i, 3).ForeColor = Color.Black
                 End If
 
                 ' Each cell's colour is set on every pass because cells keep the colours of the
