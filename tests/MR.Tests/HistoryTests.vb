@@ -223,4 +223,50 @@ Public Class HistoryTests
         End Using
     End Sub
 
+    <Test>
+    Public Sub MR42_UpdateWithoutItsAfterRow_ShowsTheAfterColumnBlank()
+        Dim cls As New CLS_M42_Sirsk(gcnnMain)
+        Dim msg As String = ""
+        Dim r As New CLS_M42_Sirsk.gtypSirsk
+        r.Initialize()
+        r.CD = "MRT2" : r.NM1 = "履歴工業" : r.TELNO = "06-1111-1111" : r.INPMAN = "0001"
+        Assert.That(cls.FncInsert(r, True, msg), [Is].EqualTo(0), msg)
+        r.CNTER = 0 : r.TELNO = "06-2222-2222"
+        Assert.That(cls.FncUpdate(r, True, msg), [Is].EqualTo(0), msg)
+        r.CNTER = 1 : r.TELNO = "06-3333-3333"
+        Assert.That(cls.FncUpdate(r, True, msg), [Is].EqualTo(0), msg)
+        Sql("DELETE FROM MR42_SIRSK_LOG WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'MRT2' AND LOG_FL = 2 AND CNTER = 1")
+        Using f = Open(New FRM_MR42_001, "MR42"), dlg As New ModalCatcher
+            Hyoji(f, "MRT2")
+            Ctl(Of Button)(f, "btnPrev").PerformClick()
+            Assert.That(dlg.Messages, [Is].Empty)
+            Assert.That(Counter(f), [Is].EqualTo("  2/  3"))
+            Assert.That(CellOf(f, "TELNO", 3).Text, [Is].Empty)
+            Assert.That(Ctl(Of Label)(f, "lblInpman").Text, [Is].EqualTo("販売 太郎"))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub MR52_UpdateWithoutItsAfterRow_ShowsTheAfterColumnBlank()
+        Dim cls As New CLS_M52_Hin(gcnnMain)
+        Dim msg As String = ""
+        Dim r As New CLS_M52_Hin.gtypHin
+        r.Initialize()
+        r.CD = "MRT3" : r.NM1 = "履歴ペン" : r.HURI_TNK_NUKI = 100D : r.INPMAN = "0001"
+        Assert.That(cls.FncInsert(r, True, msg), [Is].EqualTo(0), msg)
+        r.CNTER = 0 : r.HURI_TNK_NUKI = 120D
+        Assert.That(cls.FncUpdate(r, True, msg), [Is].EqualTo(0), msg)
+        r.CNTER = 1 : r.HURI_TNK_NUKI = 150D
+        Assert.That(cls.FncUpdate(r, True, msg), [Is].EqualTo(0), msg)
+        Sql("DELETE FROM MR52_HIN_LOG WHERE KAISYA_CD = '0001' AND HIN_CD = 'MRT3' AND LOG_FL = 2 AND CNTER = 1")
+        Using f = Open(New FRM_MR52_001, "MR52"), dlg As New ModalCatcher
+            Hyoji(f, "MRT3")
+            Ctl(Of Button)(f, "btnPrev").PerformClick()
+            Assert.That(dlg.Messages, [Is].Empty)
+            Assert.That(Counter(f), [Is].EqualTo("  2/  3"))
+            Assert.That(CellOf(f, "HURI_TNK_NUKI", 3).Text, [Is].Empty)
+            Assert.That(Ctl(Of Label)(f, "lblInpman").Text, [Is].EqualTo("販売 太郎"))
+        End Using
+    End Sub
+
 End Class
