@@ -218,6 +218,29 @@ Public Class MasterImportTests
     End Sub
 
     <Test>
+    Public Sub FbAccountNumberWithASeparator_StopsTheSupplierImport()
+        gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari
+        WriteFile("S001" & vbTab & "北浜資材" & vbTab & "1,234")
+        Choose(m_frm.radSirsk, False, "仕入先名１", "FB口座番号")
+
+        Dim msgs As List(Of String) = RunF5()
+
+        Assert.That(msgs.Last, Does.Contain("FB口座番号 (3列目) に数字以外の値が指定されています"))
+        Assert.That(Count("M42_SIRSK"), [Is].EqualTo(0))
+    End Sub
+
+    <Test>
+    Public Sub AColumnOfALoneQuote_IsImportedBlank()
+        WriteFile("S001" & vbTab & "北浜資材" & vbTab & """")
+        Choose(m_frm.radSirsk, False, "仕入先名１", "住所１")
+
+        Dim msgs As List(Of String) = RunF5()
+
+        Assert.That(msgs.Last, Does.Contain("新規登録 1 件　更新 0 件"), String.Join(vbLf, msgs))
+        Assert.That(Val("M42_SIRSK", "SIRSK_CD", "S001", "ADR1"), [Is].EqualTo(""))
+    End Sub
+
+    <Test>
     Public Sub UnknownBillingParty_StopsTheCustomerImport()
         WriteFile("C001" & vbTab & "青葉商店" & vbTab & "C999")
         Choose(m_frm.radToksk, False, "得意先名１", "請求先コード")
