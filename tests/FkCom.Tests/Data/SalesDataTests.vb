@@ -8,7 +8,8 @@ Public Class SalesDataTests
     Private Const C_MNT As String = "2024/04/10 10:00:00"
     Private Shared ReadOnly C_TABLES As String() = {"C05_SAIBAN", "C06_DENKU", "M32_TOKSK", "M52_HIN", "M53_SOUKO_HIN", "D06_JYU_HD", "D07_JYU_BD",
                                                    "D08_JYU_SYUKKA", "D11_URI_HD", "D12_URI_BD", "DR11_URI_HD_LOG", "DR12_URI_BD_LOG", "R11_URINYUKN",
-                                                   "R12_SEIQ", "R13_KAISYU_YOTEI", "R14_URINYUKNMAE", "R31_SOUKO_HIN", "DM13_SYUKKA", "M29_TANTO"}
+                                                   "R12_SEIQ", "R13_KAISYU_YOTEI", "R14_URINYUKNMAE", "R31_SOUKO_HIN", "DM13_SYUKKA", "M29_TANTO",
+                                                   "D21_HTU_HD", "D22_HTU_BD"}
     Private m_cn As Com01
 
     <SetUp>
@@ -142,6 +143,68 @@ Public Class SalesDataTests
         Assert.That(CInt(One("SELECT COUNT(*) FROM R11_URINYUKN WHERE KAISYA_CD = @P1")), [Is].EqualTo(0))
         Assert.That(CInt(One("SELECT COUNT(*) FROM R31_SOUKO_HIN WHERE KAISYA_CD = @P1")), [Is].EqualTo(0))
         Assert.That(CInt(One("SELECT COUNT(*) FROM DR11_URI_HD_LOG WHERE KAISYA_CD = @P1")), [Is].EqualTo(3), "history of add, change, delete")
+    End Sub
+
+    <Test>
+    Public Sub Sale_Update_DeletedLineLeavesTheStockApprovalTotal()
+        ' 担当者の未承認上限 500: 300 + 400 では在庫に数えず、300 の行を消すと 400 で数える
+        m_cn.RunSql("UPDATE M29_TANTO SET URI_NOT_APPROVAL_FL = 1, URI_NOT_APPROVAL_KIN = 500 WHERE KAISYA_CD = @P1", 0, C_KAI)
+        gunyURI_APPROVAL_DENPYO = genmSiyoKbn.SiyoOff
+        Dim cls As New CLS_D11_Uri(m_cn)
+        Dim hd As New CLS_D11_Uri.gtypUriHd
+        hd.Initialize()
+        hd.KAISYA_CD = C_KAI
+        hd.DEN_YMD = "20240405"
+        hd.SEQSK_CD = "T1"
+        hd.TOKSK_CD = "T1"
+        hd.TAN_CD = "0001"
+        hd.APPROVAL_FL = genmApprovalFl.Request
+        hd.Bd.Add(Line(1, 3))
+        hd.Bd.Add(Line(2, 4))
+        Dim msg As String = "", wrn As String = ""
+        Assert.That(cls.InsertOneDenpyo(hd, C_MNT, True, msg, wrn), [Is].EqualTo(0), msg)
+        Assert.That(CDec(One("SELECT SUM(SUR) FROM R31_SOUKO_HIN WHERE KAISYA_CD = @P1")), [Is].EqualTo(0D), "700 is over the limit")
+        Dim rd As New CLS_D11_Uri.gtypUriHd
+        Assert.That(cls.GetOneDenpyo(hd.DATA_NO, rd, msg, False), [Is].EqualTo(0), msg)
+        Dim d1 = rd.Bd(0)
+        d1.KousinSiji = CLS_D11_Uri.enmKouSiji.Del
+        rd.Bd(0) = d1
+        Assert.That(cls.UpdateOneDenpyo(rd, C_MNT, True, msg), [Is].EqualTo(0), msg)
+        Assert.That(CDec(One("SELECT SUM(SUR) FROM R31_SOUKO_HIN WHERE KAISYA_CD = @P1")), [Is].EqualTo(-4D))
+    End Sub
+
+    <Test>
+    Public Sub Sale_OfLinesOfTwoOrders_ReadsEachLinesOwnOrderRelay()
+        ' 受注 5 と 6 の各 1 行目に、別々の仕入先への発注
+        For Each o As Object() In {New Object() {5, 301, "S5"}, New Object() {6, 302, "S6"}}
+            m_cn.RunSql("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, CNTER) VALUES (@P1, @P2, @P2, 0)", 0, C_KAI, o(0))
+            m_cn.RunSql("INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, JYU_NO, SUR) VALUES (@P1, @P2, 1, @P2, 3)", 0, C_KAI, o(0))
+            m_cn.RunSql("INSERT INTO D21_HTU_HD (KAISYA_CD, HDATA_NO, JDATA_NO, SIRSK_CD) VALUES (@P1, @P2, @P3, @P4)", 0, C_KAI, o(1), o(0), o(2))
+            m_cn.RunSql("INSERT INTO D22_HTU_BD (KAISYA_CD, HDATA_NO, HMEI_SEQ, JDATA_NO, JMEI_SEQ) VALUES (@P1, @P2, 1, @P3, 1)", 0, C_KAI, o(1), o(0))
+        Next
+        Dim cls As New CLS_D11_Uri(m_cn)
+        Dim hd As New CLS_D11_Uri.gtypUriHd
+        hd.Initialize()
+        hd.KAISYA_CD = C_KAI
+        hd.DEN_YMD = "20240405"
+        hd.SEQSK_CD = "T1"
+        hd.TOKSK_CD = "T1"
+        hd.TAN_CD = "0001"
+        hd.JDATA_NO = 5
+        hd.JYU_NO = "5"
+        For Each j As Integer In {5, 6}
+            Dim b = Line(j - 4, 1)
+            b.JDATA_NO = j
+            b.JYU_NO = CStr(j)
+            b.JMEI_SEQ = 1
+            hd.Bd.Add(b)
+        Next
+        Dim msg As String = "", wrn As String = ""
+        Assert.That(cls.InsertOneDenpyo(hd, C_MNT, True, msg, wrn), [Is].EqualTo(0), msg)
+        Dim rd As New CLS_D11_Uri.gtypUriHd
+        Assert.That(cls.GetOneDenpyo(hd.DATA_NO, rd, msg, False), [Is].EqualTo(0), msg)
+        Assert.That(rd.Bd.Select(Function(b) b.SIRSK_CD), [Is].EqualTo({"S5", "S6"}))
+        Assert.That(rd.Bd.Select(Function(b) b.JyuRelayHtuMeiCnt), [Is].EqualTo({1, 1}))
     End Sub
 
     <Test>
