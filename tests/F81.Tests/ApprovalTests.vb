@@ -49,6 +49,7 @@ Public Class ApprovalTests
         gunyURI_APPROVAL_DENPYO = genmSiyoKbn.SiyoOn
         gunyHTU_APPROVAL_DENPYO = genmSiyoKbn.SiyoOn
         gunySIR_APPROVAL_DENPYO = genmSiyoKbn.SiyoOn
+        gunyINP_MIN_YMD = ""
         gunySMTP_SERVER = "localhost"
         gunyMAIL_PORT = s_smtp.Port
         gunyMAIL_SECURITY = genmMailSecurity.TLS
@@ -246,6 +247,23 @@ Public Class ApprovalTests
         End Using
         Assert.That(Mails().Single.Subject, [Is].EqualTo("売上の承認"))
         Assert.That(Rows("SELECT APPROVAL_FL, APPROVER_CD, KEIJO_FL FROM D11_URI_HD WHERE KAISYA_CD = @P1"), [Is].EqualTo({"4|A1|1"}))
+    End Sub
+
+    <Test>
+    Public Sub Sale_ApproveAll_OneSlipBeforeTheInputDate_SavesNone_AndSaysWhy()
+        Const T As String = "'2024-07-05 09:00:00'"
+        Exec("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, TAN_CD, APPROVAL_FL, KEIJO_FL, GENKAKE_FL, DEN_FL, CHG_YMD, TRK_YMD, MNT_YMD) VALUES " &
+             "('T81', 2, 2, '2024/06/28', 'C1', '一号商店', 'S1', 1, 0, 2, 0, " & T & ", " & T & ", " & T & ")")
+        Exec("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, KIN, ZEIOFF, GEN_ZEIOFF, CHG_YMD, TRK_YMD, MNT_YMD) VALUES ('T81', 2, 1, 1, 40000, 40000, 20000, " & T & ", " & T & ", " & T & ")")
+        gunyINP_MIN_YMD = "2024/07/01"
+        Using f = OpenAndSearch("uri"), dlg As New ModalCatcher
+            Click(f, "btnAllApproval")
+            Assert.That(Listed(f), [Is].EqualTo({"4|承認|宛先 無|営業 三郎|申請中|2|4", "4|承認|宛先 無|営業 三郎|申請中|1|4"}))
+            Click(f, "btnF5")
+            Assert.That(dlg.Messages, [Is].EqualTo({"設定した内容で承認状況を更新しますがよろしいですか？", "伝票日付には、入力可能年月日自(2024/07/01)以降の日付のみ指定可能です。"}))
+            Assert.That(Listed(f).Length, [Is].EqualTo(2), "the list stays for another try")
+        End Using
+        Assert.That(Rows("SELECT DATA_NO, APPROVAL_FL, KEIJO_FL FROM D11_URI_HD WHERE KAISYA_CD = @P1 ORDER BY DATA_NO"), [Is].EqualTo({"1|1|0", "2|1|0"}))
     End Sub
 
     <Test>
