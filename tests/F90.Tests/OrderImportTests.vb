@@ -109,11 +109,12 @@ Public Class OrderImportTests
 
     ''' <summary>A cart line RECORD_NO C_PRE+PI_Rec of quote C_PRE+PI_Mit ordered on PI_HtuYmd (yyyyMMdd).</summary>
     Private Shared Sub Cart(ByVal PI_Rec As String, ByVal PI_Mit As String, ByVal PI_Toksk As String, ByVal PI_HtuYmd As String,
-                            ByVal PI_Hin As String, ByVal PI_Sur As Decimal, ByVal PI_Tanka As Decimal, Optional ByVal PI_State As Integer = 2)
+                            ByVal PI_Hin As String, ByVal PI_Sur As Decimal, ByVal PI_Tanka As Decimal, Optional ByVal PI_State As Integer = 2,
+                            Optional ByVal PI_Kibou As String = "2099/12/31")
         Ins("App_CartList", "RECORD_NO", C_PRE & PI_Rec, "MIT_NO", C_PRE & PI_Mit, "STATE", PI_State, "TOKSK_CD", PI_Toksk,
             "MIT_YMD", PI_HtuYmd, "HTU_YMD", PI_HtuYmd, "USER_NAME", "web", "USER_MAIL", "web@example.jp", "HIN_CD", PI_Hin,
             "OUTHIN_NM", PI_Hin & "品", "OUTHIN_NM2", "", "SUR", PI_Sur, "TANI_NM", "個", "TANKA", PI_Tanka, "KIN", PI_Sur * PI_Tanka,
-            "TANI_JUR", 0, "KIBOU_NOUKI_YMD", "2099/12/31")
+            "TANI_JUR", 0, "KIBOU_NOUKI_YMD", PI_Kibou)
     End Sub
 
     ''' <summary>RECORD_NO (without the prefix) = STATE of the company's carts.</summary>
@@ -304,6 +305,16 @@ Public Class OrderImportTests
         Assert.That(CInt(Rows("SELECT DATA_NO FROM C05_SAIBAN WHERE KAISYA_CD = @P1", C_KAI)(0)(0)), [Is].EqualTo(0))
         Assert.That(Carts(), [Is].EqualTo({"R1=2", "R2=2"}))
         Assert.That(Sheet(f).RowCount, [Is].EqualTo(2))
+    End Sub
+
+    <Test>
+    Public Sub Import_CartWithoutADeliveryWish_MakesTheOrder()
+        Cart("R1", "Q1", "C1", Date.Today.ToString("yyyyMMdd"), "H1", 1, 1000, PI_Kibou:="")
+        Dim f As OrderImportForm = Open()
+        Search(f)
+
+        Assert.That(Import(f)(0), Does.StartWith("1件の受注伝票を作成しました"))
+        Assert.That(CStr(Rows("SELECT B_KIBOU_NOUKI_YMD FROM D07_JYU_BD WHERE KAISYA_CD = @P1 AND JMEI_SEQ = 1", C_KAI)(0)(0)), [Is].EqualTo(""))
     End Sub
 
     <Test>
