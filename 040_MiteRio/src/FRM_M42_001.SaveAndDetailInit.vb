@@ -77,6 +77,7 @@ Partial Public Class FRM_M42_001
                             'コード
                             '===============================================================
                             typWriteData.CD = .Cells(introwCnt, enmCol.Cd).Text
+                            typWriteData.JIGYOU_CD = .Cells(introwCnt, enmCol.JigyouCd).Text
 
                             '===============================================================
                             '追加モード、更新モードの場合、更新データ写し込み
@@ -85,7 +86,8 @@ Partial Public Class FRM_M42_001
                                 typWriteData.KousinSiji = MstDef.defKousin.Upd Then
 
                                 ' Only add and update rows copy the fields below; a delete row
-                                ' carries just the code, which is all FncDelete takes.
+                                ' carries just the code (all FncDelete takes) and the office code
+                                ' for its log line.
                                 typWriteData.NM1 = .Cells(introwCnt, enmCol.Nm1).Text
                                 typWriteData.NM2 = .Cells(introwCnt, enmCol.Nm2).Text
 
