@@ -369,6 +369,24 @@ Public Class SupplierMasterTests
     End Sub
 
     <Test>
+    Public Sub List_F5KeepsTheFormDisabledUntilTheUpdateIsDone()
+        Sup("T4001", "一番目")
+        Start()
+        ListT4()
+        TypeCell(0, FRM_M42_001.enmCol.Nm2, "変更後")
+        m_frm.btnF5.PerformClick()
+        Assert.That(m_frm.Enabled, [Is].False, "no second F5 while the update runs")
+        Dim t As Date = Now.AddSeconds(30)
+        While m_frm.bgWorkerKousin.IsBusy AndAlso Now < t
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Pump()
+        Assert.That(m_frm.Enabled, [Is].True)
+        Assert.That(Col("T4001", "SIRSK_NM2"), [Is].EqualTo("変更後"))
+    End Sub
+
+    <Test>
     Public Sub List_AForeignRowWithoutPerPaymentClosingAsksFirst_ANewRowWithAUsedCodeIsRefused()
         Sup("T4001", "一番目")
         Start()
