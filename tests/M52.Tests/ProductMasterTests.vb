@@ -310,6 +310,21 @@ Public Class ProductMasterTests
     End Sub
 
     <Test>
+    Public Sub List_ADeletedRowIsLoggedWithItsOffice()
+        AddProduct("TM52W", "消す")
+        m_cn.RunSql("UPDATE M52_HIN SET JIGYOU_CD = '01' WHERE KAISYA_CD = @P1 AND HIN_CD = 'TM52W'", 0, gstrKaiCd)
+        m_cn.RunSql("DELETE FROM C16_OPERATION_LOG WHERE KAISYA_CD = @P1 AND TANID = 'T52' AND NAIYOU LIKE '%TM52W'", 0, gstrKaiCd)
+        Start()
+        ShowList("TM52")
+        Sheet.Cells(ListRow("TM52W"), 2).Value = True          ' 削除 checked
+        Press(5)
+        Assert.That(Messages, [Is].Empty)
+        Assert.That(Hin("TM52W", "HIN_NM"), [Is].Null)
+        Assert.That(Count("SELECT COUNT(*) FROM C16_OPERATION_LOG WHERE KAISYA_CD = @P1 AND TANID = 'T52' AND NAIYOU = @P2",
+                          gstrKaiCd, "削除, 事業所コード: 01, 商品コード: TM52W"), [Is].EqualTo(1))
+    End Sub
+
+    <Test>
     Public Sub F9_DeletesTheShownProduct()
         AddProduct("TM52F", "削除する")
         Start()
@@ -421,6 +436,18 @@ Public Class ProductMasterTests
         Assert.That(m_frm.picHinGazo.Image, [Is].Not.SameAs(m_frm.picHinGazo.ErrorImage))
         Press(5)
         Assert.That(Hin("TM52L", "GAZO_PATH"), [Is].EqualTo(img2))
+    End Sub
+
+    <Test>
+    Public Sub Image_AFileThatIsNoImage_TheProductStillOpens()
+        Dim txt As String = Path.Combine(m_tmp, "tm52v.png")
+        File.WriteAllText(txt, "no image")
+        AddProduct("TM52V", "画像でない", 0, "", txt)
+        m_cn.RunSql("UPDATE M52_HIN SET HGEN_TNK_NUKI = 45 WHERE KAISYA_CD = @P1 AND HIN_CD = 'TM52V'", 0, gstrKaiCd)
+        Start()
+        EnterCode("TM52V")
+        Assert.That(m_frm.lblMode.Text, [Is].EqualTo("修正"))
+        Assert.That(m_frm.txtHgenTnkNuki.Value, [Is].EqualTo(45D), "the prices after the image are loaded")
     End Sub
 #End Region
 
