@@ -137,6 +137,27 @@ Public Class BalanceListTests
         Assert.That(Rows(dt, "SIR", "SHA"), [Is].EqualTo(New String() {"S3|仕入三|30000|0|0|30000", "|＊　テスト計　＊|30000|0|0|30000"}))
     End Sub
 
+    <Test>
+    Public Sub LS32_UnusedSupplierAllZero_KeepsAnotherTerminalsRowsForIt()
+        SeedSuppliers()
+        Exec("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, SIYO_KBN) VALUES ('TL', 'S4', '仕入四', 'S4', 'A2', 0)")
+        Exec("INSERT INTO M64_SIHSK_ZAN (KAISYA_CD, SIHSK_CD, ST_KAZN_YMD, ST_MAZN_KIN) VALUES ('TL', 'S4', '2024/03/31', 0)")
+        Exec("INSERT INTO WLS32_MAESHA_2 (TANID, KAISYA_CD, SIRSK_CD, ZEN_ZAN, KON_ZAN) VALUES ('T2', 'TL', 'S4', 5000, 5000)")
+        With MDL_LS32_Main.m_Joken
+            .Initialize()
+            .KikanFr = "2024/04/01"
+            .KikanTo = "2024/04/30"
+            .Jogai_Hassei0 = False
+            .Jogai_All0 = False
+        End With
+        Dim dt As DataTable = Nothing
+        Dim msg As String = ""
+        Assert.That(RunLS32(dt, msg), [Is].EqualTo(0), msg)
+        Dim ds As New DataSet
+        m_cn.ExecuteAdapter("SELECT COUNT(*) FROM WLS32_MAESHA_2 WHERE TANID = 'T2' AND KAISYA_CD = 'TL'", ds, "")
+        Assert.That(CInt(ds.Tables(0).Rows(0)(0)), [Is].EqualTo(1))
+    End Sub
+
     <Test, Apartment(Threading.ApartmentState.STA)>
     Public Sub LS32_ReversedPeriod_GivesTheFormsMessage()
         Using f As New FRM_LS32_001, dlg As New ModalCatcher
@@ -193,6 +214,28 @@ Public Class BalanceListTests
         Dim msg As String = ""
         Assert.That(RunLU32(dt, msg), [Is].EqualTo(0), msg)
         Assert.That(Rows(dt, "URI", "NYK"), [Is].EqualTo(New String() {"C3|自社|20000|-11000|0|9000", "|＊　テスト計　＊|20000|-11000|0|9000"}))
+    End Sub
+
+    <Test>
+    Public Sub LU32_UnusedCustomerAllZero_KeepsAnotherTerminalsRowsForIt()
+        SeedCustomers()
+        Exec("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_RM, SEQSK_CD, TOKSK_BNR_CD1, TOKSK_SYUBETU, SIYO_KBN) VALUES ('TL', 'C4', '得意四', 'C4', '01', 0, 0)")
+        Exec("INSERT INTO M63_SEQSK_ZAN (KAISYA_CD, SEQSK_CD, ST_URZN_YMD, ST_MAZN_KIN) VALUES ('TL', 'C4', '2024/03/31', 0)")
+        Exec("INSERT INTO WLU32_MAEURI_2 (TANID, KAISYA_CD, TOKSK_CD, ZEN_ZAN, KON_ZAN) VALUES ('T2', 'TL', 'C4', 5000, 5000)")
+        With MDL_LU32_Main.m_Joken
+            .Initialize()
+            .Jisya = MDL_LU32_001.JisyaSyuturyoku.Ari
+            .KikanFr = "2024/04/01"
+            .KikanTo = "2024/04/30"
+            .Jogai_Hassei0 = False
+            .Jogai_All0 = False
+        End With
+        Dim dt As DataTable = Nothing
+        Dim msg As String = ""
+        Assert.That(RunLU32(dt, msg), [Is].EqualTo(0), msg)
+        Dim ds As New DataSet
+        m_cn.ExecuteAdapter("SELECT COUNT(*) FROM WLU32_MAEURI_2 WHERE TANID = 'T2' AND KAISYA_CD = 'TL'", ds, "")
+        Assert.That(CInt(ds.Tables(0).Rows(0)(0)), [Is].EqualTo(1))
     End Sub
 
     <Test>
