@@ -139,4 +139,26 @@ Public Class OrderDataTests
         Assert.That(cls.DeleteOneDenpyo(rd, C_MNT, True, msg), [Is].EqualTo(CInt(Com01Def.Com01Err.Inv)), "deleted elsewhere")
     End Sub
 
+    <Test>
+    Public Sub Order_Update_SavesALinesChangedRemark()
+        Dim cls As New CLS_D06_Jyu(m_cn)
+        Dim hd As New CLS_D06_Jyu.gtypJyuHd
+        hd.Initialize()
+        hd.KAISYA_CD = C_KAI
+        hd.DEN_YMD = "20240401"
+        hd.Bd.Add(Line(1, "H1", 1))
+        Dim msg As String = "", wrn As String = ""
+        Assert.That(cls.InsertOneDenpyo(hd, C_MNT, True, msg, wrn), [Is].EqualTo(0), msg)
+        Dim rd As New CLS_D06_Jyu.gtypJyuHd
+        Assert.That(cls.GetOneDenpyo(hd.JDATA_NO, rd, msg, False), [Is].EqualTo(0), msg)
+        Dim u1 = rd.Bd(0)
+        u1.BIKOU = "午前中着"
+        u1.KousinSiji = CLS_D06_Jyu.enmKouSiji.Upd
+        rd.Bd(0) = u1
+        Assert.That(cls.UpdateOneDenpyo(rd, C_MNT, True, msg), [Is].EqualTo(0), msg)
+        Dim rd2 As New CLS_D06_Jyu.gtypJyuHd
+        Assert.That(cls.GetOneDenpyo(hd.JDATA_NO, rd2, msg, False), [Is].EqualTo(0), msg)
+        Assert.That(rd2.Bd(0).BIKOU, [Is].EqualTo("午前中着"))
+    End Sub
+
 End Class
