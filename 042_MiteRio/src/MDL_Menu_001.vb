@@ -717,7 +717,12 @@ Public Module MDL_Menu_001
 
 
             '処理が成功の場合コミットを行う
-            gcnnMain.Commit()
+            enErr = gcnnMain.Commit()
+            If enErr Then
+                PO_ErrMsg = "トランザクションの確定に失敗しました。"
+                intRtn = -255
+                Exit Try
+            End If
             chvTran = False
 
             ' Keeps 15 as the result; only an untouched -255 becomes 0.

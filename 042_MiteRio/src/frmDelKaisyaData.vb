@@ -69,7 +69,11 @@ Public Class frmDelKaisyaData
                 Return -255
             End If
         Next
-        gcnnMain.Commit()
+        If gcnnMain.Commit() <> Com01Def.Com01Err.Ok Then
+            gcnnMain.RollBack()
+            PO_ErrMsg = "トランザクションの確定に失敗しました。"
+            Return -255
+        End If
         Return 0
     End Function
 
