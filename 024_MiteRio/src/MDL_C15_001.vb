@@ -401,7 +401,10 @@ Module MDL_C15_001
             Next
 
             'トランザクションのコミット
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "トランザクションの確定に失敗しました。"
+                Exit Try
+            End If
             ' Clearing the flag after commit keeps Finally from rolling back.
             blnTran = False
 
