@@ -330,7 +330,10 @@ Module OrderImport
             End If
 
             '-- トランザクション終了
-            gcnnMain.Commit()
+            If gcnnMain.Commit() <> 0 Then
+                PO_ErrMsg = "トランザクションの確定に失敗しました。"
+                Exit Try
+            End If
             ' This is cleared right after Commit so that Finally does not roll back. The warning
             ' log is written after the commit, so failing to write it does not undo the import.
             bln_BeginTrance = False
