@@ -11,7 +11,7 @@ Public Class CodeChangeTests
 
     Private Const C_KAI As String = "T7"
     Private Const C_KAI_OTHER As String = "T8"
-    Private Const C_TOKSK As Integer = 0, C_HIN As Integer = 2, C_TAN As Integer = 8, C_HIN_BNR2 As Integer = 21
+    Private Const C_TOKSK As Integer = 0, C_HIN As Integer = 2, C_CHOKUSO As Integer = 4, C_TAN As Integer = 8, C_HIN_BNR2 As Integer = 21
 
     Private ReadOnly m_dir As String = TestContext.CurrentContext.TestDirectory
     Private m_File As String
@@ -162,6 +162,17 @@ Public Class CodeChangeTests
             Assert.That(Where("P02", cols), [Does].Not.Match("=[^1]"))
             Assert.That(Where("P01", cols), [Does].Not.Match("=[1-9]"))
             Assert.That(Rireki(f).Single, [Does].EndWith("|商品コードを[P01]から[P02]に変更|ボールペン 黒"))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub DirectDeliveryPlace_RenamedInTheMasterAndSlips_HistoryNamesBothParts()
+        Ins("M34_CHOKUSOSAKI", "CHOKUSO_CD", "K01", "CHOKUSO_NM1", "若葉倉庫", "CHOKUSO_NM2", "東棟")
+        Ins("D21_HTU_HD", "HDATA_NO", 1, "CHOKUSO_CD", "K01")
+        Using f = Open()
+            Assert.That(Run(f, C_CHOKUSO, {"K01" & vbTab & "K02"}).Last, [Is].EqualTo("直送先コードを 1 件変更しました"))
+            Assert.That(Where("K02", "M34_CHOKUSOSAKI.CHOKUSO_CD", "D21_HTU_HD.CHOKUSO_CD"), [Is].EqualTo("M34_CHOKUSOSAKI.CHOKUSO_CD=1,D21_HTU_HD.CHOKUSO_CD=1"))
+            Assert.That(Rireki(f).Single, [Does].EndWith("|直送先コードを[K01]から[K02]に変更|若葉倉庫 東棟"))
         End Using
     End Sub
 
