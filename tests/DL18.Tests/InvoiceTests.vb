@@ -267,6 +267,20 @@ Public Class InvoiceTests
     End Sub
 
     <Test>
+    Public Sub Print_DepositGroupTotal_ShowsEachPartysTaxAsItsOwnTaxSettingSays()
+        m_cn.RunSql("UPDATE M32_TOKSK SET TAX_PROC_FL = 2 WHERE KAISYA_CD = @P1 AND TOKSK_CD = 'G2'", 0, C_KAI)
+        Search()
+        SelectOnly("G1", "G2")
+        m_frm.chkGokeiSeiqsyo.Checked = True
+        m_frm.chkInsatuOn_Hikae.Checked = False
+        Assert.That(Print(), [Is].Empty)
+        Using wb As New XLWorkbook(Printed("請求書").Single)
+            Dim ws As IXLWorksheet = wb.Worksheet("合計請求書")
+            Assert.That({Text(ws, 12, "H"), Text(ws, 15, "H")}, [Is].EqualTo({"200", "(300)"}))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub Print_ThirtiethLineStartsTheNextPageWithItsHeading()
         Dim lines As New List(Of Object())
         For i As Integer = 1 To 32
