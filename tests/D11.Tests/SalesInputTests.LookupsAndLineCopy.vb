@@ -135,6 +135,24 @@ Partial Public Class SalesInputTests
     End Sub
 
     <Test>
+    Public Sub UnitPriceLookup_OnAnEmptyPrice_SetsThePickedPrice()
+        Start()
+        TypeEnter("txtTokskCd", "000001")
+        TypeCell(0, 5, "100001")
+        Dim info As SpdComm2.gtypSpdInfo = Ctl(Of SpdComm2.gtypSpdInfo)("m_SpdInfo")
+        CallForm("ShowEditor", info.Fld(17).Dan, info.Fld(17).Retu, True, False)
+        Dim ed As Object = Fld("txtEditorNum")
+        ed.Value = Nothing
+        WithDialog(Of FRM_FK08)(Function(dlg)
+                                    dlg.dgvTnk.CurrentCell = dlg.dgvTnk.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "標準売上単価").Cells(0)
+                                    dlg.btnOK.PerformClick()
+                                    Return True
+                                End Function, Sub() CallForm("txtEditorNum_KeyDown", ed, New KeyEventArgs(Keys.F4)))
+        Assert.That(m_msg.Messages, [Is].Empty)
+        Assert.That(CDec(Cell(0, 17)), [Is].EqualTo(2500D))
+    End Sub
+
+    <Test>
     Public Sub LastPurchasePrice_IsTheLatestPriceUpdatingPurchaseUpToTheCostDate()
         Try
             ' 同じ年の原価基準日の前 (100) と後 (300) の仕入、単価を更新しない値引 (200)
