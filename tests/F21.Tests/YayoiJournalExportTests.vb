@@ -259,6 +259,17 @@ Public Class YayoiJournalExportTests
     End Sub
 
     <Test>
+    Public Sub SummaryWithAQuote_StaysInItsField()
+        Uri(1001, "2024/04/05", "T001", 0, 1, MNT1, "510", 10000)
+        m_cn.RunSql("UPDATE D11_URI_HD SET TEKI_NM1 = @P2 WHERE KAISYA_CD = @P1 AND DATA_NO = 1001", 0, C_KAI, "5""型")
+        CurrentSummaryField = YayoiJournalExport.genmTekiyou.TekiNm
+
+        Dim strErr As String = ""
+        Assert.That(Run(strErr), [Is].EqualTo(0), strErr)
+        Assert.That(File.ReadAllLines(m_File, Encoding.GetEncoding(932))(1), Does.Contain(",""5""""型"","))
+    End Sub
+
+    <Test>
     Public Sub RedBlack_SlipChangedAfterTransfer_ReversesTheTransferredVersion_AndWritesTheNewOne()
         gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari
         UriLog(1001, "2024/04/05", 1, 1, 2, MNT1, 10000)        '転記した版
