@@ -661,7 +661,7 @@ Public Class FRM_MR32_001
             ' the previous record's caption in place.
             If lblLogFl.Text = "変更" Then
                 ' The Sub row is matched by CNTER = NEW_CNTER, and only the first match is used.
-                ' With no match SRows stays Nothing and the 変更後 cells are not rewritten for this
+                ' With no match SRows stays Nothing and the 変更後 cells are shown blank for this
                 ' record.
                 Dim sdr() As DataRow = m_dtSub.Select("CNTER = " & CType(MRows("NEW_CNTER"), Integer))   'サブ件数取得SQL
                 If sdr.Length > 0 Then
@@ -726,6 +726,10 @@ Public Class FRM_MR32_001
                         spd1_Sheet1.Cells(i, enmCol.AftVal).BackColor = Color.White
                         spd1_Sheet1.Cells(i, enmCol.AftVal).ForeColor = Color.Black
                     End If
+                Else
+                    spd1_Sheet1.Cells(i, enmCol.AftVal).Text = ""
+                    spd1_Sheet1.Cells(i, enmCol.AftVal).BackColor = Color.White
+                    spd1_Sheet1.Cells(i, enmCol.AftVal).ForeColor = Color.Black
                 End If
                 ' A 変更前 value that differs from the state the previous entry left is coloured
                 ' blue. Per the on-screen legend in Label1, that marks a field updated from
@@ -751,7 +755,7 @@ Public Class FRM_MR32_001
             lblCounter.Text = String.Format("{0,3}", m_rowIdx + 1) & "/" & String.Format("{0,3}", m_dtMain.Rows.Count)
 
             '最終更新者と最終更新時刻
-            If CType(MRows("LOG_FL"), Integer) = MstDef.defLogFl.UpdBefore Then  '区分 1:変更
+            If CType(MRows("LOG_FL"), Integer) = MstDef.defLogFl.UpdBefore AndAlso SRows IsNot Nothing Then  '区分 1:変更
                 lblInpman.Text = SRows("INP_NM").ToString
                 ' The invariant culture keeps the "/" and ":" separators fixed regardless of the
                 ' user's regional settings.
