@@ -224,6 +224,20 @@ Public Class HistoryTests
     End Sub
 
     <Test>
+    Public Sub MR32_UpdateWithoutItsAfterRow_ShowsTheAfterColumnBlank()
+        SaveCustomer()
+        Sql("DELETE FROM MR32_TOKSK_LOG WHERE KAISYA_CD = '0001' AND TOKSK_CD = 'MRT1' AND LOG_FL = 2 AND CNTER = 1")
+        Using f = Open(New FRM_MR32_001, "MR32"), dlg As New ModalCatcher
+            Hyoji(f, "MRT1")
+            Ctl(Of Button)(f, "btnPrev").PerformClick()
+            Assert.That(dlg.Messages, [Is].Empty)
+            Assert.That(Counter(f), [Is].EqualTo("  2/  3"))
+            Assert.That(CellOf(f, "TELNO", 3).Text, [Is].Empty)
+            Assert.That(Ctl(Of Label)(f, "lblInpman").Text, [Is].EqualTo("販売 太郎"))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub MR42_UpdateWithoutItsAfterRow_ShowsTheAfterColumnBlank()
         Dim cls As New CLS_M42_Sirsk(gcnnMain)
         Dim msg As String = ""
