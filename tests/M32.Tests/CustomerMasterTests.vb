@@ -350,6 +350,15 @@ Public Class CustomerMasterTests
     End Sub
 
     <Test>
+    Public Sub Detail_ShowsMidTermAndFinalClosingOnThe28th()
+        Exec("UPDATE M32_TOKSK SET CHUKET_MD = '0928', CHUKET_KAISYU_CD = '01', HONKET_MD = '0328', HONKET_KAISYU_CD = '01' WHERE KAISYA_CD = @P1 AND TOKSK_CD = 'P001'")
+        Start()
+        TypeCode("P001")
+        Assert.That(Ctl(Of Control)("cboChuketM").Text & Ctl(Of Control)("cboChuketD").Text & " " & Ctl(Of Control)("cboHonketM").Text & Ctl(Of Control)("cboHonketD").Text,
+                    [Is].EqualTo("0928 0328"))
+    End Sub
+
+    <Test>
     Public Sub Detail_F11CopiesUnderANewCode_F9Deletes()
         Start()
         TypeCode("A001")
