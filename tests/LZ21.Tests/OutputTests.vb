@@ -47,6 +47,18 @@ Public Class OutputTests
     End Sub
 
     <Test>
+    Public Sub F10_ByTheSixthCategory_TitlesTheColumnsWithItsName()
+        OpenForm()
+        Ctl(Of Ctl_ColorCheck)(m_Form, "chkPreview").Checked = False
+        Search("2024/07/01", "2024/07/31", 5)
+        PressKey(Keys.F10)
+        Using wb As New XLWorkbook(Directory.GetFiles(Path.Combine(m_Dir, "out"), "*.xlsx").Single())
+            Dim ws As IXLWorksheet = wb.Worksheet(1)
+            Assert.That({ws.Cell("A8").GetString(), ws.Cell("B8").GetString()}, [Is].EqualTo({gstrHIN_BNR6 & "ｺｰﾄﾞ", gstrHIN_BNR6 & "名"}))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub F10_PrintsTheTotalRowsRates_AsTheScreenComputesThem()
         OpenForm()
         Ctl(Of Ctl_ColorCheck)(m_Form, "chkPreview").Checked = False
