@@ -174,6 +174,24 @@ Public Class LZ11Tests
     End Sub
 
     <Test>
+    Public Sub F10_InKanaOrder_TitlesEverySheetsCodeColumnWithKana()
+        File.WriteAllLines(Path.Combine(m_Dir, "Printers.ini"), {"[Printers]", "事務所=out"})
+        m_SavedPrinters = PrinterSpool.SettingFile
+        PrinterSpool.SettingFile = Path.Combine(m_Dir, "Printers.ini")
+        PrinterSpool.Reload()
+        OpenForm()
+        Ctl(Of Ctl_ColorCheck)(m_Form, "chkPreview").Checked = False
+        Ctl(Of Ctl_GcColorCombo)(m_Form, "cboHinNarabi").SelectedIndex = 1
+        Search("2024/07/01", "2024/07/31", 1)
+        PressKey(m_Form, Keys.F10)
+        Using wb As New XLWorkbook(Directory.GetFiles(Path.Combine(m_Dir, "out"), "*.xlsx").Single())
+            ' 倉庫ごとの改ページ (47 行) の後の見出しも商品カナ
+            Dim ws As IXLWorksheet = wb.Worksheet("商品在庫一覧表")
+            Assert.That({ws.Cell("A8").GetString(), ws.Cell("A55").GetString()}, [Is].EqualTo({"商品カナ", "商品カナ"}))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub F11_SavesTheWorkbookWhereTheUserChose()
         OpenForm()
         Search("2024/07/01", "2024/07/31")
