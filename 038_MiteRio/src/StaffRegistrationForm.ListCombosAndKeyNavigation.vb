@@ -185,10 +185,10 @@ Partial Public Class StaffRegistrationForm
                 Case 11 '承認設定項目(見積)
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_NOTSET, "0")
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_CHANGE, "1")
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 33).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 37).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 34).Text <> "" Then proxyCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 38).Text <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 33).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 37).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 34).Text.Trim <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 38).Text.Trim <> "" Then proxyCount += 1
                     ' With no approver, the summary item is not added even if proxy cells are
                     ' filled, so only values 0 and 1 can be preselected. Exit Select skips just
                     ' the summary; the preselection below still runs.
@@ -198,40 +198,40 @@ Partial Public Class StaffRegistrationForm
                 Case 13 '承認設定項目(受注)
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_NOTSET, "0")
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_CHANGE, "1")
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 43).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 47).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 44).Text <> "" Then proxyCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 48).Text <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 43).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 47).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 44).Text.Trim <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 48).Text.Trim <> "" Then proxyCount += 1
                     If approverCount = 0 Then Exit Select
                     strMsg = "承認者：" & approverCount & "名　代理承認者：" & proxyCount & "名"
                     cboItiranCombo.AddList(strMsg, "2")
                 Case 15 '承認設定項目(売上)
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_NOTSET, "0")
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_CHANGE, "1")
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 53).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 57).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 54).Text <> "" Then proxyCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 58).Text <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 53).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 57).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 54).Text.Trim <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 58).Text.Trim <> "" Then proxyCount += 1
                     If approverCount = 0 Then Exit Select
                     strMsg = "承認者：" & approverCount & "名　代理承認者：" & proxyCount & "名"
                     cboItiranCombo.AddList(strMsg, "2")
                 Case 17 '承認設定項目(発注)
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_NOTSET, "0")
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_CHANGE, "1")
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 63).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 67).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 64).Text <> "" Then proxyCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 68).Text <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 63).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 67).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 64).Text.Trim <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 68).Text.Trim <> "" Then proxyCount += 1
                     If approverCount = 0 Then Exit Select
                     strMsg = "承認者：" & approverCount & "名　代理承認者：" & proxyCount & "名"
                     cboItiranCombo.AddList(strMsg, "2")
                 Case 19 '承認設定項目(仕入)
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_NOTSET, "0")
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_CHANGE, "1")
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 73).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 77).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 74).Text <> "" Then proxyCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 78).Text <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 73).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 77).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 74).Text.Trim <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 78).Text.Trim <> "" Then proxyCount += 1
                     If approverCount = 0 Then Exit Select
                     strMsg = "承認者：" & approverCount & "名　代理承認者：" & proxyCount & "名"
                     cboItiranCombo.AddList(strMsg, "2")
