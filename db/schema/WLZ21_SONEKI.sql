@@ -1,6 +1,6 @@
 -- 商品損益ワーク (LZ21): one row a terminal, company, warehouse and stocked product; balances and last purchase.
 -- TRK_YMD / MNT_YMD are text: the program inserts the server time as a literal through SELECT DISTINCT.
--- The figures take NULL: the program sets them from subqueries for every row of the terminal, another company's too.
+-- The figures take NULL: the program sets them from subqueries, which can find no row.
 CREATE TABLE WLZ21_SONEKI (
     TANID VARCHAR(10) NOT NULL DEFAULT '',
     KAISYA_CD VARCHAR(10) NOT NULL DEFAULT '',
