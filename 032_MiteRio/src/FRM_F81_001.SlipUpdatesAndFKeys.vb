@@ -105,8 +105,10 @@ Partial Public Class FRM_F81_001
                     ' the screen for these the same as for Ok.
                     If intProcRet = -150 OrElse intProcRet = -100 Then
                         m_JikkouResult.Result = enmJikkouResult.Warikomi
+                        Exit Try
                     ElseIf intProcRet <> 0 Then
                         m_JikkouResult.Result = enmJikkouResult.Err
+                        Exit Try
                     Else
                         m_JikkouResult.Result = enmJikkouResult.Ok
                     End If
@@ -296,8 +298,10 @@ Partial Public Class FRM_F81_001
 
                     If intProcRet = -150 OrElse intProcRet = -100 Then
                         m_JikkouResult.Result = enmJikkouResult.Warikomi
+                        Exit Try
                     ElseIf intProcRet <> 0 Then
                         m_JikkouResult.Result = enmJikkouResult.Err
+                        Exit Try
                     Else
                         m_JikkouResult.Result = enmJikkouResult.Ok
                     End If
@@ -413,8 +417,10 @@ Partial Public Class FRM_F81_001
 
                     If intProcRet = -150 OrElse intProcRet = -100 Then
                         m_JikkouResult.Result = enmJikkouResult.Warikomi
+                        Exit Try
                     ElseIf intProcRet <> 0 Then
                         m_JikkouResult.Result = enmJikkouResult.Err
+                        Exit Try
                     Else
                         m_JikkouResult.Result = enmJikkouResult.Ok
                     End If
@@ -603,8 +609,10 @@ Partial Public Class FRM_F81_001
 
                     If intProcRet = -150 OrElse intProcRet = -100 Then
                         m_JikkouResult.Result = enmJikkouResult.Warikomi
+                        Exit Try
                     ElseIf intProcRet <> 0 Then
                         m_JikkouResult.Result = enmJikkouResult.Err
+                        Exit Try
                     Else
                         m_JikkouResult.Result = enmJikkouResult.Ok
                     End If

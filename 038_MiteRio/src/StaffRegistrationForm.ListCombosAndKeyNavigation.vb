@@ -56,17 +56,17 @@ Partial Public Class StaffRegistrationForm
                 lblSetumei.Text = "【登録担当者】このデータを登録した担当者のコードです"
             Case 28
                 lblSetumei.Text = "【更新回数】更新された回数です"
-            ' Help text uses the even columns 10 to 18, while the approval combo cases in
-            ' SetItiranCboListTanto use the odd columns 11 to 19.
-            Case 10
+            ' Help text uses the odd columns 11 to 19, matching the approval combo cases in
+            ' SetItiranCboListTanto.
+            Case 11
                 lblSetumei.Text = "【見積承認設定】承認者を設定します。設定する場合はリストの「変更、確認」を選択してください"
-            Case 12
+            Case 13
                 lblSetumei.Text = "【受注承認設定】承認者を設定します。設定する場合はリストの「変更、確認」を選択してください"
-            Case 14
+            Case 15
                 lblSetumei.Text = "【売上承認設定】承認者を設定します。設定する場合はリストの「変更、確認」を選択してください"
-            Case 16
+            Case 17
                 lblSetumei.Text = "【発注承認設定】承認者を設定します。設定する場合はリストの「変更、確認」を選択してください"
-            Case 18
+            Case 19
                 lblSetumei.Text = "【仕入承認設定】承認者を設定します。設定する場合はリストの「変更、確認」を選択してください"
 
             Case Else
@@ -185,10 +185,10 @@ Partial Public Class StaffRegistrationForm
                 Case 11 '承認設定項目(見積)
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_NOTSET, "0")
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_CHANGE, "1")
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 33).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 37).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 34).Text <> "" Then proxyCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 38).Text <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 33).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 37).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 34).Text.Trim <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 38).Text.Trim <> "" Then proxyCount += 1
                     ' With no approver, the summary item is not added even if proxy cells are
                     ' filled, so only values 0 and 1 can be preselected. Exit Select skips just
                     ' the summary; the preselection below still runs.
@@ -198,40 +198,40 @@ Partial Public Class StaffRegistrationForm
                 Case 13 '承認設定項目(受注)
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_NOTSET, "0")
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_CHANGE, "1")
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 43).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 47).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 44).Text <> "" Then proxyCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 48).Text <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 43).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 47).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 44).Text.Trim <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 48).Text.Trim <> "" Then proxyCount += 1
                     If approverCount = 0 Then Exit Select
                     strMsg = "承認者：" & approverCount & "名　代理承認者：" & proxyCount & "名"
                     cboItiranCombo.AddList(strMsg, "2")
                 Case 15 '承認設定項目(売上)
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_NOTSET, "0")
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_CHANGE, "1")
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 53).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 57).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 54).Text <> "" Then proxyCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 58).Text <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 53).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 57).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 54).Text.Trim <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 58).Text.Trim <> "" Then proxyCount += 1
                     If approverCount = 0 Then Exit Select
                     strMsg = "承認者：" & approverCount & "名　代理承認者：" & proxyCount & "名"
                     cboItiranCombo.AddList(strMsg, "2")
                 Case 17 '承認設定項目(発注)
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_NOTSET, "0")
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_CHANGE, "1")
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 63).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 67).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 64).Text <> "" Then proxyCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 68).Text <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 63).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 67).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 64).Text.Trim <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 68).Text.Trim <> "" Then proxyCount += 1
                     If approverCount = 0 Then Exit Select
                     strMsg = "承認者：" & approverCount & "名　代理承認者：" & proxyCount & "名"
                     cboItiranCombo.AddList(strMsg, "2")
                 Case 19 '承認設定項目(仕入)
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_NOTSET, "0")
                     cboItiranCombo.AddList(C_APPROVAL_COMBO_CHANGE, "1")
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 73).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 77).Text <> "" Then approverCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 74).Text <> "" Then proxyCount += 1
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 78).Text <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 73).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 77).Text.Trim <> "" Then approverCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 74).Text.Trim <> "" Then proxyCount += 1
+                    If spdMaster.ActiveSheet.Cells(m_curRow, 78).Text.Trim <> "" Then proxyCount += 1
                     If approverCount = 0 Then Exit Select
                     strMsg = "承認者：" & approverCount & "名　代理承認者：" & proxyCount & "名"
                     cboItiranCombo.AddList(strMsg, "2")

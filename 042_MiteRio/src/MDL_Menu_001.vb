@@ -400,9 +400,13 @@ Public Module MDL_Menu_001
                 End Select
             Loop
 
-            ' blnTrans is cleared right after Commit, so the Finally block rolls back only after
-            ' an earlier exit.
-            gcnnMain.Commit()
+            ' blnTrans is cleared only after a good Commit, so the Finally block rolls back after
+            ' an earlier exit or a failed commit.
+            enErr = gcnnMain.Commit()
+            If enErr Then
+                PO_ErrMsg = "トランザクションの確定に失敗しました。"
+                Exit Try
+            End If
             blnTrans = False
 
             intRtn = 0
@@ -541,7 +545,11 @@ Public Module MDL_Menu_001
                 End Select
             Loop
 
-            gcnnMain.Commit()
+            enErr = gcnnMain.Commit()
+            If enErr Then
+                PO_ErrMsg = "トランザクションの確定に失敗しました。"
+                Exit Try
+            End If
             blnTrans = False
 
             intRtn = 0
@@ -709,7 +717,12 @@ Public Module MDL_Menu_001
 
 
             '処理が成功の場合コミットを行う
-            gcnnMain.Commit()
+            enErr = gcnnMain.Commit()
+            If enErr Then
+                PO_ErrMsg = "トランザクションの確定に失敗しました。"
+                intRtn = -255
+                Exit Try
+            End If
             chvTran = False
 
             ' Keeps 15 as the result; only an untouched -255 becomes 0.
