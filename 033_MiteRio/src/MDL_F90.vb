@@ -312,10 +312,10 @@ Module ImportQuery
                 If .HtuYmdTo <> "" Then
                     strSQL.AppendLine("CL.HTU_YMD <= '" & Replace(.HtuYmdTo, "'", "''") & "' AND ")
                 End If
-                If .MitNoAimam <> "" Then
+                If .MitNoAimai <> "" Then
                     ' This is a contains match. Only quotes are escaped, so % or _ in the input
                     ' still act as wildcards.
-                    strSQL.AppendLine("CL.MIT_NO LIKE  '%" & Replace(.MitNoAimam, "'", "''") & "%' AND ")
+                    strSQL.AppendLine("CL.MIT_NO LIKE  '%" & Replace(.MitNoAimai, "'", "''") & "%' AND ")
                 End If
             End With
             ' Only lines still in the Torikomi state that have both a quote number and a record
@@ -352,13 +352,13 @@ PROC_EXIT:
         Dim TokskCdTo As String
         Dim HtuYmdFrom As String
         Dim HtuYmdTo As String
-        Dim MitNoAimam As String
+        Dim MitNoAimai As String
         Public Sub Initialize()
             TokskCdFrom = ""
             TokskCdTo = ""
             HtuYmdFrom = ""
             HtuYmdTo = ""
-            MitNoAimam = ""
+            MitNoAimai = ""
         End Sub
     End Structure
 

@@ -1510,7 +1510,7 @@ Public Class OrderImportForm
             ImportQuery.m_Joken.TokskCdTo = Trim(txtTokskCdTo.Text)
             ImportQuery.m_Joken.HtuYmdFrom = Com06.Com06_99toDD(Trim(txtHtuYmdFrom.Text))
             ImportQuery.m_Joken.HtuYmdTo = Com06.Com06_99toDD(Trim(txtHtuYmdTo.Text))
-            ImportQuery.m_Joken.MitNoAimam = Trim(txtMitNoAimai.Text)
+            ImportQuery.m_Joken.MitNoAimai = Trim(txtMitNoAimai.Text)
 
             MDL_F90_Main.m_frmSyori.SetBarValue(2, 0, 0)
 
