@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports System.Text
 Imports FKDef.Agcm101
-Imports ExceedReport
+Imports AdvanceSoftware.VBReport8
 
 
 Module MDL_LZ12_001
