@@ -419,7 +419,7 @@ Module OrderImport
             ' when its rows sit together after sorting.
             Dim drw_ImpData_Sort() As DataRow = _
                 m_ds_ImpJyu.Tables(0).Select(Nothing, "TOKSK_CD ASC,HTU_YMD ASC,MIT_NO ASC,RECORD_NO ASC ")
-            Dim sSirNo_Mae As String = ""
+            Dim sMitNo_Mae As String = ""
 
             '-- ソート後の取込データのコピーを作成
             dt_ImpData = m_ds_ImpJyu.Tables(0).Clone()
@@ -429,9 +429,9 @@ Module OrderImport
                 dt_ImpData.ImportRow(drw_ImpData_One)
 
                 '-- 件数カウントアップ（受注）
-                If sSirNo_Mae <> drw_ImpData_One("MIT_NO").ToString Then
+                If sMitNo_Mae <> drw_ImpData_One("MIT_NO").ToString Then
                     m_SyoriCnt.ReadCnt += 1
-                    sSirNo_Mae = drw_ImpData_One("MIT_NO").ToString
+                    sMitNo_Mae = drw_ImpData_One("MIT_NO").ToString
                 End If
             Next
 

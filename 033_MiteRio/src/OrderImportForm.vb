@@ -706,10 +706,10 @@ Public Class OrderImportForm
     ''' <remarks>列の幅、行の高さ設定変更時に設定する</remarks>
     Private Sub ResizeEditor()
         'エディタの表示設定
-        Dim PO_Rect As System.Drawing.Rectangle
-        PO_Rect = SpdComm.GetCellRectangle(Me.spdMain, Me.spdMain.ActiveSheet, m_curRow, m_curCol)
+        Dim rectCell As System.Drawing.Rectangle
+        rectCell = SpdComm.GetCellRectangle(Me.spdMain, Me.spdMain.ActiveSheet, m_curRow, m_curCol)
 
-        With PO_Rect
+        With rectCell
             ' A left or top of zero or less is taken to mean the cell is scrolled out of view,
             ' and the editor is hidden. When the cell returns, m_curEditor is Nothing and
             ' ShowEditor rebuilds it.
@@ -820,10 +820,10 @@ Public Class OrderImportForm
             With spdMain.ActiveSheet
                 'スプレッドのセルに入力内容を反映する
                 If TypeOf m_curEditor Is GcComboBox Then
-                    Dim iTmpEditor As GcComboBox = CType(m_curEditor, GcComboBox)
+                    Dim cboEditor As GcComboBox = CType(m_curEditor, GcComboBox)
                     ' The column to the left of Processing holds the action code. The change
                     ' is written only when the chosen item's Tag differs from that code.
-                    If .Cells(m_curRow, m_curCol - 1).Text <> CType(iTmpEditor.SelectedItem.Tag, String) Then
+                    If .Cells(m_curRow, m_curCol - 1).Text <> CType(cboEditor.SelectedItem.Tag, String) Then
                         '同一見積№の行すべてに反映する
                         strMitNoFll = .Cells(m_curRow, enmCol.MitNoFll).Text
                         ' The scan starts at the current row and runs to the end of the grid.
@@ -833,7 +833,7 @@ Public Class OrderImportForm
                         For idx As Integer = m_curRow To .RowCount - 1
                             If .Cells(idx, enmCol.MitNoFll).Text = strMitNoFll Then
                                 .Cells(idx, m_curCol).Text = Trim(m_curEditor.Text)
-                                .Cells(idx, m_curCol - 1).Text = CType(iTmpEditor.SelectedItem.Tag, String)
+                                .Cells(idx, m_curCol - 1).Text = CType(cboEditor.SelectedItem.Tag, String)
                             End If
                         Next
                     End If
@@ -1972,7 +1972,7 @@ Public Class OrderImportForm
         End If
     End Sub
 
-    Private Sub txtSirskCdFrom_Validated(sender As Object, e As EventArgs) Handles txtTokskCdFrom.Validated
+    Private Sub txtTokskCdFrom_Validated(sender As Object, e As EventArgs) Handles txtTokskCdFrom.Validated
         txtTokskCdFrom.CdCheck()
         If lblTokskRmFrom.Text = "" Then
             txtTokskCdFrom.Text = ""
