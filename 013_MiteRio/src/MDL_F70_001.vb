@@ -73,8 +73,8 @@ Module MDL_F70_001
 			Dim wkTable As String
 			Dim wkTableJpn As String
 			Dim wkCol As String
-			Dim wkColInpman As String
-			Dim wkTanNm As String
+			Dim wkColKaisya As String
+			Dim wkNm As String
 			For i As Integer = 0 To m_ChgList.Count - 1
 				'旧コードチェック
 				wkChk = FK02_Search_Toksk(m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll, "", 0, 0)
@@ -85,7 +85,7 @@ Module MDL_F70_001
 				If wkChk = 0 Then
 					' The name comes from the old record's lookup and is written into the history
 					' entry for this pair.
-					wkTanNm = gusrFK02_Toksk.TOKSK_NM1.Trim & " " & gusrFK02_Toksk.TOKSK_NM2.Trim
+					wkNm = gusrFK02_Toksk.TOKSK_NM1.Trim & " " & gusrFK02_Toksk.TOKSK_NM2.Trim
 				ElseIf wkChk = 15 Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
@@ -125,7 +125,7 @@ Module MDL_F70_001
 				For j As Integer = 0 To 39
 					' This is reset on every pass, so only case 36 filters on the UserKaisyaCd
 					' company column and every other table filters on KAISYA_CD.
-					wkColInpman = "KAISYA_CD"
+					wkColKaisya = "KAISYA_CD"
 					Select Case j
 						Case 0
 							wkTable = "M32_TOKSK"
@@ -275,7 +275,7 @@ Module MDL_F70_001
 							wkTable = "ApplicationUsers"
 							wkTableJpn = "ユーザマスタ(BtoB)"
 							wkCol = "UserTokskCd"
-							wkColInpman = "UserKaisyaCd"
+							wkColKaisya = "UserKaisyaCd"
 						Case 37
 							wkTable = "App_CartList"
 							wkTableJpn = "カートリスト(BtoB)"
@@ -285,20 +285,20 @@ Module MDL_F70_001
 					End Select
 
 					'ロック
-					retCCL = LockRec(wkTable, wkTableJpn, wkCol, m_ChgList(i).OldCd, PO_ErrMsg, "", wkColInpman)
+					retCCL = LockRec(wkTable, wkTableJpn, wkCol, m_ChgList(i).OldCd, PO_ErrMsg, "", wkColKaisya)
 					If retCCL < 0 Then
 						Return retCCL
 					End If
 
 					'変更
-					retCCL = ChangeRec(wkTable, wkTableJpn, wkCol, m_ChgList(i).NewCd, m_ChgList(i).OldCd, PO_ErrMsg, "", wkColInpman)
+					retCCL = ChangeRec(wkTable, wkTableJpn, wkCol, m_ChgList(i).NewCd, m_ChgList(i).OldCd, PO_ErrMsg, "", wkColKaisya)
 					If retCCL < 0 Then
 						Return retCCL
 					End If
 				Next
 
 				'履歴追加
-				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "得意先コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkTanNm, "")
+				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "得意先コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkNm, "")
 				If retCCL < 0 Then
 					PO_ErrMsg = "運用設定マスタへの履歴の書き込みに失敗" & PO_ErrMsg
 					Return -255
@@ -342,12 +342,12 @@ Module MDL_F70_001
 			Dim wkTable As String
 			Dim wkTableJpn As String
 			Dim wkCol As String
-			Dim wkTanNm As String
+			Dim wkNm As String
 			For i As Integer = 0 To m_ChgList.Count - 1
 				'旧コードチェック
 				wkChk = FK02_Search_Sirsk(m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll, "", 0, 0)
 				If wkChk = 0 Then
-					wkTanNm = gusrFK02_Sirsk.SIRSK_NM1.Trim & " " & gusrFK02_Sirsk.SIRSK_NM2.Trim
+					wkNm = gusrFK02_Sirsk.SIRSK_NM1.Trim & " " & gusrFK02_Sirsk.SIRSK_NM2.Trim
 				ElseIf wkChk = 15 Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
@@ -534,7 +534,7 @@ Module MDL_F70_001
 				Next
 
 				'履歴追加
-				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "仕入先コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkTanNm, "")
+				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "仕入先コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkNm, "")
 				If retCCL < 0 Then
 					PO_ErrMsg = "運用設定マスタへの履歴の書き込みに失敗" & PO_ErrMsg
 					Return -255
@@ -576,12 +576,12 @@ Module MDL_F70_001
 			Dim wkTable As String
 			Dim wkTableJpn As String
 			Dim wkCol As String
-			Dim wkTanNm As String
+			Dim wkNm As String
 			For i As Integer = 0 To m_ChgList.Count - 1
 				'旧コードチェック
 				wkChk = FK02_Search_Hin(m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0)
 				If wkChk = 0 Then
-					wkTanNm = gusrFK02_Hin.HIN_NM.Trim & " " & gusrFK02_Hin.HIN_NM2.Trim
+					wkNm = gusrFK02_Hin.HIN_NM.Trim & " " & gusrFK02_Hin.HIN_NM2.Trim
 				ElseIf wkChk = 15 Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
@@ -754,7 +754,7 @@ Module MDL_F70_001
 				Next
 
 				'履歴追加
-				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "商品コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkTanNm, "")
+				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "商品コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkNm, "")
 				If retCCL < 0 Then
 					PO_ErrMsg = "運用設定マスタへの履歴の書き込みに失敗" & PO_ErrMsg
 					Return -255
@@ -795,12 +795,12 @@ Module MDL_F70_001
 			Dim wkTable As String
 			Dim wkTableJpn As String
 			Dim wkCol As String
-			Dim wkTanNm As String
+			Dim wkNm As String
 			For i As Integer = 0 To m_ChgList.Count - 1
 				'旧コードチェック
 				wkChk = FK02_Search_Nounyusaki("", m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll, "")
 				If wkChk = 0 Then
-					wkTanNm = gusrFK02_Nounyu.NOUNYU_NM1.Trim & " " & gusrFK02_Nounyu.NOUNYU_NM2.Trim
+					wkNm = gusrFK02_Nounyu.NOUNYU_NM1.Trim & " " & gusrFK02_Nounyu.NOUNYU_NM2.Trim
 				ElseIf wkChk = 15 Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
@@ -864,7 +864,7 @@ Module MDL_F70_001
 				Next
 
 				'履歴追加
-				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "納入先コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkTanNm, "")
+				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "納入先コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkNm, "")
 				If retCCL < 0 Then
 					PO_ErrMsg = "運用設定マスタへの履歴の書き込みに失敗" & PO_ErrMsg
 					Return -255
@@ -906,12 +906,12 @@ Module MDL_F70_001
 			Dim wkTable As String
 			Dim wkTableJpn As String
 			Dim wkCol As String
-			Dim wkTanNm As String
+			Dim wkNm As String
 			For i As Integer = 0 To m_ChgList.Count - 1
 				'旧コードチェック
 				wkChk = FK02_Search_Chokuso("", m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll, "")
 				If wkChk = 0 Then
-					wkTanNm = gusrFK02_Chokuso.CHOKUSO_NM1.Trim & " " & gusrFK02_Chokuso.CHOKUSO_NM2.Trim
+					wkNm = gusrFK02_Chokuso.CHOKUSO_NM1.Trim & " " & gusrFK02_Chokuso.CHOKUSO_NM2.Trim
 				ElseIf wkChk = 15 Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
@@ -971,7 +971,7 @@ Module MDL_F70_001
 				Next
 
 				'履歴追加
-				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "直送先コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkTanNm, "")
+				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "直送先コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkNm, "")
 				If retCCL < 0 Then
 					PO_ErrMsg = "運用設定マスタへの履歴の書き込みに失敗" & PO_ErrMsg
 					Return -255
@@ -1013,12 +1013,12 @@ Module MDL_F70_001
 			Dim wkTable As String
 			Dim wkTableJpn As String
 			Dim wkCol As String
-			Dim wkTanNm As String
+			Dim wkNm As String
 			For i As Integer = 0 To m_ChgList.Count - 1
 				'旧コードチェック
 				wkChk = FK02_Search_Souko(m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll, "")
 				If wkChk = 0 Then
-					wkTanNm = gusrFK02_Souko.SOUKO_NM.Trim
+					wkNm = gusrFK02_Souko.SOUKO_NM.Trim
 				ElseIf wkChk = 15 Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
@@ -1156,7 +1156,7 @@ Module MDL_F70_001
 				Next
 
 				'履歴追加
-				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "倉庫コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkTanNm, "")
+				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "倉庫コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkNm, "")
 				If retCCL < 0 Then
 					PO_ErrMsg = "運用設定マスタへの履歴の書き込みに失敗" & PO_ErrMsg
 					Return -255
@@ -1198,12 +1198,12 @@ Module MDL_F70_001
 			Dim wkTable As String
 			Dim wkTableJpn As String
 			Dim wkCol As String
-			Dim wkTanNm As String
+			Dim wkNm As String
 			For i As Integer = 0 To m_ChgList.Count - 1
 				'旧コードチェック
 				wkChk = FK02_Search_Jigyou(m_ChgList(i).OldCd, False)
 				If wkChk = 0 Then
-					wkTanNm = gusrFK02_Jigyou.JIGYOU_NM.Trim
+					wkNm = gusrFK02_Jigyou.JIGYOU_NM.Trim
 				ElseIf wkChk = 15 Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
@@ -1383,7 +1383,7 @@ Module MDL_F70_001
 				Next
 
 				'履歴追加
-				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "事業所コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkTanNm, "")
+				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "事業所コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkNm, "")
 				If retCCL < 0 Then
 					PO_ErrMsg = "運用設定マスタへの履歴の書き込みに失敗" & PO_ErrMsg
 					Return -255
@@ -1425,12 +1425,12 @@ Module MDL_F70_001
 			Dim wkTable As String
 			Dim wkTableJpn As String
 			Dim wkCol As String
-			Dim wkTanNm As String
+			Dim wkNm As String
 			For i As Integer = 0 To m_ChgList.Count - 1
 				'旧コードチェック
 				wkChk = FK02_Search_Buka(m_ChgList(i).OldCd, False, "")
 				If wkChk = 0 Then
-					wkTanNm = gusrFK02_Buka.BUKA_NM.Trim
+					wkNm = gusrFK02_Buka.BUKA_NM.Trim
 				ElseIf wkChk = 15 Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
@@ -1550,7 +1550,7 @@ Module MDL_F70_001
 				Next
 
 				'履歴追加
-				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "部課コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkTanNm, "")
+				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "部課コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkNm, "")
 				If retCCL < 0 Then
 					PO_ErrMsg = "運用設定マスタへの履歴の書き込みに失敗" & PO_ErrMsg
 					Return -255
@@ -1591,12 +1591,12 @@ Module MDL_F70_001
 			Dim wkTable As String
 			Dim wkTableJpn As String
 			Dim wkCol As String
-			Dim wkTanNm As String
+			Dim wkNm As String
 			For i As Integer = 0 To m_ChgList.Count - 1
 				'旧コードチェック
 				wkChk = FK02_Search_Tanto(m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll, "", "")
 				If wkChk = 0 Then
-					wkTanNm = gusrFK02_Tanto.TAN_NM.Trim
+					wkNm = gusrFK02_Tanto.TAN_NM.Trim
 				ElseIf wkChk = 15 Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
@@ -1764,7 +1764,7 @@ Module MDL_F70_001
 				End If
 
 				'履歴追加
-				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "担当者コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkTanNm, "")
+				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "担当者コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkNm, "")
 				If retCCL < 0 Then
 					PO_ErrMsg = "運用設定マスタへの履歴の書き込みに失敗" & PO_ErrMsg
 					Return -255
@@ -1806,12 +1806,12 @@ Module MDL_F70_001
 			Dim wkTable As String
 			Dim wkTableJpn As String
 			Dim wkCol As String
-			Dim wkTanNm As String
+			Dim wkNm As String
 			For i As Integer = 0 To m_ChgList.Count - 1
 				'旧コードチェック
 				wkChk = FK02_Search_Koza(m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll)
 				If wkChk = 0 Then
-					wkTanNm = gusrFK02_Koza.KOZA_NM.Trim
+					wkNm = gusrFK02_Koza.KOZA_NM.Trim
 				ElseIf wkChk = 15 Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
@@ -1887,7 +1887,7 @@ Module MDL_F70_001
 				Next
 
 				'履歴追加
-				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "口座コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkTanNm, "")
+				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "口座コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkNm, "")
 				If retCCL < 0 Then
 					PO_ErrMsg = "運用設定マスタへの履歴の書き込みに失敗" & PO_ErrMsg
 					Return -255
@@ -1930,14 +1930,14 @@ Module MDL_F70_001
 			Dim wkTable As String
 			Dim wkTableJpn As String
 			Dim wkCol As String
-			Dim wkTanNm As String
+			Dim wkNm As String
 			Dim wkOtherCond As String
 
 			For i As Integer = 0 To m_ChgList.Count - 1
 				'旧コードチェック
 				wkChk = FK02_Search_TokskBnr(PI_Kbn, m_ChgList(i).OldCd, False)
 				If wkChk = 0 Then
-					wkTanNm = gusrFK02_TokskBnr.BNR_NM.Trim
+					wkNm = gusrFK02_TokskBnr.BNR_NM.Trim
 				ElseIf wkChk = 15 Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
@@ -1996,7 +1996,7 @@ Module MDL_F70_001
 				Next
 
 				'履歴追加
-				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "得意先分類コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkTanNm, "")
+				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "得意先分類コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkNm, "")
 				If retCCL < 0 Then
 					PO_ErrMsg = "運用設定マスタへの履歴の書き込みに失敗" & PO_ErrMsg
 					Return -255
@@ -2039,14 +2039,14 @@ Module MDL_F70_001
 			Dim wkTable As String
 			Dim wkTableJpn As String
 			Dim wkCol As String
-			Dim wkTanNm As String
+			Dim wkNm As String
 			Dim wkOtherCond As String
 
 			For i As Integer = 0 To m_ChgList.Count - 1
 				'旧コードチェック
 				wkChk = FK02_Search_SirskBnr(PI_Kbn, m_ChgList(i).OldCd, False)
 				If wkChk = 0 Then
-					wkTanNm = gusrFK02_SirskBnr.BNR_NM.Trim
+					wkNm = gusrFK02_SirskBnr.BNR_NM.Trim
 				ElseIf wkChk = 15 Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
@@ -2105,7 +2105,7 @@ Module MDL_F70_001
 				Next
 
 				'履歴追加
-				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "仕入先分類コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkTanNm, "")
+				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "仕入先分類コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkNm, "")
 				If retCCL < 0 Then
 					PO_ErrMsg = "運用設定マスタへの履歴の書き込みに失敗" & PO_ErrMsg
 					Return -255
@@ -2148,14 +2148,14 @@ Module MDL_F70_001
 			Dim wkTable As String
 			Dim wkTableJpn As String
 			Dim wkCol As String
-			Dim wkTanNm As String
+			Dim wkNm As String
 			Dim wkOtherCond As String
 
 			For i As Integer = 0 To m_ChgList.Count - 1
 				'旧コードチェック
 				wkChk = FK02_Search_HinBnr(PI_Kbn, m_ChgList(i).OldCd, False)
 				If wkChk = 0 Then
-					wkTanNm = gusrFK02_HinBnr.BNR_NM.Trim
+					wkNm = gusrFK02_HinBnr.BNR_NM.Trim
 				ElseIf wkChk = 15 Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
@@ -2214,7 +2214,7 @@ Module MDL_F70_001
 				Next
 
 				'履歴追加
-				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "商品分類コード" & PI_Kbn & "を[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkTanNm, "")
+				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "商品分類コード" & PI_Kbn & "を[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkNm, "")
 				If retCCL < 0 Then
 					PO_ErrMsg = "運用設定マスタへの履歴の書き込みに失敗" & PO_ErrMsg
 					Return -255
@@ -2256,12 +2256,12 @@ Module MDL_F70_001
 			Dim wkTable As String
 			Dim wkTableJpn As String
 			Dim wkCol As String
-			Dim wkTanNm As String
+			Dim wkNm As String
 			For i As Integer = 0 To m_ChgList.Count - 1
 				'旧コードチェック
 				wkChk = FK02_Search_Tiku(m_ChgList(i).OldCd, False)
 				If wkChk = 0 Then
-					wkTanNm = gusrFK02_Tiku.BNR_NM.Trim
+					wkNm = gusrFK02_Tiku.BNR_NM.Trim
 				ElseIf wkChk = 15 Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
@@ -2353,7 +2353,7 @@ Module MDL_F70_001
 				Next
 
 				'履歴追加
-				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "地区コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkTanNm, "")
+				retCCL = FK01_WriteUnyoInfo("F70", "", "コード変更履歴(" & Now.ToString("yyyy/MM/dd HH:mm:ss:fff") & ")", "地区コードを[" & m_ChgList(i).OldCd & "]から[" & m_ChgList(i).NewCd & "]に変更", PO_ErrMsg, False, False, m_chgTime & " " & m_inpmanNm, wkNm, "")
 				If retCCL < 0 Then
 					PO_ErrMsg = "運用設定マスタへの履歴の書き込みに失敗" & PO_ErrMsg
 					Return -255
@@ -2518,20 +2518,20 @@ Module MDL_F70_001
 				Case "D12_URI_BD", "D32_SIR_BD", "D42_NYUSYU_BD", "D72_NYUKN_BD", "D81_SHA_HD"
 					'支払先コードで読む場合、D81_SHA_HBのUPDATEでD81_SHA_BDが一律更新されてしまい
 					'元の値に戻せないため、SHA_HDのみ変更し、SHA_BD、SHA_HBは触らないようにした
-					Dim wkTanNm As String
+					Dim wkHdTable As String
 					Select Case PI_Table
 						Case "D12_URI_BD"
-							wkTanNm = "D11_URI_HD"
+							wkHdTable = "D11_URI_HD"
 						Case "D32_SIR_BD"
-							wkTanNm = "D31_SIR_HD"
+							wkHdTable = "D31_SIR_HD"
 						Case "D42_NYUSYU_BD"
-							wkTanNm = "D41_NYUSYU_HD"
+							wkHdTable = "D41_NYUSYU_HD"
 						Case "D72_NYUKN_BD"
-							wkTanNm = "D71_NYUKN_HD"
+							wkHdTable = "D71_NYUKN_HD"
 						Case Else
-							wkTanNm = "D81_SHA_HD"
+							wkHdTable = "D81_SHA_HD"
 					End Select
-					wkSQL = "SELECT H.CNTER FROM " & wkTanNm & " AS H WITH (UPDLOCK) "
+					wkSQL = "SELECT H.CNTER FROM " & wkHdTable & " AS H WITH (UPDLOCK) "
 					wkSQL += "INNER JOIN " & PI_Table & " AS B ON "
 					wkSQL += " B." & PI_Col & "  = '" & PI_OldCd & "' AND "
 					wkSQL += " B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' "
