@@ -203,7 +203,7 @@ Public Class OrderImportForm
                 e.Cancel = True
                 If m_curRow < 0 Then
                     'エディタ表示
-                    Call Me.ShowEditor(0, 2)
+                    Call Me.ShowEditor(0, enmCol.Syori)
                 Else
                     'エディタ表示
                     Call Me.ShowEditor(m_curRow, m_curCol)
@@ -1349,7 +1349,7 @@ Public Class OrderImportForm
 
                 If .RowCount <> 0 Then
                     '書式設定
-                    .Cells(0, 2, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
+                    .Cells(0, enmCol.Syori, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
                     ' The text style is applied across columns 2 to the end first. The numeric
                     ' styles then override it on quantity, weight, unit price and amount. In
                     ' the reverse order the text style would overwrite them.
