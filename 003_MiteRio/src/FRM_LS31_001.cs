@@ -88,7 +88,7 @@ namespace MiteRio
                             }
                         }
                     }
-                    else if (udtKei.Genkake_Fl == 1)
+                    else if (udtKei.Genkake_Fl == (int)FKDef.genmGenKakeFl.Kake)
                     {
                         if (udtKei.TaxProcFl != FKDef.genmTaxProcFl.Nasi)
                         {
@@ -102,7 +102,7 @@ namespace MiteRio
                             }
                         }
                     }
-                    else if (udtKei.Genkake_Fl == 3)
+                    else if (udtKei.Genkake_Fl == (int)FKDef.genmGenKakeFl.Mae)
                     {
                         if (udtKei.TaxProcFl != FKDef.genmTaxProcFl.Nasi)
                         {
@@ -133,7 +133,7 @@ namespace MiteRio
 
                     // Column 8 of the upper row gets the offset date only when Genkake_Fl is 1.
                     // "他" is appended when further offset dates exist.
-                    if (udtKei.Genkake_Fl == 1)
+                    if (udtKei.Genkake_Fl == (int)FKDef.genmGenKakeFl.Kake)
                     {
                         if (udtKei.ExistOtherKesiYmd == true)
                         {
@@ -185,7 +185,7 @@ namespace MiteRio
                     // fill it.
                     if (PI_AllKei == true || udtKei.DataType == "3")
                     {
-                        if (udtKei.Genkake_Fl == 1)
+                        if (udtKei.Genkake_Fl == (int)FKDef.genmGenKakeFl.Kake)
                         {
 
                             // With Shaden_Syu_Fl 2, MaeFuriShaKin keeps its sign under Zensya and
@@ -213,7 +213,7 @@ namespace MiteRio
                                 w_SheetView.Cells[intRow + 1, 9].Value = (udtKei.KaiShaKin * -1);
                             }
                         }
-                        else if (udtKei.Genkake_Fl == 3)
+                        else if (udtKei.Genkake_Fl == (int)FKDef.genmGenKakeFl.Mae)
                         {
                             w_SheetView.Cells[intRow + 1, 9].Value = udtKei.MaeShaKin;
                         }
