@@ -103,7 +103,7 @@ Public Class FRM_MR42_001
             Me.btnAfter.Enabled = False
             Me.btnPrev.Enabled = False
 
-            Me.spd1_Sheet1.SetActiveCell(0, 2)
+            Me.spd1_Sheet1.SetActiveCell(0, enmCol.MainVal)
             spd1.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
 
         Catch ex As Exception
@@ -156,13 +156,13 @@ Public Class FRM_MR42_001
                     End If
                 End If
                 If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ColWidthMain", strWk) = 0 And strWk <> "" Then
-                    spd1_Sheet1.Columns(2).Width = CInt(strWk)
+                    spd1_Sheet1.Columns(enmCol.MainVal).Width = CInt(strWk)
                 End If
                 If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ColWidthSub", strWk) = 0 And strWk <> "" Then
-                    spd1_Sheet1.Columns(3).Width = CInt(strWk)
+                    spd1_Sheet1.Columns(enmCol.AftVal).Width = CInt(strWk)
                 End If
                 If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ColWidthSetumei", strWk) = 0 And strWk <> "" Then
-                    spd1_Sheet1.Columns(4).Width = CInt(strWk)
+                    spd1_Sheet1.Columns(enmCol.Setumei).Width = CInt(strWk)
                 End If
             End If
 
@@ -193,9 +193,9 @@ Public Class FRM_MR42_001
         Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
         Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
         Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
-        Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "ColWidthMain", CStr(spd1_Sheet1.Columns(2).Width))
-        Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "ColWidthSub", CStr(spd1_Sheet1.Columns(3).Width))
-        Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "ColWidthSetumei", CStr(spd1_Sheet1.Columns(4).Width))
+        Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "ColWidthMain", CStr(spd1_Sheet1.Columns(enmCol.MainVal).Width))
+        Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "ColWidthSub", CStr(spd1_Sheet1.Columns(enmCol.AftVal).Width))
+        Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "ColWidthSetumei", CStr(spd1_Sheet1.Columns(enmCol.Setumei).Width))
 
     End Sub
 
@@ -264,7 +264,7 @@ Public Class FRM_MR42_001
                     ' The item names are copied into the row header before columns 0 and 1 are
                     ' hidden. Column 0 stays in the sheet because MoveRecord reads the field names
                     ' from it.
-                    .RowHeader.Cells(i, 0).Text = .Cells(i, 1).Text
+                    .RowHeader.Cells(i, 0).Text = .Cells(i, enmCol.FieldKm).Text
                 Next
 
                 ''''-----------------------------------------------------------
