@@ -293,7 +293,7 @@ Public Class FRM_MR32_001
                 For i As Integer = 0 To .RowCount - 1
                     ' The row header shows the item name from column 1, because columns 0 and 1
                     ' are hidden just below. The rows come from the designer, 87 in all.
-                    .RowHeader.Cells(i, 0).Text = .Cells(i, 1).Text
+                    .RowHeader.Cells(i, 0).Text = .Cells(i, enmCol.FieldKm).Text
                 Next
             End With
             spd1_Sheet1.Columns(enmCol.FieldNm).Visible = False
@@ -592,9 +592,9 @@ Public Class FRM_MR32_001
     Private Sub MoveRecord(PI_iti As enmRec)
         Dim msg As String = ""
         Try
-            Dim MRows As DataRow
-            Dim SRows As DataRow
-            Dim PrevRows As DataRow
+            Dim drMain As DataRow
+            Dim drSub As DataRow
+            Dim drPrev As DataRow
 
             'レコード移動
             Select Case PI_iti
@@ -630,9 +630,9 @@ Public Class FRM_MR32_001
             End Select
 
             'レコード表示
-            MRows = m_dtMain.Rows(m_rowIdx)
+            drMain = m_dtMain.Rows(m_rowIdx)
             '区分に応じた表示とする 0:新規 1:変更 2:削除
-            Select Case CType(MRows("LOG_FL"), Integer)
+            Select Case CType(drMain("LOG_FL"), Integer)
                 Case MstDef.defLogFl.Add
                     lblLogFl.Text = "新規"
                     lblLogFl.ForeColor = Color.Blue
@@ -655,33 +655,33 @@ Public Class FRM_MR32_001
             End Select
 
             'サブレコード取得（存在してれば）⇒変更後となる書込み内容
-            SRows = Nothing
+            drSub = Nothing
             ' Later steps test the caption set above, not LOG_FL. The captions "変更" and "削除" must
             ' stay identical to these string comparisons. A LOG_FL value matching no case leaves
             ' the previous record's caption in place.
             If lblLogFl.Text = "変更" Then
                 ' The Sub row is matched by CNTER = NEW_CNTER, and only the first match is used.
-                ' With no match SRows stays Nothing and the 変更後 cells are shown blank for this
+                ' With no match drSub stays Nothing and the 変更後 cells are shown blank for this
                 ' record.
-                Dim sdr() As DataRow = m_dtSub.Select("CNTER = " & CType(MRows("NEW_CNTER"), Integer))   'サブ件数取得SQL
+                Dim sdr() As DataRow = m_dtSub.Select("CNTER = " & CType(drMain("NEW_CNTER"), Integer))   'サブ件数取得SQL
                 If sdr.Length > 0 Then
-                    SRows = sdr(0)
+                    drSub = sdr(0)
                 End If
             End If
 
             '変更前前データのサブレコード取得（存在してれば）
-            PrevRows = Nothing
+            drPrev = Nothing
             ' Only a change or a delete is compared with the entry before it. If that entry was
             ' itself a change with a matching Sub row, its after-image replaces it, because that
             ' is the state the change left behind. Otherwise the Main row itself is the comparison
             ' base.
             If m_rowIdx <> 0 AndAlso (lblLogFl.Text = "変更" Or lblLogFl.Text = "削除") Then
-                PrevRows = m_dtMain.Rows(m_rowIdx - 1)
-                Select Case CType(PrevRows("LOG_FL"), Integer)
+                drPrev = m_dtMain.Rows(m_rowIdx - 1)
+                Select Case CType(drPrev("LOG_FL"), Integer)
                     Case MstDef.defLogFl.UpdBefore
-                        Dim sdr() As DataRow = m_dtSub.Select("CNTER = " & CType(PrevRows("NEW_CNTER"), Integer))   'サブ件数取得SQL
+                        Dim sdr() As DataRow = m_dtSub.Select("CNTER = " & CType(drPrev("NEW_CNTER"), Integer))   'サブ件数取得SQL
                         If sdr.Length > 0 Then
-                            PrevRows = sdr(0)
+                            drPrev = sdr(0)
                         End If
                     Case Else
                 End Select
@@ -693,31 +693,31 @@ Public Class FRM_MR32_001
                 ' both the Main and Sub tables, or the row lookup throws and the whole display
                 ' fails.
                 Dim itemName As String = spd1_Sheet1.Cells(i, enmCol.FieldNm).Text
-                spd1_Sheet1.Cells(i, enmCol.MainVal).Text = MRows(itemName).ToString()
+                spd1_Sheet1.Cells(i, enmCol.MainVal).Text = drMain(itemName).ToString()
                 Select Case itemName
                     Case "EIG_TNT_CD"       '営業担当者
                         ' The code is shown with its name in parentheses. The name comes from
                         ' EIG_TNT_NM or SIRSK_RM of the same row.
-                        spd1_Sheet1.Cells(i, enmCol.MainVal).Text = MRows(itemName).ToString() & " (" & MRows("EIG_TNT_NM").ToString & ")"
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).Text = drMain(itemName).ToString() & " (" & drMain("EIG_TNT_NM").ToString & ")"
                     Case "SOUSAI_SIRSK_CD"  '相殺仕入先
-                        spd1_Sheet1.Cells(i, enmCol.MainVal).Text = MRows(itemName).ToString() & " (" & MRows("SIRSK_RM").ToString & ")"
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).Text = drMain(itemName).ToString() & " (" & drMain("SIRSK_RM").ToString & ")"
                     Case Else
-                        spd1_Sheet1.Cells(i, enmCol.MainVal).Text = MRows(itemName).ToString()
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).Text = drMain(itemName).ToString()
                 End Select
 
                 'サブレコードが存在していれば変更後セットし判断⇒比較表示(変更値とは異なる値の場合の色付)
-                If SRows IsNot Nothing Then
+                If drSub IsNot Nothing Then
                     '変更後
                     Select Case itemName
                         Case "EIG_TNT_CD"       '営業担当者
-                            spd1_Sheet1.Cells(i, enmCol.AftVal).Text = SRows(itemName).ToString() & " (" & SRows("EIG_TNT_NM").ToString & ")"
+                            spd1_Sheet1.Cells(i, enmCol.AftVal).Text = drSub(itemName).ToString() & " (" & drSub("EIG_TNT_NM").ToString & ")"
                         Case "SOUSAI_SIRSK_CD"  '相殺仕入先
-                            spd1_Sheet1.Cells(i, enmCol.AftVal).Text = SRows(itemName).ToString() & " (" & SRows("SIRSK_RM").ToString & ")"
+                            spd1_Sheet1.Cells(i, enmCol.AftVal).Text = drSub(itemName).ToString() & " (" & drSub("SIRSK_RM").ToString & ")"
                         Case Else
-                            spd1_Sheet1.Cells(i, enmCol.AftVal).Text = SRows(itemName).ToString()
+                            spd1_Sheet1.Cells(i, enmCol.AftVal).Text = drSub(itemName).ToString()
                     End Select
                     '変更前後の比較で異なる色を付ける
-                    If MRows(itemName).ToString() <> SRows(itemName).ToString() Then
+                    If drMain(itemName).ToString() <> drSub(itemName).ToString() Then
                         spd1_Sheet1.Cells(i, enmCol.AftVal).BackColor = Color.MistyRose
                         spd1_Sheet1.Cells(i, enmCol.AftVal).ForeColor = Color.Red
                     Else
@@ -734,9 +734,9 @@ Public Class FRM_MR32_001
                 ' A 変更前 value that differs from the state the previous entry left is coloured
                 ' blue. Per the on-screen legend in Label1, that marks a field updated from
                 ' outside the registration screen.
-                If PrevRows IsNot Nothing Then
+                If drPrev IsNot Nothing Then
                     '変更前データと比較して異なる色を付ける
-                    If MRows(itemName).ToString() <> PrevRows(itemName).ToString() Then
+                    If drMain(itemName).ToString() <> drPrev(itemName).ToString() Then
                         spd1_Sheet1.Cells(i, enmCol.MainVal).BackColor = Color.LightCyan
                         spd1_Sheet1.Cells(i, enmCol.MainVal).ForeColor = Color.Blue
                     Else
@@ -755,14 +755,14 @@ Public Class FRM_MR32_001
             lblCounter.Text = String.Format("{0,3}", m_rowIdx + 1) & "/" & String.Format("{0,3}", m_dtMain.Rows.Count)
 
             '最終更新者と最終更新時刻
-            If CType(MRows("LOG_FL"), Integer) = MstDef.defLogFl.UpdBefore AndAlso SRows IsNot Nothing Then  '区分 1:変更
-                lblInpman.Text = SRows("INP_NM").ToString
+            If CType(drMain("LOG_FL"), Integer) = MstDef.defLogFl.UpdBefore AndAlso drSub IsNot Nothing Then  '区分 1:変更
+                lblInpman.Text = drSub("INP_NM").ToString
                 ' The invariant culture keeps the "/" and ":" separators fixed regardless of the
                 ' user's regional settings.
-                txtUpdTime.Text = CType(SRows("MNT_YMD"), DateTime).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                txtUpdTime.Text = CType(drSub("MNT_YMD"), DateTime).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
             Else
-                lblInpman.Text = MRows("INP_NM").ToString
-                txtUpdTime.Text = CType(MRows("MNT_YMD"), DateTime).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                lblInpman.Text = drMain("INP_NM").ToString
+                txtUpdTime.Text = CType(drMain("MNT_YMD"), DateTime).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
             End If
 
             'ボタン制御
