@@ -201,12 +201,12 @@ Public Class FRM_MR52_001
                 For i As Integer = 0 To .RowCount - 1
                     ' The row header takes the item name from column 1. This lets columns 0 and 1
                     ' be hidden while column 0 still serves as the field-name key.
-                    .RowHeader.Cells(i, 0).Text = .Cells(i, 1).Text
+                    .RowHeader.Cells(i, 0).Text = .Cells(i, enmCol.FieldKm).Text
                 Next
             End With
             '0・1列目非表示
-            spd1_Sheet1.Columns(0).Visible = False
-            spd1_Sheet1.Columns(1).Visible = False
+            spd1_Sheet1.Columns(enmCol.FieldNm).Visible = False
+            spd1_Sheet1.Columns(enmCol.FieldKm).Visible = False
 
             spd1_Sheet1.Columns(enmCol.Setumei).BackColor = CtlDef.lockedBackColor  'ロックされているセルは色変える
 
@@ -216,16 +216,16 @@ Public Class FRM_MR52_001
             ' hides none.
             If FK01.gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
                 For i = 0 To spd1_Sheet1.Rows.Count - 1
-                    If spd1_Sheet1.Cells(i, 0).Text = "SYOKEIHI_FL" OrElse
-                        spd1_Sheet1.Cells(i, 0).Text = "BUGYO_KARI_KMK" OrElse
-                        spd1_Sheet1.Cells(i, 0).Text = "BUGYO_KARI_HJO_FL" OrElse
-                        spd1_Sheet1.Cells(i, 0).Text = "BUGYO_KARI_HJO" OrElse
-                        spd1_Sheet1.Cells(i, 0).Text = "YAYOI_KARI_KMK" OrElse
-                        spd1_Sheet1.Cells(i, 0).Text = "YAYOI_KARI_HJO_FL" OrElse
-                        spd1_Sheet1.Cells(i, 0).Text = "YAYOI_KARI_HJO" OrElse
-                        spd1_Sheet1.Cells(i, 0).Text = "DAIJIN_KARI_KMK" OrElse
-                        spd1_Sheet1.Cells(i, 0).Text = "DAIJIN_KARI_HJO_FL" OrElse
-                        spd1_Sheet1.Cells(i, 0).Text = "DAIJIN_KARI_HJO" Then
+                    If spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "SYOKEIHI_FL" OrElse
+                        spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "BUGYO_KARI_KMK" OrElse
+                        spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "BUGYO_KARI_HJO_FL" OrElse
+                        spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "BUGYO_KARI_HJO" OrElse
+                        spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "YAYOI_KARI_KMK" OrElse
+                        spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "YAYOI_KARI_HJO_FL" OrElse
+                        spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "YAYOI_KARI_HJO" OrElse
+                        spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "DAIJIN_KARI_KMK" OrElse
+                        spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "DAIJIN_KARI_HJO_FL" OrElse
+                        spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "DAIJIN_KARI_HJO" Then
 
                         spd1_Sheet1.Rows(i).Visible = False
                     End If
@@ -234,36 +234,36 @@ Public Class FRM_MR52_001
                 Select Case (FK01.gunyKAIKEI_SOFT)
                     Case FKDef.genmKaikeiSoft.Bugyo_i
                         For i = 0 To spd1_Sheet1.Rows.Count - 1
-                            If spd1_Sheet1.Cells(i, 0).Text = "YAYOI_KARI_KMK" OrElse
-                                spd1_Sheet1.Cells(i, 0).Text = "YAYOI_KARI_HJO_FL" OrElse
-                                spd1_Sheet1.Cells(i, 0).Text = "YAYOI_KARI_HJO" OrElse
-                                spd1_Sheet1.Cells(i, 0).Text = "DAIJIN_KARI_KMK" OrElse
-                                spd1_Sheet1.Cells(i, 0).Text = "DAIJIN_KARI_HJO_FL" OrElse
-                                spd1_Sheet1.Cells(i, 0).Text = "DAIJIN_KARI_HJO" Then
+                            If spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "YAYOI_KARI_KMK" OrElse
+                                spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "YAYOI_KARI_HJO_FL" OrElse
+                                spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "YAYOI_KARI_HJO" OrElse
+                                spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "DAIJIN_KARI_KMK" OrElse
+                                spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "DAIJIN_KARI_HJO_FL" OrElse
+                                spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "DAIJIN_KARI_HJO" Then
 
                                 spd1_Sheet1.Rows(i).Visible = False
                             End If
                         Next
                     Case FKDef.genmKaikeiSoft.Yayoi
                         For i = 0 To spd1_Sheet1.Rows.Count - 1
-                            If spd1_Sheet1.Cells(i, 0).Text = "BUGYO_KARI_KMK" OrElse
-                                spd1_Sheet1.Cells(i, 0).Text = "BUGYO_KARI_HJO_FL" OrElse
-                                spd1_Sheet1.Cells(i, 0).Text = "BUGYO_KARI_HJO" OrElse
-                                spd1_Sheet1.Cells(i, 0).Text = "DAIJIN_KARI_KMK" OrElse
-                                spd1_Sheet1.Cells(i, 0).Text = "DAIJIN_KARI_HJO_FL" OrElse
-                                spd1_Sheet1.Cells(i, 0).Text = "DAIJIN_KARI_HJO" Then
+                            If spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "BUGYO_KARI_KMK" OrElse
+                                spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "BUGYO_KARI_HJO_FL" OrElse
+                                spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "BUGYO_KARI_HJO" OrElse
+                                spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "DAIJIN_KARI_KMK" OrElse
+                                spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "DAIJIN_KARI_HJO_FL" OrElse
+                                spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "DAIJIN_KARI_HJO" Then
 
                                 spd1_Sheet1.Rows(i).Visible = False
                             End If
                         Next
                     Case FKDef.genmKaikeiSoft.Daijin
                         For i = 0 To spd1_Sheet1.Rows.Count - 1
-                            If spd1_Sheet1.Cells(i, 0).Text = "BUGYO_KARI_KMK" OrElse
-                                spd1_Sheet1.Cells(i, 0).Text = "BUGYO_KARI_HJO_FL" OrElse
-                                spd1_Sheet1.Cells(i, 0).Text = "BUGYO_KARI_HJO" OrElse
-                                spd1_Sheet1.Cells(i, 0).Text = "YAYOI_KARI_KMK" OrElse
-                                spd1_Sheet1.Cells(i, 0).Text = "YAYOI_KARI_HJO_FL" OrElse
-                                spd1_Sheet1.Cells(i, 0).Text = "YAYOI_KARI_HJO" Then
+                            If spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "BUGYO_KARI_KMK" OrElse
+                                spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "BUGYO_KARI_HJO_FL" OrElse
+                                spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "BUGYO_KARI_HJO" OrElse
+                                spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "YAYOI_KARI_KMK" OrElse
+                                spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "YAYOI_KARI_HJO_FL" OrElse
+                                spd1_Sheet1.Cells(i, enmCol.FieldNm).Text = "YAYOI_KARI_HJO" Then
                                 spd1_Sheet1.Rows(i).Visible = False
                             End If
                         Next
@@ -584,7 +584,7 @@ PROC_EXIT:
             End If
 
             'スプレッドの変更前欄を前レコードの変更後欄に設定
-            Dim drMainAft As DataRow = Nothing
+            Dim drPrev As DataRow = Nothing
             ' The first record has no predecessor, so its before column is never compared.
             If m_rowIdx <> 0 Then
                 If Me.lblLogFl.Text = "変更" Or Me.lblLogFl.Text = "削除" Then
@@ -592,13 +592,13 @@ PROC_EXIT:
                     ' The before column is compared with the state the previous record left
                     ' behind. For an update that is its Sub row (after values), otherwise the Main
                     ' row itself.
-                    drMainAft = m_dtMain.Rows(m_rowIdx - 1)
+                    drPrev = m_dtMain.Rows(m_rowIdx - 1)
                     'set logfl
-                    Select Case CType(drMainAft("LOG_FL"), MstDef.defLogFl)
+                    Select Case CType(drPrev("LOG_FL"), MstDef.defLogFl)
                         Case MstDef.defLogFl.UpdBefore
-                            Dim drsSel() As DataRow = m_dtSub.Select("CNTER = " & CInt(drMainAft("NEW_CNTER")))
+                            Dim drsSel() As DataRow = m_dtSub.Select("CNTER = " & CInt(drPrev("NEW_CNTER")))
                             If drsSel.Length > 0 Then
-                                drMainAft = drsSel(0)
+                                drPrev = drsSel(0)
                             End If
                     End Select
                 End If
@@ -607,71 +607,71 @@ PROC_EXIT:
             ' Every sheet row, hidden ones too, is looked up by its column 0 name. Each name must
             ' exist as a column in Main, and in Sub for updates, or the lookup throws.
             For i As Integer = 0 To spd1_Sheet1.RowCount - 1
-                Dim strArr As String = spd1_Sheet1.Cells(i, 0).Text
+                Dim strColName As String = spd1_Sheet1.Cells(i, enmCol.FieldNm).Text
 
                 '前レコードの生成処理
-                spd1_Sheet1.Cells(i, 2).Text = drMain(strArr).ToString
+                spd1_Sheet1.Cells(i, enmCol.MainVal).Text = drMain(strColName).ToString
 
-                Select Case strArr
+                Select Case strColName
                     Case "SOUKO_CD"
                         ' Code fields show the code plus trimmed short name, e.g. code 001 with
                         ' name ABC gives "001 (ABC)". The comparisons below use only the raw code,
                         ' so a name-only difference is not highlighted.
-                        spd1_Sheet1.Cells(i, 2).Text = drMain(strArr).ToString & " (" & drMain("SOUKO_RM").ToString.Trim & ")"
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).Text = drMain(strColName).ToString & " (" & drMain("SOUKO_RM").ToString.Trim & ")"
                     Case "TOKSK_CD"
-                        spd1_Sheet1.Cells(i, 2).Text = drMain(strArr).ToString & " (" & drMain("TOKSK_RM").ToString.Trim & ")"
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).Text = drMain(strColName).ToString & " (" & drMain("TOKSK_RM").ToString.Trim & ")"
                     Case "SIRSK_CD"
-                        spd1_Sheet1.Cells(i, 2).Text = drMain(strArr).ToString & " (" & drMain("SIRSK_RM").ToString.Trim & ")"
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).Text = drMain(strColName).ToString & " (" & drMain("SIRSK_RM").ToString.Trim & ")"
                     Case Else
-                        spd1_Sheet1.Cells(i, 2).Text = drMain(strArr).ToString
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).Text = drMain(strColName).ToString
                 End Select
 
                 ' drSub is only set for updates. Without it the after column is blanked; for new
                 ' and delete records it is hidden anyway.
                 If drSub Is Nothing = False Then
                     '変更レコードの生成処理
-                    Select Case strArr
+                    Select Case strColName
                         Case "SOUKO_CD"
-                            spd1_Sheet1.Cells(i, 3).Text = drSub(strArr).ToString & " (" & drSub("SOUKO_RM").ToString.Trim & ")"
+                            spd1_Sheet1.Cells(i, enmCol.AftVal).Text = drSub(strColName).ToString & " (" & drSub("SOUKO_RM").ToString.Trim & ")"
                         Case "TOKSK_CD"
-                            spd1_Sheet1.Cells(i, 3).Text = drSub(strArr).ToString & " (" & drSub("TOKSK_RM").ToString.Trim & ")"
+                            spd1_Sheet1.Cells(i, enmCol.AftVal).Text = drSub(strColName).ToString & " (" & drSub("TOKSK_RM").ToString.Trim & ")"
                         Case "SIRSK_CD"
-                            spd1_Sheet1.Cells(i, 3).Text = drSub(strArr).ToString & " (" & drSub("SIRSK_RM").ToString.Trim & ")"
+                            spd1_Sheet1.Cells(i, enmCol.AftVal).Text = drSub(strColName).ToString & " (" & drSub("SIRSK_RM").ToString.Trim & ")"
                         Case Else
-                            spd1_Sheet1.Cells(i, 3).Text = drSub(strArr).ToString
+                            spd1_Sheet1.Cells(i, enmCol.AftVal).Text = drSub(strColName).ToString
                     End Select
                     '前レコードと変更レコードの比較処理
-                    If drMain(strArr).ToString <> drSub(strArr).ToString Then
+                    If drMain(strColName).ToString <> drSub(strColName).ToString Then
                         ' Red on pink marks a field changed by this update, matching the note in
                         ' Label1.
-                        spd1_Sheet1.Cells(i, 3).BackColor = Color.MistyRose
-                        spd1_Sheet1.Cells(i, 3).ForeColor = Color.Red
+                        spd1_Sheet1.Cells(i, enmCol.AftVal).BackColor = Color.MistyRose
+                        spd1_Sheet1.Cells(i, enmCol.AftVal).ForeColor = Color.Red
                     Else
-                        spd1_Sheet1.Cells(i, 3).BackColor = Color.White
-                        spd1_Sheet1.Cells(i, 3).ForeColor = Color.Black
+                        spd1_Sheet1.Cells(i, enmCol.AftVal).BackColor = Color.White
+                        spd1_Sheet1.Cells(i, enmCol.AftVal).ForeColor = Color.Black
                     End If
                 Else
-                    spd1_Sheet1.Cells(i, 3).Text = ""
-                    spd1_Sheet1.Cells(i, 3).BackColor = Color.White
-                    spd1_Sheet1.Cells(i, 3).ForeColor = Color.Black
+                    spd1_Sheet1.Cells(i, enmCol.AftVal).Text = ""
+                    spd1_Sheet1.Cells(i, enmCol.AftVal).BackColor = Color.White
+                    spd1_Sheet1.Cells(i, enmCol.AftVal).ForeColor = Color.Black
                 End If
 
                 ' Each cell's colour is set on every pass because cells keep the colours of the
                 ' previously shown record.
-                If drMainAft Is Nothing = False Then
+                If drPrev Is Nothing = False Then
                     '前レコードと一つ前レコードの比較処理
-                    If drMain(strArr).ToString <> drMainAft(strArr).ToString Then
+                    If drMain(strColName).ToString <> drPrev(strColName).ToString Then
                         ' Blue marks a value that differs from the state left by the previous
                         ' record.
-                        spd1_Sheet1.Cells(i, 2).BackColor = Color.LightCyan
-                        spd1_Sheet1.Cells(i, 2).ForeColor = Color.Blue
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).BackColor = Color.LightCyan
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).ForeColor = Color.Blue
                     Else
-                        spd1_Sheet1.Cells(i, 2).BackColor = Color.White
-                        spd1_Sheet1.Cells(i, 2).ForeColor = Color.Black
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).BackColor = Color.White
+                        spd1_Sheet1.Cells(i, enmCol.MainVal).ForeColor = Color.Black
                     End If
                 Else
-                    spd1_Sheet1.Cells(i, 2).BackColor = Color.White
-                    spd1_Sheet1.Cells(i, 2).ForeColor = Color.Black
+                    spd1_Sheet1.Cells(i, enmCol.MainVal).BackColor = Color.White
+                    spd1_Sheet1.Cells(i, enmCol.MainVal).ForeColor = Color.Black
                 End If
             Next
 
