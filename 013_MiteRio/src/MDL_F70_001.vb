@@ -86,7 +86,7 @@ Module MDL_F70_001
 					' The name comes from the old record's lookup and is written into the history
 					' entry for this pair.
 					wkNm = gusrFK02_Toksk.TOKSK_NM1.Trim & " " & gusrFK02_Toksk.TOKSK_NM2.Trim
-				ElseIf wkChk = 15 Then 'データ無し
+				ElseIf wkChk = Com01Def.Com01Err.Inv Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
 				Else
@@ -348,7 +348,7 @@ Module MDL_F70_001
 				wkChk = FK02_Search_Sirsk(m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll, "", 0, 0)
 				If wkChk = 0 Then
 					wkNm = gusrFK02_Sirsk.SIRSK_NM1.Trim & " " & gusrFK02_Sirsk.SIRSK_NM2.Trim
-				ElseIf wkChk = 15 Then 'データ無し
+				ElseIf wkChk = Com01Def.Com01Err.Inv Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
 				Else
@@ -582,7 +582,7 @@ Module MDL_F70_001
 				wkChk = FK02_Search_Hin(m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0)
 				If wkChk = 0 Then
 					wkNm = gusrFK02_Hin.HIN_NM.Trim & " " & gusrFK02_Hin.HIN_NM2.Trim
-				ElseIf wkChk = 15 Then 'データ無し
+				ElseIf wkChk = Com01Def.Com01Err.Inv Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
 				Else
@@ -801,7 +801,7 @@ Module MDL_F70_001
 				wkChk = FK02_Search_Nounyusaki("", m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll, "")
 				If wkChk = 0 Then
 					wkNm = gusrFK02_Nounyu.NOUNYU_NM1.Trim & " " & gusrFK02_Nounyu.NOUNYU_NM2.Trim
-				ElseIf wkChk = 15 Then 'データ無し
+				ElseIf wkChk = Com01Def.Com01Err.Inv Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
 				Else
@@ -912,7 +912,7 @@ Module MDL_F70_001
 				wkChk = FK02_Search_Chokuso("", m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll, "")
 				If wkChk = 0 Then
 					wkNm = gusrFK02_Chokuso.CHOKUSO_NM1.Trim & " " & gusrFK02_Chokuso.CHOKUSO_NM2.Trim
-				ElseIf wkChk = 15 Then 'データ無し
+				ElseIf wkChk = Com01Def.Com01Err.Inv Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
 				Else
@@ -1019,7 +1019,7 @@ Module MDL_F70_001
 				wkChk = FK02_Search_Souko(m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll, "")
 				If wkChk = 0 Then
 					wkNm = gusrFK02_Souko.SOUKO_NM.Trim
-				ElseIf wkChk = 15 Then 'データ無し
+				ElseIf wkChk = Com01Def.Com01Err.Inv Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
 				Else
@@ -1204,7 +1204,7 @@ Module MDL_F70_001
 				wkChk = FK02_Search_Jigyou(m_ChgList(i).OldCd, False)
 				If wkChk = 0 Then
 					wkNm = gusrFK02_Jigyou.JIGYOU_NM.Trim
-				ElseIf wkChk = 15 Then 'データ無し
+				ElseIf wkChk = Com01Def.Com01Err.Inv Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
 				Else
@@ -1431,7 +1431,7 @@ Module MDL_F70_001
 				wkChk = FK02_Search_Buka(m_ChgList(i).OldCd, False, "")
 				If wkChk = 0 Then
 					wkNm = gusrFK02_Buka.BUKA_NM.Trim
-				ElseIf wkChk = 15 Then 'データ無し
+				ElseIf wkChk = Com01Def.Com01Err.Inv Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
 				Else
@@ -1597,7 +1597,7 @@ Module MDL_F70_001
 				wkChk = FK02_Search_Tanto(m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll, "", "")
 				If wkChk = 0 Then
 					wkNm = gusrFK02_Tanto.TAN_NM.Trim
-				ElseIf wkChk = 15 Then 'データ無し
+				ElseIf wkChk = Com01Def.Com01Err.Inv Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
 				Else
@@ -1812,7 +1812,7 @@ Module MDL_F70_001
 				wkChk = FK02_Search_Koza(m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll)
 				If wkChk = 0 Then
 					wkNm = gusrFK02_Koza.KOZA_NM.Trim
-				ElseIf wkChk = 15 Then 'データ無し
+				ElseIf wkChk = Com01Def.Com01Err.Inv Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
 				Else
@@ -1938,7 +1938,7 @@ Module MDL_F70_001
 				wkChk = FK02_Search_TokskBnr(PI_Kbn, m_ChgList(i).OldCd, False)
 				If wkChk = 0 Then
 					wkNm = gusrFK02_TokskBnr.BNR_NM.Trim
-				ElseIf wkChk = 15 Then 'データ無し
+				ElseIf wkChk = Com01Def.Com01Err.Inv Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
 				Else
@@ -2047,7 +2047,7 @@ Module MDL_F70_001
 				wkChk = FK02_Search_SirskBnr(PI_Kbn, m_ChgList(i).OldCd, False)
 				If wkChk = 0 Then
 					wkNm = gusrFK02_SirskBnr.BNR_NM.Trim
-				ElseIf wkChk = 15 Then 'データ無し
+				ElseIf wkChk = Com01Def.Com01Err.Inv Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
 				Else
@@ -2156,7 +2156,7 @@ Module MDL_F70_001
 				wkChk = FK02_Search_HinBnr(PI_Kbn, m_ChgList(i).OldCd, False)
 				If wkChk = 0 Then
 					wkNm = gusrFK02_HinBnr.BNR_NM.Trim
-				ElseIf wkChk = 15 Then 'データ無し
+				ElseIf wkChk = Com01Def.Com01Err.Inv Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
 				Else
@@ -2262,7 +2262,7 @@ Module MDL_F70_001
 				wkChk = FK02_Search_Tiku(m_ChgList(i).OldCd, False)
 				If wkChk = 0 Then
 					wkNm = gusrFK02_Tiku.BNR_NM.Trim
-				ElseIf wkChk = 15 Then 'データ無し
+				ElseIf wkChk = Com01Def.Com01Err.Inv Then 'データ無し
 					PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
 					Return -255
 				Else
