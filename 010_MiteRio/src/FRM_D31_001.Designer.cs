@@ -11,7 +11,7 @@ namespace MiteRio
         private int ErrCheck_Add_1(ref Control PO_FocusCtl, ref string PO_ErrMsg)
         {
             int ret = -255;
-            int result_GetDenpyoLst;
+            int nRet;
             var lstDenpyo = new System.Collections.Generic.List<CLS_D31_Sir.gtypSirHd>();
             var TgtHtu = default(CLS_D21_Htu.gtypHtuHd);
             var TgtJyu = default(CLS_D06_Jyu.gtypJyuHd);
@@ -41,8 +41,8 @@ namespace MiteRio
                     m_clsSir.m_Joken.DenNo_Fr = txtDenNo.Text;
                     m_clsSir.m_Joken.DenNo_To = txtDenNo.Text;
 
-                    result_GetDenpyoLst = m_clsSir.GetDenpyoLst(ref lstDenpyo, ref PO_ErrMsg, true);
-                    if (result_GetDenpyoLst == 0)
+                    nRet = m_clsSir.GetDenpyoLst(ref lstDenpyo, ref PO_ErrMsg, true);
+                    if (nRet == 0)
                     {                // 対象データあり
 
                         // 入力された伝票Noは既に存在しています。
@@ -54,7 +54,7 @@ namespace MiteRio
                             return ret;
                         }
                     }
-                    else if (result_GetDenpyoLst != 15)
+                    else if (nRet != 15)
                     {                                                                                       // エラーあり
                         return ret;
                     }
@@ -81,9 +81,9 @@ namespace MiteRio
                         return ret;
                     }
 
-                    result_GetDenpyoLst = GetSirskStruct(txtSirskCd.Text, "", MstDef.defFindSiyoKbn.All);
+                    nRet = GetSirskStruct(txtSirskCd.Text, "", MstDef.defFindSiyoKbn.All);
 
-                    if (result_GetDenpyoLst == 0)
+                    if (nRet == 0)
                     {
                         // 仕入先の使用区分が[使用しない]に設定されている場合はエラー
                         if (m_Sirsk.SIYO_KBN == MstDef.defSiyoKbn.Off)
@@ -145,7 +145,7 @@ namespace MiteRio
                         // 仕入締切日の取得
                         ResetKjnDate(m_KjnDate.DefaultDenYmd, false, false, false);
                     }
-                    else if (result_GetDenpyoLst == 15)
+                    else if (nRet == 15)
                     {
                         PO_FocusCtl = txtSirskCd;
                         PO_ErrMsg = "入力された仕入先コードは存在しません。";
@@ -160,11 +160,11 @@ namespace MiteRio
                     // 受注伝票の取得
                     if (m_Target.JDATA_NO != 0)
                     {
-                        result_GetDenpyoLst = m_clsJyu.GetOneDenpyo(m_Target.JDATA_NO, ref TgtJyu, ref PO_ErrMsg, false);
-                        if (result_GetDenpyoLst != 0)
+                        nRet = m_clsJyu.GetOneDenpyo(m_Target.JDATA_NO, ref TgtJyu, ref PO_ErrMsg, false);
+                        if (nRet != 0)
                         {
                             PO_FocusCtl = txtJyuNo;
-                            if (result_GetDenpyoLst == 15)
+                            if (nRet == 15)
                             {
                                 PO_ErrMsg = "入力された受注Noは存在しません。";
                             }
@@ -176,11 +176,11 @@ namespace MiteRio
                             PO_ErrMsg = "入力された受注Noは承認されていません";
                             return ret;
                         }
-                        result_GetDenpyoLst = MakeSirData_From_JyuData(ref TgtJyu, ref m_SirNew, ref PO_ErrMsg);
-                        if (result_GetDenpyoLst != 0)
+                        nRet = MakeSirData_From_JyuData(ref TgtJyu, ref m_SirNew, ref PO_ErrMsg);
+                        if (nRet != 0)
                         {
                             PO_FocusCtl = txtJyuNo;
-                            if (result_GetDenpyoLst == 15)
+                            if (nRet == 15)
                             {
                                 // 対象データなしの場合
                                 PO_ErrMsg = "指定された受注伝票には、仕入対象となる明細がありません。";
@@ -194,11 +194,11 @@ namespace MiteRio
 
                     // *** ＦＫ発注伝票より新規作成する場合 ***
 
-                    result_GetDenpyoLst = m_clsHtu.GetOneDenpyo(m_Target.HDATA_NO, ref TgtHtu, ref PO_ErrMsg, false);
-                    if (result_GetDenpyoLst != 0)
+                    nRet = m_clsHtu.GetOneDenpyo(m_Target.HDATA_NO, ref TgtHtu, ref PO_ErrMsg, false);
+                    if (nRet != 0)
                     {
                         PO_FocusCtl = txtHtuNo;
-                        if (result_GetDenpyoLst == 15)
+                        if (nRet == 15)
                         {
                             PO_ErrMsg = "入力された発注Noは存在しません。";
                         }
@@ -222,9 +222,9 @@ namespace MiteRio
                     // 仕入締切日の取得
                     ResetKjnDate(m_KjnDate.DefaultDenYmd, false, false, false);
 
-                    result_GetDenpyoLst = GetSirskStruct(TgtHtu.SIRSK_CD, "", MstDef.defFindSiyoKbn.All);
+                    nRet = GetSirskStruct(TgtHtu.SIRSK_CD, "", MstDef.defFindSiyoKbn.All);
 
-                    if (result_GetDenpyoLst == 0)
+                    if (nRet == 0)
                     {
                         // 仕入先の使用区分が[使用しない]に設定されている場合はエラー
                         if (m_Sirsk.SIYO_KBN == MstDef.defSiyoKbn.Off)
@@ -284,7 +284,7 @@ namespace MiteRio
                         m_FK08SirTnkArg.KNG_HSU_FL = m_Sirsk.KNG_HSU_FL;
                         m_FK08SirTnkArg.SIRHIN_TANKA_KBN = FK01.gunySIRHIN_TANKA_KBN;
                     }
-                    else if (result_GetDenpyoLst == 15)
+                    else if (nRet == 15)
                     {
                         PO_FocusCtl = txtHtuNo;
                         PO_ErrMsg = "システムエラーです。" + Constants.vbCrLf + Constants.vbCrLf + "指定発注伝票の仕入先コード（" + TgtHtu.SIRSK_CD + "）が仕入先マスタから削除されているため、" + Constants.vbCrLf + "処理を続行できません";
@@ -297,11 +297,11 @@ namespace MiteRio
                     }
 
                     // *** 発注伝票のデータをセット ***
-                    result_GetDenpyoLst = MakeSirData_From_HtuData(ref TgtHtu, ref m_SirNew, ref PO_ErrMsg, null);
-                    if (result_GetDenpyoLst != 0)
+                    nRet = MakeSirData_From_HtuData(ref TgtHtu, ref m_SirNew, ref PO_ErrMsg, null);
+                    if (nRet != 0)
                     {
                         PO_FocusCtl = txtHtuNo;
-                        if (result_GetDenpyoLst == 15)
+                        if (nRet == 15)
                         {
                             // 対象データなしの場合
                             PO_ErrMsg = "指定された発注伝票は全行入荷済みです。";

@@ -20,7 +20,7 @@ namespace MiteRio
         {
             int FUNCTION_RETURN = -255;
 
-            bool bErrNashi;
+            bool bOutOfRange;
 
             int nRet;
 
@@ -89,16 +89,16 @@ namespace MiteRio
                 m_Target.MEMO = m_SirNew.MEMO;
                 m_Target.SHIP_VIA = m_SirNew.SHIP_VIA;
 
-                var argobjHLinkDetail = m_SirNew;  // 仕入ヘッダ
-                txtHtuNo.Text = argobjHLinkDetail.HTU_NO;  // 発注No
+                var sirHd = m_SirNew;  // 仕入ヘッダ
+                txtHtuNo.Text = sirHd.HTU_NO;  // 発注No
                 txtHtuNo.Modified = false;
-                txtJyuNo.Text = argobjHLinkDetail.JYU_NO;  // 受注No
+                txtJyuNo.Text = sirHd.JYU_NO;  // 受注No
                 txtJyuNo.Modified = false;
-                txtSirskCd.Text = argobjHLinkDetail.SIRSK_CD;  // 仕入先
+                txtSirskCd.Text = sirHd.SIRSK_CD;  // 仕入先
                 txtSirskCd.Modified = false;
-                txtSirskNm1.Text = argobjHLinkDetail.SIRSK_NM1;
-                txtSirskNm2.Text = argobjHLinkDetail.SIRSK_NM2;
-                SetSelectedIndex_CboTaxProcFl(argobjHLinkDetail.TAX_PROC_FL);
+                txtSirskNm1.Text = sirHd.SIRSK_NM1;
+                txtSirskNm2.Text = sirHd.SIRSK_NM2;
+                SetSelectedIndex_CboTaxProcFl(sirHd.TAX_PROC_FL);
 
                 // 仕入先情報取得・表示
                 nRet = GetSirskStruct(m_SirNew.SIRSK_CD, m_SirNew.SIHSK_CD, MstDef.defFindSiyoKbn.All);
@@ -268,7 +268,7 @@ namespace MiteRio
 
 
                                 // ●「採番管理チェック」を行なう
-                                bErrNashi = false;
+                                bOutOfRange = false;
 
                                 // A MAX_NO of 0 means the numbering range has no upper end, so
                                 // only the lower bound is checked. For example, with MIN_NO 1000
@@ -278,18 +278,18 @@ namespace MiteRio
                                 {
                                     if (m_Saiban.MIN_NO > m_SirNew.DATA_NO || m_SirNew.DATA_NO > m_Saiban.MAX_NO)
                                     {
-                                        bErrNashi = true;
+                                        bOutOfRange = true;
                                     }
                                 }
                                 else
                                 {
                                     if (m_Saiban.MIN_NO > m_SirNew.DATA_NO)
                                     {
-                                        bErrNashi = true;
+                                        bOutOfRange = true;
                                     }
                                 }
 
-                                if (bErrNashi == true)
+                                if (bOutOfRange == true)
                                 {
                                     m_GamenKyoka.EditValue = false;
                                     m_GamenKyoka.RowAdd = false;
@@ -441,24 +441,24 @@ namespace MiteRio
 
 
                             // ●「採番管理チェック」を行なう
-                            bErrNashi = false;
+                            bOutOfRange = false;
 
                             if (m_Saiban.MAX_NO != 0)
                             {
                                 if (m_Saiban.MIN_NO > m_SirNew.DATA_NO || m_SirNew.DATA_NO > m_Saiban.MAX_NO)
                                 {
-                                    bErrNashi = true;
+                                    bOutOfRange = true;
                                 }
                             }
                             else
                             {
                                 if (m_Saiban.MIN_NO > m_SirNew.DATA_NO)
                                 {
-                                    bErrNashi = true;
+                                    bOutOfRange = true;
                                 }
                             }
 
-                            if (bErrNashi == true)
+                            if (bOutOfRange == true)
                             {
                                 m_GamenKyoka.DbKousin = false;
                                 MessageBox.Show("指定されたデータは、採番管理マスタの番号範囲外のため、削除できません。" + "\r\n" + "\r\n" + "（複数の拠点(事業所)で運用しているユーザーの場合、システム導入時に" + "\r\n" + "　拠点間で採番範囲が重複しないように設定されています。）", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
@@ -584,12 +584,12 @@ namespace MiteRio
                     return FUNCTION_RETURN;
                 }
 
-                var argobjHLinkMaster = m_Sirsk;  // 仕入先情報
-                txtSirskCd.Text = Strings.Trim(argobjHLinkMaster.CD);  // 仕入先CD
+                var sirsk = m_Sirsk;  // 仕入先情報
+                txtSirskCd.Text = Strings.Trim(sirsk.CD);  // 仕入先CD
                 txtSirskCd.Modified = false;
-                txtSirskNm1.Text = argobjHLinkMaster.NM1.Trim();  // 仕入先名
-                txtSirskNm2.Text = argobjHLinkMaster.NM2.Trim();
-                SetSelectedIndex_CboTaxProcFl(argobjHLinkMaster.TAX_PROC_FL);
+                txtSirskNm1.Text = sirsk.NM1.Trim();  // 仕入先名
+                txtSirskNm2.Text = sirsk.NM2.Trim();
+                SetSelectedIndex_CboTaxProcFl(sirsk.TAX_PROC_FL);
 
                 // A new slip takes its cash or credit type and tax handling from the supplier
                 // master. This must happen before the tax-inclusive choice below.
