@@ -1090,13 +1090,13 @@ Public Module FK08
                 ' requires them; otherwise they stay "". They are stored already formatted for
                 ' display.
                 m_FK08Info.YoteiSur = Format$(FK02.gusrFK02_Hin.YOTEI_SUR, FK01.gstrFmtSurSyosuDisp)
-                Dim dM40RecCnt As Decimal = 0
-                lngRtn = FK11.GetUriRuiSur(PI_HinCd, dM40RecCnt, 0, strErrMsg)
+                Dim decUriRuiSur As Decimal = 0
+                lngRtn = FK11.GetUriRuiSur(PI_HinCd, decUriRuiSur, 0, strErrMsg)
                 ' Failing to get the cumulative quantity aborts the whole dialog with -255.
                 If lngRtn <> 0 Then
                     Exit Try
                 Else
-                    m_FK08Info.UriRuiSur = Format$(dM40RecCnt, FK01.gstrFmtSurSyosuDisp)
+                    m_FK08Info.UriRuiSur = Format$(decUriRuiSur, FK01.gstrFmtSurSyosuDisp)
                 End If
             End If
 
