@@ -270,7 +270,7 @@ Partial Public Class CLS_D11_Uri
         Dim iUpdCnt As Integer
         Dim _cStr As New System.Text.StringBuilder
         Dim iRet As Com01Err
-        Dim iColCnt As Integer, iRowCnt As Integer
+        Dim iSyuMeiCnt As Integer, iRowCnt As Integer
 
         Update_DM11_SYU_HD = -255
 
@@ -304,9 +304,7 @@ Partial Public Class CLS_D11_Uri
             _cStr.AppendLine(" NOUNYU_GOTANTOU = '" & Com06.Com06_ForSql(PI_HdStruct.NOUNYU_GOTANTOU, False) & "', ")
             _cStr.AppendLine(" MEMO = '" & Com06.Com06_ForSql(PI_HdStruct.MEMO, False) & "', ")
             _cStr.AppendLine(" SYU_FL = " & PI_HdStruct.SYU_FL & ", ")
-            ' iColCnt is reused as a plain counter of qualifying lines here and not as a column
-            ' index.
-            iColCnt = 0
+            iSyuMeiCnt = 0
             ' SYU_MEI_SUR is recounted from the lines passed in, not taken from the struct. Only
             ' lines with a non-blank warehouse code and a quantity above zero count. For example,
             ' three lines where one has a blank SOUKO_CD and one has SUR 0 give 1.
@@ -314,11 +312,11 @@ Partial Public Class CLS_D11_Uri
                 ' And evaluates both sides, and Trim runs on every line, so a line whose SOUKO_CD
                 ' is Nothing throws and the call returns -255.
                 If PI_HdStruct.Bd(iRowCnt).SOUKO_CD.Trim() <> "" And PI_HdStruct.Bd(iRowCnt).SUR > 0 Then
-                    iColCnt += 1
+                    iSyuMeiCnt += 1
                 End If
             Next
             ' A trailing comma is needed because more SET items follow.
-            _cStr.AppendLine(" SYU_MEI_SUR = " & iColCnt & ", ")
+            _cStr.AppendLine(" SYU_MEI_SUR = " & iSyuMeiCnt & ", ")
             _cStr.AppendLine(" SYU_SUMI_MEI_SUR = " & PI_HdStruct.SYU_SUMI_MEI_SUR & ", ")
             _cStr.AppendLine(" MNT_YMD = '" & Com06.Com06_ForSql(PI_MntYmd, False) & "', ")
             _cStr.AppendLine(" CHG_YMD = '" & Com06.Com06_ForSql(PI_MntYmd, False) & "', ")
