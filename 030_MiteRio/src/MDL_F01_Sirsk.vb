@@ -135,7 +135,7 @@ Module MDL_F01_Sirsk
         Dim aryItem() As String
         Dim iRet As Integer
         Dim rtnCode As Integer = -255
-        Dim blnTransGin As Boolean = False
+        Dim blnTrans As Boolean = False
         Dim line As Integer
 
         Try
@@ -184,15 +184,15 @@ Module MDL_F01_Sirsk
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
-            blnTransGin = True
+            blnTrans = True
 
             'データ行のインポート
             For line = PI_IdLineNo To aryItem.Length - 1
                 ' Each row starts from a new structure, so no field carries over from the previous
                 ' row.
-                Dim PoStruct As CLS_M42_Sirsk.gtypSirsk = New CLS_M42_Sirsk.gtypSirsk
+                Dim typLine As CLS_M42_Sirsk.gtypSirsk = New CLS_M42_Sirsk.gtypSirsk
                 'データ行の項目チェック
-                iRet = CheckDataLine(line, aryItem(line), PoStruct, PO_ErrMsg)
+                iRet = CheckDataLine(line, aryItem(line), typLine, PO_ErrMsg)
                 If iRet <> 0 Then
                     ' -100 means the user declined a duplicate prompt. Its message is empty, so no
                     ' row number is added.
@@ -204,7 +204,7 @@ Module MDL_F01_Sirsk
                 End If
 
                 'デフォルトデータ補完後チェック
-                Dim resultList As List(Of MstDef.gtypMstErrCheck) = m_clsSirsk.FncErrCheck(PoStruct, PO_ErrMsg)
+                Dim resultList As List(Of MstDef.gtypMstErrCheck) = m_clsSirsk.FncErrCheck(typLine, PO_ErrMsg)
                 If resultList.Count <> 0 Then
                     PO_ErrMsg = CStr(line + 1) & "行目" & vbNewLine & "登録前チェックでエラー"
                     For i As Integer = 0 To resultList.Count - 1
@@ -215,7 +215,7 @@ Module MDL_F01_Sirsk
 
                 ' Kousin relies on m_existMyRec from the CheckDataLine call just above, so no
                 ' other row may be checked between the two calls.
-                iRet = Kousin(PoStruct, PO_ErrMsg)       'インポートしたデータの更新
+                iRet = Kousin(typLine, PO_ErrMsg)       'インポートしたデータの更新
                 If iRet <> 0 Then
                     '更新処理時点のエラー
                     PO_ErrMsg = CStr(line + 1) & "行目" & vbNewLine & PO_ErrMsg
@@ -234,7 +234,7 @@ Module MDL_F01_Sirsk
             'コミット
             gcnnMain.Commit()
             ' Clearing the flag after commit keeps Finally from rolling back a committed import.
-            blnTransGin = False
+            blnTrans = False
 
             rtnCode = 0
         Catch ex As Exception
@@ -245,9 +245,9 @@ Module MDL_F01_Sirsk
         Finally
             ' Finally runs after Exit Try and after an exception alike, and rtnCode is 0 only on
             ' the commit path.
-            If rtnCode <> 0 And blnTransGin = True Then
+            If rtnCode <> 0 And blnTrans = True Then
                 gcnnMain.RollBack()
-                blnTransGin = False
+                blnTrans = False
             End If
         End Try
         Import_Sirsk = rtnCode
@@ -371,19 +371,19 @@ Module MDL_F01_Sirsk
                 Exit Try
             End If
             'デフォルトの決済方法コードを選択する
-            Dim multi As Boolean = False
+            Dim blnFind As Boolean = False
             m_defaultKaisyuCd = "" '一旦クリア
             For i As Integer = 0 To m_lstKaisyu.Count - 1
                 ' m_defaultKaisyuCd was just cleared, so this loop only matches a master code that
                 ' trims to blank. If one exists, the default stays blank. Otherwise the first
                 ' listed code becomes the default for new records.
                 If m_lstKaisyu(i).KAISYU_CD.Trim = m_defaultKaisyuCd Then
-                    multi = True
+                    blnFind = True
                     Exit For
                 End If
             Next
             '通常の設定ならリストの最先端をデフォルトに設定
-            If multi = False Then
+            If blnFind = False Then
                 ' This index is safe because an empty collection-method list already ended the
                 ' method above.
                 m_defaultKaisyuCd = m_lstKaisyu(0).KAISYU_CD.Trim
