@@ -22,13 +22,13 @@ Public Class FRM_DL02_002
 
         InitializeComponent()
 
-        Dim PR_ErrMSG As String = ""
+        Dim strErrMsg As String = ""
         Try
 
             CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             '実行するための事前準備
-            FK04.FK04_SetCombo_Jigyou(True, PR_ErrMSG, cboJigyou)
+            FK04.FK04_SetCombo_Jigyou(True, strErrMsg, cboJigyou)
             ' This is only the starting value. InitPrinter overwrites it from the ini file.
             chkInsatuOn_Syukko.Checked = True '初期状態で印刷ON
 
@@ -38,14 +38,14 @@ Public Class FRM_DL02_002
             m_cboPrinter(0) = cboPrinter_Syukko
 
             '画面に前回設定条件を表示
-            If 0 > InitControl(PR_ErrMSG) Then
-                ' On an early exit the message stays in PR_ErrMSG. Finally shows it and sets
+            If 0 > InitControl(strErrMsg) Then
+                ' On an early exit the message stays in strErrMsg. Finally shows it and sets
                 ' Abort, and the collapse below is skipped.
                 Exit Sub
             End If
 
             '印刷項目(ON/OFF,ﾌﾟﾘﾝﾀｰ)の表示
-            If 0 > InitPrinter(PR_ErrMSG) Then
+            If 0 > InitPrinter(strErrMsg) Then
                 Exit Sub
             End If
 
@@ -59,10 +59,10 @@ Public Class FRM_DL02_002
 
         Catch ex As Exception
             Dim st As New StackTrace() : Dim sf As StackFrame : sf = st.GetFrame(0)
-            PR_ErrMSG = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
-            If PR_ErrMSG <> "" Then
-                MessageBox.Show(PR_ErrMSG, "出荷指示書", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, "出荷指示書", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 ' Abort is set so the caller can tell that setup failed.
                 Me.DialogResult = Windows.Forms.DialogResult.Abort
             End If
@@ -95,7 +95,7 @@ Public Class FRM_DL02_002
 
     Private Sub btnOk_Click(sender As Object, e As EventArgs) Handles btnOk.Click
 
-        Dim PR_ErrMSG As String = ""
+        Dim strErrMsg As String = ""
         Try
 
             ' The log is written before validation, so every OK attempt is logged, even one that
@@ -107,12 +107,12 @@ Public Class FRM_DL02_002
             txtDenYmdFr_Validated(Nothing, Nothing)
 
             '入力ﾁｪｯｸ
-            If 0 > ErrCheck(PR_ErrMSG) Then
+            If 0 > ErrCheck(strErrMsg) Then
                 Exit Sub
             End If
 
             '都度条件を設定する。
-            If 0 > SetJoken(PR_ErrMSG) Then
+            If 0 > SetJoken(strErrMsg) Then
                 Exit Sub
             End If
 
@@ -140,10 +140,10 @@ Public Class FRM_DL02_002
 
         Catch ex As Exception
             Dim st As New StackTrace() : Dim sf As StackFrame : sf = st.GetFrame(0)
-            PR_ErrMSG = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
-            If PR_ErrMSG <> "" Then
-                MessageBox.Show(PR_ErrMSG, "出荷指示書", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, "出荷指示書", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         End Try
 
@@ -200,7 +200,7 @@ Public Class FRM_DL02_002
     Private Function InitPrinter(ByRef PO_ErrMsg As String) As Integer
 
         InitPrinter = -255
-        Dim RS As String = ""
+        Dim strWk As String = ""
         Try
 
             For i As Integer = 0 To 0
@@ -210,10 +210,10 @@ Public Class FRM_DL02_002
                 '事業所毎プリンター名をアプリ用フォルダの iniファイル から取得
                 Dim strPrinterNm As String = ""
                 Dim DefPrinter As String = ""   'Ｃプリンターズに登録されているデフォルトプリンター
-                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL02_Main.m_iniKeyPrinterNm(i), RS) = 0 _
-                    And RS <> "" Then
+                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL02_Main.m_iniKeyPrinterNm(i), strWk) = 0 _
+                    And strWk <> "" Then
 
-                    strPrinterNm = Trim(RS)
+                    strPrinterNm = Trim(strWk)
                 End If
 
                 'iniファイルから取得したプリンター名を確認
@@ -239,9 +239,9 @@ Public Class FRM_DL02_002
                 End If
 
                 'iniから印刷するチェックを取得
-                Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL02_Main.m_iniKeyInsatuOn(i), RS)
+                Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL02_Main.m_iniKeyInsatuOn(i), strWk)
                 ' Only a stored "0" turns printing off. A blank or any other value leaves it on.
-                If RS.Trim = "0" Then
+                If strWk.Trim = "0" Then
                     chkInsatuOn.Checked = False    '印刷しない
                 Else
                     chkInsatuOn.Checked = True     '印刷する

@@ -302,16 +302,16 @@ Module MDL_DL02_001
 			'条件（発行チェックがあればデータ取得）
 
 			'条件作成
-			Dim L_strNoukiYmd$ = ""
+			Dim L_strJDataNo$ = ""
 			For i% = 0 To m_dtPrintOn.Rows.Count - 1
 				If i = 0 Then
-					L_strNoukiYmd = m_dtPrintOn.Rows(i).Item("JDATA_NO")
+					L_strJDataNo = m_dtPrintOn.Rows(i).Item("JDATA_NO")
 				Else
-					L_strNoukiYmd = L_strNoukiYmd & "," & m_dtPrintOn.Rows(i).Item("JDATA_NO")
+					L_strJDataNo = L_strJDataNo & "," & m_dtPrintOn.Rows(i).Item("JDATA_NO")
 				End If
 			Next
 
-			L_SQL.AppendLine(" (H.JDATA_NO IN (" & L_strNoukiYmd & ")) AND  ")
+			L_SQL.AppendLine(" (H.JDATA_NO IN (" & L_strJDataNo & ")) AND  ")
 			L_SQL.AppendLine(" (B.DENKU_CD IN ('410','420','430','490','491')) AND  ")
 			L_SQL.AppendLine(" H.KAISYA_CD = '" & gstrKaiCd & "' ")
 
