@@ -1088,7 +1088,7 @@ exit_Renamed:
             If ptnCd < 0 Then GoTo exit_Renamed
 
             'ptnCd=15なら新規に採番する
-            If ptnCd = 15 Then
+            If ptnCd = Com01Def.Com01Err.Inv Then
                 ' GetJokenNo returns 15 when the name has not been saved yet; a new number is then
                 ' allocated into intJokenNo.
                 ptnCd = GetNewJokenNo(intJokenNo, PO_ErrMsg)
@@ -1409,7 +1409,7 @@ exit_Renamed:
             If ptnCd < 0 Then GoTo exit_Renamed
 
             'ptnCd=15なら削除された条件
-            If ptnCd = 15 Then
+            If ptnCd = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "指定した条件は削除されています"
                 GoTo exit_Renamed
             End If
@@ -1420,9 +1420,9 @@ exit_Renamed:
             ptnCd = ReadUserJoken(strUnyoKey_Pre, ds, PO_ErrMsg)    'データの取得
             If ptnCd < 0 Then
                 GoTo exit_Renamed
-            ElseIf ptnCd = 15 Then
+            ElseIf ptnCd = Com01Def.Com01Err.Inv Then
                 m_Joken.Initialize()
-                SetUserJoken = 15 '対象なしでも復元した内容を印刷したい場合がある
+                SetUserJoken = Com01Def.Com01Err.Inv '対象なしでも復元した内容を印刷したい場合がある
                 GoTo exit_Renamed
             End If
 
@@ -2279,7 +2279,7 @@ exit_Renamed:
                     End If
                 Next
             End If
-            GetJokenNo = 15
+            GetJokenNo = Com01Def.Com01Err.Inv
         Catch ex As Exception
             With New System.Diagnostics.StackTrace().GetFrame(0)
                 PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & .GetMethod.ReflectedType.ToString & vbCrLf & .GetMethod.Name
