@@ -50,7 +50,7 @@ Public Class FRM_F09_001
 
         If nRet = C_OK Then
             MessageBox.Show(nUpdCnt & "件の得意先の与信限度額を更新しました。", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Information)
-        ElseIf nRet = 15 Then
+        ElseIf nRet = Com01Def.Com01Err.Inv Then
             MessageBox.Show("与信限度額を更新する得意先はありません。", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -43,7 +43,7 @@ Module MDL_F09_001
 
             clsToksk = New CLS_M32_Toksk(gcnnMain)
             ret = clsToksk.GetToksk(lstToksk, PO_ErrMsg)
-            If ret <> 0 AndAlso ret <> 15 Then Exit Try
+            If ret <> 0 AndAlso ret <> Com01Def.Com01Err.Inv Then Exit Try
 
             '終了日の過ぎた枠を終える
             For i As Integer = 0 To lstToksk.Count - 1
@@ -67,7 +67,7 @@ Module MDL_F09_001
             Next
             If lstUpd.Count = 0 Then
                 ' 更新なしはエラーではない: バッチ起動では PO_ErrMsg が残ると終わりにメッセージを出して止まる
-                JikkoYosinGendoUpdate = 15
+                JikkoYosinGendoUpdate = Com01Def.Com01Err.Inv
                 Exit Try
             End If
 
