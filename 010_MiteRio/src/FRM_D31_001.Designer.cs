@@ -47,8 +47,7 @@ namespace MiteRio
 
                         // 入力された伝票Noは既に存在しています。
                         // この伝票Noで新規伝票の作成を続行しますか？
-                        DialogResult dlgRst = MessageBox.Show("入力された伝票Noは既に存在していますが、" + Constants.vbCrLf + "この伝票Noで新規伝票の作成を続行しますか？", C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2);
-                        if (dlgRst != DialogResult.Yes)
+                        if (MessageBox.Show("入力された伝票Noは既に存在していますが、" + Constants.vbCrLf + "この伝票Noで新規伝票の作成を続行しますか？", C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) != DialogResult.Yes)
                         {
                             PO_FocusCtl = txtDenNo;
                             return ret;

@@ -332,7 +332,6 @@ namespace MiteRio
                                     var wHASEI_SIM_YMD = Com06.Com06_99toDD(m_Sihsk.SHA_SIM_YMD);
                                     var wSIME_YMD = Com06.Com06_99toDD(m_SirNew.SIME_YMD);
                                     var wSIME_YMD_E = Com06.ToYMDFormat(wSIME_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD);
-                                    var wHASEI_DATE = wHASEI_SIM_YMD;
 
                                     // Payment closing is taken as covering this slip when the
                                     // payee's latest closing date sorts at or after the slip's
@@ -340,13 +339,13 @@ namespace MiteRio
                                     // both sides compare in one date form. This is a plain ordinal
                                     // string comparison, so it depends on both values having the
                                     // same fixed-width year-month-day layout.
-                                    if (Operators.CompareString(wHASEI_DATE, wSIME_YMD, false) >= 0)
+                                    if (Operators.CompareString(wHASEI_SIM_YMD, wSIME_YMD, false) >= 0)
                                     {
                                         // The equal and later cases lock the screen under the same
                                         // condition and differ only in the message wording. Edits
                                         // stay allowed only when the payment-closing permission
                                         // flag is Ari.
-                                        if (Operators.CompareString(wHASEI_DATE, wSIME_YMD, false) == 0)
+                                        if (Operators.CompareString(wHASEI_SIM_YMD, wSIME_YMD, false) == 0)
                                         {
                                             if (FK01.gunySIHAKYOKA_KBN != FKDef.genmKyokaKbn.Ari)
                                             {
@@ -477,11 +476,10 @@ namespace MiteRio
                                 var wHASEI_SIM_YMD = Com06.Com06_99toDD(m_Sihsk.SHA_SIM_YMD);
                                 var wSIME_YMD = Com06.Com06_99toDD(m_SirNew.SIME_YMD);
                                 var wSIME_YMD_E = Com06.ToYMDFormat(wSIME_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD);
-                                var wHASEI_DATE = wHASEI_SIM_YMD;
 
-                                if (Operators.CompareString(wHASEI_DATE, wSIME_YMD, false) >= 0)
+                                if (Operators.CompareString(wHASEI_SIM_YMD, wSIME_YMD, false) >= 0)
                                 {
-                                    if (Operators.CompareString(wHASEI_DATE, wSIME_YMD, false) == 0)
+                                    if (Operators.CompareString(wHASEI_SIM_YMD, wSIME_YMD, false) == 0)
                                     {
                                         if (FK01.gunySIHAKYOKA_KBN != FKDef.genmKyokaKbn.Ari)
                                         {
