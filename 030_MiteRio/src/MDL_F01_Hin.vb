@@ -448,7 +448,7 @@ Module MDL_F01_Hin
             intRtn = m_clsKazei.GetMstLst(m_lstKazei, True, PO_ErrMsg, True)
             If intRtn < 0 Then Exit Function
             '課税区分が１件も登録されていない場合
-            If intRtn = 15 Then
+            If intRtn = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "課税区分が１つも登録されていないので商品登録はできません"
                 Exit Function
             End If

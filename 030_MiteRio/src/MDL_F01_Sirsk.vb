@@ -293,7 +293,7 @@ Module MDL_F01_Sirsk
             If iRet < 0 Then
                 '取得処理でエラー
                 Exit Try
-            ElseIf iRet = 15 Then
+            ElseIf iRet = Com01Def.Com01Err.Inv Then
                 '取得データ0
                 PO_ErrMsg = "回収方法が１つも登録されていないので仕入先登録はできません"
                 Exit Try
@@ -313,7 +313,7 @@ Module MDL_F01_Sirsk
             If iRet < 0 Then
                 '取得処理でエラー
                 Exit Try
-            ElseIf iRet = 15 Then
+            ElseIf iRet = Com01Def.Com01Err.Inv Then
                 '取得データ0
                 PO_ErrMsg = "担当者が１つも登録されていないので仕入先登録はできません"
                 Exit Try

@@ -290,7 +290,7 @@ Module MDL_F01_Toksk
             intRtn = m_clsKaisyu.GetKaisyu(m_lstKaisyu, PO_ErrMsg, "", 0D)
             If intRtn < 0 Then
                 Exit Try
-            ElseIf intRtn = 15 Then
+            ElseIf intRtn = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "回収方法が１つも登録されていないので得意先登録はできません"
                 Exit Try
             End If
@@ -305,7 +305,7 @@ Module MDL_F01_Toksk
             intRtn = m_clsTanto.GetTanto(m_lstTanto, PO_ErrMsg)
             If intRtn < 0 Then
                 Exit Try
-            ElseIf intRtn = 15 Then
+            ElseIf intRtn = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "担当者が１つも登録されていないので得意先登録はできません"
                 Exit Try
             End If
