@@ -4,8 +4,6 @@ using System.Windows.Forms;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 using GrapeCity.Win.Editors;
-using VB = Microsoft.VisualBasic;
-using System.Runtime.CompilerServices;
 using FarPoint.Win.Spread.CellType;
 
 
@@ -672,7 +670,7 @@ namespace MiteRio
 
         private void spdMaster_KeyDown(object sender, KeyEventArgs e)
         {
-            FncItiranKeyDown(RuntimeHelpers.GetObjectValue(sender), e);
+            FncItiranKeyDown(sender, e);
         }
 
         private void spdMaster_LeaveCell(object sender, LeaveCellEventArgs e)
