@@ -112,7 +112,7 @@ namespace MiteRio
         /// </summary>
         private void ShowSetumei(string PI_CtrlName, int PI_Row = -1, int PI_Col = -1)
         {
-            int _Idx1 = 0, _Idx2 = 0;
+            int _FldIdx = 0, _TopRow = 0;
 
             // Cleared first so that an unmatched control, an unmatched grid column, or a column
             // hidden by settings leaves the line empty rather than showing stale help.
@@ -343,11 +343,11 @@ namespace MiteRio
 
 
 
-            // Maps the grid row and column to a field index in _Idx1. The indexes start at 0, so
+            // Maps the grid row and column to a field index in _FldIdx. The indexes start at 0, so
             // an unresolved cell falls into whichever case has the value 0, if any.
-            SpdComm2.GetSpdFldIdx(ref m_SpdInfo, PI_Row, PI_Col, ref _Idx1, ref _Idx2);
+            SpdComm2.GetSpdFldIdx(ref m_SpdInfo, PI_Row, PI_Col, ref _FldIdx, ref _TopRow);
 
-            switch (_Idx1)
+            switch (_FldIdx)
             {
                 case (int)GS.SPR.SprFld_D01.flg_del:
                     lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい";
@@ -448,7 +448,7 @@ namespace MiteRio
         /// </summary>
         private void SubModeAdd_1()
 		{
-			string _ProcName = "";
+			string _ErrMsg = "";
             string _DenNo = "";
             Control _Ctrl = null;
 
@@ -456,9 +456,9 @@ namespace MiteRio
             {
                 // A non-zero result means numbering could not be prepared. The method returns
                 // before anything is cleared or the mode changes, but the finally block still
-                // runs: it shows the form, moves focus, and reports _ProcName if the numbering
+                // runs: it shows the form, moves focus, and reports _ErrMsg if the numbering
                 // call filled it in.
-                if (FK01.FK01_GetSaiban(false, "C", m_KjnDate.DefaultDenYmd, ref m_Saiban.SAIBANHOU, ref m_Saiban.DATA_NO, ref m_Saiban.DEN_NO, ref _ProcName, ref m_Saiban.MIN_NO, ref m_Saiban.MAX_NO) != 0)
+                if (FK01.FK01_GetSaiban(false, "C", m_KjnDate.DefaultDenYmd, ref m_Saiban.SAIBANHOU, ref m_Saiban.DATA_NO, ref m_Saiban.DEN_NO, ref _ErrMsg, ref m_Saiban.MIN_NO, ref m_Saiban.MAX_NO) != 0)
 				{
 					return;
                 }
@@ -508,7 +508,7 @@ namespace MiteRio
                 // Frame 0 is this method, so the message names the class and method where the
                 // failure was caught, not where it was thrown.
                 MethodBase _MyMethodBase = new StackTrace().GetFrame(0).GetMethod();
-                _ProcName = ex.Message + "\r\n" + "\r\n" + _MyMethodBase.ReflectedType.ToString() + "\r\n" + _MyMethodBase.Name;
+                _ErrMsg = ex.Message + "\r\n" + "\r\n" + _MyMethodBase.ReflectedType.ToString() + "\r\n" + _MyMethodBase.Name;
 			}
 			finally
 			{
@@ -531,12 +531,12 @@ namespace MiteRio
 				{
 				}
 
-				// A non-empty _ProcName is the only error signal. It is set either by the
+				// A non-empty _ErrMsg is the only error signal. It is set either by the
 				// numbering call or by the catch block, and it is shown once, after focus has been
 				// set.
-				if (_ProcName != "")
+				if (_ErrMsg != "")
 				{
-                    MessageBox.Show(_ProcName, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                    MessageBox.Show(_ErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 				}
 			}
 		}
@@ -550,7 +550,7 @@ namespace MiteRio
 		/// </summary>
 		private void SubModeEdit_1(MyMode PI_Mode)
 		{
-			string _ProcName = "";
+			string _ErrMsg = "";
 			Control _Ctrl = null;
 
 			try
@@ -582,7 +582,7 @@ namespace MiteRio
 			catch (Exception ex)
 			{
                 MethodBase _MyMethodBase = new StackTrace().GetFrame(0).GetMethod();
-                _ProcName = ex.Message + "\r\n" + "\r\n" + _MyMethodBase.ReflectedType.ToString() + "\r\n" + _MyMethodBase.Name;
+                _ErrMsg = ex.Message + "\r\n" + "\r\n" + _MyMethodBase.ReflectedType.ToString() + "\r\n" + _MyMethodBase.Name;
 			}
 			finally
 			{
@@ -603,9 +603,9 @@ namespace MiteRio
 				{
 				}
 
-				if (_ProcName != "")
+				if (_ErrMsg != "")
 				{
-                    MessageBox.Show(_ProcName, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                    MessageBox.Show(_ErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
 				}
 			}
 		}
