@@ -10,7 +10,7 @@ Public Module FK03SirMei
 
     Public Function ShowSansyo(ByRef PI_OwnerForm As System.Windows.Forms.Form, ByVal PI_Default_SirskCd As String, ByVal PI_IsLock_SirskCd As Boolean, ByVal PI_InitialCond_KeijoFl As genmFK03InitialCond_KeijoFl, ByVal PI_Default_HinCd As String, ByVal PI_IsLock_HinCd As Boolean, ByRef PO_SelData As gtypFK03SirMei, Optional ByVal PI_CanUseDenpyoHyouji As Boolean = False) As Integer
 
-        Dim mstrResultMessage As String = ""
+        Dim strResultMessage As String = ""
         ' Stays -255 only when the form aborts while being built or an exception occurs. 0 means a
         ' line was chosen, and 100 means the dialog closed without a choice.
         Dim RetVal As Integer = -255
@@ -19,7 +19,7 @@ Public Module FK03SirMei
 
         Try
 
-            mstrResultMessage = ""
+            strResultMessage = ""
 
             '---------------------------------------------------------------------------
             '   実行
@@ -62,7 +62,7 @@ Public Module FK03SirMei
             Dim st1 As New System.Diagnostics.StackTrace()
             ' Frame 0 is this method, so the message names this module's type and ShowSansyo.
             Dim sf1 As System.Diagnostics.StackFrame = st1.GetFrame(0)
-            mstrResultMessage = ex.Message _
+            strResultMessage = ex.Message _
                 & vbCrLf & vbCrLf & sf1.GetMethod.ReflectedType.ToString _
                 & vbCrLf & sf1.GetMethod.Name
         Finally
@@ -79,8 +79,8 @@ Public Module FK03SirMei
                 End Try
             End If
 
-            If mstrResultMessage <> "" Then
-                MessageBox.Show(mstrResultMessage, C_MODULE_NAME, _
+            If strResultMessage <> "" Then
+                MessageBox.Show(strResultMessage, C_MODULE_NAME, _
                 MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         End Try

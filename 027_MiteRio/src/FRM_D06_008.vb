@@ -329,8 +329,8 @@ Public Class FRM_D06_008
 
             ' This reads the hidden HDataNo column, not the visible purchase-order number. Heading
             ' rows hold an empty string there, so double-clicking a heading does nothing.
-            Dim n_sHtuNo As String = Trim(spd1.ActiveSheet.Cells(e.Row, colIdx.HDataNo).Text)
-            If n_sHtuNo = "" Then Exit Try
+            Dim sHDataNo As String = Trim(spd1.ActiveSheet.Cells(e.Row, colIdx.HDataNo).Text)
+            If sHDataNo = "" Then Exit Try
 
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
@@ -338,7 +338,7 @@ Public Class FRM_D06_008
 
             ' Arguments are positional and separated by single spaces, with the purchase-order
             ' data number last.
-            sParam = gstrKaiCd & " " & gstrInpMan & " " & gstrTanmatu & " " & gstrTanmatuName & " 0 即時修正 " & n_sHtuNo
+            sParam = gstrKaiCd & " " & gstrInpMan & " " & gstrTanmatu & " " & gstrTanmatuName & " 0 即時修正 " & sHDataNo
 
 
             'データ入力画面が既に表示されている場合、操作禁止のため一旦終了させる
@@ -655,16 +655,16 @@ Public Class FRM_D06_008
 
             Dim lngRow As Integer = 0
 
-            For comj As Integer = 0 To m_JyuNew.Bd.Count - 1
+            For bdIdx As Integer = 0 To m_JyuNew.Bd.Count - 1
                 ' Deleted order lines get neither a heading nor their purchase-order rows, even
                 ' when purchase orders link to them.
-                If m_JyuNew.Bd.Item(comj).DelChk = True Then Continue For
+                If m_JyuNew.Bd.Item(bdIdx).DelChk = True Then Continue For
 
                 sB = New StringBuilder
                 ' The filter is only the JMEI_SEQ condition, which ties purchase-order detail rows
                 ' to this sales-order line. The second argument never appears in the resulting
                 ' text.
-                sB.AppendFormat("JMEI_SEQ = " & CType(m_JyuNew.Bd.Item(comj).JMEI_SEQ, String) & "", "HTU_NO ,HTU_STATE ,LINE_NO")
+                sB.AppendFormat("JMEI_SEQ = " & CType(m_JyuNew.Bd.Item(bdIdx).JMEI_SEQ, String) & "", "HTU_NO ,HTU_STATE ,LINE_NO")
                 rDataArray = dtTable.Select(sB.ToString())
                 sB = Nothing
 
@@ -685,12 +685,12 @@ Public Class FRM_D06_008
                             oFpObject.Cells(lngRow, 5, lngRow, 5).StyleName = C_STYLENAME_SUR
                             oFpObject.Cells(lngRow, 6, lngRow, 6).StyleName = C_STYLENAME_TANKA
                             oFpObject.Cells(lngRow, 7, lngRow, 7).StyleName = C_STYLENAME_CURRENCY
-                            oFpObject.Cells(lngRow, 0).Text = "受行No " & CType(m_JyuNew.Bd.Item(comj).LINE_NO, String) & ": " & m_JyuNew.Bd.Item(comj).HIN_CD & " " & m_JyuNew.Bd.Item(comj).HIN_NM1 & " " & m_JyuNew.Bd.Item(comj).KIKAKU
+                            oFpObject.Cells(lngRow, 0).Text = "受行No " & CType(m_JyuNew.Bd.Item(bdIdx).LINE_NO, String) & ": " & m_JyuNew.Bd.Item(bdIdx).HIN_CD & " " & m_JyuNew.Bd.Item(bdIdx).HIN_NM1 & " " & m_JyuNew.Bd.Item(bdIdx).KIKAKU
                             ' The heading figures come from the sales-order line in m_JyuNew, not
                             ' from the query.
-                            oFpObject.Cells(lngRow, 5).Text = m_JyuNew.Bd.Item(comj).SUR.ToString
-                            oFpObject.Cells(lngRow, 6).Text = m_JyuNew.Bd.Item(comj).TANKA.ToString
-                            oFpObject.Cells(lngRow, 7).Text = m_JyuNew.Bd.Item(comj).KIN.ToString
+                            oFpObject.Cells(lngRow, 5).Text = m_JyuNew.Bd.Item(bdIdx).SUR.ToString
+                            oFpObject.Cells(lngRow, 6).Text = m_JyuNew.Bd.Item(bdIdx).TANKA.ToString
+                            oFpObject.Cells(lngRow, 7).Text = m_JyuNew.Bd.Item(bdIdx).KIN.ToString
                             ' The empty value here is what makes a double-click on a heading row
                             ' do nothing.
                             oFpObject.Cells(lngRow, colIdx.HDataNo).Text = ""
@@ -775,7 +775,7 @@ Public Class FRM_D06_008
     Private Function SpdWriteKeisen(ByVal PI_TopRow As Integer,
                                     ByVal PI_LeftCol As Integer,
                                     ByVal PI_RowCount As Integer,
-                                    ByVal PI_ColCoount As Integer,
+                                    ByVal PI_ColCount As Integer,
                                     ByVal PI_LineTop As Boolean,
                                     ByVal PI_LineLeft As Boolean,
                                     ByVal PI_LineRight As Boolean,
@@ -787,27 +787,27 @@ Public Class FRM_D06_008
 
         Try
 
-            Dim lines As FarPoint.Win.ComplexBorderSide = Nothing
-            Dim linew As FarPoint.Win.ComplexBorderSide = Nothing
-            Dim linee As FarPoint.Win.ComplexBorderSide = Nothing
-            Dim lines2 As FarPoint.Win.ComplexBorderSide = Nothing
+            Dim lineTop As FarPoint.Win.ComplexBorderSide = Nothing
+            Dim lineLeft As FarPoint.Win.ComplexBorderSide = Nothing
+            Dim lineRight As FarPoint.Win.ComplexBorderSide = Nothing
+            Dim lineBottom As FarPoint.Win.ComplexBorderSide = Nothing
 
             Dim spr As SheetView = spd1.ActiveSheet
-            Dim range As New CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCoount)
+            Dim range As New CellRange(PI_TopRow, PI_LeftCol, PI_RowCount, PI_ColCount)
 
             '--------------------------------------------------------------------
             '   罫線作成
             '--------------------------------------------------------------------
             '罫線種類:実線
-            If PI_LineTop = True Then lines = New FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.ThinLine)
-            If PI_LineLeft = True Then linew = New FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.ThinLine)
-            If PI_LineRight = True Then linee = New FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.ThinLine)
-            If PI_LineBottom = True Then lines2 = New FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.ThinLine)
+            If PI_LineTop = True Then lineTop = New FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.ThinLine)
+            If PI_LineLeft = True Then lineLeft = New FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.ThinLine)
+            If PI_LineRight = True Then lineRight = New FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.ThinLine)
+            If PI_LineBottom = True Then lineBottom = New FarPoint.Win.ComplexBorderSide(FarPoint.Win.ComplexBorderSideStyle.ThinLine)
 
             ' The ComplexBorder arguments are in the order left, top, right, bottom. A side passed
             ' as Nothing gets no line. Only the outline of the range is drawn, not the lines
             ' between its cells.
-            spr.SetOutlineBorder(range, New FarPoint.Win.ComplexBorder(linew, lines, linee, lines2))
+            spr.SetOutlineBorder(range, New FarPoint.Win.ComplexBorder(lineLeft, lineTop, lineRight, lineBottom))
 
             SpdWriteKeisen = 0
 
