@@ -2526,7 +2526,7 @@ Public Class FRM_D06_005
 
             ' Rounds to 0 decimal places using the parent's rounding flag, cast to the Com07
             ' rounding kind.
-            decKin = CDec(Com07.COM07_RoundDecimal(PI_Sur * PI_Tanka, 0, CType(PI_KngHsuFl, Com07.Com07_RoundKbn), True))
+            decKin = Com07.COM07_RoundDecimal(PI_Sur * PI_Tanka, 0, CType(PI_KngHsuFl, Com07.Com07_RoundKbn), True)
 
             ' These bounds match the cost column style (C_STYLENAME_KIN) and the cost editor
             ' range, so an automatic cost can always be displayed and re-edited.
