@@ -508,7 +508,7 @@ Public Class CLS_M81_Busyo
         Const THIS_METHOD_NAME As String = "FncInsert"
 
         Dim Com01Err As Com01Def.Com01Err
-        Dim Executed As Boolean = False
+        Dim bTrStart As Boolean = False
         Dim StrSql As String
 
         FncInsert = -255
@@ -527,7 +527,7 @@ Public Class CLS_M81_Busyo
                 Else
                     ' Records that this call opened the transaction, so Finally rolls back only a
                     ' transaction this method began.
-                    Executed = True
+                    bTrStart = True
                 End If
             End If
 
@@ -591,7 +591,7 @@ Public Class CLS_M81_Busyo
             '
             If PI_CanCommit Then
                 Call m_Com01.Commit()
-                Executed = False
+                bTrStart = False
             End If
 
             FncInsert = 0
@@ -606,9 +606,9 @@ Public Class CLS_M81_Busyo
 
         Finally
             ' Rolls back only when this call began the transaction and did not end with 0.
-            If FncInsert <> 0 And PI_CanCommit And Executed Then
+            If FncInsert <> 0 And PI_CanCommit And bTrStart Then
                 Call m_Com01.RollBack()
-                Executed = False
+                bTrStart = False
             End If
         End Try
 
@@ -631,7 +631,7 @@ Public Class CLS_M81_Busyo
         Const THIS_METHOD_NAME As String = "FncUpdate"
 
         Dim Com01Err As Com01Def.Com01Err
-        Dim Executed As Boolean = False
+        Dim bTrStart As Boolean = False
         Dim StrSql As String
         Dim RecCnt As Integer
         Dim Stat As Integer
@@ -650,7 +650,7 @@ Public Class CLS_M81_Busyo
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 Else
-                    Executed = True
+                    bTrStart = True
                 End If
             End If
 
@@ -711,7 +711,7 @@ Public Class CLS_M81_Busyo
             '
             If PI_CanCommit Then
                 Call m_Com01.Commit()
-                Executed = False
+                bTrStart = False
             End If
 
             FncUpdate = 0
@@ -725,9 +725,9 @@ Public Class CLS_M81_Busyo
             PO_ErrMsg = PO_ErrMsg & sf.GetMethod().Name '発生元のメソッド名を表示
 
         Finally
-            If FncUpdate <> 0 And PI_CanCommit And Executed Then
+            If FncUpdate <> 0 And PI_CanCommit And bTrStart Then
                 Call m_Com01.RollBack()
-                Executed = False
+                bTrStart = False
             End If
         End Try
 
@@ -749,7 +749,7 @@ Public Class CLS_M81_Busyo
         Const THIS_METHOD_NAME As String = "FncDelete"
 
         Dim Com01Err As Com01Def.Com01Err
-        Dim Executed As Boolean = False
+        Dim bTrStart As Boolean = False
         Dim StrSql As String
         Dim Stat As Integer
 
@@ -768,7 +768,7 @@ Public Class CLS_M81_Busyo
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 Else
-                    Executed = True
+                    bTrStart = True
                 End If
             End If
 
@@ -809,7 +809,7 @@ Public Class CLS_M81_Busyo
             '
             If PI_CanCommit Then
                 Call m_Com01.Commit()
-                Executed = False
+                bTrStart = False
             End If
 
             FncDelete = 0
@@ -823,9 +823,9 @@ Public Class CLS_M81_Busyo
             PO_ErrMsg = PO_ErrMsg & sf.GetMethod().Name '発生元のメソッド名を表示
 
         Finally
-            If FncDelete <> 0 And PI_CanCommit And Executed Then
+            If FncDelete <> 0 And PI_CanCommit And bTrStart Then
                 Call m_Com01.RollBack()
-                Executed = False
+                bTrStart = False
             End If
         End Try
 
