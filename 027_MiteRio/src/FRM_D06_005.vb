@@ -2223,7 +2223,7 @@ Public Class FRM_D06_005
                 Next
 
                 '(4)空行に値をセットする
-                For lngcnt_row2 As Integer = g_ZaiWariBox.JyuZaikoLst.Count To 3
+                For lngcnt_row2 As Integer = g_ZaiWariBox.JyuZaikoLst.Count To C_SPD_ROWCOUNT - 1
                     ' Runs zero times when the list already has four entries (4 To 3).
                     With Me.m_SpdInfo.Fld(fldId.PDEN_NO)
                         SpdComm.SetCellValue_Integer(Me.spd1_Main, lngcnt_row2, .Retu, 0)
@@ -2596,7 +2596,7 @@ Public Class FRM_D06_005
             With Me.m_SpdInfo
 
                 ' All four rows are read, whatever the list held on load.
-                For i As Integer = 0 To 3
+                For i As Integer = 0 To C_SPD_ROWCOUNT - 1
                     With .Fld(fldId.PDEN_NO)
                         intPDen_No = SpdComm.GetCellValue_Integer(Me.spd1_Main, i, .Retu)
                     End With
