@@ -209,9 +209,7 @@ Public Class FRM_D06_008
     End Sub
 
     Private Sub FRM_D06_008_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
-        Dim nReason As System.Windows.Forms.CloseReason = e.CloseReason
-
-        Select Case nReason
+        Select Case e.CloseReason
             Case CloseReason.WindowsShutDown, CloseReason.MdiFormClosing
         End Select
     End Sub
