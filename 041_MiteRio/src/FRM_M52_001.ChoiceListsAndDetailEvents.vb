@@ -661,16 +661,7 @@ Partial Class FRM_M52_001
                 txtGazoPath.Text = strFolder & "\" & strFilen
 
                 '選択されたファイルのフルパス
-                Using fs As New System.IO.FileStream(
-                    txtGazoPath.Text,
-                    System.IO.FileMode.Open,
-                    System.IO.FileAccess.Read)
-                    ' An Image created by FromStream needs its stream for the image's lifetime,
-                    ' so a copy is shown and the stream is closed.
-                    Using img As System.Drawing.Image = System.Drawing.Image.FromStream(fs)
-                        picHinGazo.Image = New System.Drawing.Bitmap(img)
-                    End Using
-                End Using
+                picHinGazo.Image = ReadImageFile(txtGazoPath.Text)
 
                 'ユーザー操作による変更
                 Call SubChangeMode(MyMode.KobetuEditChanged)
@@ -699,6 +690,18 @@ Partial Class FRM_M52_001
         End Try
     End Sub
 
+    ''' <summary>
+    ''' An image file read into a copy. An Image created by FromStream needs its stream for the
+    ''' image's lifetime, so the copy is returned and the file is closed.
+    ''' </summary>
+    Private Function ReadImageFile(ByVal PI_Path As String) As System.Drawing.Image
+        Using fs As New System.IO.FileStream(PI_Path, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+            Using img As System.Drawing.Image = System.Drawing.Image.FromStream(fs)
+                Return New System.Drawing.Bitmap(img)
+            End Using
+        End Using
+    End Function
+
     '------------------------------------------------------------------------------
     '   商品画像パスのTextBox.validated処理
     '------------------------------------------------------------------------------
@@ -715,14 +718,7 @@ Partial Class FRM_M52_001
                     ' LoadAsync returns before the download finishes.
                     picHinGazo.LoadAsync(txtGazoPath.Text)
                 Else
-                    Using fs As New System.IO.FileStream(
-                    txtGazoPath.Text,
-                    System.IO.FileMode.Open,
-                    System.IO.FileAccess.Read)
-                        Using img As System.Drawing.Image = System.Drawing.Image.FromStream(fs)
-                            picHinGazo.Image = New System.Drawing.Bitmap(img)
-                        End Using
-                    End Using
+                    picHinGazo.Image = ReadImageFile(txtGazoPath.Text)
                 End If
 
                 'ユーザー操作による変更

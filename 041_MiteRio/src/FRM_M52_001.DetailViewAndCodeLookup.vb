@@ -397,14 +397,7 @@ Partial Class FRM_M52_001
                             If txtGazoPath.Text.IndexOf("http") = 0 Then
                                 picHinGazo.LoadAsync(Trim(txtGazoPath.Text))
                             Else
-                                ' Image.FromStream needs its stream kept open for as long as the
-                                ' image is used, so a copy is shown and the file is released.
-                                Using fileIO As New System.IO.FileStream(Trim(txtGazoPath.Text), _
-                                         System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                                    Using imgFile As System.Drawing.Image = System.Drawing.Image.FromStream(fileIO)
-                                        picHinGazo.Image = New System.Drawing.Bitmap(imgFile)
-                                    End Using
-                                End Using
+                                picHinGazo.Image = ReadImageFile(Trim(txtGazoPath.Text))
                             End If
                         End If
                     Catch exWEB As System.Net.WebException
