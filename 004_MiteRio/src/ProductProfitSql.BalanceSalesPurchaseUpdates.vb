@@ -348,6 +348,7 @@ Bye_King:
                 m_strSQL.AppendLine(" D12.HIN_CD= M52.HIN_CD AND")
                 m_strSQL.AppendLine(" D12.KAISYA_CD= M52.KAISYA_CD")
                 m_strSQL.AppendLine(" WHERE")
+                m_strSQL.AppendLine(" D12.KAISYA_CD = @P1 AND")
                 ' The WHERE test on D11 removes detail lines that have no header row despite the
                 ' LEFT JOIN. Only posted slips (KEIJO_FL = 1) are counted.
                 m_strSQL.AppendLine(" D11.KEIJO_FL=1 AND ")
@@ -386,7 +387,7 @@ Bye_King:
 
                 ' A True result from RunSql is handled as failure. The loop stops there, and
                 ' passes already run are not undone here.
-                If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
+                If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0, FK01.CompanyCode) Then
                     PO_ErrMsg = "商品損益ワーク売上数量の更新に失敗しました。"
                     ' Leaves intRtn at -255 so the caller sees failure along with PO_ErrMsg.
                     GoTo Bye_King
@@ -439,6 +440,7 @@ Bye_King:
                 m_strSQL.AppendLine(" D12.HIN_CD= M52.HIN_CD AND")
                 m_strSQL.AppendLine(" D12.KAISYA_CD= M52.KAISYA_CD")
                 m_strSQL.AppendLine(" WHERE")
+                m_strSQL.AppendLine(" D12.KAISYA_CD = @P1 AND")
                 m_strSQL.AppendLine(" D11.KEIJO_FL=1 AND ")
                 m_strSQL.AppendLine(" D11.DEN_YMD >= '" + FncSqlStr(MDL_LZ21_Main.m_Joken.KikanFr) + "'AND D11.DEN_YMD <= '" + FncSqlStr(MDL_LZ21_Main.m_Joken.KikanTo) + "' AND")
                 m_strSQL.AppendLine(" D12.DENKU_CD NOT IN ('533') AND")
@@ -465,7 +467,7 @@ Bye_King:
                 m_strSQL.AppendLine("  AND WK.HIN_CD=URI_DATA.HIN_CD")
 
 
-                If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
+                If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0, FK01.CompanyCode) Then
                     PO_ErrMsg = "商品損益ワーク売上金額の更新に失敗しました。"
                     GoTo Bye_King
                 End If
@@ -519,6 +521,7 @@ Bye_King:
                 m_strSQL.AppendLine(" D32.HIN_CD= M52.HIN_CD AND")
                 m_strSQL.AppendLine(" D32.KAISYA_CD= M52.KAISYA_CD")
                 m_strSQL.AppendLine(" WHERE")
+                m_strSQL.AppendLine(" D32.KAISYA_CD = @P1 AND")
                 ' Detail lines without a posted header are dropped by this WHERE test, even though
                 ' the join is LEFT.
                 m_strSQL.AppendLine(" D31.KEIJO_FL=1 AND ")
@@ -553,7 +556,7 @@ Bye_King:
                 m_strSQL.AppendLine("  AND WK.HIN_CD=SIR_DATA.HIN_CD")
 
 
-                If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
+                If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0, FK01.CompanyCode) Then
                     PO_ErrMsg = "商品損益ワーク仕入数量の更新に失敗しました。"
                     GoTo Bye_King
                 End If
@@ -606,6 +609,7 @@ Bye_King:
                 m_strSQL.AppendLine(" D32.HIN_CD= M52.HIN_CD AND")
                 m_strSQL.AppendLine(" D32.KAISYA_CD= M52.KAISYA_CD")
                 m_strSQL.AppendLine(" WHERE")
+                m_strSQL.AppendLine(" D32.KAISYA_CD = @P1 AND")
                 m_strSQL.AppendLine(" D31.KEIJO_FL=1 AND ")
                 m_strSQL.AppendLine(" D31.DEN_YMD >= '" + FncSqlStr(MDL_LZ21_Main.m_Joken.KikanFr) + "'AND D31.DEN_YMD <= '" + FncSqlStr(MDL_LZ21_Main.m_Joken.KikanTo) + "' AND")
                 m_strSQL.AppendLine(" D32.DENKU_CD NOT IN ('190') AND ")
@@ -632,7 +636,7 @@ Bye_King:
                 m_strSQL.AppendLine("  AND WK.HIN_CD=SIR_DATA.HIN_CD")
 
 
-                If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0) Then
+                If FK01.gcnnMain.RunSql(m_strSQL.ToString, 0, FK01.CompanyCode) Then
                     PO_ErrMsg = "商品損益ワーク仕入金額の更新に失敗しました。"
                     GoTo Bye_King
                 End If

@@ -119,6 +119,20 @@ Public Class SearchTests
     End Sub
 
     <Test>
+    Public Sub Search_CountsOnlyThisCompanysSlips_OfAProductCodeAnotherCompanyUsesToo()
+        ' 別会社 (0001) の同じ商品コード TP001 の 7 月の仕入 4 (300)・売上 2 (400) は、この会社の TP001 に入らない
+        Sql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, ZAIKO_YOUHI, TANA_HOU, HGEN_TNK_NUKI) VALUES ('0001','TP001','りんご','りんご',1,0,100)")
+        Sql("INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, DEN_YMD, KEIJO_FL, CHG_YMD) VALUES ('0001',9901,'2024/07/05',1,'2024-07-05 10:00')")
+        Sql("INSERT INTO D32_SIR_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, SOUKO_CD, DENKU_CD, SUR, TANKA, KIN) VALUES ('0001',9901,1,1,'TP001','S1','110',4,75,300)")
+        Sql("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_YMD, KEIJO_FL) VALUES ('0001',9901,'2024/07/10',1)")
+        Sql("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, SOUKO_CD, DENKU_CD, SUR, KIN) VALUES ('0001',9901,1,1,'TP001','S1','510',2,400)")
+        OpenForm()
+        Search("2024/07/01", "2024/07/31")
+        Dim tp001 As String() = ResultRows()(0)
+        Assert.That({Num(tp001(5)), Num(tp001(6)), Num(tp001(11)), Num(tp001(12))}, [Is].EqualTo({20D, 2000D, 8D, 1600D}))
+    End Sub
+
+    <Test>
     Public Sub WrongPeriodOrRange_GivesTheMessage_AndShowsNoList()
         OpenForm()
         Using mb As New ModalCatcher()
