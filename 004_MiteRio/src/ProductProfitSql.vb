@@ -58,6 +58,10 @@ Partial Module ProductProfitSql
             strSQL.AppendLine(" FROM ")
             strSQL.AppendLine(" ( ")
             strSQL.AppendLine(" SELECT")
+            ' Two-line mode's outer ORDER BY needs the supply flag it groups by.
+            If m_Joken.DisplayMode = DisplayMode.TowLine Then
+                strSQL.AppendLine(" WLZ21.ZAICHOKU_FL,")
+            End If
             strSQL.AppendLine(" WLZ21.KAISYA_CD AS KAISYA_CD,")
             strSQL.AppendLine(" WLZ21.KAISYA_RYK AS KAISYA_RYK,")
             strSQL.AppendLine(" WLZ21.HIN_CD AS CD,")

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports System.Threading
 Imports NUnit.Framework
 Imports FarPoint.Win.Spread
@@ -72,6 +73,19 @@ Public Class SearchTests
         Assert.That({Num(rows(6)(12)), Num(rows(7)(12)), Num(rows(8)(12))}, [Is].EqualTo({2600D, 900D, 3500D}))
         ' 計の原価・損益・利益率 (18～20 列) は片側だけの品も両側の和: 在庫分だけの TP001、在庫分以外だけの TP002
         Assert.That({Num(rows(0)(19)), Num(rows(0)(20)), Num(rows(2)(18)), Num(rows(2)(19))}, [Is].EqualTo({800D, 50D, 600D, 300D}))
+    End Sub
+
+    <Test>
+    Public Sub TwoLines_TheProductQueryReadsStockRowsFirst()
+        OpenForm()
+        Using New ModalCatcher()
+            Search("2024/07/01", "2024/07/31", 6, 3)
+        End Using
+        ' 2行の条件で商品別の読み込み (GetData_Hin) を呼ぶと、在庫分 (TP001, TP003) が在庫分以外 (TP002) の前に来る
+        Dim getData As MethodInfo = GetType(ProductProfitLossForm).Assembly.GetType("MiteRio.ProductProfitSql").GetMethod("GetData_Hin")
+        Dim args() As Object = {New DataSet, ""}
+        Assert.That(getData.Invoke(Nothing, args), [Is].EqualTo(0), CStr(args(1)))
+        Assert.That(DirectCast(args(0), DataSet).Tables(0).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("CD"))), [Is].EqualTo({"TP001", "TP003", "TP002"}))
     End Sub
 
     <Test>
