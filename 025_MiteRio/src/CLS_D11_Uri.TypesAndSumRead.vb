@@ -557,7 +557,7 @@ Partial Public Class CLS_D11_Uri
         ''' <returns>コピー内容</returns>
         Public Function Clone() As gtypUriHd
             ' MemberwiseClone copies only the Bd reference, not the lines, which is why the loop
-            ' below rebuilds the lists.
+            ' below builds a new list for the copy.
             Dim objTypSiireHd As Object = MemberwiseClone()
             Dim HeadCopy As gtypUriHd
             If objTypSiireHd Is Nothing Then
@@ -566,18 +566,15 @@ Partial Public Class CLS_D11_Uri
                 HeadCopy = DirectCast(objTypSiireHd, gtypUriHd)
             End If
 
-            Dim BdList00 As New List(Of gtypUriBd)
             Dim BdList01 As New List(Of gtypUriBd)
             ' Bd must not be Nothing here. A header made with New and no Initialize call throws at
             ' Bd.Count.
             For i As Integer = 0 To Bd.Count - 1
-                BdList00.Add(Bd(i).Clone)
                 BdList01.Add(Bd(i).Clone)
             Next i
-            ' MemberwiseClone left the original and the copy sharing one list, so both now get
-            ' their own list of cloned lines. This also replaces the list on the instance Clone is
-            ' called on. Anything holding its old Bd list no longer sees that record's lines.
-            Bd = BdList00
+            ' MemberwiseClone left the original and the copy sharing one list, so the copy now gets
+            ' its own list of cloned lines. The instance Clone is called on keeps its list, so
+            ' anything holding that list still sees this record's lines.
             HeadCopy.Bd = BdList01
 
             Return HeadCopy

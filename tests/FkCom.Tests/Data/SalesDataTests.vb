@@ -208,6 +208,18 @@ Public Class SalesDataTests
     End Sub
 
     <Test>
+    Public Sub SaleHeader_Clone_KeepsTheSourcesLineList()
+        Dim hd As New CLS_D11_Uri.gtypUriHd
+        hd.Initialize()
+        hd.Bd.Add(Line(1, 3))
+        Dim held As List(Of CLS_D11_Uri.gtypUriBd) = hd.Bd
+        Dim cp = hd.Clone()
+        held.Add(Line(2, 2))
+        Assert.That(hd.Bd, [Is].SameAs(held), "a grid bound to the list still edits the slip")
+        Assert.That(cp.Bd.Select(Function(b) b.MEI_SEQ), [Is].EqualTo({1}), "the copy has its own lines")
+    End Sub
+
+    <Test>
     Public Sub Sale_Update_ChangedOrDeletedElsewhere()
         Dim cls As New CLS_D11_Uri(m_cn)
         Dim hd As New CLS_D11_Uri.gtypUriHd
