@@ -1568,6 +1568,8 @@ Public Class OrderImportForm
             '実行結果
             '    FRM_COM09_001.CancelClicked == True  中止ボタン押下
             '    戻り値 < 0                          更新実行エラー
+            m_TorikomiResult.Initialize()
+            MDL_F90_Main.g_Errmsg.Clear()
 
             'エディタ非表示
             Call HideEditor()

@@ -308,6 +308,27 @@ Public Class OrderImportTests
     End Sub
 
     <Test>
+    Public Sub Import_NothingToImportAfterAFailedRun_SaysOnlyThat()
+        Cart("R1", "Q1", "C1", Date.Today.AddDays(-1).ToString("yyyyMMdd"), "H2", 1, 500)
+        Dim f As OrderImportForm = Open()
+        Search(f)
+
+        ' A run with an error in its data, then nothing chosen to import.
+        Dim msg As String = Import(f)(0)
+        Assert.That(msg, Does.StartWith("取込データにエラーがありました。"))
+        File.Delete(msg.Split({"詳細は "}, StringSplitOptions.None)(1).Split({" を参照"}, StringSplitOptions.None)(0))
+        Choose(f, 0, C_HORYU)
+        Assert.That(Import(f), [Is].EqualTo({"取込、更新対象のデータはありません"}))
+
+        ' A run that fails (no order numbering), then nothing chosen to import.
+        Sql("DELETE FROM C05_SAIBAN WHERE KAISYA_CD = @P1", C_KAI)
+        Choose(f, 0, C_TORIKOMI)
+        Assert.That(Import(f), [Is].EqualTo({"採番管理マスタに伝票分類[4]が登録されていません。"}))
+        Choose(f, 0, C_HORYU)
+        Assert.That(Import(f), [Is].EqualTo({"取込、更新対象のデータはありません"}))
+    End Sub
+
+    <Test>
     Public Sub Import_CartWithoutADeliveryWish_MakesTheOrder()
         Cart("R1", "Q1", "C1", Date.Today.ToString("yyyyMMdd"), "H1", 1, 1000, PI_Kibou:="")
         Dim f As OrderImportForm = Open()
