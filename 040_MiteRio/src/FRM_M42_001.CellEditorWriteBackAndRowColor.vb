@@ -459,9 +459,9 @@ Partial Public Class FRM_M42_001
                         End If
 
                         ' txtItiranKm was cleared in SetEditor, so it holds only the reading typed
-                        ' in this edit. That reading is appended to column 7, not replacing it.
-                        ' For example, "やま" in column 7 and a typed reading "だ" give "やまだ".
-                        txtItiranKm.Text = curSheet.Cells(m_curRow, 7).Text & txtItiranKm.Text
+                        ' in this edit. That reading replaces column 7; with no reading typed,
+                        ' column 7 keeps its reading.
+                        If txtItiranKm.Text = "" Then txtItiranKm.Text = curSheet.Cells(m_curRow, 7).Text
                         curSheet.Cells(m_curRow, 7).Text = txtItiranKm.Text
                         ' The Yayoi sub code defaults to the name only while column 109 is empty.
                         If (curSheet.Cells(m_curRow, 109).Text = "") Then

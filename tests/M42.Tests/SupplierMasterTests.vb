@@ -387,6 +387,22 @@ Public Class SupplierMasterTests
     End Sub
 
     <Test>
+    Public Sub List_ANewNameGivesTheRowItsReading_ANameWithoutOneKeepsTheOldReading()
+        Sup("T4001", "一番目")
+        Sup("T4002", "二番目")
+        m_cn.RunSql("UPDATE M42_SIRSK SET SIRSK_KM = 'ｲﾁﾊﾞﾝﾒ' WHERE SIRSK_CD = 'T4001'", 0)
+        m_cn.RunSql("UPDATE M42_SIRSK SET SIRSK_KM = 'ﾆﾊﾞﾝﾒ' WHERE SIRSK_CD = 'T4002'", 0)
+        Start()
+        ListT4()
+        TypeCell(0, FRM_M42_001.enmCol.Nm1, "Alpha")
+        TypeCell(1, FRM_M42_001.enmCol.Nm1, "弐番目")
+        Press(m_frm.btnF5, m_frm.bgWorkerKousin)
+        Assert.That(m_msg.Messages, [Is].Empty)
+        Assert.That(Col("T4001", "SIRSK_KM"), [Is].EqualTo("Alpha"), "the new name's reading, not the old one's with it")
+        Assert.That(Col("T4002", "SIRSK_KM"), [Is].EqualTo("ﾆﾊﾞﾝﾒ"))
+    End Sub
+
+    <Test>
     Public Sub List_AForeignRowWithoutPerPaymentClosingAsksFirst_ANewRowWithAUsedCodeIsRefused()
         Sup("T4001", "一番目")
         Start()
