@@ -399,10 +399,10 @@ Partial Friend Class FRM_M52_001
                                 Me.txtRm.Text = Trim(Me.m_curEditor.Text)
                                 .Cells(Me.m_curRow, m_rmCol).Text = Me.txtRm.Text
                             End If
-                            ' The reading that the IME collected into txtItiranKm is appended to
-                            ' the reading already in column 6. For example, "アイ" plus "ウエ" gives
-                            ' "アイウエ".
-                            Me.txtItiranKm.Text = .Cells(Me.m_curRow, 6).Text & Me.txtItiranKm.Text
+                            ' The reading that the IME collected into txtItiranKm replaces the
+                            ' reading in column 6; with no reading collected, column 6 keeps its
+                            ' reading.
+                            If Me.txtItiranKm.Text = "" Then Me.txtItiranKm.Text = .Cells(Me.m_curRow, 6).Text
                             .Cells(Me.m_curRow, 6).Text = Me.txtItiranKm.Text
                         End If
 

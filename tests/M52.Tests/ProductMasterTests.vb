@@ -532,6 +532,21 @@ Public Class ProductMasterTests
     End Sub
 
     <Test>
+    Public Sub List_ANewNameGivesTheRowItsReading_ANameWithoutOneKeepsTheOldReading()
+        AddProduct("TM52K", "読み")
+        AddProduct("TM52L", "読み")
+        m_cn.RunSql("UPDATE M52_HIN SET HIN_KM = 'ﾖﾐ' WHERE KAISYA_CD = @P1 AND HIN_CD IN ('TM52K', 'TM52L')", 0, gstrKaiCd)
+        Start()
+        ShowList("TM52")
+        TypeCell(ListRow("TM52K"), 4, "Note A5")
+        TypeCell(ListRow("TM52L"), 4, "帳面")
+        Press(5)
+        Assert.That(Messages, [Is].Empty)
+        Assert.That(Hin("TM52K", "HIN_KM"), [Is].EqualTo("Note A5"), "the new name's reading, not the old one's with it")
+        Assert.That(Hin("TM52L", "HIN_KM"), [Is].EqualTo("ﾖﾐ"))
+    End Sub
+
+    <Test>
     Public Sub List_AVisitedNumberCellMarksTheRowOnlyWhenChanged()
         AddProduct("TM52U", "価格")
         Start()
