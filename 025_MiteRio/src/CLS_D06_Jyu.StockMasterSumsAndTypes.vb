@@ -622,23 +622,19 @@ Partial Public Class CLS_D06_Jyu
         End Sub
 
         ''' <summary>
-        ''' Returns a copy whose line-stock list is a new list. This instance also gets a fresh
-        ''' list, so afterwards neither shares a list with the other or with any earlier holder of
-        ''' the old one.
+        ''' Returns a copy whose line-stock list is a new list. This instance keeps its own list, so
+        ''' afterwards the two share no list and any holder of this one still sees this line.
         ''' </summary>
         Public Function Clone() As gtypJyuBd
             Dim rtnBd As gtypJyuBd = CType(Me.MemberwiseClone(), gtypJyuBd)
-            Dim selfLst As New List(Of gtypJyuZaiko)
             Dim copyLst As New List(Of gtypJyuZaiko)
 
             ' gtypJyuZaiko is a structure, so each Add stores its own copy of the entry; the two
             ' lists share no elements.
             For i As Integer = 0 To JyuZaikoLst.Count - 1
-                selfLst.Add(JyuZaikoLst(i))
                 copyLst.Add(JyuZaikoLst(i))
             Next
 
-            JyuZaikoLst = selfLst
             rtnBd.JyuZaikoLst = copyLst
 
             Return rtnBd
@@ -797,24 +793,19 @@ Partial Public Class CLS_D06_Jyu
         End Sub
 
         ''' <summary>
-        ''' Deep copy: each line is cloned separately for this header and for the copy. After the
-        ''' call, neither header shares its line list, any line's stock list, or the list it held
-        ''' before.
+        ''' Deep copy: each line is cloned for the copy. After the call, the two headers share
+        ''' neither their line list nor any line's stock list, and this header keeps the list it
+        ''' held before.
         ''' </summary>
         Public Function Clone() As gtypJyuHd
             Dim rtnHd As gtypJyuHd = CType(Me.MemberwiseClone(), gtypJyuHd)
-            Dim selfLst As New List(Of gtypJyuBd)
             Dim copyLst As New List(Of gtypJyuBd)
 
             For i As Integer = 0 To Bd.Count - 1
-                ' Bd(i) returns a copy of the line, so its Clone replaces the list on that
-                ' temporary only. The stored line is untouched, and each Add receives an
-                ' independent clone.
-                selfLst.Add(Bd(i).Clone())
+                ' Each Add receives a clone with its own stock list; the stored line is untouched.
                 copyLst.Add(Bd(i).Clone())
             Next
 
-            Bd = selfLst
             rtnHd.Bd = copyLst
 
             Return rtnHd

@@ -140,6 +140,23 @@ Public Class OrderDataTests
     End Sub
 
     <Test>
+    Public Sub OrderHeaderAndLine_Clone_KeepTheSourcesLists()
+        Dim b1 = Line(1, "H1", 3)
+        Dim heldStock As List(Of CLS_D06_Jyu.gtypJyuZaiko) = b1.JyuZaikoLst
+        Dim bCopy = b1.Clone()
+        Assert.That(b1.JyuZaikoLst, [Is].SameAs(heldStock), "the line keeps its stock list")
+        Assert.That(bCopy.JyuZaikoLst, [Is].Not.SameAs(heldStock))
+        Dim hd As New CLS_D06_Jyu.gtypJyuHd
+        hd.Initialize()
+        hd.Bd.Add(b1)
+        Dim held As List(Of CLS_D06_Jyu.gtypJyuBd) = hd.Bd
+        Dim cp = hd.Clone()
+        held.Add(Line(2, "H2", 5))
+        Assert.That(hd.Bd, [Is].SameAs(held), "the header keeps its line list")
+        Assert.That(cp.Bd.Select(Function(b) b.JMEI_SEQ), [Is].EqualTo({1}), "the copy has its own lines")
+    End Sub
+
+    <Test>
     Public Sub Order_Update_SavesALinesChangedRemark()
         Dim cls As New CLS_D06_Jyu(m_cn)
         Dim hd As New CLS_D06_Jyu.gtypJyuHd
