@@ -59,6 +59,24 @@ Public Class OutputTests
     End Sub
 
     <Test>
+    Public Sub F10_ByTheSixthCategoryInTwoLines_TitlesTheColumnsOfEveryPageWithItsName()
+        ' 分類6 が 24 個 (各 1 品、7/15 に売上) あれば 2行の印刷は 2 ページ (2 ページめの見出しは 56 + 8 行目)
+        Dim nums As IEnumerable(Of Integer) = Enumerable.Range(1, 24)
+        Sql("INSERT INTO M51_HIN_BNR (KAISYA_CD, HIN_BNR_KBN, HIN_BNR_CD, HIN_BNR_NM) VALUES " & String.Join(",", nums.Select(Function(i) "('T21','6','C" & i & "','分類" & i & "')")))
+        Sql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, HIN_BNR_CD6, ZAIKO_YOUHI) VALUES " & String.Join(",", nums.Select(Function(i) "('T21','TQ" & i & "','品','品','C" & i & "',0)")))
+        Sql("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, SOUKO_CD, DENKU_CD, SUR, KIN) VALUES " & String.Join(",", nums.Select(Function(i) "('T21',9002," & (i + 1) & "," & (i + 1) & ",'TQ" & i & "','','510',1,100)")))
+        OpenForm()
+        Ctl(Of Ctl_ColorCheck)(m_Form, "chkPreview").Checked = False
+        Search("2024/07/01", "2024/07/31", 5, 3)
+        PressKey(Keys.F10)
+        Using wb As New XLWorkbook(Directory.GetFiles(Path.Combine(m_Dir, "out"), "*.xlsx").Single())
+            Dim ws As IXLWorksheet = wb.Worksheet(1)
+            Assert.That({ws.Cell("A8").GetString(), ws.Cell("B8").GetString(), ws.Cell("A64").GetString(), ws.Cell("B64").GetString()},
+                        [Is].EqualTo({gstrHIN_BNR6 & "ｺｰﾄﾞ", gstrHIN_BNR6 & "名", gstrHIN_BNR6 & "ｺｰﾄﾞ", gstrHIN_BNR6 & "名"}))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub F10_PrintsTheTotalRowsRates_AsTheScreenComputesThem()
         OpenForm()
         Ctl(Of Ctl_ColorCheck)(m_Form, "chkPreview").Checked = False
