@@ -522,9 +522,9 @@ Partial Public Class CustomerMasterForm
                                 txtRm.Text = Trim(m_curEditor.Text)
                                 .Cells(m_curRow, m_rmCol).Text = txtRm.Text
                             End If
-                            ' The new reading is appended to the existing one. For example, "AB"
-                            ' in column 7 plus a captured "CD" becomes "ABCD".
-                            txtItiranKm.Text = .Cells(m_curRow, 7).Text & txtItiranKm.Text
+                            ' The reading captured in this edit replaces column 7; with no reading
+                            ' captured, column 7 keeps its reading.
+                            If txtItiranKm.Text = "" Then txtItiranKm.Text = .Cells(m_curRow, 7).Text
                             .Cells(m_curRow, 7).Text = txtItiranKm.Text
                             ' Column 86 is filled from name 1 only while column 124 is empty.
                             If .Cells(m_curRow, 124).Text = "" Then

@@ -247,6 +247,20 @@ Public Class CustomerMasterTests
     End Sub
 
     <Test>
+    Public Sub List_ANewNameGivesTheRowItsReading_ANameWithoutOneKeepsTheOldReading()
+        Exec("UPDATE M32_TOKSK SET TOKSK_KM = 'ｴｲ' WHERE KAISYA_CD = @P1 AND TOKSK_CD = 'A001'")
+        Exec("UPDATE M32_TOKSK SET TOKSK_KM = 'ｹｲ' WHERE KAISYA_CD = @P1 AND TOKSK_CD = 'K001'")
+        Start()
+        ShowList()
+        TypeCell(RowOf("A001"), 3, "Alpha")
+        TypeCell(RowOf("K001"), 3, "弐番目")
+        Press("btnF5")
+        Assert.That(m_msg.Messages, [Is].Empty)
+        Assert.That(Val("A001", "TOKSK_KM"), [Is].EqualTo("Alpha"), "the new name's reading, not the old one's with it")
+        Assert.That(Val("K001", "TOKSK_KM"), [Is].EqualTo("ｹｲ"))
+    End Sub
+
+    <Test>
     Public Sub List_F5_ChecksEveryRowAndWritesNothingWhenOneFails()
         Start()
         ShowList()
