@@ -290,7 +290,7 @@ Exit_Function:
         Dim ii As Integer
         Dim wBdRow As CLS_D11_Uri.gtypUriBd = Nothing
 
-        Dim wIrreleventLineIdx As Integer = -1 '対象外行Index
+        Dim wDeleteList As New List(Of Integer) '対象外行Index
 
         Dim wCvZei As Decimal
         Dim wCvKin As Decimal
@@ -331,11 +331,10 @@ Exit_Function:
 
 
                 '税行の場合
-                If wBdRow.LINE_NO = FK01.gunyTAX_LAST_LINE_NO Then
-                    ' Only one index is kept. If more than one row has this LINE_NO, only the last
-                    ' one is removed after the loop. Rows above gunyTAX_LAST_LINE_NO are not
-                    ' treated as tax rows here.
-                    wIrreleventLineIdx = ii
+                If wBdRow.LINE_NO >= FK01.gunyTAX_LAST_LINE_NO Then
+                    ' Rows at or after the tax line number are tax rows, one per rate. They are
+                    ' all removed after the loop, as in the plain-yen copy.
+                    wDeleteList.Add(ii)
                 Else
 
                     bTUKA_FL = False
@@ -390,10 +389,10 @@ Exit_Function:
 
             Next
 
-            ' Removing after the loop keeps the loop's indices valid while it runs.
-            If wIrreleventLineIdx <> -1 Then
-                m_UriNew.Bd.RemoveAt(wIrreleventLineIdx)
-            End If
+            ' Removing after the loop, from the highest index down, keeps the indices valid.
+            For ii = wDeleteList.Count - 1 To 0 Step -1
+                m_UriNew.Bd.RemoveAt(wDeleteList.Item(ii))
+            Next
 
             wAns = 0
 

@@ -179,6 +179,48 @@ Partial Public Class SalesInputTests
         Assert.That(Ctl(Of Control)("txtDenNo").Text, [Is].EqualTo(denNo))
     End Sub
 
+    ''' <summary>A dollar slip of 2004 (伝票毎外税 for the test) with a 10% line of USD 10.50 and an 8% line, so two tax lines (256, 257), copied with F10 in the copy dialog's PI_Change.</summary>
+    Private Sub CopyForeignSlip(ByVal PI_Change As Action(Of FRM_D11_004))
+        m_cn.RunSql("UPDATE M32_TOKSK SET TAX_PROC_FL = 1 WHERE KAISYA_CD = @P1 AND TOKSK_CD = '2004'", 0, gstrKaiCd)
+        Start()
+        TypeEnter("txtTokskCd", "2004")
+        TypeCell(0, 5, "100001")
+        TypeCell(0, 12, "1")
+        TypeCell(0, 19, "10.5")
+        TypeCell(2, 5, "F001")
+        TypeCell(2, 12, "1")
+        Dim denNo As String = Ctl(Of Control)("txtDenNo").Text
+        PressF5()
+        Dim dataNo As Object = Scalar("SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @P1 AND DEN_NO = @P2", gstrKaiCd, CInt(denNo))
+        Assert.That(CInt(Scalar("SELECT COUNT(*) FROM D12_URI_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2 AND LINE_NO >= 256", gstrKaiCd, dataNo)), [Is].EqualTo(2))
+        m_frm.Dispose()
+        Start()
+        Ctl(Of Button)("btnF8").PerformClick()
+        Application.DoEvents()
+        TypeEnter("txtDenNo", denNo)
+        WithDialog(Of FRM_D11_004)(Function(dlg)
+                                       PI_Change(dlg)
+                                       CType(Priv(dlg, "btnOk"), Button).PerformClick()
+                                       Return True
+                                   End Function, Sub() Ctl(Of Button)("btnF10").PerformClick())
+        Assert.That(Mode, [Is].EqualTo("AddCancelToCustomer"), String.Join("/", m_msg.Messages))
+    End Sub
+
+    <Test>
+    Public Sub F10_ForeignSlipCopiedToAnotherTaxProc_LeavesOutEveryTaxLine_AndSavesOnePerRate()
+        Try
+            CopyForeignSlip(Sub(dlg) CType(Priv(dlg, "cboTaxProcFl"), ComboBox).SelectedIndex = 2)
+            Assert.That(Ctl(Of CLS_D11_Uri.gtypUriHd)("m_UriNew").Bd.Select(Function(b) b.LINE_NO), [Is].EqualTo({1, 2}))
+            Dim newDenNo As String = Ctl(Of Control)("txtDenNo").Text
+            PressF5()
+            Dim newDataNo As Object = Scalar("SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @P1 AND DEN_NO = @P2", gstrKaiCd, CInt(newDenNo))
+            Assert.That(newDataNo, [Is].Not.Null, String.Join("/", m_msg.Messages))
+            Assert.That(CInt(Scalar("SELECT COUNT(*) FROM D12_URI_BD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2 AND LINE_NO >= 256", gstrKaiCd, newDataNo)), [Is].EqualTo(2))
+        Finally
+            m_cn.RunSql("UPDATE M32_TOKSK SET TAX_PROC_FL = 9 WHERE KAISYA_CD = @P1 AND TOKSK_CD = '2004'", 0, gstrKaiCd)
+        End Try
+    End Sub
+
     ''' <summary>A company-wide setting (C15_UNYO) with another value; Nothing removes it.</summary>
     Private Sub SetUnyo(ByVal PI_Key As String, ByVal PI_Val As String)
         m_cn.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = @P1 AND PG_ID = '' AND TAN_CD = '' AND UNYO_KEY = @P2", 0, gstrKaiCd, PI_Key)
