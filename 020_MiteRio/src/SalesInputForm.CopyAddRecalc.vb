@@ -368,10 +368,10 @@ Exit_Function:
                             wBdRow.TANKA = 0
                             wBdRow.KIN = 0
                         Else
-                            ' For example, GAI_TANKA 10.50 at RATE 150 gives TANKA 1575. KIN is
-                            ' rounded to the unit-price display digits, not to whole yen.
+                            ' For example, GAI_TANKA 10.50 at RATE 150 gives TANKA 1575. TANKA keeps
+                            ' the unit-price display digits, KIN is rounded to whole yen.
                             wBdRow.TANKA = Com07.COM07_RoundDecimal(wBdRow.GAI_TANKA * m_UriNew.RATE, FK01.gKetaTANKA_SYOSU_DISP, CType(m_Toksk.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
-                            wBdRow.KIN = Com07.COM07_RoundDecimal(wBdRow.GAI_KIN * m_UriNew.RATE, FK01.gKetaTANKA_SYOSU_DISP, CType(m_Toksk.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
+                            wBdRow.KIN = Com07.COM07_RoundDecimal(wBdRow.GAI_KIN * m_UriNew.RATE, 0, CType(m_Toksk.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                         End If
                     End If
 

@@ -221,6 +221,17 @@ Partial Public Class SalesInputTests
         End Try
     End Sub
 
+    <Test>
+    Public Sub F10_ForeignSlipCopiedAtAnotherRate_TakesTheYenAmountInWholeYen()
+        Try
+            ' 2024/05/10 のレートは 150.25: USD 10.50 は 1577.625 円、得意先の端数処理 (切捨て) で 1577 円 (複写は登録しない)
+            CopyForeignSlip(Sub(dlg) CType(Priv(dlg, "txtDenYmd"), TextBox).Text = "2024/05/10")
+            Assert.That(CDec(Cell(0, 18)), [Is].EqualTo(1577D))
+        Finally
+            m_cn.RunSql("UPDATE M32_TOKSK SET TAX_PROC_FL = 9 WHERE KAISYA_CD = @P1 AND TOKSK_CD = '2004'", 0, gstrKaiCd)
+        End Try
+    End Sub
+
     ''' <summary>A company-wide setting (C15_UNYO) with another value; Nothing removes it.</summary>
     Private Sub SetUnyo(ByVal PI_Key As String, ByVal PI_Val As String)
         m_cn.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = @P1 AND PG_ID = '' AND TAN_CD = '' AND UNYO_KEY = @P2", 0, gstrKaiCd, PI_Key)
