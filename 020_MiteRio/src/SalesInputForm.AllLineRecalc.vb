@@ -70,6 +70,8 @@ Partial Public Class SalesInputForm
             ' DanSuu 3 and RowAdd on give WW_Rows 5 and ii 0 and 3, leaving rows 6 to 8 as the
             ' entry record. An empty sheet runs no pass and returns 0.
             For ii = 0 To WW_Rows - m_SpdInfo.DanSuu + 1 Step m_SpdInfo.DanSuu
+                ' A line whose cost is not set again below has no cost change.
+                WW_ChangeValue_Gentanka = False
                 WW_Type = SpdComm.GetCellValue_Boolean(spd1_Main, ii + m_SpdInfo.Fld(fldId.DelChk).Dan, m_SpdInfo.Fld(fldId.DelChk).Retu)
                 JDataNo = SpdComm.GetCellValue_Integer(spd1_Main, ii + m_SpdInfo.Fld(fldId.JDATA_NO).Dan, m_SpdInfo.Fld(fldId.JDATA_NO).Retu)
                 JMeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, ii + m_SpdInfo.Fld(fldId.JMEI_SEQ).Dan, m_SpdInfo.Fld(fldId.JMEI_SEQ).Retu)

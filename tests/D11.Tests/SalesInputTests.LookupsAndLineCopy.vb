@@ -171,6 +171,26 @@ Partial Public Class SalesInputTests
     End Sub
 
     <Test>
+    Public Sub SlipDateChanged_RecostsTheLastPurchasePriceLine_KeepsTheCostTypedOnTheNextLine()
+        ' 000002 は最終仕入単価 (2024/06/01 には 90)、100001 は標準原価で原価を手で 5000 に
+        Start()
+        TypeEnter("txtTokskCd", "000001")
+        TypeCell(0, 5, "000002")
+        TypeCell(0, 12, "1")
+        TypeCell(2, 5, "100001")
+        TypeCell(2, 12, "3")
+        TypeCell(2, 16, "5000")
+        Dim box As Control = Ctl(Of Control)("txtDenYmd")
+        box.Text = "2024/06/01"
+        box.GetType().GetProperty("Modified").SetValue(box, True)
+        CallForm("txtDenYmd_Validated", box, EventArgs.Empty)
+        Application.DoEvents()
+        Assert.That(CDec(Cell(0, 15)), [Is].EqualTo(90D))
+        Assert.That(CDec(Cell(0, 16)), [Is].EqualTo(90D))
+        Assert.That(CDec(Cell(2, 16)), [Is].EqualTo(5000D))
+    End Sub
+
+    <Test>
     Public Sub Memo_KeptOnOkOnly()
         Start()
         TypeEnter("txtTokskCd", "000001")
