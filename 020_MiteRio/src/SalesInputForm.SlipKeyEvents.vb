@@ -396,6 +396,11 @@ Partial Public Class SalesInputForm
                 Case radApproval_Request.Name
                     nApprovalFl = FKDef.genmApprovalFl.Request
                     lblApprovalFl_Nm.Text = ""
+                Case radApproval_Back.Name
+                    nApprovalFl = FKDef.genmApprovalFl.Back
+                    lblApprovalFl_Nm.Text = ""
+                Case radApproval_Approve.Name
+                    nApprovalFl = FKDef.genmApprovalFl.EndApprove
             End Select
 
             ' Editing is unlocked only when the approval state actually changes. Clicking the

@@ -56,6 +56,21 @@ Partial Public Class SalesInputTests
     End Sub
 
     <Test>
+    Public Sub ApprovalRadios_BackAndApproveStoreTheirOwnState()
+        Start()
+        Ctl(Of Button)("btnF8").PerformClick()
+        Application.DoEvents()
+        TypeEnter("txtDenNo", "1101")
+        Assert.That(Mode, [Is].EqualTo("EditCancelToSlipSearch"), String.Join("/", m_msg.Messages))
+        Dim state = Function() Fld("m_ApploverInfo").GetType().GetField("ApprovalFl").GetValue(Fld("m_ApploverInfo"))
+        Assert.That(state(), [Is].EqualTo(FKDef.genmApprovalFl.EndApprove))
+        CallForm("radApproval_Save_Click", Ctl(Of Control)("radApproval_Approve"), EventArgs.Empty)
+        Assert.That(state(), [Is].EqualTo(FKDef.genmApprovalFl.EndApprove), "承認 stays approved")
+        CallForm("radApproval_Save_Click", Ctl(Of Control)("radApproval_Back"), EventArgs.Empty)
+        Assert.That(state(), [Is].EqualTo(FKDef.genmApprovalFl.Back), "差戻")
+    End Sub
+
+    <Test>
     Public Sub FromPart032_ReferenceShowsTheSlipWithoutUpdate_QuickEditOpensItForEditing()
         gstrAddParam = New String() {"", "0", "参照", "90001"}
         Start()
