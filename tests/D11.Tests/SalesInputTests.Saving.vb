@@ -232,6 +232,18 @@ Partial Public Class SalesInputTests
         End Try
     End Sub
 
+    <Test>
+    Public Sub F10_ForeignSlipCopiedToTaxIncluded_KeepsTheCentsOfTheForeignAmount()
+        Try
+            ' 伝票毎内税へ: USD 10.50 に税 1 (10%、ドル未満切捨て) で 11.50、円は 11.50 x 142.5 = 1638.75 の切捨て
+            CopyForeignSlip(Sub(dlg) CType(Priv(dlg, "cboTaxProcFl"), ComboBox).SelectedIndex = 3)
+            Assert.That(CDec(Cell(0, 20)), [Is].EqualTo(11.5D))
+            Assert.That(CDec(Cell(0, 18)), [Is].EqualTo(1638D))
+        Finally
+            m_cn.RunSql("UPDATE M32_TOKSK SET TAX_PROC_FL = 9 WHERE KAISYA_CD = @P1 AND TOKSK_CD = '2004'", 0, gstrKaiCd)
+        End Try
+    End Sub
+
     ''' <summary>A company-wide setting (C15_UNYO) with another value; Nothing removes it.</summary>
     Private Sub SetUnyo(ByVal PI_Key As String, ByVal PI_Val As String)
         m_cn.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = @P1 AND PG_ID = '' AND TAN_CD = '' AND UNYO_KEY = @P2", 0, gstrKaiCd, PI_Key)
