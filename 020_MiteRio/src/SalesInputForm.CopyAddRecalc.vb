@@ -296,6 +296,7 @@ Exit_Function:
         Dim wCvKin As Decimal
 
         Dim bTUKA_FL As Boolean = False
+        Dim wTukaIdx As Integer = MDL_FK25.FK25_GetTukaIdx(_currencyList, m_UriNew.TUKA_CD)
 
         Try
             PO_ErrMsg = ""
@@ -348,7 +349,7 @@ Exit_Function:
                         ' amount.
                         Com07.COM07_CalcZeiOff(wBdRow.GAI_TANKA, wBdRow.ZEIRIT, Com07.TaxKind.Uti, CType(m_Toksk.TAX_HSU_FL, Com07.Com07_RoundKbn), wCvZei, wCvKin)
                         wBdRow.GAI_TANKA = wCvZei
-                        wBdRow.GAI_KIN = Com07.COM07_RoundDecimal(wBdRow.SUR * wBdRow.GAI_TANKA, _currencyList(MDL_FK25.FK25_GetTukaIdx(_currencyList, m_UriNew.TUKA_CD)).KIN_KETA, CType(m_Toksk.KNG_HSU_FL, Com07.Com07_RoundKbn), True)
+                        wBdRow.GAI_KIN = Com07.COM07_RoundDecimal(wBdRow.SUR * wBdRow.GAI_TANKA, _currencyList(wTukaIdx).KIN_KETA, CType(m_Toksk.KNG_HSU_FL, Com07.Com07_RoundKbn), True)
 
                         '複写元が外税で複写先が内税
                     ElseIf g_CopySetting.Old_TAX_PROC_FL <> FKDef.genmTaxProcFl.DenUti _
@@ -356,7 +357,7 @@ Exit_Function:
                         bTUKA_FL = True
                         Com07.COM07_CalcZeiOff(wBdRow.GAI_TANKA, wBdRow.ZEIRIT, Com07.TaxKind.Soto, CType(m_Toksk.TAX_HSU_FL, Com07.Com07_RoundKbn), wCvZei, wCvKin)
                         wBdRow.GAI_TANKA = wCvZei + wCvKin
-                        wBdRow.GAI_KIN = Com07.COM07_RoundDecimal(wBdRow.SUR * wBdRow.GAI_TANKA, _currencyList(MDL_FK25.FK25_GetTukaIdx(_currencyList, m_UriNew.TUKA_CD)).KIN_KETA, CType(m_Toksk.KNG_HSU_FL, Com07.Com07_RoundKbn), True)
+                        wBdRow.GAI_KIN = Com07.COM07_RoundDecimal(wBdRow.SUR * wBdRow.GAI_TANKA, _currencyList(wTukaIdx).KIN_KETA, CType(m_Toksk.KNG_HSU_FL, Com07.Com07_RoundKbn), True)
 
                     End If
 
