@@ -122,14 +122,14 @@ Public Class SearchTests
     <Test>
     Public Sub Search_LeavesTheFiguresOfOtherTerminalsAndCompanies()
         ' 別端末 (PC99) とこの端末の別会社 (0001) の作業行の残高・原価は、この会社の集計で書き換わらない
-        Sql("INSERT INTO WLZ21_SONEKI (TANID, KAISYA_CD, HIN_CD, ZEN_ZAN_SUR_KEI, KON_ZAN_SUR_KEI, HGEN_TNK_NUKI) VALUES " &
-            "('PC99','T21','OTHER',5,6,70), ('PC01','0001','ELSE',5,6,70)")
+        Sql("INSERT INTO WLZ21_SONEKI (TANID, KAISYA_CD, HIN_CD, ZEN_ZAN_SUR_KEI, KON_ZAN_SUR_KEI, HGEN_TNK_NUKI, KON_ZAN_KIN_IDOU) VALUES " &
+            "('PC99','T21','OTHER',5,6,70,80), ('PC01','0001','ELSE',5,6,70,80)")
         OpenForm()
         Search("2024/07/01", "2024/07/31")
         Dim ds As New DataSet
-        gcnnMain.ExecuteAdapter("SELECT ZEN_ZAN_SUR_KEI, KON_ZAN_SUR_KEI, HGEN_TNK_NUKI FROM WLZ21_SONEKI WHERE HIN_CD IN ('OTHER','ELSE') ORDER BY HIN_CD", ds, "")
+        gcnnMain.ExecuteAdapter("SELECT ZEN_ZAN_SUR_KEI, KON_ZAN_SUR_KEI, HGEN_TNK_NUKI, KON_ZAN_KIN_IDOU FROM WLZ21_SONEKI WHERE HIN_CD IN ('OTHER','ELSE') ORDER BY HIN_CD", ds, "")
         Assert.That(ds.Tables(0).Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) If(IsDBNull(v), "NULL", CDec(v).ToString("0"))))),
-                    [Is].EqualTo({"5 6 70", "5 6 70"}))
+                    [Is].EqualTo({"5 6 70 80", "5 6 70 80"}))
     End Sub
 
     <Test>
