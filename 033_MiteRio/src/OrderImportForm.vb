@@ -1261,6 +1261,9 @@ Public Class OrderImportForm
 
             '一覧データ表示
             If ShowData() < 0 Then
+                FK01.FK01_FncToTopGamen(Me.Handle, strMsg)
+                MDL_F90_Main.m_frmSyori.Close()
+                MDL_F90_Main.m_frmSyori = Nothing
                 Exit Try
             End If
 

@@ -229,6 +229,17 @@ Public Class OrderImportTests
     End Sub
 
     <Test>
+    Public Sub Search_ACartTheListCannotShow_ClosesTheProgressWindow()
+        Cart("R1", "Q1", "C1", "20240603", "H1", 1, 1000)
+        ' No order day, so no reply date can be worked out for this line and filling the list stops there.
+        Cart("R2", "Q2", "C2", "", "H1", 1, 1000)
+        Dim f As OrderImportForm = Open()
+
+        Assert.That(Search(f), Has.Count.EqualTo(1))
+        Assert.That(Application.OpenForms.OfType(Of FRM_COM09_001)(), [Is].Empty)
+    End Sub
+
+    <Test>
     Public Sub Choice_AppliesToEveryLineOfTheQuote_AndTheReplyDateToItsLine()
         Cart("R1", "Q1", "C1", "20240603", "H1", 3, 1005)
         Cart("R2", "Q1", "C1", "20240603", "H2", 2, 500)
