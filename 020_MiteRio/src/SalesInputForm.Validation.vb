@@ -855,8 +855,8 @@ Partial Public Class SalesInputForm
                         Dim udtsFK20_Saiken As New FK20.typFK20Saiken
                         iRet = GetSaikenInfo(False, udtsFK20_Saiken)
 
-                        ' 15 skips the limit comparison but still reaches the shipment block
-                        ' below. Any other non-zero result exits with no message set here.
+                        ' 15 skips the limit comparison. Any other non-zero result exits with
+                        ' no message set here, before the shipment questions below.
                         Select Case iRet
                             Case 0
 
@@ -948,32 +948,32 @@ Partial Public Class SalesInputForm
                             Case Else
                                 Exit Function
                         End Select
+                    End If
+                End If
+            End If
 
-                        ' This block sits inside the credit check conditions, so it is reached
-                        ' only when those apply and GetSaikenInfo returned 0 or 15.
-                        If (FK01.gunyMOBILE_SYUKKA_OPTION = genmMobileSyukkaOption.Ari) Then
-                            If (m_UriOld.SYU_FL = 1) Then
-                                If MessageBox.Show("修正前は出荷検品済でしたがが、未検品に戻しますか？", _
-                                    C_GAMEN_NAME, _
-                                    MessageBoxButtons.YesNo, MessageBoxIcon.Question, _
-                                    MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-                                    ' On Yes, the inspected flag and the list flag are both
-                                    ' cleared. Declining keeps them and is not a failure.
-                                    Me.MobileShipmentCheck.Checked = False
-                                    m_UriNew.SYU_LIST_FL = 0
-                                End If
-                            Else
-                                ' A list that has been issued but not yet inspected can be reset
-                                ' to not issued.
-                                If (m_UriOld.SYU_FL = 0 And m_UriOld.SYU_LIST_FL = 1) Then
-                                    If MessageBox.Show("修正前は出荷検品リスト発行済でしたが、未発行に戻しますか？", _
-                                        C_GAMEN_NAME, _
-                                        MessageBoxButtons.YesNo, MessageBoxIcon.Question, _
-                                        MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-                                        m_UriNew.SYU_LIST_FL = 0
-                                    End If
-                                End If
-                            End If
+            ' Asked whenever the mobile shipment option is on, whether or not the credit
+            ' check above ran.
+            If (FK01.gunyMOBILE_SYUKKA_OPTION = genmMobileSyukkaOption.Ari) Then
+                If (m_UriOld.SYU_FL = 1) Then
+                    If MessageBox.Show("修正前は出荷検品済でしたがが、未検品に戻しますか？", _
+                        C_GAMEN_NAME, _
+                        MessageBoxButtons.YesNo, MessageBoxIcon.Question, _
+                        MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
+                        ' On Yes, the inspected flag and the list flag are both
+                        ' cleared. Declining keeps them and is not a failure.
+                        Me.MobileShipmentCheck.Checked = False
+                        m_UriNew.SYU_LIST_FL = 0
+                    End If
+                Else
+                    ' A list that has been issued but not yet inspected can be reset
+                    ' to not issued.
+                    If (m_UriOld.SYU_FL = 0 And m_UriOld.SYU_LIST_FL = 1) Then
+                        If MessageBox.Show("修正前は出荷検品リスト発行済でしたが、未発行に戻しますか？", _
+                            C_GAMEN_NAME, _
+                            MessageBoxButtons.YesNo, MessageBoxIcon.Question, _
+                            MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
+                            m_UriNew.SYU_LIST_FL = 0
                         End If
                     End If
                 End If

@@ -298,6 +298,42 @@ Partial Public Class SalesInputTests
     End Sub
 
     <Test>
+    Public Sub InspectedSlipOfACustomerWithoutCreditDays_Edited_IsAskedWhetherToResetTheInspection()
+        Try
+            ' 出荷検品を使う会社。4101 は与信日なし (与信チェックは行わない)。000001 は倉庫 S01 の商品なので出荷データができる
+            SetUnyo("MOBILE_SYUKKA_OPTION", "1")
+            Start()
+            TypeEnter("txtTokskCd", "4101")
+            TypeCell(0, 5, "000001")
+            TypeCell(0, 12, "2")
+            Dim denNo As String = Ctl(Of Control)("txtDenNo").Text
+            PressF5()
+            Dim dataNo As Object = Scalar("SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @P1 AND DEN_NO = @P2", gstrKaiCd, CInt(denNo))
+            Assert.That(dataNo, [Is].Not.Null, String.Join("/", m_msg.Messages))
+            m_frm.Dispose()
+            ' 全数を検品済み、出荷検品リストも発行済み
+            m_cn.RunSql("UPDATE DM13_SYUKKA SET KENPIN_SUMI_SUR = SUR, KENPIN_SUMI_FL = 1, SYU_FL = 1 WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", 0, gstrKaiCd, dataNo)
+            m_cn.RunSql("UPDATE D11_URI_HD SET SYU_LIST_FL = 1 WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", 0, gstrKaiCd, dataNo)
+
+            ' 単価を直して更新: 未検品に戻すかを問い、「はい」で出荷検品リストは未発行に
+            Start()
+            Ctl(Of Button)("btnF8").PerformClick()
+            Application.DoEvents()
+            TypeEnter("txtDenNo", denNo)
+            Assert.That(Mode, [Is].EqualTo("EditCancelToSlipSearch"), String.Join("/", m_msg.Messages))
+            TypeCell(0, 17, "1300")
+            m_msg.Answer = DialogResult.Yes
+            PressF5()
+            Assert.That(m_msg.Messages, Has.Member("修正前は出荷検品済でしたがが、未検品に戻しますか？"))
+            Assert.That(CInt(Scalar("SELECT CNTER FROM D11_URI_HD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", gstrKaiCd, dataNo)), [Is].EqualTo(1), String.Join("/", m_msg.Messages))
+            Assert.That(CDec(Scalar("SELECT TOTAL_KIN FROM D11_URI_HD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", gstrKaiCd, dataNo)), [Is].EqualTo(2600D))
+            Assert.That(CInt(Scalar("SELECT SYU_LIST_FL FROM D11_URI_HD WHERE KAISYA_CD = @P1 AND DATA_NO = @P2", gstrKaiCd, dataNo)), [Is].EqualTo(0))
+        Finally
+            SetUnyo("MOBILE_SYUKKA_OPTION", Nothing)
+        End Try
+    End Sub
+
+    <Test>
     Public Sub DeletedSalesLines_DeleteTheirLinkedPurchaseLines_InTheSameSave()
         Try
             SetUnyo("URI_USE_DOJISIR", "1")
