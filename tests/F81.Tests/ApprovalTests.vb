@@ -267,6 +267,30 @@ Public Class ApprovalTests
     End Sub
 
     <Test>
+    Public Sub Order_SentBack_WithTheSubApproverOption_ItsFirstApproverMainOrSubGetsTheApproveAction()
+        Const T As String = "'2024-07-05 09:00:00'"
+        Exec("UPDATE D06_JYU_HD SET APPROVAL_FL = 2, APPROVER_CD = 'A1' WHERE KAISYA_CD = 'T81' AND JDATA_NO = 1")
+        Exec("INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, MAIL, JYU_FIRST_APPROVAL_FL, JYU_FIRST_APPROVAL_KIN, JYU_FIRST_APPROVER_MAIN, JYU_FIRST_APPROVER_SUB, " &
+             "JYU_END_APPROVER_MAIN) VALUES ('T81', 'S3', '営業 五郎', 's3@t81.localhost', 1, 100000, 'B1', 'A1', 'B1')")
+        Exec("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, TAN_CD, APPROVAL_FL, APPROVER_CD, DENHA_FL, CHG_YMD, TRK_YMD, MNT_YMD) VALUES " &
+             "('T81', 4, '        4', '2024/07/02', 'C1', '一号商店', 'S3', 2, 'A1', 0, " & T & ", " & T & ", " & T & ")")
+        Exec("INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, ZEIOFF, GEN_ZEIOFF, CHG_YMD, TRK_YMD, MNT_YMD) VALUES ('T81', 4, 1, 1, 50000, 30000, " & T & ", " & T & ", " & T & ")")
+        gstrTsutiDenpyo = "jyu"
+        Using f As New FRM_F81_001, dlg As New ModalCatcher
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of CheckBox)(f, "chkApplying").Checked = False
+            Ctl(Of CheckBox)(f, "chkBack").Checked = True
+            Ctl(Of CheckBox)(f, "chkApproverSub").Checked = True
+            Click(f, "btnKensaku")
+            Assert.That(Listed(f), [Is].EqualTo({"0|||営業 四郎|差戻|1|4", "0|||営業 五郎|差戻|4|4"}), "A1 is the first approver of S2's orders (main) and of S3's (sub)")
+            Click(f, "btnAllApproval")
+            Assert.That(Listed(f), [Is].EqualTo({"4|承認|宛先 無|営業 四郎|差戻|1|4", "4|承認|宛先 無|営業 五郎|差戻|4|4"}))
+            Assert.That(dlg.Messages, [Is].Empty)
+        End Using
+    End Sub
+
+    <Test>
     Public Sub MailCheck_WithoutSmtpSettings_IsRefused()
         gunySMTP_SERVER = ""
         Using f = OpenAndSearch("jyu"), dlg As New ModalCatcher
