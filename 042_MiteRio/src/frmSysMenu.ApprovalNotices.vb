@@ -257,8 +257,10 @@ Partial Public Class frmSysMenu
             End If
 
             For i As Integer = 0 To 5
-                ' Slots left Nothing are ignored by Controls.Remove.
+                ' Slots left Nothing are ignored by Controls.Remove. The rest are disposed too, since
+                ' SyouninTsuti makes new labels.
                 Me.pnlInfoMain.Controls.Remove(ApproveLinkLabel(i))
+                If ApproveLinkLabel(i) IsNot Nothing Then ApproveLinkLabel(i).Dispose()
             Next
 
             ' Each refresh rebuilds the list from the panel's top-left corner.

@@ -172,6 +172,21 @@ Public Class MenuTests
     End Sub
 
     <Test>
+    Public Sub Notices_HourlyRefresh_DisposesTheApprovalLabelsItReplaces()
+        Using f = OpenMenu(), dlg As New ModalCatcher
+            Dim tick = GetType(frmSysMenu).GetMethod("Timer1_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dim pnl = Ctl(f, "pnlInfoMain")
+            tick.Invoke(f, {f, EventArgs.Empty})
+            Dim first = pnl.Controls.Cast(Of Control).ToList()
+            Assert.That(first, Has.Some.Property("Text").EndsWith("件の見積伝票が承認待ちです。"))
+            tick.Invoke(f, {f, EventArgs.Empty})
+            Assert.That(first.Where(Function(c) Not c.IsDisposed Or pnl.Controls.Contains(c)), [Is].Empty, "the first refresh's labels are gone")
+            Assert.That(pnl.Controls.Cast(Of Control).Select(Function(c) c.Text), Has.Some.EndsWith("件の見積伝票が承認待ちです。"))
+            Assert.That(dlg.Messages, [Is].Empty)
+        End Using
+    End Sub
+
+    <Test>
     Public Sub TerminalState_ClearsOneOtherTerminal_WithItsPrograms()
         Sql("DELETE FROM C01_TANMATU WHERE RISID = 'PC02'")
         Sql("INSERT INTO C01_TANMATU (RISID, ACTKBN, TANID, KAISYA_CD, INPMAN) VALUES ('PC02', 1, 'PC02', '0001', '0002')")
